@@ -1,0 +1,55 @@
+Partial Class frmEditAzione
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cmbDutchingTipoQuote As ComboBox
+    Friend WithEvents lblTipoDutching As Label
+    Friend WithEvents CmbTipoDutching As ComboBox
+    Friend WithEvents chkInvertiDutching As CheckBox
+    Friend WithEvents Label14 As Label
+    Friend WithEvents cmbCriterioSelezioniDutching As ComboBox
+    Friend WithEvents lblstakedutching As Label
+    Friend WithEvents BtnSelNessuna As Button
+    Friend WithEvents BtnSelTutte As Button
+    Friend WithEvents lblNotaDutching As Label
+    Friend WithEvents chkAutoRename As CheckBox
+    Friend WithEvents gbSottoTipoCanc As GroupBox
+    Friend WithEvents rbNonAbbIntegre As RadioButton
+    Friend WithEvents rbNonAbbTutte As RadioButton
+    Friend WithEvents rbNonAbbinateParz As RadioButton
+    Friend WithEvents chkEmailSintesi As CheckBox
+    Friend WithEvents gbStatoRegola As GroupBox
+    Friend WithEvents rbRegolaAttiva As RadioButton
+    Friend WithEvents rbRegolaDisattiva As RadioButton
+    Friend WithEvents TP11_Stored_Values As TabPage
+    Friend WithEvents Panel_Stored_Values As Panel
+    Friend WithEvents gbSV As GroupBox
+    Friend WithEvents rbSV_Mercato As RadioButton
+    Friend WithEvents rbSV_Selezione As RadioButton
+    Friend WithEvents chkSVTutteSel As CheckBox
+    Friend WithEvents txtSVNome As TextBox
+    Friend WithEvents lblNomeValSV As Label
+    Friend WithEvents CmbTipoSVSelezione As ComboBox
+    Friend WithEvents cmbTipoSVMercato As ComboBox
+    Friend WithEvents txtNotaSV As TextBox
+    Friend WithEvents lblNotaSV As Label
+    Friend WithEvents gbSVFisso As GroupBox
+    Friend WithEvents rbSVTipoDec As RadioButton
+    Friend WithEvents rbSVTipoInt As RadioButton
+    Friend WithEvents rbSVTipoSTR As RadioButton
+    Friend WithEvents txtSVValore As TextBox
+    Friend WithEvents NUD_SV_Int As NumericUpDown
+    Friend WithEvents lblFormulaSV As Label
+    Friend WithEvents txtFormulaSV As TextBox
+    Friend WithEvents GroupBox6 As GroupBox
+    Friend WithEvents rbTutteLeSelezioni As RadioButton
+    Friend WithEvents rbSelezioneIndicata As RadioButton
+    Friend WithEvents RangeQuoteCancella As ctlRangeQuote
+    Friend WithEvents CmbDeltaTipoTrading As ComboBox
+    Friend WithEvents Label19 As Label
+    Friend WithEvents CmbDeltaTipoAttivaA As ComboBox
+    Friend WithEvents CmbDeltaTipoPiazzaA As ComboBox
+    Friend WithEvents NUD_Dec_Attiva_A As NumericUpDown
+    Friend WithEvents NUD_NR_RIP As NumericUpDown
+    Friend WithEvents chkRipetiSuccesso As CheckBox
+    Friend WithEvents cmbPersistenzaDutching As ComboBox
+End Class

@@ -1,0 +1,49 @@
+Partial Class frmEventi
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents MKTCH_ApriMerc As ColumnHeader
+    Friend WithEvents ImageList1 As ImageList
+    Friend WithEvents MKTCH_VincentelQPunta As ColumnHeader
+    Friend WithEvents MKTCH_BookPunta As ColumnHeader
+    Friend WithEvents MKTCH_BookBanca As ColumnHeader
+    Friend WithEvents MKTCH_VincenteQBanca As ColumnHeader
+    Friend WithEvents MKTCH_Vincente As ColumnHeader
+    Friend WithEvents picEvento As PictureBox
+    Friend WithEvents BtnAddMonitor As Button
+    Friend WithEvents Tab_Nazioni As TabPage
+    Friend WithEvents listaNazioni As ListView
+    Friend WithEvents CH_Naz As ColumnHeader
+    Friend WithEvents BtnNeNaz As Button
+    Friend WithEvents BtnTuNaz As Button
+    Friend WithEvents BtnNazioniEuropa As Button
+    Friend WithEvents CHNome As ColumnHeader
+    Friend WithEvents BtnlNazSudAmerica As Button
+    Friend WithEvents BtnNazioniCAm As Button
+    Friend WithEvents BtnNazioniAfrica As Button
+    Friend WithEvents BtnNazioniAsia As Button
+    Friend WithEvents chkAggNazioni As CheckBox
+    Friend WithEvents BtnNazNordAm As Button
+    Friend WithEvents BtnNazOceania As Button
+    Friend WithEvents cmbSport As ComboBox
+    Friend WithEvents gbInGioco As GroupBox
+    Friend WithEvents ContextMenuStrip1 As ContextMenuStrip
+    Friend WithEvents FiltraEventiPerQuestaNazioneToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents AzzeraFiltroNazioniToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents cmbOperativita As ComboBox
+    Friend WithEvents MKTCH_ORDATT As ColumnHeader
+    Friend WithEvents MKTCH_ORDESEG As ColumnHeader
+    Friend WithEvents MKTCH_ORDPART As ColumnHeader
+    Friend WithEvents CHTipster As ColumnHeader
+    Friend WithEvents Tab_Competizioni As TabPage
+    Friend WithEvents ListaCompetizioni As ListView
+    Friend WithEvents ColumnHeader1 As ColumnHeader
+    Friend WithEvents ColumnHeader2 As ColumnHeader
+    Friend WithEvents BtnNeComp As Button
+    Friend WithEvents BtnTuComp As Button
+    Friend WithEvents AzzeraFiltroCompetizioniToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents FiltraEventiPerQuestaCompetizioneToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents TSMI_Sep2 As ToolStripSeparator
+    Friend WithEvents BtnSelPrefTutti As Button
+    Friend WithEvents MKTCH_PL As ColumnHeader
+    Friend WithEvents CHPREF_Paese As ColumnHeader
+End Class

@@ -1,0 +1,55 @@
+Partial Class frmEventi
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents CHPREF_Competizione As ColumnHeader
+    Friend WithEvents btnPreferiti As Button
+    Friend WithEvents CHPREF_Note As ColumnHeader
+    Friend WithEvents BtnNotaPref As Button
+    Friend WithEvents lbloperativita As Label
+    Friend WithEvents lblsport As Label
+    Friend WithEvents SplitContainer2 As SplitContainer
+    Friend WithEvents lvOverUnder As ListView
+    Friend WithEvents CHOU As ColumnHeader
+    Friend WithEvents CHOU05 As ColumnHeader
+    Friend WithEvents CHOU15 As ColumnHeader
+    Friend WithEvents CHOU25 As ColumnHeader
+    Friend WithEvents CHOU35 As ColumnHeader
+    Friend WithEvents CHOU45 As ColumnHeader
+    Friend WithEvents CHOU55 As ColumnHeader
+    Friend WithEvents CHOU65 As ColumnHeader
+    Friend WithEvents CHOU75 As ColumnHeader
+    Friend WithEvents CHOU85 As ColumnHeader
+    Friend WithEvents DateTimePicker1 As DateTimePicker
+    Friend WithEvents MKTCH_BETTINGTYPE As ColumnHeader
+    Friend WithEvents lblRaggruppa As Label
+    Friend WithEvents cmbRaggruppa As ComboBox
+    Friend WithEvents chkHotEvents As CheckBox
+    Friend WithEvents lblHotEvents As Label
+    Friend WithEvents BtnRemovePref As Button
+    Friend WithEvents Tab_Palinsesto As TabPage
+    Friend WithEvents StatusStrip1 As StatusStrip
+    Friend WithEvents TSL_Sports As ToolStripStatusLabel
+    Friend WithEvents TSL_Eventi As ToolStripStatusLabel
+    Friend WithEvents TSL_Mercati As ToolStripStatusLabel
+    Friend WithEvents ToolStrip1 As ToolStrip
+    Friend WithEvents TSB_ExpandAll As ToolStripButton
+    Friend WithEvents TSB_CollapseAll As ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents TSB_AddPref As ToolStripButton
+    Friend WithEvents TSB_AddMonitor As ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As ToolStripSeparator
+    Friend WithEvents TS_TEXT As ToolStripTextBox
+    Friend WithEvents TSB_SEARCH As ToolStripButton
+    Friend WithEvents TSB_SearchNext As ToolStripButton
+    Friend WithEvents TreeView1 As TreeView
+    Friend WithEvents lblLoading As Label
+    Friend WithEvents ContextMenu_TipiMKT As ContextMenuStrip
+    Friend WithEvents MKTCH_Liq As ColumnHeader
+    Friend WithEvents TSMI_Sep1 As ToolStripSeparator
+    Friend WithEvents FiltroRisultatiTSMI As ToolStripMenuItem
+    Friend WithEvents TSMI_Ris_0_0 As ToolStripMenuItem
+    Friend WithEvents TSMI_Ris_1_0 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As ToolStripSeparator
+    Friend WithEvents SelezionaTuttiToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents AzzeraTSMI As ToolStripMenuItem
+End Class

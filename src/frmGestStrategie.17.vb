@@ -1,0 +1,4 @@
+Partial Public Class frmGestStrategie
+    Inherits System.Windows.Forms.Form
+
+End Class

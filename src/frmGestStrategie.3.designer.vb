@@ -1,0 +1,4 @@
+Partial Class frmGestStrategie
+    Inherits System.Windows.Forms.Form
+
+End Class

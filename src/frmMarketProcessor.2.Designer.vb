@@ -1,0 +1,51 @@
+Partial Class frmMarketProcessor
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lvProcessori As ListView
+    Friend WithEvents SplitContainer1 As SplitContainer
+    Friend WithEvents ToolStrip1 As ToolStrip
+    Friend WithEvents TSB_Nuovo As ToolStripButton
+    Friend WithEvents TSB_Elimina As ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents TSB_Avvia As ToolStripButton
+    Friend WithEvents TSB_Arresta As ToolStripButton
+    Friend WithEvents StatusStrip1 As StatusStrip
+    Friend WithEvents TSL_Quanti As ToolStripStatusLabel
+    Friend WithEvents CHName As ColumnHeader
+    Friend WithEvents CHStatus As ColumnHeader
+    Friend WithEvents TS_Ontop As ToolStripButton
+    Friend WithEvents CmbFiltriPredefiniti As ComboBox
+    Friend WithEvents TabControl1 As TabControl
+    Friend WithEvents TP_Parametri As TabPage
+    Friend WithEvents TP_Log As TabPage
+    Friend WithEvents Label2 As Label
+    Friend WithEvents lvLog As ListView
+    Friend WithEvents ColumnHeader1 As ColumnHeader
+    Friend WithEvents ColumnHeader2 As ColumnHeader
+    Friend WithEvents lblTipoEvento As Label
+    Friend WithEvents CmbTipoEvento As ComboBox
+    Friend WithEvents Timer1 As Timer
+    Friend WithEvents TSB_ArrestaTutti As ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As ToolStripSeparator
+    Friend WithEvents TextBox1 As TextBox
+    Friend WithEvents Label3 As Label
+    Friend WithEvents gbStrategia As GroupBox
+    Friend WithEvents lblStrategia As Label
+    Friend WithEvents BtnSelStrat As Button
+    Friend WithEvents ContextMenuStrip1 As ContextMenuStrip
+    Friend WithEvents lblNMKTMAX As Label
+    Friend WithEvents NUD_MaxNMKT As NumericUpDown
+    Friend WithEvents cmbDurataInrRif As ComboBox
+    Friend WithEvents Label4 As Label
+    Friend WithEvents TSB_FiltroMercati As ToolStripButton
+    Friend WithEvents TSB_Monitor As ToolStripButton
+    Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+    Friend WithEvents Label5 As Label
+    Friend WithEvents cmbInizioTraOre As ComboBox
+    Friend WithEvents TSL_Simulazione As ToolStripStatusLabel
+    Friend WithEvents HelpProvider1 As HelpProvider
+    Friend WithEvents chkSostituisciStrat As CheckBox
+    Friend WithEvents TSB_Clone As ToolStripButton
+    Friend WithEvents lbltest As Label
+    Friend WithEvents TSB_FermaTutte As ToolStripButton
+End Class

@@ -1,0 +1,49 @@
+Partial Class frmMercato
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents LVCasi As ListView
+    Friend WithEvents CHSelVincente As ColumnHeader
+    Friend WithEvents CHProfittoL As ColumnHeader
+    Friend WithEvents CHProfittoN As ColumnHeader
+    Friend WithEvents TSB_Centra As ToolStripDropDownButton
+    Friend WithEvents TS_Liquidita As ToolStripStatusLabel
+    Friend WithEvents TP_LogEventi As TabPage
+    Friend WithEvents lvLog As ListView
+    Friend WithEvents CH_LOG_Contatore As ColumnHeader
+    Friend WithEvents CH_LOG_DataOra As ColumnHeader
+    Friend WithEvents CH_LOG_Descrizione As ColumnHeader
+    Friend WithEvents CH_LOG_Conferma As ColumnHeader
+    Friend WithEvents ToolStrip1 As ToolStrip
+    Friend WithEvents TS_BTN_Cashout As ToolStripButton
+    Friend WithEvents PanelScore As Panel
+    Friend WithEvents TSB_Statistiche As ToolStripButton
+    Friend WithEvents TSB_Video As ToolStripButton
+    Friend WithEvents pichome As PictureBox
+    Friend WithEvents picaway As PictureBox
+    Friend WithEvents TSBFormazioni As ToolStripButton
+    Friend WithEvents lblPossesso As Label
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents TSB_Animazione As ToolStripButton
+    Friend WithEvents OpenFileDialog1 As OpenFileDialog
+    Friend WithEvents PanelRaceTime As Panel
+    Friend WithEvents TSB_AddMonitorMercati As ToolStripDropDownButton
+    Friend WithEvents TSL_CashoutTot As ToolStripLabel
+    Friend WithEvents CHNonAbb As ColumnHeader
+    Friend WithEvents CHAbb As ColumnHeader
+    Friend WithEvents HelpProvider1 As HelpProvider
+    Friend WithEvents TP_InAttesa As TabPage
+    Friend WithEvents lvPending As ListView
+    Friend WithEvents CHAttesaTipologia As ColumnHeader
+    Friend WithEvents CHAttesaData As ColumnHeader
+    Friend WithEvents CHAttesaStake As ColumnHeader
+    Friend WithEvents CHAttesaPAtt As ColumnHeader
+    Friend WithEvents CHAttesaPEsec As ColumnHeader
+    Friend WithEvents CHAttesaSelezione As ColumnHeader
+    Friend WithEvents CHAttesaColore As ColumnHeader
+    Friend WithEvents CHAttesaIdRif As ColumnHeader
+    Friend WithEvents CHAttesaCancella As ColumnHeader
+    Friend WithEvents CHAttesaSmart As ColumnHeader
+    Friend WithEvents CHAttesaInsegui As ColumnHeader
+    Friend WithEvents ToolStripButton1 As ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As ToolStripSeparator
+End Class

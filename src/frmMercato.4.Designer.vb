@@ -1,0 +1,53 @@
+Partial Class frmMercato
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents OrdinaPerQuotaPuntaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents OrdinaPerPosizioneBetfairToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents OrdinaPerQuotaBancaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents OrdinaPerAbbinateToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents TSB_Info As ToolStripDropDownButton
+    Friend WithEvents rbProponi As RadioButton
+    Friend WithEvents rbAbbina As RadioButton
+    Friend WithEvents lvOrdini As ListView
+    Friend WithEvents CHBetId As ColumnHeader
+    Friend WithEvents CHSelezione As ColumnHeader
+    Friend WithEvents CHTipo As ColumnHeader
+    Friend WithEvents CHPersist As ColumnHeader
+    Friend WithEvents CHDataInser As ColumnHeader
+    Friend WithEvents CHQuotaRich As ColumnHeader
+    Friend WithEvents CHStake As ColumnHeader
+    Friend WithEvents CHStato As ColumnHeader
+    Friend WithEvents CHStakeEs As ColumnHeader
+    Friend WithEvents CHQuotaMedEs As ColumnHeader
+    Friend WithEvents CHStakeRim As ColumnHeader
+    Friend WithEvents CHseVince As ColumnHeader
+    Friend WithEvents CHsePerde As ColumnHeader
+    Friend WithEvents CHCancella As ColumnHeader
+    Friend WithEvents CHEdit As ColumnHeader
+    Friend WithEvents CHParzABB As ColumnHeader
+    Friend WithEvents DDB_Grafici As ToolStripDropDownButton
+    Friend WithEvents GraficiMercatoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CandlestickSelezioniToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RadioButton10 As RadioButton
+    Friend WithEvents RadioButton9 As RadioButton
+    Friend WithEvents RadioButton8 As RadioButton
+    Friend WithEvents CHQMP As ColumnHeader
+    Friend WithEvents CHSP As ColumnHeader
+    Friend WithEvents CHQMB As ColumnHeader
+    Friend WithEvents CHSB As ColumnHeader
+    Friend WithEvents UltimaQuotaScambiataToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PanelScoreTennis As Panel
+    Friend WithEvents lblHomeTennis As Label
+    Friend WithEvents PbServingA As PictureBox
+    Friend WithEvents PbServingH As PictureBox
+    Friend WithEvents lblAwayTennis As Label
+    Friend WithEvents lblTennisPuntiA As Label
+    Friend WithEvents lblTennisPuntiH As Label
+    Friend WithEvents lblSet3A As Label
+    Friend WithEvents lblSet3H As Label
+    Friend WithEvents lblSet2A As Label
+    Friend WithEvents lblSet2H As Label
+    Friend WithEvents lblSet1A As Label
+    Friend WithEvents lblSet1H As Label
+    Friend WithEvents lblSet5A As Label
+End Class

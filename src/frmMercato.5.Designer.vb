@@ -1,0 +1,49 @@
+Partial Class frmMercato
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lblSet5H As Label
+    Friend WithEvents lblSet4A As System.Windows.Forms.Label
+    Friend WithEvents lblSet4H As System.Windows.Forms.Label
+    Friend WithEvents lblset5 As System.Windows.Forms.Label
+    Friend WithEvents lblset4 As System.Windows.Forms.Label
+    Friend WithEvents lblset3 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lblset1 As System.Windows.Forms.Label
+    Friend WithEvents lblset2 As System.Windows.Forms.Label
+    Friend WithEvents lblStatusTennis As Label
+    Friend WithEvents TSMI_VaiEvento As ToolStripMenuItem
+    Friend WithEvents btnCompetizione As Button
+    Friend WithEvents chkNascondiRisImposs As CheckBox
+    Friend WithEvents DUDBanca As DomainUpDown
+    Friend WithEvents chkSovrascriviB As CheckBox
+    Friend WithEvents DUDPunta As DomainUpDown
+    Friend WithEvents chkSovrascriviP As CheckBox
+    Friend WithEvents ToolStripSeparator4 As ToolStripSeparator
+    Friend WithEvents AscendenteToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents DiscendenteToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents BtnCloseStakes As Button
+    Friend WithEvents TSB_Tipsters As ToolStripButton
+    Friend WithEvents TP_EqPrices As TabPage
+    Friend WithEvents lvQuoteEq As ListView
+    Friend WithEvents CHMercato As ColumnHeader
+    Friend WithEvents CHQPEQ As ColumnHeader
+    Friend WithEvents CHQBEQ As ColumnHeader
+    Friend WithEvents CHSel As ColumnHeader
+    Friend WithEvents CHQP As ColumnHeader
+    Friend WithEvents CHQB As ColumnHeader
+    Friend WithEvents TSLINPLAY As ToolStripLabel
+    Friend WithEvents TSSEP_INGIOCO As ToolStripSeparator
+    Friend WithEvents chkOrdinaGridAuto As CheckBox
+    Friend WithEvents TSDD_QuoteVirtuali As ToolStripDropDownButton
+    Friend WithEvents TSMI_QuoteVirtuali_SI As ToolStripMenuItem
+    Friend WithEvents TSMI_QuoteVirtuali_NO As ToolStripMenuItem
+    Friend WithEvents CHAttesaEdit As ColumnHeader
+    Friend WithEvents TSB_Abbinate As ToolStripButton
+    Friend WithEvents TP_ValoriMemorizzati As TabPage
+    Friend WithEvents lvStoredValues As ListView
+    Friend WithEvents CHMercatoSel As ColumnHeader
+    Friend WithEvents CHNomeSV As ColumnHeader
+    Friend WithEvents CHValoreSV As ColumnHeader
+    Friend WithEvents CHNotaSV As ColumnHeader
+    Friend WithEvents CHTipoSV As ColumnHeader
+End Class

@@ -1,0 +1,50 @@
+Partial Class frmMercato
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TSB_SI3 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TSB_SI4 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TSB_SI5 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TP_Stats As System.Windows.Forms.TabPage
+    Friend WithEvents PicStats As System.Windows.Forms.PictureBox
+    Friend WithEvents lblInfo As System.Windows.Forms.Label
+    Friend WithEvents lvH2H As ListView
+    Friend WithEvents CH_H2H_Data As ColumnHeader
+    Friend WithEvents CH_H2H_Home As ColumnHeader
+    Friend WithEvents CH_H2H_Away As ColumnHeader
+    Friend WithEvents CH_H2H_Ris As ColumnHeader
+    Friend WithEvents CH_H2H_Luogo As ColumnHeader
+    Friend WithEvents splitContStatistiche As SplitContainer
+    Friend WithEvents lblH2H As Label
+    Friend WithEvents CH_H2H_competition As ColumnHeader
+    Friend WithEvents CHDataEsec As ColumnHeader
+    Friend WithEvents AltriMercati_CMS As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents BtnTipoMercato As Button
+    Friend WithEvents TableLayoutPanel_Ladders As NoScrollTableLayoutPanel
+    Friend WithEvents TS_HiddenRunners As ToolStrip
+    Friend WithEvents CHDataOraSV As ColumnHeader
+    Friend WithEvents CHModDaSV As ColumnHeader
+    Friend WithEvents ContextMenuVisibilita As ContextMenuStrip
+    Friend WithEvents BarraPulsantiTSMI As ToolStripMenuItem
+    Friend WithEvents BarraTempoTSMI As ToolStripMenuItem
+    Friend WithEvents BarraRisultatoTSMI As ToolStripMenuItem
+    Friend WithEvents BarraProbabilitàTSMI As ToolStripMenuItem
+    Friend WithEvents PanelProb As Panel
+    Friend WithEvents BarraDiStatoTSMI As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As ToolStripSeparator
+    Friend WithEvents AttivaTutteTSMI As ToolStripMenuItem
+    Friend WithEvents DisattivaTutteTSMI As ToolStripMenuItem
+    Friend WithEvents picFlag As PictureBox
+    Friend WithEvents BtnOpzioniGriglia As Button
+    Friend WithEvents BtnTopMost As Button
+    Friend WithEvents TP_Traderscopio As TabPage
+    Friend WithEvents TSB_Opzioni As ToolStripButton
+    Friend WithEvents lblSet As Label
+    Friend WithEvents lblTennisSet As Label
+    Friend WithEvents lblTennisSetA As Label
+    Friend WithEvents lblTennisSetH As Label
+    Friend WithEvents ToolStrip_VM As ToolStrip
+    Friend WithEvents TSB_VM_DeleteAll As ToolStripButton
+    Friend WithEvents TSB_VM_DeleteSelected As ToolStripButton
+    Friend WithEvents TSDD_MercatiMonitorati As ToolStripDropDownButton
+    Friend WithEvents TSL_BetDelayModels As ToolStripStatusLabel
+End Class

@@ -1,0 +1,55 @@
+Partial Class frmMonitorMercati
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lvmonitor As System.Windows.Forms.ListView
+    Friend WithEvents CHEVENTO As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHINGIOCO As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHSTATO As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHBOOKP As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHBOOKB As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHVOLUME As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHMINPL As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHMAXPL As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHPL As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHDATAINI As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHNONABB As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHABB As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHRIS As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHLASTAGG As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents TSB_Delete As System.Windows.Forms.ToolStripButton
+    Friend WithEvents CHMKT As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHCASHOUT As System.Windows.Forms.ColumnHeader
+    Friend WithEvents TSB_EliminaChiusi As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TSB_ApriMercato As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents TSS_lblContaMercati As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents TSS_lblTimer As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents CHStrategia As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TSB_ApplicaStrat As System.Windows.Forms.ToolStripButton
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents TSB_AnnullaStrategia As System.Windows.Forms.ToolStripButton
+    Friend WithEvents CHStratStato As System.Windows.Forms.ColumnHeader
+    Friend WithEvents TSB_Restart As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TSB_Stop As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TSB_Cashout_Globale As ToolStripButton
+    Friend WithEvents TSS_lblMercatiChiusi As ToolStripStatusLabel
+    Friend WithEvents TSB_Seleziona_Tutti As ToolStripButton
+    Friend WithEvents CHTime As ColumnHeader
+    Friend WithEvents TSL_Cashout As ToolStripLabel
+    Friend WithEvents HelpProvider1 As HelpProvider
+    Friend WithEvents CHStratLog As ColumnHeader
+    Friend WithEvents MenuStrategie As ContextMenuStrip
+    Friend WithEvents CHSPORT As ColumnHeader
+    Friend WithEvents TSB_Dettagli As ToolStripButton
+    Friend WithEvents TSB_OnTop As ToolStripButton
+    Friend WithEvents ToolStripSeparator8 As ToolStripSeparator
+    Friend WithEvents TSDD_ColonneAttive As ToolStripDropDownButton
+    Friend WithEvents ToolStripSeparator9 As ToolStripSeparator
+    Friend WithEvents CHABBPARZ As ColumnHeader
+    Friend WithEvents CHDELAY As ColumnHeader
+    Friend WithEvents CHTR As ColumnHeader
+End Class

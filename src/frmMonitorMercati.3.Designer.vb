@@ -1,0 +1,51 @@
+Partial Class frmMonitorMercati
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents CHSL As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents EliminaMercatoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ApriMercatoTSMI As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SelezionaTuttiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EliminaChiusiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents TS_Sep_Dettagli As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AvviaStrategiaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ArrestaStrategiaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AnnullaStrategiaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CopiaLaTabellaNegliAppuntiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CancellaLeMieScommesseNonAbbinateToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CHDataCH As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHWinner As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColonneVisualizzateToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CHFormula1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHFormula2 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHFormula3 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents TSDD_Annulla As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents AnnullaTutteTSMI As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSDD_Arresta As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents ArrestaTutteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ApriMercatoLadderTSMI As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents TSB_Book As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmbSelezioni As System.Windows.Forms.ComboBox
+    Friend WithEvents CHSel1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHSel2 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHSel3 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHSel4 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHSel5 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHHT As System.Windows.Forms.ColumnHeader
+    Friend WithEvents DettagliCoinvolgimentoInStrategiaTSMI As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSL_AutoRemove_Descr As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents CHCompetition As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHNota As ColumnHeader
+    Friend WithEvents ToolStripMenuItem3 As ToolStripSeparator
+    Friend WithEvents EditaNotaMercatoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ChiudiMercatoTSMI As ToolStripMenuItem
+    Friend WithEvents ApriFinestraMercatoTraderscopioTSMI As ToolStripMenuItem
+    Friend WithEvents TSL_MaxPL As ToolStripStatusLabel
+    Friend WithEvents TSL_MinPL As ToolStripStatusLabel
+    Friend WithEvents CHLastSusp As ColumnHeader
+End Class

@@ -1,0 +1,50 @@
+Partial Class frmOpzioni
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents chkSuonaMatchedMon As CheckBox
+    Friend WithEvents chkSuonaPartMatchedMON As CheckBox
+    Friend WithEvents chkSuonaGoalMon As CheckBox
+    Friend WithEvents ChkSuonaPlacedMon As CheckBox
+    Friend WithEvents ChkSuonaCancelledMon As CheckBox
+    Friend WithEvents ChkSuonaMKTSuspendedMon As CheckBox
+    Friend WithEvents ChkSuonaMKTClosedMon As CheckBox
+    Friend WithEvents ChkSuonaInplayMon As CheckBox
+    Friend WithEvents chkUQSNomeSel As CheckBox
+    Friend WithEvents GroupBox24 As GroupBox
+    Friend WithEvents lblValuta3 As Label
+    Friend WithEvents Label33 As Label
+    Friend WithEvents chkCancellaScVoid As CheckBox
+    Friend WithEvents GroupBox26 As GroupBox
+    Friend WithEvents GroupBox25 As GroupBox
+    Friend WithEvents GroupBox27 As GroupBox
+    Friend WithEvents txtTelegram As TextBox
+    Friend WithEvents lblIDTelegram As Label
+    Friend WithEvents chkMessaggiAutomazione As CheckBox
+    Friend WithEvents GroupBox28 As GroupBox
+    Friend WithEvents NUD_MonitorMkt As NumericUpDown
+    Friend WithEvents Label35 As Label
+    Friend WithEvents Label36 As Label
+    Friend WithEvents GroupBox29 As GroupBox
+    Friend WithEvents BtnNeColSR As Button
+    Friend WithEvents BtnTuColSR As Button
+    Friend WithEvents GroupBox30 As GroupBox
+    Friend WithEvents Label38 As Label
+    Friend WithEvents Label37 As Label
+    Friend WithEvents chkCashoutPercBook As CheckBox
+    Friend WithEvents BtnDefaultBeep1 As Button
+    Friend WithEvents BtnDefaultBeep8 As Button
+    Friend WithEvents BtnDefaultBeep2 As Button
+    Friend WithEvents BtnDefaultFemale1 As Button
+    Friend WithEvents BtnDefaultFemale8 As Button
+    Friend WithEvents BtnDefaultMale8 As Button
+    Friend WithEvents BtnDefaultFemale2 As Button
+    Friend WithEvents BtnDefaultMale2 As Button
+    Friend WithEvents BtnDefaultFemale6 As Button
+    Friend WithEvents BtnDefaultMale6 As Button
+    Friend WithEvents BtnDefaultBeep6 As Button
+    Friend WithEvents BtnDefaultFemale5 As Button
+    Friend WithEvents BtnDefaultMale5 As Button
+    Friend WithEvents BtnDefaultBeep5 As Button
+    Friend WithEvents BtnDefaultFemale3 As Button
+    Friend WithEvents BtnDefaultMale3 As Button
+End Class

@@ -1,0 +1,57 @@
+Partial Class frmOpzioni
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents BtnDefaultBeep12 As Button
+    Friend WithEvents BtnTest12 As Button
+    Friend WithEvents lblwav12 As Label
+    Friend WithEvents BtnSelFileWav12 As Button
+    Friend WithEvents GroupBox35 As GroupBox
+    Friend WithEvents BtnDefaultBeep11 As Button
+    Friend WithEvents BtnTest11 As Button
+    Friend WithEvents lblwav11 As Label
+    Friend WithEvents BtnSelFileWav11 As Button
+    Friend WithEvents chkSuonaAccountDown As CheckBox
+    Friend WithEvents chkSuonaAccountUp As CheckBox
+    Friend WithEvents chkAddToMonitorOnBet As CheckBox
+    Friend WithEvents Label21 As Label
+    Friend WithEvents NUD_MonitorAutoRemove As NumericUpDown
+    Friend WithEvents Label19 As Label
+    Friend WithEvents chkMonitorAutoRemove As CheckBox
+    Friend WithEvents Label22 As Label
+    Friend WithEvents rbCSZoomAuto2 As RadioButton
+    Friend WithEvents rbCSZoomAuto1 As RadioButton
+    Friend WithEvents rbCSZoomAuto0 As RadioButton
+    Friend WithEvents GroupBox37 As GroupBox
+    Friend WithEvents Label25 As Label
+    Friend WithEvents rbLinZoomAuto2 As RadioButton
+    Friend WithEvents rbLinZoomAuto1 As RadioButton
+    Friend WithEvents rbLinZoomAuto0 As RadioButton
+    Friend WithEvents CmbChartFreq As ComboBox
+    Friend WithEvents Label32 As Label
+    Friend WithEvents cmbPreselTabLadder As ComboBox
+    Friend WithEvents Label34 As Label
+    Friend WithEvents GroupBox38 As GroupBox
+    Friend WithEvents CmbSecondiRTCharts As ComboBox
+    Friend WithEvents chkRealTimeChartVol As CheckBox
+    Friend WithEvents Label39 As Label
+    Friend WithEvents CmbRSI As ComboBox
+    Friend WithEvents chkGrigliaNascSel As CheckBox
+    Friend WithEvents chkBarraPulsanti As CheckBox
+    Friend WithEvents chkBarraStato As CheckBox
+    Friend WithEvents chkBarraProb As CheckBox
+    Friend WithEvents ChkRigaTitoliGriglia As CheckBox
+    Friend WithEvents chkGridColPulsCandle As CheckBox
+    Friend WithEvents lblOffsetScalper As Label
+    Friend WithEvents Label42 As Label
+    Friend WithEvents Label43 As Label
+    Friend WithEvents NUD_Scalper_Lay As NumericUpDown
+    Friend WithEvents Label41 As Label
+    Friend WithEvents Label40 As Label
+    Friend WithEvents NUD_Scalper_Back As NumericUpDown
+    Friend WithEvents chkOverUnderSR As CheckBox
+    Friend WithEvents GroupBox22 As GroupBox
+    Friend WithEvents Button10 As Button
+    Friend WithEvents Button9 As Button
+    Friend WithEvents Button8 As Button
+    Friend WithEvents Label7 As Label
+End Class

@@ -1,0 +1,53 @@
+Partial Class frmOpzioni
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Button7 As System.Windows.Forms.Button
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Button6 As System.Windows.Forms.Button
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents Button5 As System.Windows.Forms.Button
+    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents chkGrigliaPrevisioneEsito As CheckBox
+    Friend WithEvents gbSchedeFMKT As GroupBox
+    Friend WithEvents chkFMKTSchedaStatistiche As CheckBox
+    Friend WithEvents chkFMKTSchedaLadder As CheckBox
+    Friend WithEvents chkFMKTSchedaTradescopio As CheckBox
+    Friend WithEvents rbOpenTraderscopio As RadioButton
+    Friend WithEvents chkFMKTSchedaLog As CheckBox
+    Friend WithEvents chkFMKTSchedaRiepilogo As CheckBox
+    Friend WithEvents chkFMKTPredictor As CheckBox
+    Friend WithEvents chkFMKTPending As CheckBox
+    Friend WithEvents NUD_Race_Time As NumericUpDown
+    Friend WithEvents lvRaceTimes As ListView
+    Friend WithEvents ColumnHeader9 As ColumnHeader
+    Friend WithEvents ColumnHeader10 As ColumnHeader
+    Friend WithEvents chkPanel1R As CheckBox
+    Friend WithEvents chkPanel3R As CheckBox
+    Friend WithEvents GroupBox39 As GroupBox
+    Friend WithEvents TS_Ladder1ROrder As ToolStrip
+    Friend WithEvents TSL_Ladder_1R_Pos As ToolStripLabel
+    Friend WithEvents TSL_Ladder_1R_Wom As ToolStripLabel
+    Friend WithEvents TSL_Ladder_1R_LTP As ToolStripLabel
+    Friend WithEvents TSL_Ladder_1R_Matched As ToolStripLabel
+    Friend WithEvents Label44 As Label
+    Friend WithEvents lv_ColonneSR As ListView
+    Friend WithEvents CH_ColSelCOLONNA As ColumnHeader
+    Friend WithEvents BtnDownColSR As Button
+    Friend WithEvents chkColSRDefault As CheckBox
+    Friend WithEvents gb_Colonna_CO_Ladder As GroupBox
+    Friend WithEvents rbLadderColCash_Distr As RadioButton
+    Friend WithEvents rbLadderColCash_sel As RadioButton
+    Friend WithEvents chkCOAltraSel As CheckBox
+    Friend WithEvents chkConfermaScomm As CheckBox
+    Friend WithEvents BtnDefaultGen As Button
+    Friend WithEvents BtnDefaultMkt As Button
+    Friend WithEvents BtnDefaultLive As Button
+    Friend WithEvents BtnDefaultBF As Button
+    Friend WithEvents BtnDefaultGrid As Button
+    Friend WithEvents BtnDefaultTrading As Button
+    Friend WithEvents BtnDefaultCO As Button
+    Friend WithEvents BtnDefaultGrafici As Button
+    Friend WithEvents BtnDefaultLadder As Button
+    Friend WithEvents cmbConfigurazioni As ComboBox
+End Class

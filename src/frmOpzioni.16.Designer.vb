@@ -1,0 +1,52 @@
+Partial Class frmOpzioni
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents BtnCFGAdd As Button
+    Friend WithEvents BtnCFGDelete As Button
+    Friend WithEvents lblConfigurazioniSalvate As Label
+    Friend WithEvents BtnCFGImposta As Button
+    Friend WithEvents ToolTip1 As ToolTip
+    Friend WithEvents BtnCFGSave As Button
+    Friend WithEvents BtnCFGRename As Button
+    Friend WithEvents NUD_AutoCentraL As NumericUpDown
+    Friend WithEvents Label45 As Label
+    Friend WithEvents BtnEsportaSet As Button
+    Friend WithEvents SaveFileDialog1 As SaveFileDialog
+    Friend WithEvents BtnImportaSet As Button
+    Friend WithEvents UDTimeRec As NumericUpDown
+    Friend WithEvents chkAutoRemoveSoloNoSc As CheckBox
+    Friend WithEvents rbOpenSoloLadder As RadioButton
+    Friend WithEvents rbOpenSoloGriglia As RadioButton
+    Friend WithEvents chkCellsBlinkOn As CheckBox
+    Friend WithEvents chkScommesseSubito As CheckBox
+    Friend WithEvents Label46 As Label
+    Friend WithEvents lvEventTypes As ListView
+    Friend WithEvents ColumnHeader11 As ColumnHeader
+    Friend WithEvents Button14 As Button
+    Friend WithEvents Button19 As Button
+    Friend WithEvents chkCentraLadderSosp As CheckBox
+    Friend WithEvents GroupBox40 As GroupBox
+    Friend WithEvents chkAddSignalsToMonitor As CheckBox
+    Friend WithEvents NudSchedaLadder5 As NumericUpDown
+    Friend WithEvents NudSchedaLadder4 As NumericUpDown
+    Friend WithEvents NudSchedaLadder3 As NumericUpDown
+    Friend WithEvents NudSchedaLadder2 As NumericUpDown
+    Friend WithEvents NudSchedaLadder1 As NumericUpDown
+    Friend WithEvents Label47 As Label
+    Friend WithEvents GroupBox41 As GroupBox
+    Friend WithEvents CmbTipoMercato As ComboBox
+    Friend WithEvents Label48 As Label
+    Friend WithEvents lblNomeStrat As Label
+    Friend WithEvents BtnSelStrategia As Button
+    Friend WithEvents Label49 As Label
+    Friend WithEvents ContextMenuStrip1 As ContextMenuStrip
+    Friend WithEvents lvStratauto As ListView
+    Friend WithEvents ColumnHeader12 As ColumnHeader
+    Friend WithEvents ColumnHeader13 As ColumnHeader
+    Friend WithEvents BtnAddStrat As Button
+    Friend WithEvents Label50 As Label
+    Friend WithEvents chkNetButton As CheckBox
+    Friend WithEvents rbOpenSoloTS As RadioButton
+    Friend WithEvents lblCompactModes As Label
+    Friend WithEvents chkMarketVersion As CheckBox
+End Class

@@ -1,0 +1,57 @@
+Partial Class frmOpzioni
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TabOpzioni As TabControl
+    Friend WithEvents Page_Griglia As TabPage
+    Friend WithEvents PageLadder As TabPage
+    Friend WithEvents Label2 As Label
+    Friend WithEvents UDNColBanca As NumericUpDown
+    Friend WithEvents UDNColPunta As NumericUpDown
+    Friend WithEvents Label1 As Label
+    Friend WithEvents BtnOk As Button
+    Friend WithEvents BtnAnnulla As Button
+    Friend WithEvents GroupBox1 As GroupBox
+    Friend WithEvents RBColPB1 As RadioButton
+    Friend WithEvents RBColPB2 As RadioButton
+    Friend WithEvents PageBetfair As TabPage
+    Friend WithEvents chkQuoteVirt As CheckBox
+    Friend WithEvents chkgraficosxladder As CheckBox
+    Friend WithEvents Page_Generale As TabPage
+    Friend WithEvents chkplnetto As CheckBox
+    Friend WithEvents BtnColorPunta As Button
+    Friend WithEvents ColorDialog1 As ColorDialog
+    Friend WithEvents BtnColorBanca As Button
+    Friend WithEvents BtnColorMiglBanca As Button
+    Friend WithEvents BtnColorMiglPunta As Button
+    Friend WithEvents BtnColorSpread As Button
+    Friend WithEvents Page_Trading As TabPage
+    Friend WithEvents chkScommesseSmart As CheckBox
+    Friend WithEvents chkTrading As CheckBox
+    Friend WithEvents UDTradingOffset As NumericUpDown
+    Friend WithEvents Label5 As Label
+    Friend WithEvents chkTrackingMouse As CheckBox
+    Friend WithEvents chkColonnaVolumi As CheckBox
+    Friend WithEvents Page_Suoni As TabPage
+    Friend WithEvents GroupBox4 As GroupBox
+    Friend WithEvents chkSuonaMatched As CheckBox
+    Friend WithEvents lblWav1 As Label
+    Friend WithEvents BtnSelFileWav1 As Button
+    Friend WithEvents OpenFileDialog1 As OpenFileDialog
+    Friend WithEvents BtnTest1 As Button
+    Friend WithEvents GroupBox5 As GroupBox
+    Friend WithEvents BtnTest2 As Button
+    Friend WithEvents ChkSuonaPlaced As CheckBox
+    Friend WithEvents lblWav2 As Label
+    Friend WithEvents BtnSelFileWav2 As Button
+    Friend WithEvents GroupBox6 As GroupBox
+    Friend WithEvents BtnTest3 As Button
+    Friend WithEvents BtnTest4 As Button
+    Friend WithEvents ChkSuonaCancelled As CheckBox
+    Friend WithEvents ChkSuonaMKTSuspended As CheckBox
+    Friend WithEvents lblWav3 As Label
+    Friend WithEvents lblWav4 As Label
+    Friend WithEvents BtnSelFileWav3 As Button
+    Friend WithEvents BtnSelFileWav4 As Button
+    Friend WithEvents chkVolumiRec As CheckBox
+    Friend WithEvents Label6 As Label
+End Class

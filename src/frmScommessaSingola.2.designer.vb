@@ -1,0 +1,55 @@
+Partial Class frmScommessaSingola
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lblSelezione1 As Label
+    Friend WithEvents Label1 As Label
+    Friend WithEvents Label2 As Label
+    Friend WithEvents Label3 As Label
+    Friend WithEvents Label4 As Label
+    Friend WithEvents BtnInvia As Button
+    Friend WithEvents BtnAnnulla As Button
+    Friend WithEvents lblSeVince1 As Label
+    Friend WithEvents lblSePerde1 As Label
+    Friend WithEvents RBPunta As RadioButton
+    Friend WithEvents RBBanca As RadioButton
+    Friend WithEvents GBTipoScommessa As GroupBox
+    Friend WithEvents GBPersistenza As GroupBox
+    Friend WithEvents RBPersistTieni As RadioButton
+    Friend WithEvents RBPersistNessuna As RadioButton
+    Friend WithEvents GBParametri As GroupBox
+    Friend WithEvents UDQuota1 As DomainUpDown
+    Friend WithEvents lblNomeEvento As Label
+    Friend WithEvents RBPuntaBanca As RadioButton
+    Friend WithEvents RBPBSubito As RadioButton
+    Friend WithEvents RBBancaPunta As RadioButton
+    Friend WithEvents lblSelezione2 As Label
+    Friend WithEvents UDQuota2 As DomainUpDown
+    Friend WithEvents lblSePerde2 As Label
+    Friend WithEvents lblSeVince2 As Label
+    Friend WithEvents lblSePerdeTot As Label
+    Friend WithEvents lblSeVinceTot As Label
+    Friend WithEvents chkSmartTrading As CheckBox
+    Friend WithEvents lbltotTitolo As Label
+    Friend WithEvents chkBloccaOffset As CheckBox
+    Friend WithEvents chkCancellaScommesse As CheckBox
+    Friend WithEvents lblSelezione As Label
+    Friend WithEvents BtnBack3 As Button
+    Friend WithEvents BtnBack2 As Button
+    Friend WithEvents BtnBack1 As Button
+    Friend WithEvents lblBack3 As Label
+    Friend WithEvents lblBack2 As Label
+    Friend WithEvents lblBack1 As Label
+    Friend WithEvents lblLay3 As Label
+    Friend WithEvents lblLay2 As Label
+    Friend WithEvents lblLay1 As Label
+    Friend WithEvents BtnLay3 As Button
+    Friend WithEvents BtnLay2 As Button
+    Friend WithEvents BtnLay1 As Button
+    Friend WithEvents lblStatus As Label
+    Friend WithEvents GBCashoutAv As GroupBox
+    Friend WithEvents TrackBar1 As TrackBar
+    Friend WithEvents lblperc As Label
+    Friend WithEvents LVCasi As ListView
+    Friend WithEvents CHSelVincente As ColumnHeader
+    Friend WithEvents CHProfittoL As ColumnHeader
+End Class

@@ -1,0 +1,57 @@
+Partial Class frmSegnaliLista
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents CHEvent As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHMarketType As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHOrario As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHBetType As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CHValido As System.Windows.Forms.ColumnHeader
+    Friend WithEvents TSB_DeleteAll As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TSB_AggiungiAMonitor As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tmr_Valida As Timer
+    Friend WithEvents CHBetID As ColumnHeader
+    Friend WithEvents CHMinPrice As ColumnHeader
+    Friend WithEvents CHMaxPrice As ColumnHeader
+    Friend WithEvents CHPrice As ColumnHeader
+    Friend WithEvents CHPoints As ColumnHeader
+    Friend WithEvents ImageList1 As ImageList
+    Friend WithEvents CHFonte As ColumnHeader
+    Friend WithEvents CHSport As ColumnHeader
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents TSL_Contatore As ToolStripLabel
+    Friend WithEvents SplitContainer1 As SplitContainer
+    Friend WithEvents lvFonti As ListView
+    Friend WithEvents CHNome As ColumnHeader
+    Friend WithEvents CHFile As ColumnHeader
+    Friend WithEvents CHRicaricaAuto As ColumnHeader
+    Friend WithEvents CHIntervallo As ColumnHeader
+    Friend WithEvents CHEscludiNV As ColumnHeader
+    Friend WithEvents CHRiconosc As ColumnHeader
+    Friend WithEvents CHLastAgg As ColumnHeader
+    Friend WithEvents ToolStrip2 As ToolStrip
+    Friend WithEvents TSBNuova As ToolStripButton
+    Friend WithEvents TSB_Edit As ToolStripButton
+    Friend WithEvents TSB_Delete As ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As ToolStripSeparator
+    Friend WithEvents TSB_Update As ToolStripButton
+    Private WithEvents CHMarket As ColumnHeader
+    Private WithEvents CHSelection As ColumnHeader
+    Friend WithEvents CHPlaceDate As ColumnHeader
+    Friend WithEvents CHStrategia As ColumnHeader
+    Friend WithEvents TSB_DeleteNonV As ToolStripButton
+    Friend WithEvents CHDataRic As ColumnHeader
+    Friend WithEvents HelpProvider1 As HelpProvider
+    Friend WithEvents TSB_DelSig As ToolStripButton
+    Friend WithEvents TSB_SigEdit As ToolStripButton
+    Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+    Friend WithEvents TSL_FiltroProvider As ToolStripLabel
+    Friend WithEvents TSTB_FiltroProvider As ToolStripTextBox
+    Friend WithEvents TSB_ResetFiltroProvider As ToolStripButton
+    Friend WithEvents ToolStripSeparator4 As ToolStripSeparator
+    Friend WithEvents TSL_FiltroNomeMercato As ToolStripLabel
+    Friend WithEvents TSTB_FitroNomeMercato As ToolStripTextBox
+    Friend WithEvents TSB_ResetFiltroMarketName As ToolStripButton
+    Friend WithEvents ToolStripSeparator5 As ToolStripSeparator
+    Friend WithEvents ToolStripLabel2 As ToolStripLabel
+    Friend WithEvents TSTB_FitroMarketId As ToolStripTextBox
+End Class

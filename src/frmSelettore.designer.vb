@@ -1,0 +1,50 @@
+Partial Class frmSelettore
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ListSelettore As ListView
+    Friend WithEvents CH_Orario As ColumnHeader
+    Friend WithEvents CH_Nazione As ColumnHeader
+    Friend WithEvents ColumnHeader3 As ColumnHeader
+    Friend WithEvents CHMercato As ColumnHeader
+    Friend WithEvents CHAbbinata As ColumnHeader
+    Friend WithEvents GroupBox5 As GroupBox
+    Friend WithEvents GroupBox4 As GroupBox
+    Friend WithEvents GroupBox3 As GroupBox
+    Friend WithEvents gb_tipi_mercato As GroupBox
+    Friend WithEvents gb_nazioni As GroupBox
+    Friend WithEvents ToolStrip1 As ToolStrip
+    Friend WithEvents BtnNeNaz As Button
+    Friend WithEvents BtnTuNaz As Button
+    Friend WithEvents listTipiMercato As CheckedListBox
+    Friend WithEvents BtnNeTipiMerc As Button
+    Friend WithEvents BtnTuTipiMerc As Button
+    Friend WithEvents chkMieScommesse As CheckBox
+    Friend WithEvents rbInGiocoEntrambi As RadioButton
+    Friend WithEvents rbInGiocoNo As RadioButton
+    Friend WithEvents rbInGiocoSi As RadioButton
+    Friend WithEvents RBTime6 As RadioButton
+    Friend WithEvents RBTime5 As RadioButton
+    Friend WithEvents RBTime4 As RadioButton
+    Friend WithEvents RBTime3 As RadioButton
+    Friend WithEvents RBTime2 As RadioButton
+    Friend WithEvents RBTime1 As RadioButton
+    Friend WithEvents TSBAddPreferiti As ToolStripButton
+    Friend WithEvents ColumnHeader11 As ColumnHeader
+    Friend WithEvents StatusStrip1 As StatusStrip
+    Friend WithEvents TSSLMercatiSel As ToolStripStatusLabel
+    Friend WithEvents TSBApriMercato As ToolStripButton
+    Friend WithEvents gb_competizioni As GroupBox
+    Friend WithEvents listCompetizioni As CheckedListBox
+    Friend WithEvents BtnNeComp As Button
+    Friend WithEvents BtnTuComp As Button
+    Friend WithEvents SplitContainerOrizz As SplitContainer
+    Friend WithEvents ImageList1 As ImageList
+    Friend WithEvents CH_Ingioco As ColumnHeader
+    Friend WithEvents TSB_Aggiorna As ToolStripButton
+    Friend WithEvents listaNazioni As ListView
+    Friend WithEvents CH_Naz As ColumnHeader
+    Friend WithEvents CHEvento As ColumnHeader
+    Friend WithEvents CHCompetizione As ColumnHeader
+    Friend WithEvents ToolStripSeparator2 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+End Class
