@@ -5,7 +5,6 @@ Partial Public Class frmScommessaSingola
 
 #Region "Variabili e proprietà private della form"
 
-    Private Property mybtmkt As clsBTMercato
 
 #End Region
 

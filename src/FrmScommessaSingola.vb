@@ -63,7 +63,6 @@ Partial Public Class frmScommessaSingola
     Friend WithEvents CHPuls As ColumnHeader
 
     Private m_prenotaaggquote As Boolean
-    Private m_tipoquotaco As STRTG_tipoQuoteCashoutGlob
 
     ''' <summary>
     ''' Declared WithEvents, so assigning another market object detaches the Handles methods from
@@ -78,9 +77,6 @@ Partial Public Class frmScommessaSingola
 
     'stato della singola scommessa
     Private m_modocashout As Boolean   'scommessa è in cashout
-    Private m_nrunners As Integer
-    Private m_iBTR As Integer 'indice NORMALIZZATO in BtrToRep
-    Private m_idmktb As Integer 'id del mercato beTR
 
 
     'booleane situazione per controllo

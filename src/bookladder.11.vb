@@ -4,8 +4,6 @@ Imports TSM = Microsoft.VisualBasic.Strings
 Partial Public Class bookladder
     Inherits System.Windows.Forms.UserControl
 
-    Private Property BL_BTmercato As clsBTMercato
-
 
 
     Private Sub picIntestazione_Paint(sender As Object, e As PaintEventArgs) Handles picIntestazione.Paint

@@ -14,11 +14,6 @@ Imports SyriRen.modMain
 Partial Public Class clsBTMercato
 
     '--------------------------Monitoraggio--------------------------------
-    Public Property btMarketbook As MarketBook
-
-    Public Property btMarketcatalogue As MarketCatalogue
-
-    Public Property monitor As Boolean
 
     Public Sub CancellaScommesseSuRiga(ByVal riga As Integer, ByVal lato As Side, ByVal iBTR As Integer)
         Try

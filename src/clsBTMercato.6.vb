@@ -7,7 +7,6 @@ Imports Newtonsoft.Json.Linq
 
 Partial Public Class clsBTMercato
 
-    Public Property btMarketbook As MarketBook
 
 
     ''' <summary>

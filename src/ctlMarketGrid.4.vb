@@ -8,7 +8,6 @@ Partial Public Class ctlMarketGrid
 #End Region
 
 #Region "PROPRIETA CUSTOM"
-    Public Property modoTabellone As Boolean
 #End Region
 
 #Region "METODI PROPRI DELLA BASE DOWNLOADABLE"

@@ -8,8 +8,6 @@ Partial Public Class frmDutching
     ' PROPRIETA'
     '*********************************************
 
-    Private Property m_btmkt As clsBTMercato
-
     Public Sub VariazioneRisFrmDUTCHING()
 
         Try

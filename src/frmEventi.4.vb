@@ -1,7 +1,6 @@
 Partial Public Class frmEventi
     Inherits System.Windows.Forms.Form
 
-    Private Property m_ricevitoreris As cl_ricevitoreRIS
 
 #Region "SERVIZIO PREFERITI Eventi / Mercati"
     Private Sub BtnAddPref_Click(sender As Object, e As EventArgs) Handles BtnAddPref.Click

@@ -15,10 +15,7 @@ Partial Public Class frmGestStrategie
     ''' </summary>
     Dim m_strategiabloccata As Boolean
 
-    Dim GESTSTRTG_strategia As modStrategie.clStrategia
 
-    Friend WithEvents tree As System.Windows.Forms.TreeView
-    Friend WithEvents txtDescrizione As System.Windows.Forms.RichTextBox
 
 #Region "TREE EVENTS"
 

@@ -8,7 +8,6 @@ Partial Public Class frmGestStrategie
     <DllImport("user32.dll", EntryPoint:="SendMessage")>
     Private Shared Function SendMessage(ByVal hWnd As IntPtr, ByVal msg As Integer, ByVal wp As IntPtr, ByVal lp As IntPtr) As IntPtr
     End Function
-    Private m_strategiabloccata As Boolean
     Private m_strategianascosta As Boolean
 
     Private ElencoFilesStrategie As List(Of clStrategiaFile)
@@ -25,7 +24,6 @@ Partial Public Class frmGestStrategie
     Private m_nodoCondCopiato As modStrategie.clNodoCondizioni
 
     ' constants
-    Const TVM_SETEXTENDEDSTYLE As Integer = 4396
     ''' <summary>
     ''' The Win32 TreeView messages in decimal: TV_FIRST 0x1100 plus 44 and 45, i.e. 0x112C and
     ''' 0x112D.

@@ -14,7 +14,6 @@ Partial Public Class frmMercato
 
 
     '' ORDINECOLONNAED
-    Const ORDINICOLONNAEDIT As Integer = DataGridViewContentAlignment.MiddleLeft
 
     Public Sub InizializzaGriglia()
 

@@ -161,9 +161,6 @@ Partial Public Class frmMercato
         End Try
     End Sub
 
-    Private Declare Function SendMessage Lib "User32" (ByVal hWnd As IntPtr, ByVal Msg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
-    Private Declare Function ReleaseCapture Lib "User32" () As Boolean
-
     Private Sub BtnWindowClose_Click(sender As Object, e As EventArgs) Handles BtnWindowClose.Click
         Me.Close()
     End Sub

@@ -5,7 +5,6 @@ Partial Public Class frmScommessaSingola
     Inherits System.Windows.Forms.Form
 
     Private m_tipoquotaco As STRTG_tipoQuoteCashoutGlob 'tipo quota per il cashout provvisorio
-    Private m_modocashout As Boolean
     ''' <summary>
     ''' Count of catalogue runners, including ones SetLVCasi later skips as removed or hidden.
     ''' </summary>
@@ -19,30 +18,7 @@ Partial Public Class frmScommessaSingola
     ''' </summary>
     Private m_idmktb As Integer
 
-    Friend WithEvents BtnAnnulla As System.Windows.Forms.Button
-    Friend WithEvents GBTipoScommessa As System.Windows.Forms.GroupBox
-    Friend WithEvents GBPersistenza As System.Windows.Forms.GroupBox
-    Friend WithEvents GBParametri As System.Windows.Forms.GroupBox
-    Friend WithEvents UDQuota1 As System.Windows.Forms.DomainUpDown
-    Friend WithEvents lblNomeEvento As System.Windows.Forms.Label
-    Friend WithEvents UDQuota2 As System.Windows.Forms.DomainUpDown
-    Friend WithEvents chkCancellaScommesse As System.Windows.Forms.CheckBox
-    Friend WithEvents lblSelezione As System.Windows.Forms.Label
-    Friend WithEvents GBCashoutAv As System.Windows.Forms.GroupBox
-    Friend WithEvents LVCasi As System.Windows.Forms.ListView
-    Friend WithEvents lblPerde As System.Windows.Forms.Label
-    Friend WithEvents lblVince As System.Windows.Forms.Label
-    Friend WithEvents ChkQuoteLive2 As System.Windows.Forms.CheckBox
-    Friend WithEvents ChkQuoteLive1 As System.Windows.Forms.CheckBox
-    Friend WithEvents Btn50 As System.Windows.Forms.Button
-    Friend WithEvents chkFOKIst As System.Windows.Forms.CheckBox
-    Friend WithEvents CmbTipoQuotaLive As System.Windows.Forms.ComboBox
-    Friend WithEvents lblWarning As System.Windows.Forms.Label
-    Friend WithEvents HelpProvider1 As System.Windows.Forms.HelpProvider
-    Friend WithEvents CmbStakeTipo1 As ComboBox
-    Friend WithEvents CmbStakeTipo2 As ComboBox
 
-    Private WithEvents mybtmkt As clsBTMercato
 
 
     Private Sub SetLVCasi()

@@ -2,7 +2,6 @@ Imports SyriRen.modMain
 Partial Public Class frmScommessaSingola
     Inherits System.Windows.Forms.Form
 
-    Private Property mybtmkt As clsBTMercato
 
 #Region "Gestione avvertimenti e limiti"
 

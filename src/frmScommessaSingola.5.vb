@@ -31,7 +31,6 @@ Partial Public Class frmScommessaSingola
     End Sub
 
 
-    Private Property mybtmkt As clsBTMercato
     Private Sub UDQuota1_SelectedItemChanged(sender As Object, e As EventArgs) Handles UDQuota1.SelectedItemChanged, UDQuota2.SelectedItemChanged
 
         Try

@@ -50,7 +50,6 @@ Partial Public Module modMain
 
     Partial Public Class clStopLoss
         Public listaIdPendingLanciati As New List(Of String)
-        Public Property idOrdinePadre As String = ""
         Public Property customerOrderRef As String = ""
         Public Property customerStrategyRef As String = ""
         Public Property idmercatostrategia As String = ""

@@ -148,7 +148,7 @@ Partial Public Module modMain
         Public Property SCCond_MantieniSeSospeso As Boolean 'PER SABOTAGGI SU LATO BACK EBAY
         '***************************************************NUOVO TRADIZIONALE CONDIZIONATO SPECIFICA 103
         Public Property iBTR As Integer                  'SORGENTEICAMPOIBTR
-        Public Property idOrdinePadre As String         'ID ULTIMO ORDINE PIAZZATO A MERCATO DAL QUALE DIPENDE L'SL
+        Public Property idOrdinePadre As String = ""    'ID ULTIMO ORDINE PIAZZATO A MERCATO DAL QUALE DIPENDE L'SL
         Public Property stakeOrigPadre As Decimal             'VALORIZZO AL MOMENTO DELLA CREAZIONE INUTILE E SBAGLIATO
         Public Property stakeEseguitoPadre As Decimal         'VALORIZZO QUANTO ACCUMULATO SOLO ALL'USCIRE DI SCENA DELL'SL Cioè la somma delle qty delle piazzature stacccate sul posto sl!
         Public Property stakeInAttesa As Decimal              'TOLGO DAL POOL QUELLO CHE VÀ A MERCATO E AGGIUNGO L'ACCUMULATO SE MAI VENISSE DISATTIVATO
@@ -172,8 +172,6 @@ Partial Public Module modMain
         '***************************************************SPOSTAMENTO STOP COME PER PENDING FEATURE
 
         Public Property idUltimoOrdineChiusuraTrading As String 'serve come ultima tradingid utilizzata, anche per registrare chi ha chiuso se poi non è come si era deciso
-        Public Property customerOrderRef As String
-        Public Property customerStrategyRef As String
     End Class
 
 End Module

@@ -246,7 +246,10 @@ Partial Public Module modOpzioni
     ''' <summary>
     ''' Classe che raccoglie le informazioni da salvare relative ad un cambio di schema colori (modifica 04/08/2015)
     ''' </summary>
-    ''' <remarks></remarks>
+    ''' <remarks>
+    ''' Brush and Pen fields hold references shared by every user of the theme. Entries taken from
+    ''' Brushes, Pens or SystemBrushes are framework-owned and must not be disposed.
+    ''' </remarks>
     Public Class clSchemaColori
         ''' <summary>
         ''' Holds a colour scheme as Color values plus GDI+ brushes and pens built from them; unlike
@@ -267,6 +270,10 @@ Partial Public Module modOpzioni
         Public genericFG As Color
         Public brush_genericFG As Brush
         Public genericDisabledFG As Color
+        ''' <summary>
+        ''' genericDisabledFG and this brush are set separately in each theme and should name the
+        ''' same colour.
+        ''' </summary>
         Public genericDisabledFGBrush As Brush
         Public labelBG As Color
         Public labelFG As Color
@@ -290,10 +297,15 @@ Partial Public Module modOpzioni
         Public listvwlighterBG As Color
         Public brush_listvwlighterBG As Brush
 
+        'color for disabled listview
         Public listvwdisabledBG As Color
         Public brush_listvwdisabledBG As Brush
 
         Public listvwPrecCOBG As Color
+        ''' <summary>
+        ''' This brush is kept separately from listviewTesto. Changing one colour does not update
+        ''' the other, so both must be edited together.
+        ''' </summary>
         Public listviewTestoBrush As Brush
 
         Public DatagridCellBG As Color
@@ -303,6 +315,7 @@ Partial Public Module modOpzioni
         Public SfondoCelleLadder As Color
         Public brush_SfondoCelleLadder As Brush
         Public SfondoGraficoladder As Brush
+        'colori listview colonne singole scommesse
         Public testoLVblu As Color
         Public brush_testoLVblu As Brush
         Public testoLVverde As Color
@@ -313,17 +326,25 @@ Partial Public Module modOpzioni
         Public testoLVrossoScuro As Color
         Public treeviewBG As Color
         Public treeviewFG As Color
+        'colore callout toolstrip
         Public StatusStripBG As Color
 
+        ''' <summary>
+        ''' TabControlBG and TabControlBGSel are brushes rather than colours. Both themes must
+        ''' supply a Brush for them.
+        ''' </summary>
         Public TabControlBG As Brush
         Public TabControlBGSel As Brush
+        'colore di backgound pagine TAb control
         Public tabPagesBG As Color
         Public brush_tabPagesBG As Brush
+        'colori menu items
         Public menuItemBG As Color
         Public brush_menuItemBG As Brush
         Public menuItemFG As Color
         Public menuitemFGDisabled As Brush
         Public menuItemSeparator As Pen
+        'colori griglia strumenti
         Public pennaGriglia As Pen
 
         ''' <summary>
