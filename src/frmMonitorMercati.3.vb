@@ -60,10 +60,6 @@ Partial Public Class frmMonitorMercati
         End Try
     End Sub
 
-    Private Sub frmMonitorMercati_Closed(sender As Object, e As CancelEventArgs) Handles Me.Closed
-
-    End Sub
-
     ''' <summary>
     ''' Closing is cancelled after hiding, so this form instance stays alive and can be shown again
     ''' with its list intact. The size is saved to the MarketMonitor section on every close.
