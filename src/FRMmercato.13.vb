@@ -1161,7 +1161,7 @@ Partial Public Class frmMercato
 
                             e.PaintBackground(e.CellBounds, True)
 
-                            Dim listalad As List(Of Betfair.ESAClient.Protocol.PriceSize)
+                            Dim listalad As List(Of PriceSize)
 
                             ' In simulation mode the ladder comes from the runner's simulated
                             ' lists instead of the live book.
@@ -1355,7 +1355,7 @@ Partial Public Class frmMercato
                             Dim pieca_attivo As Boolean
                             Dim rigaBox As Rectangle
                             e.PaintBackground(e.CellBounds, True)
-                            Dim listalad As List(Of Betfair.ESAClient.Protocol.PriceSize)
+                            Dim listalad As List(Of PriceSize)
 
 
                             If ModoSIMULAZIONE Then
