@@ -110,7 +110,7 @@ Partial Public Class bookladder
                         Dim LadderQuote As Decimal = BLGetQuotaDaRiga(m_rigamouse)
 
                         If m_colonnamouse = COLONNACASHOUT Then
-                            If BL_BTmercato.BTRunner.Item(0).NroScAbbinateParzialmente > 0 Or BL_BTmercato.BTRunner.Item(0).NroScAbbinateTotalmente > 0 Then
+                            If BL_BTmercato.BTRunner(0).NroScAbbinateParzialmente > 0 Or BL_BTmercato.BTRunner(0).NroScAbbinateTotalmente > 0 Then
                                 ' A cash-out preview is shown only when bets are partly or fully
                                 ' matched. A returned quota of 0 or less means no cash-out is
                                 ' available at this price, so the preview is hidden.
@@ -209,7 +209,7 @@ Partial Public Class bookladder
                         ' A price-column drag starts only when a pin sits on exactly this absolute
                         ' row. Otherwise nothing is dragged from the price column.
                         If iColonna_corr = COLONNAPREZZO Then
-                            Dim tr = BL_BTmercato.BTRunner.Item(iBTR_selezionato)
+                            Dim tr = BL_BTmercato.BTRunner(iBTR_selezionato)
                             Dim pn = tr.listapins.Find(Function(pin) pin.riga = riga_corr)
                             If Not pn Is Nothing Then
                                 m_chiavescom = "n," & riga_corr.ToString & "," & iColonna_corr.ToString
@@ -223,7 +223,7 @@ Partial Public Class bookladder
                         ' With all three, the cut points 0.33 and 0.66 split the cell into thirds:
                         ' orders, pending, stop, from left to right.
                         If iColonna_corr = COLONNASCOMMESSEBACK Then
-                            With BL_BTmercato.BTRunner.Item(iBTR_selezionato)
+                            With BL_BTmercato.BTRunner(iBTR_selezionato)
                                 If .Map_OrdiniBQ.Item(riga_corr) > 0 And .MappaPendingBQ.Item(riga_corr) = 0 And .MappaSL_BQ.Item(riga_corr) + .MappaSC_BQ.Item(riga_corr) = 0 Then
                                     cond_scommderivubicomandi = True
                                     lato_scomm = ModApiBetfair.Side.BACK
@@ -274,7 +274,7 @@ Partial Public Class bookladder
                         ' in the middle and matched orders on the right, so the fraz_cella tests
                         ' pick the opposite kinds.
                         If iColonna_corr = COLONNASCOMMESSELAY Then
-                            With BL_BTmercato.BTRunner.Item(iBTR_selezionato)
+                            With BL_BTmercato.BTRunner(iBTR_selezionato)
                                 If .Map_OrdiniLQ.Item(riga_corr) > 0 And .MappaPendingLQ.Item(riga_corr) = 0 And .MappaSL_LQ.Item(riga_corr) + .MappaSC_LQ.Item(riga_corr) = 0 Then
                                     cond_scommderivubicomandi = True
                                     lato_scomm = ModApiBetfair.Side.LAY
@@ -345,7 +345,7 @@ Partial Public Class bookladder
                     Dim iRiga = CInt(Fix(e.Y / ALTEZZACELLA))
                     If m_colonnamouse = COLONNASCOMMESSELAY Or m_colonnamouse = COLONNASCOMMESSEBACK Then
                         Dim viewstring As String
-                        With BL_BTmercato.BTRunner.Item(iBTR_selezionato)
+                        With BL_BTmercato.BTRunner(iBTR_selezionato)
                             If (m_colonnamouse = COLONNASCOMMESSELAY And .Map_OrdiniLQ.Item(iRiga) > 0) Or (m_colonnamouse = COLONNASCOMMESSEBACK And .Map_OrdiniBQ.Item(iRiga) > 0) Then
                                 Dim LadderQuote = BLGetQuotaDaRiga(iRiga)
                                 viewstring = BL_BTmercato.getTagOrdine(LadderQuote)
@@ -413,7 +413,7 @@ Partial Public Class bookladder
                         ElseIf Posizione_txt(0) = "w" Then  'qdo sposto la coda sl su sl
                             BL_BTmercato.PendingOrders_SpostaSLShadow(iBTR_selezionato, BTCint(Posizione_txt(1)), riga_corr, IIf(BTCint(Posizione_txt(2)) = COLONNASCOMMESSEBACK, ModApiBetfair.Side.BACK, ModApiBetfair.Side.LAY))
                         ElseIf Posizione_txt(0) = "n" Then
-                            Dim pn = BL_BTmercato.BTRunner.Item(iBTR_selezionato).listapins.Find(Function(pin) pin.riga = BTCint(Posizione_txt(1)))
+                            Dim pn = BL_BTmercato.BTRunner(iBTR_selezionato).listapins.Find(Function(pin) pin.riga = BTCint(Posizione_txt(1)))
 
                             ' The pin is moved by changing its riga in place. If no pin is found
                             ' on the source row, the drop changes nothing.

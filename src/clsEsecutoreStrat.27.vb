@@ -68,7 +68,7 @@ Partial Public Class clsEsecutoreStrat
                     ' runner's own key. The catalogue-based modes convert a catalogue position
                     ' through BTR1_FROM_CAT1 instead.
                     For i = 1 To mercatoricerca.numero_runners
-                        If mercatoricerca.BTRunner.Item(i).PosSelezioneQP = PosizioneFinale1 Then
+                        If mercatoricerca.BTRunner(i).PosSelezioneQP = PosizioneFinale1 Then
                             idrunner1 = i
                             r1err = True
                             Exit For
@@ -77,7 +77,7 @@ Partial Public Class clsEsecutoreStrat
 
                 Case STRTG_tipoSelezione.PosQuoteB
                     For i = 1 To mercatoricerca.numero_runners
-                        If mercatoricerca.BTRunner.Item(i).PosSelezioneQB = PosizioneFinale1 Then
+                        If mercatoricerca.BTRunner(i).PosSelezioneQB = PosizioneFinale1 Then
                             idrunner1 = i
                             r1err = True
                             Exit For
@@ -91,7 +91,7 @@ Partial Public Class clsEsecutoreStrat
                     If Not mercatoricerca.ordinamentoVolumiDisp Then mercatoricerca.CalcolaPosizioniVolumi()
 
                     For i = 1 To mercatoricerca.numero_runners
-                        If mercatoricerca.BTRunner.Item(i).PosSelezione_V = PosizioneFinale1 Then
+                        If mercatoricerca.BTRunner(i).PosSelezione_V = PosizioneFinale1 Then
                             idrunner1 = i
                             r1err = True
                             Exit For
@@ -104,7 +104,7 @@ Partial Public Class clsEsecutoreStrat
                     If Not mercatoricerca.ordinamentoUQSDisp Then mercatoricerca.CalcolaPosizioniUQS()
 
                     For i = 1 To mercatoricerca.numero_runners
-                        If mercatoricerca.BTRunner.Item(i).PosSelezione_UQS = PosizioneFinale1 Then
+                        If mercatoricerca.BTRunner(i).PosSelezione_UQS = PosizioneFinale1 Then
                             idrunner1 = i
                             r1err = True
                             Exit For
@@ -164,7 +164,7 @@ Partial Public Class clsEsecutoreStrat
                     If Not mercatoricerca.ordinamentoPLDisp Then mercatoricerca.CalcolaPosizioniPL()
 
                     For i = 1 To mercatoricerca.numero_runners
-                        If mercatoricerca.BTRunner.Item(i).PosSelezione_PL = PosizioneFinale1 Then
+                        If mercatoricerca.BTRunner(i).PosSelezione_PL = PosizioneFinale1 Then
                             idrunner1 = i
                             r1err = True
                             Exit For
@@ -225,7 +225,7 @@ Partial Public Class clsEsecutoreStrat
 
                 Case STRTG_tipoSelezione.PosQuoteP
                     For i = 1 To mercatoricerca.numero_runners
-                        If mercatoricerca.BTRunner.Item(i).PosSelezioneQP = PosizioneFinale2 Then
+                        If mercatoricerca.BTRunner(i).PosSelezioneQP = PosizioneFinale2 Then
                             idrunner2 = i
                             r2err = True
                             Exit For
@@ -234,7 +234,7 @@ Partial Public Class clsEsecutoreStrat
 
                 Case STRTG_tipoSelezione.PosQuoteB
                     For i = 1 To mercatoricerca.numero_runners
-                        If mercatoricerca.BTRunner.Item(i).PosSelezioneQB = PosizioneFinale2 Then
+                        If mercatoricerca.BTRunner(i).PosSelezioneQB = PosizioneFinale2 Then
                             idrunner2 = i
                             r2err = True
                             Exit For
@@ -245,7 +245,7 @@ Partial Public Class clsEsecutoreStrat
                     If Not mercatoricerca.ordinamentoVolumiDisp Then mercatoricerca.CalcolaPosizioniVolumi()
 
                     For i = 1 To mercatoricerca.numero_runners
-                        If mercatoricerca.BTRunner.Item(i).PosSelezione_V = PosizioneFinale2 Then
+                        If mercatoricerca.BTRunner(i).PosSelezione_V = PosizioneFinale2 Then
                             idrunner2 = i
                             r2err = True
                             Exit For
@@ -256,7 +256,7 @@ Partial Public Class clsEsecutoreStrat
                     If Not mercatoricerca.ordinamentoUQSDisp Then mercatoricerca.CalcolaPosizioniUQS()
 
                     For i = 1 To mercatoricerca.numero_runners
-                        If mercatoricerca.BTRunner.Item(i).PosSelezione_UQS = PosizioneFinale2 Then
+                        If mercatoricerca.BTRunner(i).PosSelezione_UQS = PosizioneFinale2 Then
                             idrunner2 = i
                             r2err = True
                             Exit For
@@ -302,7 +302,7 @@ Partial Public Class clsEsecutoreStrat
                     If Not mercatoricerca.ordinamentoPLDisp Then mercatoricerca.CalcolaPosizioniPL()
 
                     For i = 1 To mercatoricerca.numero_runners
-                        If mercatoricerca.BTRunner.Item(i).PosSelezione_PL = PosizioneFinale2 Then
+                        If mercatoricerca.BTRunner(i).PosSelezione_PL = PosizioneFinale2 Then
                             idrunner2 = i
                             r2err = True
                             Exit For

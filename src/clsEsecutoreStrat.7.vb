@@ -32,16 +32,16 @@ Partial Public Class clsEsecutoreStrat
                         Case STRTG_tipoQuotaScommessa.MiglioreBanca
                             quota_min = mercatoCalcQuote.getBestAvToLay(idrunner, par.escludimiescommesse_1)
                         Case STRTG_tipoQuotaScommessa.UQS
-                            quota_min = mercatoCalcQuote.BTRunner.Item(idrunner).LastPricePrec
+                            quota_min = mercatoCalcQuote.BTRunner(idrunner).LastPricePrec
                         Case STRTG_tipoQuotaScommessa.QuotaMinScambiata
                             ' Every ladder conversion in this method passes the result of
                             ' comparing RigaLadderMax with 349, so all of them use the same
                             ' ladder.
-                            quota_min = getQuotaRiga(mercatoCalcQuote.BTRunner.Item(idrunner).RIGAMIN, mercatoCalcQuote.RigaLadderMax = 349)
+                            quota_min = getQuotaRiga(mercatoCalcQuote.BTRunner(idrunner).RIGAMIN, mercatoCalcQuote.RigaLadderMax = 349)
                         Case STRTG_tipoQuotaScommessa.QuotaMaxScambiata
-                            quota_min = getQuotaRiga(mercatoCalcQuote.BTRunner.Item(idrunner).RIGAMAX, mercatoCalcQuote.RigaLadderMax = 349)
+                            quota_min = getQuotaRiga(mercatoCalcQuote.BTRunner(idrunner).RIGAMAX, mercatoCalcQuote.RigaLadderMax = 349)
                         Case STRTG_tipoQuotaScommessa.QuotaPiuScambiata
-                            quota_min = getQuotaRiga(mercatoCalcQuote.BTRunner.Item(idrunner).RIGAVOLMAX, mercatoCalcQuote.RigaLadderMax = 349)
+                            quota_min = getQuotaRiga(mercatoCalcQuote.BTRunner(idrunner).RIGAVOLMAX, mercatoCalcQuote.RigaLadderMax = 349)
                         Case STRTG_tipoQuotaScommessa.Formula
                             quota_min = QuotaValidaPiuVicina(DecimalDaFormula(ValutaEspressione(mercatoCalcQuote.SostituisciVariabiliEspressione(par.formulaquota_1, Me))), mercatoCalcQuote.RigaLadderMax = 349)
                         Case STRTG_tipoQuotaScommessa.FormulaQM
@@ -71,7 +71,7 @@ Partial Public Class clsEsecutoreStrat
                             ' treated like a key that was not found.
                             Select Case par.svDove_1
                                 Case STRTG_SVDove.selezione
-                                    sv = mercatoCalcQuote.BTRunner.Item(idrunner).Runner_Stored_Values.Find(Function(x) x.chiave = par.id_chiaveSV)
+                                    sv = mercatoCalcQuote.BTRunner(idrunner).Runner_Stored_Values.Find(Function(x) x.chiave = par.id_chiaveSV)
                                 Case STRTG_SVDove.mercato
                                     sv = mercatoCalcQuote.MarketStoredValues.Find(Function(x) x.chiave = par.id_chiaveSV)
                                 Case STRTG_SVDove.strategia
@@ -133,13 +133,13 @@ Partial Public Class clsEsecutoreStrat
                         Case STRTG_tipoQuotaScommessa.MiglioreBanca
                             quota_max = mercatoCalcQuote.getBestAvToLay(idrunner, par.escludimiescommesse_2)
                         Case STRTG_tipoQuotaScommessa.UQS
-                            quota_max = mercatoCalcQuote.BTRunner.Item(idrunner).LastPricePrec
+                            quota_max = mercatoCalcQuote.BTRunner(idrunner).LastPricePrec
                         Case STRTG_tipoQuotaScommessa.QuotaMinScambiata
-                            quota_max = getQuotaRiga(mercatoCalcQuote.BTRunner.Item(idrunner).RIGAMIN, mercatoCalcQuote.RigaLadderMax = 349)
+                            quota_max = getQuotaRiga(mercatoCalcQuote.BTRunner(idrunner).RIGAMIN, mercatoCalcQuote.RigaLadderMax = 349)
                         Case STRTG_tipoQuotaScommessa.QuotaMaxScambiata
-                            quota_max = getQuotaRiga(mercatoCalcQuote.BTRunner.Item(idrunner).RIGAMAX, mercatoCalcQuote.RigaLadderMax = 349)
+                            quota_max = getQuotaRiga(mercatoCalcQuote.BTRunner(idrunner).RIGAMAX, mercatoCalcQuote.RigaLadderMax = 349)
                         Case STRTG_tipoQuotaScommessa.QuotaPiuScambiata
-                            quota_max = getQuotaRiga(mercatoCalcQuote.BTRunner.Item(idrunner).RIGAVOLMAX, mercatoCalcQuote.RigaLadderMax = 349)
+                            quota_max = getQuotaRiga(mercatoCalcQuote.BTRunner(idrunner).RIGAVOLMAX, mercatoCalcQuote.RigaLadderMax = 349)
                         Case STRTG_tipoQuotaScommessa.Formula
                             quota_max = QuotaValidaPiuVicina(DecimalDaFormula(ValutaEspressione(mercatoCalcQuote.SostituisciVariabiliEspressione(par.formulaquota_2, Me))), mercatoCalcQuote.RigaLadderMax = 349)
                         Case STRTG_tipoQuotaScommessa.FormulaQM
@@ -165,7 +165,7 @@ Partial Public Class clsEsecutoreStrat
                             Dim sv As clBT_StoredValue = Nothing
                             Select Case par.svDove_2
                                 Case STRTG_SVDove.selezione
-                                    sv = mercatoCalcQuote.BTRunner.Item(idrunner).Runner_Stored_Values.Find(Function(x) x.chiave = par.id_chiaveSV2)
+                                    sv = mercatoCalcQuote.BTRunner(idrunner).Runner_Stored_Values.Find(Function(x) x.chiave = par.id_chiaveSV2)
                                 Case STRTG_SVDove.mercato
                                     sv = mercatoCalcQuote.MarketStoredValues.Find(Function(x) x.chiave = par.id_chiaveSV2)
                                 Case STRTG_SVDove.strategia

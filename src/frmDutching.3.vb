@@ -313,9 +313,9 @@ Partial Public Class frmDutching
             For i As Integer = 1 To m_numerorunners
                 ' Only ACTIVE runners get a row. Their Boolean entries in RunnerIsActive_BTR stay
                 ' False otherwise.
-                If Me.m_btmkt.btMarketbook.runners.Item(m_btmkt.BTRunner.Item(i).idB0SuMarketBook).status = PossibleRunnerStatus.ACTIVE Then
-                    Dim IDrunnerMarketcat As Integer = Me.m_btmkt.BTRunner.Item(i).idB0SuMarketCat + 1
-                    Dim IDrunnerMarketbook As Integer = Me.m_btmkt.BTRunner.Item(i).idB0SuMarketBook + 1
+                If Me.m_btmkt.btMarketbook.runners.Item(m_btmkt.BTRunner(i).idB0SuMarketBook).status = PossibleRunnerStatus.ACTIVE Then
+                    Dim IDrunnerMarketcat As Integer = Me.m_btmkt.BTRunner(i).idB0SuMarketCat + 1
+                    Dim IDrunnerMarketbook As Integer = Me.m_btmkt.BTRunner(i).idB0SuMarketBook + 1
 
                     RunnerIsActive_BTR(i) = True
                     contquanterighe += 1
@@ -323,7 +323,7 @@ Partial Public Class frmDutching
                     ' Nine values fill columns 0 to 8, and the rest start empty. The stake is
                     ' prefilled only in multiple-bet mode, but IIf evaluates both arguments, so
                     ' the main form stake text is parsed in either mode.
-                    DataGridView1.Rows.Add(False, AccorciaNomeRunner(Me.m_btmkt.BTRunner.Item(i).selectionNameWH), "0", "0", Col04_CB_TIPO.Items(CmbTipoQuotaLive.SelectedIndex), "0", "", IIf(m_mododutching, "", ValoreDecDaTXT(frmMain.TSPUNTAText.Text).ToString("#0.00", BTNUMBERFORMAT)), "")
+                    DataGridView1.Rows.Add(False, AccorciaNomeRunner(Me.m_btmkt.BTRunner(i).selectionNameWH), "0", "0", Col04_CB_TIPO.Items(CmbTipoQuotaLive.SelectedIndex), "0", "", IIf(m_mododutching, "", ValoreDecDaTXT(frmMain.TSPUNTAText.Text).ToString("#0.00", BTNUMBERFORMAT)), "")
                     ' The row Tag keeps the runner position with the row. Automatic sorting
                     ' reorders rows, but the Tag travels with its row.
                     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Tag = i

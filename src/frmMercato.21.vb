@@ -370,9 +370,9 @@ Partial Public Class frmMercato
                 Else
                     ' Unselected rows alternate backgrounds, with odd rows using the darker brush.
                     If e.ItemIndex Mod 2 = 1 Then
-                        e.Graphics.FillRectangle(temaSelezionato.brush_listvwdarkerBG(), e.Bounds)
+                        e.Graphics.FillRectangle(temaSelezionato.brush_listvwdarkerBG, e.Bounds)
                     Else
-                        e.Graphics.FillRectangle(temaSelezionato.brush_listvwSfondo(), e.Bounds)
+                        e.Graphics.FillRectangle(temaSelezionato.brush_listvwSfondo, e.Bounds)
                     End If
 
                     e.DrawText()

@@ -104,7 +104,7 @@ Partial Public Class frmMercato
             AggiornaCasiSVSP(False)
             CompilaLVPending()
             ' The three counters are read from the first runner only.
-            With m_btmercato.BTRunner.Item(0)
+            With m_btmercato.BTRunner(0)
                 lblScommesseA.Text = .NroScNonAbbinate.ToString
                 lblScommesseP.Text = .NroScAbbinateParzialmente.ToString
                 lblScommesseE.Text = .NroScAbbinateTotalmente.ToString

@@ -176,10 +176,10 @@ Partial Public Class frmMercato
             m_btmercato.CalcolaPrevisioneScommessa(idb1move, quota, valorestake, lato)
             For Each abl As bookladder In listaladders
                 If valorestake > 0 Then
-                    Dim plse As Decimal = m_btmercato.BTRunner.Item(abl.iBTR_selezionato).PLSeVince
-                    Dim plsemin As Decimal = m_btmercato.BTRunner.Item(abl.iBTR_selezionato).PLSeVinceMin
-                    Dim plmaxfdub As Decimal = m_btmercato.BTRunner.Item(abl.iBTR_selezionato).PREV_esitoLMaxCompleto
-                    Dim plminfdub As Decimal = m_btmercato.BTRunner.Item(abl.iBTR_selezionato).PREV_esitoLMinCompleto
+                    Dim plse As Decimal = m_btmercato.BTRunner(abl.iBTR_selezionato).PLSeVince
+                    Dim plsemin As Decimal = m_btmercato.BTRunner(abl.iBTR_selezionato).PLSeVinceMin
+                    Dim plmaxfdub As Decimal = m_btmercato.BTRunner(abl.iBTR_selezionato).PREV_esitoLMaxCompleto
+                    Dim plminfdub As Decimal = m_btmercato.BTRunner(abl.iBTR_selezionato).PREV_esitoLMinCompleto
                     ' The commission multiplier is applied only to positive results. Losses are
                     ' shown unchanged.
                     If BTOptions.Generale.PLNETTO Then

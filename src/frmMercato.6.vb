@@ -554,7 +554,7 @@ Partial Public Class frmMercato
 
                 ' Selections are indexed 1..m_numero_runners in BTRunner.
                 For cx = 1 To m_numero_runners
-                    Me.chkLBSelezioni.Items.Add(m_btmercato.BTRunner.Item(cx).selectionNameWH, True)
+                    Me.chkLBSelezioni.Items.Add(m_btmercato.BTRunner(cx).selectionNameWH, True)
                 Next
 
                 m_predictorAttivo = True

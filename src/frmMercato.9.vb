@@ -69,13 +69,13 @@ Partial Public Class frmMercato
                     rectAW.X = rect.Width
                     ' Colour 1 is the home side and colour 2 the away side, each fading vertically
                     ' to a 40% lighter shade.
-                    Dim br As LinearGradientBrush = New LinearGradientBrush(rect, BTOptions.Colori.ColoriSel.Item(1), ControlPaint.Light(BTOptions.Colori.ColoriSel.Item(1), 0.4), LinearGradientMode.Vertical)
+                    Dim br As LinearGradientBrush = New LinearGradientBrush(rect, BTOptions.Colori.ColoriSel(1), ControlPaint.Light(BTOptions.Colori.ColoriSel(1), 0.4), LinearGradientMode.Vertical)
                     e.Graphics.FillRectangle(br, rect)
                     e.Graphics.DrawRectangle(Pens.DarkGray, rect)
 
                     Dim msbar As LinearGradientBrush = Nothing
 
-                    msbar = New LinearGradientBrush(rectAW, BTOptions.Colori.ColoriSel.Item(2), ControlPaint.Light(BTOptions.Colori.ColoriSel.Item(2), 0.4), LinearGradientMode.Vertical)
+                    msbar = New LinearGradientBrush(rectAW, BTOptions.Colori.ColoriSel(2), ControlPaint.Light(BTOptions.Colori.ColoriSel(2), 0.4), LinearGradientMode.Vertical)
 
                     e.Graphics.FillRectangle(msbar, rectAW)
                     e.Graphics.DrawRectangle(Pens.DarkGray, rectAW)

@@ -59,7 +59,7 @@ Partial Public Module modMain
     End Try
   End Function
 
-  Public Function SetLVSubItem(ByVal lis As ListViewItem.ListViewSubItem, ByVal valore As String, Optional ByVal ColoreSfondo As Color = Nothing, Optional ByVal ColoreCarattere As Color = Nothing, Optional ByVal Grassetto As Boolean = False) As Boolean
+  Public Function SetLVSubItem(ByVal lis As ListViewItem.ListViewSubItem, ByVal valore As String, Optional ByVal ColoreSfondo As Color = Nothing, Optional ByVal ColoreCarattere As Color = Nothing, Optional ByVal in_grassetto As Boolean = False) As Boolean
     Dim cambiato As Boolean
     Try
       If lis.Text <> valore Then
@@ -79,12 +79,12 @@ Partial Public Module modMain
           cambiato = True
         End If
       End If
-      ' Grassetto defaults to False, so callers that omit it clear the bold. The new Font carries
+      ' in_grassetto defaults to False, so callers that omit it clear the bold. The new Font carries
       ' only the one style, so any other style on the sub-item is dropped.
-      If Grassetto = True And lis.Font.Bold = False Then
+      If in_grassetto = True And lis.Font.Bold = False Then
         lis.Font = New Font(lis.Font, FontStyle.Bold)
         cambiato = True
-      ElseIf Grassetto = False And lis.Font.Bold = True Then
+      ElseIf in_grassetto = False And lis.Font.Bold = True Then
         lis.Font = New Font(lis.Font, FontStyle.Regular)
         cambiato = True
       End If
