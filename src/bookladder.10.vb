@@ -224,40 +224,40 @@ Partial Public Class bookladder
                         ' orders, pending, stop, from left to right.
                         If iColonna_corr = COLONNASCOMMESSEBACK Then
                             With BL_BTmercato.BTRunner(iBTR_selezionato)
-                                If .Map_OrdiniBQ.Item(riga_corr) > 0 And .MappaPendingBQ.Item(riga_corr) = 0 And .MappaSL_BQ.Item(riga_corr) + .MappaSC_BQ.Item(riga_corr) = 0 Then
+                                If .Map_OrdiniBQ(riga_corr) > 0 And .MappaPendingBQ(riga_corr) = 0 And .MappaSL_BQ(riga_corr) + .MappaSC_BQ(riga_corr) = 0 Then
                                     cond_scommderivubicomandi = True
                                     lato_scomm = ModApiBetfair.Side.BACK
-                                ElseIf .Map_OrdiniBQ.Item(riga_corr) = 0 And .MappaPendingBQ.Item(riga_corr) > 0 And .MappaSL_BQ.Item(riga_corr) + .MappaSC_BQ.Item(riga_corr) = 0 Then
+                                ElseIf .Map_OrdiniBQ(riga_corr) = 0 And .MappaPendingBQ(riga_corr) > 0 And .MappaSL_BQ(riga_corr) + .MappaSC_BQ(riga_corr) = 0 Then
                                     cond_sclayderivubicomandi = True
-                                ElseIf .Map_OrdiniBQ.Item(riga_corr) = 0 And .MappaPendingBQ.Item(riga_corr) = 0 And .MappaSL_BQ.Item(riga_corr) + .MappaSC_BQ.Item(riga_corr) > 0 Then
+                                ElseIf .Map_OrdiniBQ(riga_corr) = 0 And .MappaPendingBQ(riga_corr) = 0 And .MappaSL_BQ(riga_corr) + .MappaSC_BQ(riga_corr) > 0 Then
                                     cond_scommderivupending = True
                                 ' This branch is reached only when the row has no orders, no
                                 ' pending and no stop amount, because the branch above takes any
                                 ' row with a stop amount. A shadow entry in MappaPEx_BQ is
                                 ' therefore dragged only on its own.
-                                ElseIf .Map_OrdiniBQ.Item(riga_corr) = 0 And .MappaPendingBQ.Item(riga_corr) = 0 And .MappaPEx_BQ.Item(riga_corr) > 0 Then
+                                ElseIf .Map_OrdiniBQ(riga_corr) = 0 And .MappaPendingBQ(riga_corr) = 0 And .MappaPEx_BQ(riga_corr) > 0 Then
                                     cond_sclayderivupending = True
-                                ElseIf .Map_OrdiniBQ.Item(riga_corr) > 0 And .MappaPendingBQ.Item(riga_corr) > 0 And .MappaSL_BQ.Item(riga_corr) + .MappaSC_BQ.Item(riga_corr) = 0 Then
+                                ElseIf .Map_OrdiniBQ(riga_corr) > 0 And .MappaPendingBQ(riga_corr) > 0 And .MappaSL_BQ(riga_corr) + .MappaSC_BQ(riga_corr) = 0 Then
                                     If fraz_cella < 0.5 Then
                                         cond_scommderivubicomandi = True
                                         lato_scomm = ModApiBetfair.Side.BACK
                                     Else
                                         cond_sclayderivubicomandi = True
                                     End If
-                                ElseIf .Map_OrdiniBQ.Item(riga_corr) > 0 And .MappaPendingBQ.Item(riga_corr) = 0 And .MappaSL_BQ.Item(riga_corr) + .MappaSC_BQ.Item(riga_corr) > 0 Then
+                                ElseIf .Map_OrdiniBQ(riga_corr) > 0 And .MappaPendingBQ(riga_corr) = 0 And .MappaSL_BQ(riga_corr) + .MappaSC_BQ(riga_corr) > 0 Then
                                     If fraz_cella < 0.5 Then
                                         cond_scommderivubicomandi = True
                                         lato_scomm = ModApiBetfair.Side.BACK
                                     Else
                                         cond_scommderivupending = True
                                     End If
-                                ElseIf .Map_OrdiniBQ.Item(riga_corr) = 0 And .MappaPendingBQ.Item(riga_corr) > 0 And .MappaSL_BQ.Item(riga_corr) + .MappaSC_BQ.Item(riga_corr) > 0 Then
+                                ElseIf .Map_OrdiniBQ(riga_corr) = 0 And .MappaPendingBQ(riga_corr) > 0 And .MappaSL_BQ(riga_corr) + .MappaSC_BQ(riga_corr) > 0 Then
                                     If fraz_cella < 0.5 Then
                                         cond_sclayderivubicomandi = True
                                     Else
                                         cond_scommderivupending = True
                                     End If
-                                ElseIf .Map_OrdiniBQ.Item(riga_corr) > 0 And .MappaPendingBQ.Item(riga_corr) > 0 And .MappaSL_BQ.Item(riga_corr) + .MappaSC_BQ.Item(riga_corr) > 0 Then
+                                ElseIf .Map_OrdiniBQ(riga_corr) > 0 And .MappaPendingBQ(riga_corr) > 0 And .MappaSL_BQ(riga_corr) + .MappaSC_BQ(riga_corr) > 0 Then
                                     If fraz_cella < 0.33 Then
                                         cond_scommderivubicomandi = True
                                         lato_scomm = ModApiBetfair.Side.BACK
@@ -275,36 +275,36 @@ Partial Public Class bookladder
                         ' pick the opposite kinds.
                         If iColonna_corr = COLONNASCOMMESSELAY Then
                             With BL_BTmercato.BTRunner(iBTR_selezionato)
-                                If .Map_OrdiniLQ.Item(riga_corr) > 0 And .MappaPendingLQ.Item(riga_corr) = 0 And .MappaSL_LQ.Item(riga_corr) + .MappaSC_LQ.Item(riga_corr) = 0 Then
+                                If .Map_OrdiniLQ(riga_corr) > 0 And .MappaPendingLQ(riga_corr) = 0 And .MappaSL_LQ(riga_corr) + .MappaSC_LQ(riga_corr) = 0 Then
                                     cond_scommderivubicomandi = True
                                     lato_scomm = ModApiBetfair.Side.LAY
-                                ElseIf .Map_OrdiniLQ.Item(riga_corr) = 0 And .MappaPendingLQ.Item(riga_corr) > 0 And .MappaSL_LQ.Item(riga_corr) + .MappaSC_LQ.Item(riga_corr) = 0 Then
+                                ElseIf .Map_OrdiniLQ(riga_corr) = 0 And .MappaPendingLQ(riga_corr) > 0 And .MappaSL_LQ(riga_corr) + .MappaSC_LQ(riga_corr) = 0 Then
                                     cond_sclayderivubicomandi = True
-                                ElseIf .Map_OrdiniLQ.Item(riga_corr) = 0 And .MappaPendingLQ.Item(riga_corr) = 0 And .MappaSL_LQ.Item(riga_corr) + .MappaSC_LQ.Item(riga_corr) > 0 Then
+                                ElseIf .Map_OrdiniLQ(riga_corr) = 0 And .MappaPendingLQ(riga_corr) = 0 And .MappaSL_LQ(riga_corr) + .MappaSC_LQ(riga_corr) > 0 Then
                                     cond_scommderivupending = True
-                                ElseIf .Map_OrdiniLQ.Item(riga_corr) = 0 And .MappaPendingLQ.Item(riga_corr) = 0 And .MappaPEx_LQ.Item(riga_corr) > 0 Then
+                                ElseIf .Map_OrdiniLQ(riga_corr) = 0 And .MappaPendingLQ(riga_corr) = 0 And .MappaPEx_LQ(riga_corr) > 0 Then
                                     cond_sclayderivupending = True
-                                ElseIf .Map_OrdiniLQ.Item(riga_corr) > 0 And .MappaPendingLQ.Item(riga_corr) > 0 And .MappaSL_LQ.Item(riga_corr) + .MappaSC_LQ.Item(riga_corr) = 0 Then
+                                ElseIf .Map_OrdiniLQ(riga_corr) > 0 And .MappaPendingLQ(riga_corr) > 0 And .MappaSL_LQ(riga_corr) + .MappaSC_LQ(riga_corr) = 0 Then
                                     If fraz_cella < 0.5 Then
                                         cond_sclayderivubicomandi = True
                                     Else
                                         cond_scommderivubicomandi = True
                                         lato_scomm = ModApiBetfair.Side.LAY
                                     End If
-                                ElseIf .Map_OrdiniLQ.Item(riga_corr) > 0 And .MappaPendingLQ.Item(riga_corr) = 0 And .MappaSL_LQ.Item(riga_corr) + .MappaSC_LQ.Item(riga_corr) > 0 Then
+                                ElseIf .Map_OrdiniLQ(riga_corr) > 0 And .MappaPendingLQ(riga_corr) = 0 And .MappaSL_LQ(riga_corr) + .MappaSC_LQ(riga_corr) > 0 Then
                                     If fraz_cella < 0.5 Then
                                         cond_scommderivupending = True
                                     Else
                                         cond_scommderivubicomandi = True
                                         lato_scomm = ModApiBetfair.Side.LAY
                                     End If
-                                ElseIf .Map_OrdiniLQ.Item(riga_corr) = 0 And .MappaPendingLQ.Item(riga_corr) > 0 And .MappaSL_LQ.Item(riga_corr) + .MappaSC_LQ.Item(riga_corr) > 0 Then
+                                ElseIf .Map_OrdiniLQ(riga_corr) = 0 And .MappaPendingLQ(riga_corr) > 0 And .MappaSL_LQ(riga_corr) + .MappaSC_LQ(riga_corr) > 0 Then
                                     If fraz_cella < 0.5 Then
                                         cond_scommderivupending = True
                                     Else
                                         cond_sclayderivubicomandi = True
                                     End If
-                                ElseIf .Map_OrdiniLQ.Item(riga_corr) > 0 And .MappaPendingLQ.Item(riga_corr) > 0 And .MappaSL_LQ.Item(riga_corr) + .MappaSC_LQ.Item(riga_corr) > 0 Then
+                                ElseIf .Map_OrdiniLQ(riga_corr) > 0 And .MappaPendingLQ(riga_corr) > 0 And .MappaSL_LQ(riga_corr) + .MappaSC_LQ(riga_corr) > 0 Then
                                     If fraz_cella < 0.33 Then
                                         cond_scommderivupending = True
                                     ElseIf fraz_cella < 0.66 Then
@@ -346,7 +346,7 @@ Partial Public Class bookladder
                     If m_colonnamouse = COLONNASCOMMESSELAY Or m_colonnamouse = COLONNASCOMMESSEBACK Then
                         Dim viewstring As String
                         With BL_BTmercato.BTRunner(iBTR_selezionato)
-                            If (m_colonnamouse = COLONNASCOMMESSELAY And .Map_OrdiniLQ.Item(iRiga) > 0) Or (m_colonnamouse = COLONNASCOMMESSEBACK And .Map_OrdiniBQ.Item(iRiga) > 0) Then
+                            If (m_colonnamouse = COLONNASCOMMESSELAY And .Map_OrdiniLQ(iRiga) > 0) Or (m_colonnamouse = COLONNASCOMMESSEBACK And .Map_OrdiniBQ(iRiga) > 0) Then
                                 Dim LadderQuote = BLGetQuotaDaRiga(iRiga)
                                 viewstring = BL_BTmercato.getTagOrdine(LadderQuote)
                                 If viewstring.Length > 0 Then
