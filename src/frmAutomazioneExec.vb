@@ -4,6 +4,7 @@ Imports System.IO
 Imports System.Reflection
 Imports System.Runtime.InteropServices
 Imports System.Text.Encoding
+Imports SyriRen.My.Resources.RisorseBT
 
 Public Class frmAutomazioneExec
 
@@ -60,15 +61,15 @@ Public Class frmAutomazioneExec
         RicreaMenuStrategie()
         Task.Run(
             Sub()
-                TSB_Strat_Apri.Image = My.Resources._16_open
+                TSB_Strat_Apri.Image = My.Resources.RisorseBT._16_open
                 If GLOB_ISTEMASCURO Then
-                    TSB_OnTop.Image = InvertImageColors(My.Resources._16_topmost)
-                    TSB_RaggruppaNodi.Image = InvertImageColors(My.Resources._16_collapse)
-                    TSB_Espandi.Image = InvertImageColors(My.Resources._16_expand)
+                    TSB_OnTop.Image = InvertImageColors(My.Resources.RisorseBT._16_topmost)
+                    TSB_RaggruppaNodi.Image = InvertImageColors(My.Resources.RisorseBT._16_collapse)
+                    TSB_Espandi.Image = InvertImageColors(My.Resources.RisorseBT._16_expand)
                 Else
-                    TSB_OnTop.Image = My.Resources._16_topmost
-                    TSB_RaggruppaNodi.Image = My.Resources._16_collapse
-                    TSB_Espandi.Image = My.Resources._16_expand
+                    TSB_OnTop.Image = My.Resources.RisorseBT._16_topmost
+                    TSB_RaggruppaNodi.Image = My.Resources.RisorseBT._16_collapse
+                    TSB_Espandi.Image = My.Resources.RisorseBT._16_expand
                 End If
             End Sub)
         ' Grid lines are drawn only in the light theme.
@@ -617,7 +618,7 @@ Public Class frmAutomazioneExec
             Dim striscieperlista As New Dictionary(Of String, String) ' key = percorso/nome del file, value = nome della strategia
             For Each strada In Directory.GetDirectories(cartella)
                 Dim cartella_x = CType(dditems.Add(Path.GetFileName(strada)), ToolStripMenuItem)
-                cartella_x.Image = My.Resources._16_folder
+                cartella_x.Image = My.Resources.RisorseBT._16_folder
                 cartella_x.ForeColor = temaSelezionato.menuItemFG
                 cartella_x.BackColor = temaSelezionato.menuItemBG
                 cartella_x.ImageScaling = ToolStripItemImageScaling.None
@@ -642,17 +643,17 @@ Public Class frmAutomazioneExec
                 ' Only the file path is lowercased, so a match needs the GLOB_strategieImmediate
                 ' entries to be lowercase too.
                 If chiave.Key.ToLower = GLOB_strategieImmediate(1) Then
-                    cmd.Image = My.Resources._16_strat1
+                    cmd.Image = My.Resources.RisorseBT._16_strat1
                 ElseIf chiave.Key.ToLower = GLOB_strategieImmediate(2) Then
-                    cmd.Image = My.Resources._16_strat2
+                    cmd.Image = My.Resources.RisorseBT._16_strat2
                 ElseIf chiave.Key.ToLower = GLOB_strategieImmediate(3) Then
-                    cmd.Image = My.Resources._16_strat3
+                    cmd.Image = My.Resources.RisorseBT._16_strat3
                 ElseIf chiave.Key.ToLower = GLOB_strategieImmediate(4) Then
-                    cmd.Image = My.Resources._16_strat4
+                    cmd.Image = My.Resources.RisorseBT._16_strat4
                 ElseIf chiave.Key.ToLower = GLOB_strategieImmediate(5) Then
-                    cmd.Image = My.Resources._16_strat5
+                    cmd.Image = My.Resources.RisorseBT._16_strat5
                 Else
-                    cmd.Image = My.Resources._16_automaz
+                    cmd.Image = My.Resources.RisorseBT._16_automaz
                 End If
                 cmd.ImageScaling = ToolStripItemImageScaling.None
                 cmd.ForeColor = temaSelezionato.menuItemFG

@@ -20,8 +20,8 @@ Partial Public Class frmDutching
 
     Public Sub New()
         InitializeComponent()
-        btnAnnulla.Image = My.Resources._16_cancel
-        btnOk.Image = My.Resources._16_ok
+        btnAnnulla.Image = My.Resources.RisorseBT._16_cancel
+        btnOk.Image = My.Resources.RisorseBT._16_ok
 
         Dim Col01_CK_INCL As New DataGridViewCheckBoxColumn
         Dim Col02_TB_RUNR As New DataGridViewTextBoxColumn
@@ -60,23 +60,23 @@ Partial Public Class frmDutching
             ' number.
             .Columns.AddRange(New DataGridViewColumn() {Col01_CK_INCL, Col02_TB_RUNR, Col03_TB_QUOT, Col04_TB_QUOT, Col04_CB_TIPO, Col05_TB_OFFS, Col06_TB_CASH, Col07_TB_STAK, COLONNAFILL, COLONNAPL, Col10_TB_PLPREC, Col11_TB_PLTOT, Col_12_TB_PROPORZ})
 
-            .Columns.Item(0).Name = My.Resources.Percentuale_book
+            .Columns.Item(0).Name = My.Resources.RisorseBT.Percentuale_book
             .Columns.Item(0).Width = 105
-            .Columns.Item(1).Name = My.Resources.Selezione
+            .Columns.Item(1).Name = My.Resources.RisorseBT.Selezione
             .Columns.Item(1).Width = 180
             .Columns.Item(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
             .Columns.Item(1).ReadOnly = True
-            .Columns.Item(2).Name = My.Resources.Abbrev_Quota_Punta & " LIVE"
+            .Columns.Item(2).Name = My.Resources.RisorseBT.Abbrev_Quota_Punta & " LIVE"
             .Columns.Item(2).Width = 50
             .Columns.Item(2).DefaultCellStyle.BackColor = BTOptions.Colori.COLORESFONDOPUNTA
             .Columns.Item(2).DefaultCellStyle.ForeColor = IdealTextColor(.Columns.Item(2).DefaultCellStyle.BackColor)
             .Columns.Item(2).ReadOnly = True
-            .Columns.Item(3).Name = My.Resources.Abbrev_Quota_Banca & " LIVE"
+            .Columns.Item(3).Name = My.Resources.RisorseBT.Abbrev_Quota_Banca & " LIVE"
             .Columns.Item(3).Width = 50
             .Columns.Item(3).DefaultCellStyle.BackColor = BTOptions.Colori.COLORESFONDOBANCA
             .Columns.Item(3).DefaultCellStyle.ForeColor = IdealTextColor(.Columns.Item(3).DefaultCellStyle.BackColor)
             .Columns.Item(3).ReadOnly = True
-            .Columns.Item(4).Name = My.Resources.Tipo_Quota
+            .Columns.Item(4).Name = My.Resources.RisorseBT.Tipo_Quota
             .Columns.Item(4).Width = 70
             .Columns.Item(4).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
             If GLOB_ISTEMASCURO Then
@@ -85,7 +85,7 @@ Partial Public Class frmDutching
 
             .Columns.Item(5).Name = "Offset"
             .Columns.Item(5).Width = 60
-            .Columns.Item(COLONNAQUOTA).Name = My.Resources.Quota_Scommessa
+            .Columns.Item(COLONNAQUOTA).Name = My.Resources.RisorseBT.Quota_Scommessa
             .Columns.Item(COLONNAQUOTA).Width = 80
             .Columns.Item(COLONNASTAKE).Name = "Stake"
             .Columns.Item(COLONNASTAKE).HeaderText = "Stake"
@@ -93,15 +93,15 @@ Partial Public Class frmDutching
             .Columns.Item(8).Name = "Fill %"
             .Columns.Item(8).Width = 60
             .Columns.Item(8).ReadOnly = True
-            .Columns.Item(9).Name = My.Resources.P_L_Questa_Sc
-            .Columns.Item(9).HeaderText = My.Resources.P_L_Questa_Sc
-            .Columns.Item(COLONNAPLPREC).Name = My.Resources.P_L_Prec
-            .Columns.Item(COLONNAPLPREC).HeaderText = My.Resources.P_L_Prec
+            .Columns.Item(9).Name = My.Resources.RisorseBT.P_L_Questa_Sc
+            .Columns.Item(9).HeaderText = My.Resources.RisorseBT.P_L_Questa_Sc
+            .Columns.Item(COLONNAPLPREC).Name = My.Resources.RisorseBT.P_L_Prec
+            .Columns.Item(COLONNAPLPREC).HeaderText = My.Resources.RisorseBT.P_L_Prec
             .Columns.Item(COLONNAPLPREC).ReadOnly = True
-            .Columns.Item(COLONNAPLTOT).Name = My.Resources.P_L_Totale
-            .Columns.Item(COLONNAPLTOT).HeaderText = My.Resources.P_L_Totale
+            .Columns.Item(COLONNAPLTOT).Name = My.Resources.RisorseBT.P_L_Totale
+            .Columns.Item(COLONNAPLTOT).HeaderText = My.Resources.RisorseBT.P_L_Totale
             .Columns.Item(COLONNAPLTOT).ReadOnly = True
-            .Columns.Item(COLONNAPROPORZIONE).Name = My.Resources.Proporzione
+            .Columns.Item(COLONNAPROPORZIONE).Name = My.Resources.RisorseBT.Proporzione
             ' The loop covers all 13 columns. Column 4 (the odds type combo) and column 5 (the
             ' offset) cannot be sorted.
             For i = 0 To COLONNAPROPORZIONE
@@ -116,26 +116,26 @@ Partial Public Class frmDutching
         ' Keep this list in the same order as CmbTipoQuotaLive. New rows pick their item here
         ' using CmbTipoQuotaLive.SelectedIndex.
         With Col04_CB_TIPO
-            .Items.Add(My.Resources.ENUM_STRTG_tipoQuoteCashoutGlob_quotadisp_Abbr)
-            .Items.Add(My.Resources.ENUM_STRTG_tipoQuoteCashoutGlob_Disp_pm1_Abbr)
-            .Items.Add(My.Resources.ENUM_STRTG_tipoQuoteCashoutGlob_davantibook_Abbr)
-            .Items.Add(My.Resources.ENUM_STRTG_tipoQuoteCashoutGlob_QPR_Abbr)
+            .Items.Add(My.Resources.RisorseBT.ENUM_STRTG_tipoQuoteCashoutGlob_quotadisp_Abbr)
+            .Items.Add(My.Resources.RisorseBT.ENUM_STRTG_tipoQuoteCashoutGlob_Disp_pm1_Abbr)
+            .Items.Add(My.Resources.RisorseBT.ENUM_STRTG_tipoQuoteCashoutGlob_davantibook_Abbr)
+            .Items.Add(My.Resources.RisorseBT.ENUM_STRTG_tipoQuoteCashoutGlob_QPR_Abbr)
         End With
         With CmbTipoQuotaLive
-            .Items.Add(My.Resources.ENUM_STRTG_tipoQuoteCashoutGlob_quotadisp_Abbr & " | " & My.Resources.ENUM_STRTG_tipoQuoteCashoutGlob_quotadisp)
-            .Items.Add(My.Resources.ENUM_STRTG_tipoQuoteCashoutGlob_Disp_pm1_Abbr & " | " & My.Resources.ENUM_STRTG_tipoQuoteCashoutGlob_Disp_pm1)
-            .Items.Add(My.Resources.ENUM_STRTG_tipoQuoteCashoutGlob_davantibook_Abbr & " | " & My.Resources.ENUM_STRTG_tipoQuoteCashoutGlob_davantibook)
-            .Items.Add(My.Resources.ENUM_STRTG_tipoQuoteCashoutGlob_QPR_Abbr & " | " & My.Resources.ENUM_STRTG_tipoQuoteCashoutGlob_QPR)
+            .Items.Add(My.Resources.RisorseBT.ENUM_STRTG_tipoQuoteCashoutGlob_quotadisp_Abbr & " | " & My.Resources.RisorseBT.ENUM_STRTG_tipoQuoteCashoutGlob_quotadisp)
+            .Items.Add(My.Resources.RisorseBT.ENUM_STRTG_tipoQuoteCashoutGlob_Disp_pm1_Abbr & " | " & My.Resources.RisorseBT.ENUM_STRTG_tipoQuoteCashoutGlob_Disp_pm1)
+            .Items.Add(My.Resources.RisorseBT.ENUM_STRTG_tipoQuoteCashoutGlob_davantibook_Abbr & " | " & My.Resources.RisorseBT.ENUM_STRTG_tipoQuoteCashoutGlob_davantibook)
+            .Items.Add(My.Resources.RisorseBT.ENUM_STRTG_tipoQuoteCashoutGlob_QPR_Abbr & " | " & My.Resources.RisorseBT.ENUM_STRTG_tipoQuoteCashoutGlob_QPR)
             ' The saved option is used directly as an index, so it must be 0 to 3 to match the
             ' four items.
             .SelectedIndex = BTOptions.CashOut.TipoQuotaCashout
         End With
 
         With cmbTipoDutching
-            .Items.Add(My.Resources.Dutching_Tipo1_Stake_Disponibile)
-            .Items.Add(My.Resources.Dutching_Tipo2_Profitto_Richiesto)
-            .Items.Add(My.Resources.Dutching_Tipo3_Profitto_Differenziato)
-            .Items.Add(My.Resources.Dutching_Tipo4_Profitto_Differenziato_Proporzionale)
+            .Items.Add(My.Resources.RisorseBT.Dutching_Tipo1_Stake_Disponibile)
+            .Items.Add(My.Resources.RisorseBT.Dutching_Tipo2_Profitto_Richiesto)
+            .Items.Add(My.Resources.RisorseBT.Dutching_Tipo3_Profitto_Differenziato)
+            .Items.Add(My.Resources.RisorseBT.Dutching_Tipo4_Profitto_Differenziato_Proporzionale)
             ' Clamps the saved value to the four items. For example, 7 becomes 3 and -2 becomes 0.
             .SelectedIndex = Math.Min(3, Math.Max(0, BTCint(leggiChiaveINI("Dutching", "DutchingType", "0"))))
         End With
@@ -148,26 +148,26 @@ Partial Public Class frmDutching
         chklive.Checked = BTOptions.CashOut.QuoteLiveCashout
 
         GridEnableDoubleBuffered(Me.DataGridView1)
-        lblPersistenza.Text = My.Resources.Persistenza & ":"
-        cmbPersistenza.Items.Add(My.Resources.LAPSE)
-        cmbPersistenza.Items.Add(My.Resources.PERSIST)
+        lblPersistenza.Text = My.Resources.RisorseBT.Persistenza & ":"
+        cmbPersistenza.Items.Add(My.Resources.RisorseBT.LAPSE)
+        cmbPersistenza.Items.Add(My.Resources.RisorseBT.PERSIST)
         ' Copied from the main form. Index 0 is LAPSE and index 1 is PERSIST; SetDati may append
         ' MARKET_ON_CLOSE at index 2.
         cmbPersistenza.SelectedIndex = frmMain.TSCmbPersistenza.SelectedIndex
         If GLOB_ISTEMASCURO Then
             UseImmersiveDarkMode(Me.Handle, True)
             ApplicaSchemaColori(Me, Me.Controls)
-            NessunaToolStripMenuItem.Image = My.Resources._16_sel_nothing
-            TutteToolStripMenuItem.Image = My.Resources._16_selectall
+            NessunaToolStripMenuItem.Image = My.Resources.RisorseBT._16_sel_nothing
+            TutteToolStripMenuItem.Image = My.Resources.RisorseBT._16_selectall
 
             lblNomeEvento.BackColor = temaSelezionato.listvwlighterBG
             lbltime.BackColor = temaSelezionato.listvwdarkerBG
             lblavvertenza.BackColor = temaSelezionato.listvwdarkerBG
-            BtnDoOrdina.Image = InvertImageColors(My.Resources._16_sort)
+            BtnDoOrdina.Image = InvertImageColors(My.Resources.RisorseBT._16_sort)
         Else
-            TutteToolStripMenuItem.Image = My.Resources._16_selectall
-            NessunaToolStripMenuItem.Image = My.Resources._16_sel_nothing
-            BtnDoOrdina.Image = My.Resources._16_sort
+            TutteToolStripMenuItem.Image = My.Resources.RisorseBT._16_selectall
+            NessunaToolStripMenuItem.Image = My.Resources.RisorseBT._16_sel_nothing
+            BtnDoOrdina.Image = My.Resources.RisorseBT._16_sort
         End If
 
         ' All four panels take Panel1's bounds, so they overlap in the same place.
@@ -206,15 +206,15 @@ Partial Public Class frmDutching
             m_RisultatiEventoDisponibili = getRisBTEvento(btmkt.btMarketcatalogue.[event].id) IsNot Nothing
             m_btmkt = btmkt
             With cmbOrdinaGrid
-                .Items.Add(My.Resources.Posizione_Betfair)
-                .Items.Add(My.Resources.Ultima_Quota_Scambiata)
-                .Items.Add(My.Resources.Volume_selezione)
-                .Items.Add(My.Resources.Opzioni_Colori_MiglioreQuotaLB)
-                .Items.Add(My.Resources.Opzioni_Colori_MiglioreQuotaLP)
+                .Items.Add(My.Resources.RisorseBT.Posizione_Betfair)
+                .Items.Add(My.Resources.RisorseBT.Ultima_Quota_Scambiata)
+                .Items.Add(My.Resources.RisorseBT.Volume_selezione)
+                .Items.Add(My.Resources.RisorseBT.Opzioni_Colori_MiglioreQuotaLB)
+                .Items.Add(My.Resources.RisorseBT.Opzioni_Colori_MiglioreQuotaLP)
                 ' Only for sport id 7, the sort list gets two extra entries at indices 5 and 6.
                 If btmkt.idSport = "7" Then
-                    .Items.Add(My.Resources.Saddle_Cloth_Number)
-                    .Items.Add(My.Resources.Stall_Number)
+                    .Items.Add(My.Resources.RisorseBT.Saddle_Cloth_Number)
+                    .Items.Add(My.Resources.RisorseBT.Stall_Number)
                 End If
                 .SelectedIndex = 0
             End With
@@ -223,7 +223,7 @@ Partial Public Class frmDutching
 
             If m_btmkt.btMarketcatalogue.description.bspMarket And Not m_btmkt.btMarketbook.bspReconciled Then
                 'se il mercato incalcolo è BSP aggiungo il mercato on close
-                cmbPersistenza.Items.Add(My.Resources.MARKET_ON_CLOSE)
+                cmbPersistenza.Items.Add(My.Resources.RisorseBT.MARKET_ON_CLOSE)
             End If
             ' The second argument is True only when the market's ladder ends at row 349.
             fillUPDownQuote(DUP_Quota, m_btmkt.RigaLadderMax = 349)
@@ -245,7 +245,7 @@ Partial Public Class frmDutching
                 Me.Text = "Dutching"
                 lblmeno.Visible = rbBanca.Checked
             Else
-                Me.Text = My.Resources.Scommessa_Multipla
+                Me.Text = My.Resources.RisorseBT.Scommessa_Multipla
                 ' In multiple-bet mode the stake starts from the main form's stake text.
                 Me.UDStake3.Value = ValoreDecDaTXT(frmMain.TSPUNTAText.Text)
             End If
@@ -297,7 +297,7 @@ Partial Public Class frmDutching
     Private Sub ResetDataGridView()
         Try
             ' The count starts at 0 out of the market's active runners.
-            DataGridView1.Columns.Item(1).HeaderText = My.Resources.Selezione & " [ 0 / " & Me.m_btmkt.btMarketbook.numberOfActiveRunners.ToString & " ]"
+            DataGridView1.Columns.Item(1).HeaderText = My.Resources.RisorseBT.Selezione & " [ 0 / " & Me.m_btmkt.btMarketbook.numberOfActiveRunners.ToString & " ]"
             ' ReDim to n gives indices 0 to n. Runner positions 1 to n fit, and all previous
             ' values are cleared.
             ReDim RigaGridDiRunner_BTR(Me.m_numerorunners)

@@ -1,5 +1,5 @@
 Imports System.Reflection
-Imports SyriRen.My.Resources
+Imports SyriRen.My.Resources.RisorseBT
 
 ''' <summary>
 ''' Finestra di dialogo per la <strong>creazione/modifica</strong> delle strategie. <br></br>

@@ -24,7 +24,7 @@ Public Class frmInfoMercato
 
 
     Private Sub frmInfoMercato_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        BtnOk.Image = My.Resources._16_ok
+        BtnOk.Image = My.Resources.RisorseBT._16_ok
     End Sub
 
     Private Async Sub InizializzaWebView()

@@ -18,9 +18,9 @@ Public Class frmLoading
             ' Centres the logo horizontally: a 300-pixel client width gives Left = 90.
             PictureBox1.Left = (Me.ClientRectangle.Width - PictureBox1.Width) / 2
             If GLOB_ISTEMASCURO Then
-                PictureBox1.Image = InvertImageColors(My.Resources.xtrader_logo3)
+                PictureBox1.Image = InvertImageColors(My.Resources.RisorseBT.xtrader_logo3)
             Else
-                PictureBox1.Image = My.Resources.xtrader_logo3
+                PictureBox1.Image = My.Resources.RisorseBT.xtrader_logo3
             End If
         End If
 

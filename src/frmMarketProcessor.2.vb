@@ -41,7 +41,7 @@ Partial Public Class frmMarketProcessor
         bloccaagg = True
         Dim items As List(Of ElementoComboConTag) = New Global.System.Collections.Generic.List(Of ElementoComboConTag)
         With items
-            .Add(New ElementoComboConTag("<" & My.Resources.Selezionare & ">", ""))
+            .Add(New ElementoComboConTag("<" & My.Resources.RisorseBT.Selezionare & ">", ""))
 
             For i As Integer = 1 To listasports.Count
                 Dim id As String = listasports(i - 1).eventType.id
@@ -68,17 +68,17 @@ Partial Public Class frmMarketProcessor
         bloccachklist = False
         Call AggiornaListaFiltriPredef(listasports(0).eventType.id)
 
-        TSB_Monitor.Image = My.Resources._16_monitor
+        TSB_Monitor.Image = My.Resources.RisorseBT._16_monitor
         TSB_FiltroMercati.Image = frmMain.TSMI_MarketsFilter.Image
 
         If GLOB_ISTEMASCURO Then
             UseImmersiveDarkMode(Me.Handle, True)
             ApplicaSchemaColori(Me, Me.Controls)
-            TS_Ontop.Image = InvertImageColors(My.Resources._16_topmost)
+            TS_Ontop.Image = InvertImageColors(My.Resources.RisorseBT._16_topmost)
             lvProcessori.GridLines = False
             lvLog.GridLines = False
         Else
-            TS_Ontop.Image = My.Resources._16_topmost
+            TS_Ontop.Image = My.Resources.RisorseBT._16_topmost
         End If
 
 
@@ -97,7 +97,7 @@ Partial Public Class frmMarketProcessor
         'Gestione Simulazione
         With TSL_Simulazione
             .BackColor = Color.DarkOrange
-            .Text = My.Resources.Simul_Attivata
+            .Text = My.Resources.RisorseBT.Simul_Attivata
             .Visible = ModoSIMULAZIONE And Not NoSimulationDetails
         End With
 
@@ -138,12 +138,12 @@ Partial Public Class frmMarketProcessor
                 If mp.status Then activecount += 1
             Next
 
-            TSL_Quanti.Text = String.Format(My.Resources.Processors_contatore,
+            TSL_Quanti.Text = String.Format(My.Resources.RisorseBT.Processors_contatore,
                                                 lvProcessori.Items.Count.ToString,
                                                 activecount.ToString)
 
             If activecount > 0 Then
-                frmMain.TSSL_Processors.Text = String.Format(My.Resources.Processors_Operativi, activecount.ToString)
+                frmMain.TSSL_Processors.Text = String.Format(My.Resources.RisorseBT.Processors_Operativi, activecount.ToString)
             End If
 
             frmMain.TSSL_Processors.Visible = activecount > 0
@@ -205,53 +205,53 @@ Partial Public Class frmMarketProcessor
 
         Try
             If processore.idSport = Nothing OrElse processore.idSport = "" Then
-                dettaglierrore = My.Resources.DM_Processor_Sport
+                dettaglierrore = My.Resources.RisorseBT.DM_Processor_Sport
                 Return False
             End If
 
             If Not processore.usasegnali Then
                 If processore.idFiltro = Nothing OrElse processore.idFiltro = "" Then
-                    dettaglierrore = My.Resources.DM_Filtro_Non_Specificato
+                    dettaglierrore = My.Resources.RisorseBT.DM_Filtro_Non_Specificato
                     Return False
                 End If
 
                 If ListaFiltriMercati Is Nothing Then
-                    dettaglierrore = My.Resources.DM_Filtro_Non_Trovato
+                    dettaglierrore = My.Resources.RisorseBT.DM_Filtro_Non_Trovato
                     Return False
                 End If
                 If ListaFiltriMercati.Find(Function(x) x.id = processore.idFiltro) Is Nothing Then
-                    dettaglierrore = My.Resources.DM_Filtro_Non_Trovato
+                    dettaglierrore = My.Resources.RisorseBT.DM_Filtro_Non_Trovato
                     Return False
                 End If
             End If
 
             If processore.refreshrateSeconds = Nothing OrElse processore.refreshrateSeconds = 0 Then
-                dettaglierrore = My.Resources.DM_Processor_RefreshRate
+                dettaglierrore = My.Resources.RisorseBT.DM_Processor_RefreshRate
                 Return False
             End If
 
             If processore.refTimeSeconds = Nothing OrElse processore.refTimeSeconds = 0 Then
-                dettaglierrore = My.Resources.DM_Processor_RefPeriod
+                dettaglierrore = My.Resources.RisorseBT.DM_Processor_RefPeriod
                 Return False
             End If
 
             If processore.maxmarketsinreftime = Nothing OrElse processore.maxmarketsinreftime = 0 Then
-                dettaglierrore = My.Resources.DM_Processor_MaxMkt
+                dettaglierrore = My.Resources.RisorseBT.DM_Processor_MaxMkt
                 Return False
             End If
 
             If processore.percorsostrategia = "" Then
-                dettaglierrore = My.Resources.DM_Processor_Strategia
+                dettaglierrore = My.Resources.RisorseBT.DM_Processor_Strategia
                 Return False
             End If
 
             If Not File.Exists(processore.percorsostrategia) Then
-                dettaglierrore = My.Resources.DM_Processor_File_Strategia
+                dettaglierrore = My.Resources.RisorseBT.DM_Processor_File_Strategia
                 Return False
             End If
 
             If processore.usasegnali And chkListTipi.CheckedItems.Count = 0 Then
-                dettaglierrore = My.Resources.DM_Processor_TipiMercato
+                dettaglierrore = My.Resources.RisorseBT.DM_Processor_TipiMercato
                 Return False
             End If
 

@@ -111,12 +111,12 @@ Partial Public Class frmMercato
             ' With no GraphicsUnit given, the size is in points, like the fonts above.
             font12Bold = New Font("Segoe UI", 12, FontStyle.Bold)
 
-            TSL_STRATPLAY.Image = My.Resources._16_automazione_play
-            TSL_STRATSTOP.Image = My.Resources._16_automazione_stop
+            TSL_STRATPLAY.Image = My.Resources.RisorseBT._16_automazione_play
+            TSL_STRATSTOP.Image = My.Resources.RisorseBT._16_automazione_stop
 
-            TSB_Dutching_Button.Image = My.Resources._16_Dutching
-            TSB_ScommMulti.Image = My.Resources._16_scomm_multi
-            TSB_Nota.Image = My.Resources._16_edit
+            TSB_Dutching_Button.Image = My.Resources.RisorseBT._16_Dutching
+            TSB_ScommMulti.Image = My.Resources.RisorseBT._16_scomm_multi
+            TSB_Nota.Image = My.Resources.RisorseBT._16_edit
 
 
         Catch ex As Exception

@@ -332,7 +332,7 @@ Partial Class frmSelColonne
         'BtnApplica
         '
         resources.ApplyResources(Me.BtnApplica, "BtnApplica")
-        Me.BtnApplica.Image = My.Resources.Resources.up_icon
+        Me.BtnApplica.Image = My.Resources.RisorseBT.up_icon
         Me.BtnApplica.Name = "BtnApplica"
         Me.ToolTip1.SetToolTip(Me.BtnApplica, resources.GetString("BtnApplica.ToolTip"))
         Me.BtnApplica.UseVisualStyleBackColor = True

@@ -1,6 +1,6 @@
 Imports System.ComponentModel
 Imports System.Reflection
-Imports SyriRen.My.Resources
+Imports SyriRen.My.Resources.RisorseBT
 
 Public Class frmTesterCondizione
 

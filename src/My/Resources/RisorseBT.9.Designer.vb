@@ -1130,6 +1130,13 @@ Namespace My.Resources
             End Get
         End Property
 
+        Public Shared ReadOnly Property up_icon() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("up_icon", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+
         Public Shared ReadOnly Property UQS_UVS() As String
             Get
                 Return ResourceManager.GetString("UQS_UVS", resourceCulture)
