@@ -248,7 +248,7 @@ Partial Public Class frmDutching
         lblNomeEvento.ForeColor = IdealTextColor(lblNomeEvento.BackColor)
     End Sub
 
-    Private Sub m_btmkt_DivieneChiuso(ByRef mercato As clsBTMercato, dastatoprecedente As Boolean)
+    Private Sub m_btmkt_DivieneChiuso(ByRef mercato As clsBTMercato, dastatoprecedente As Boolean) Handles m_btmkt.DivieneChiuso
         SetChiuso()
     End Sub
     Private Sub SetChiuso()

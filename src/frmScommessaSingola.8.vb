@@ -38,7 +38,7 @@ Partial Public Class frmScommessaSingola
             Call String.Format("{0}.{1}({2})", MB.ReflectedType.FullName, MB.Name, String.Join(",", MB.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
         End Try
     End Sub
-    Private Sub mybtmkt_DivieneChiuso(ByRef mercato As clsBTMercato, dastatoprec As Boolean)
+    Private Sub mybtmkt_DivieneChiuso(ByRef mercato As clsBTMercato, dastatoprec As Boolean) Handles mybtmkt.DivieneChiuso
         SetChiuso()
     End Sub
     ''' <summary>
