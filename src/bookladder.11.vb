@@ -4,7 +4,7 @@ Imports TSM = Microsoft.VisualBasic.Strings
 Partial Public Class bookladder
     Inherits System.Windows.Forms.UserControl
 
-    Private WithEvents BL_BTmercato As clsBTMercato
+    Private Property BL_BTmercato As clsBTMercato
 
 
 

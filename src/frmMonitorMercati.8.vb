@@ -167,7 +167,7 @@ Partial Public Class frmMonitorMercati
 
                 ' FindAll returns a separate list, so setting monitor to False inside the loop
                 ' does not disturb the enumeration.
-                For Each mercato In BTListaMercati.FindAll(Function(m) m.monitor)
+                For Each mercato As clsBTMercato In BTListaMercati.FindAll(Function(m) m.monitor)
                     ' A market with no book is never treated as closed here.
                     If Not mercato.btMarketbook Is Nothing AndAlso mercato.btMarketbook.status = MarketStatus.CLOSED Then
                         Dim eliminato As Boolean = False
