@@ -307,7 +307,7 @@ Partial Public Class frmMercato
     End Sub
     Private Sub TastoDestroSuControlli(sender As Object, e As MouseEventArgs) Handles lblRisultato.MouseDown,
         lblScore.MouseDown, lblhome.MouseDown,
-        lblAway.MouseDown, lblNomeEventoOrario.MouseDown, ProbBar1.MouseDown, TimeBar1.MouseDown, TableLayoutPanel_Ladders.MouseDown, ToolStrip1.MouseDown, PanelScore.MouseDown, pichome.MouseDown, picaway.MouseDown, PanelRaceTime.MouseDown, PanelScoreTennis.MouseDown, lblPercPunta.MouseDown, lblPercBanca.MouseDown, PanelTitolo.MouseDown, lblWindowTitolo.MouseDown
+        lblAway.MouseDown, lblNomeEventoOrario.MouseDown, ProbBar1.MouseDown, TimeBar1.MouseDown, TableLayoutPanel_Ladders.MouseDown, ToolStrip1.MouseDown, PanelScore.MouseDown, pichome.MouseDown, picaway.MouseDown, PanelRaceTime.MouseDown, PanelScoreTennis.MouseDown, lblPercPunta.MouseDown, lblPercBanca.MouseDown, PanelTitolo.MouseDown, lblWindowTitolo.MouseDown, lblInGioco.MouseDown, ToolStripLVOrdini.MouseDown
 
         Try
             ' Only the right button opens the visibility menu, from any of the listed header and
@@ -339,6 +339,120 @@ Partial Public Class frmMercato
     Private Sub BarraProbabilitàToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BarraProbabilitàTSMI.Click
         BarraProbabilitàTSMI.Checked = Not BarraProbabilitàTSMI.Checked
         RiposizionaControlliForm()
+    End Sub
+
+    Private Sub BarraDiStatoTSMI_Click(sender As Object, e As EventArgs) Handles BarraDiStatoTSMI.Click
+        BarraDiStatoTSMI.Checked = Not BarraDiStatoTSMI.Checked
+        RiposizionaControlliForm()
+    End Sub
+
+    ''' <summary>
+    ''' Shows (True) or hides (False) every bar of the visibility menu, then redoes the layout once.
+    ''' </summary>
+    Private Sub ImpostaTutteLeBarre(visibili As Boolean)
+        BarraPulsantiTSMI.Checked = visibili
+        BarraTempoTSMI.Checked = visibili
+        BarraRisultatoTSMI.Checked = visibili
+        BarraProbabilitàTSMI.Checked = visibili
+        BarraDiStatoTSMI.Checked = visibili
+        RiposizionaControlliForm()
+    End Sub
+
+    Private Sub AttivaTutteTSMI_Click(sender As Object, e As EventArgs) Handles AttivaTutteTSMI.Click
+        ImpostaTutteLeBarre(True)
+    End Sub
+
+    Private Sub DisattivaTutteTSMI_Click(sender As Object, e As EventArgs) Handles DisattivaTutteTSMI.Click
+        ImpostaTutteLeBarre(False)
+    End Sub
+
+    Private Sub TSB_Opzioni_Click(sender As Object, e As EventArgs) Handles TSB_Opzioni.Click
+        ' Page 2 of the options dialog is the market window page.
+        GLOB_MAINFORM.doOpzioni(2)
+    End Sub
+
+    Private Sub BtnOpzioniGriglia_Click(sender As Object, e As EventArgs) Handles BtnOpzioniGriglia.Click
+        ' Page 3 of the options dialog is the grid page.
+        GLOB_MAINFORM.doOpzioni(3)
+    End Sub
+
+    ''' <summary>
+    ''' Flips the topmost state of the detached window and shows the matching pin icon, as the
+    ''' detach does.
+    ''' </summary>
+    Private Sub BtnTopMost_Click(sender As Object, e As EventArgs) Handles BtnTopMost.Click
+        eratopmost = Not eratopmost
+        Me.TopMost = eratopmost
+        Dim icona As Image = If(eratopmost, My.Resources.RisorseBT._12_topmost, My.Resources.RisorseBT._12_notopmost)
+        If GLOB_ISTEMASCURO Then icona = InvertImageColors(icona)
+        BtnTopMost.Image = icona
+    End Sub
+
+    ' The status bar icons animate while the mouse is over them, as the account icon of the main
+    ' window does, and go back to the static icon on leaving.
+    Private Sub StatusUPDATEBOOKFREQUENCY_MouseEnter(sender As Object, e As EventArgs) Handles StatusUPDATEBOOKFREQUENCY.MouseEnter
+        If GLOB_ISTEMASCURO Then
+            StatusUPDATEBOOKFREQUENCY.Image = My.Resources.RisorseBT._24_refresh_ani_white
+        Else
+            StatusUPDATEBOOKFREQUENCY.Image = My.Resources.RisorseBT._24_refresh_ani_black
+        End If
+    End Sub
+
+    Private Sub StatusUPDATEBOOKFREQUENCY_MouseLeave(sender As Object, e As EventArgs) Handles StatusUPDATEBOOKFREQUENCY.MouseLeave
+        If GLOB_ISTEMASCURO Then
+            StatusUPDATEBOOKFREQUENCY.Image = InvertImageColors(My.Resources.RisorseBT._24_refresh_black)
+        Else
+            StatusUPDATEBOOKFREQUENCY.Image = My.Resources.RisorseBT._24_refresh_black
+        End If
+    End Sub
+
+    Private Sub TSS_RitardoScomm_MouseEnter(sender As Object, e As EventArgs) Handles TSS_RitardoScomm.MouseEnter
+        If GLOB_ISTEMASCURO Then
+            TSS_RitardoScomm.Image = My.Resources.RisorseBT._24_hover_clock_white
+        Else
+            TSS_RitardoScomm.Image = My.Resources.RisorseBT._24_hover_clock_black
+        End If
+    End Sub
+
+    Private Sub TSS_RitardoScomm_MouseLeave(sender As Object, e As EventArgs) Handles TSS_RitardoScomm.MouseLeave
+        If GLOB_ISTEMASCURO Then
+            TSS_RitardoScomm.Image = InvertImageColors(My.Resources.RisorseBT._24_clock_black)
+        Else
+            TSS_RitardoScomm.Image = My.Resources.RisorseBT._24_clock_black
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Opens the low-latency time window of this market. It is made once; closing it only hides
+    ''' it, so a later click shows the same window again.
+    ''' </summary>
+    Private Sub TSS_RitardoScomm_Click(sender As Object, e As EventArgs) Handles TSS_RitardoScomm.Click
+        Try
+            If myfrmTimer Is Nothing Then
+                myfrmTimer = New frmMKTTime
+                myfrmTimer.setmkt(m_btmercato, m_RicevitoreRis, Me)
+            End If
+            myfrmTimer.Show()
+            myfrmTimer.BringToFront()
+        Catch ex As Exception
+            Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
+            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Draws the stadium name in the score panel, in the same style as the elapsed-time label.
+    ''' </summary>
+    Private Sub lblInfo_Paint(sender As Object, e As PaintEventArgs) Handles lblInfo.Paint
+        Try
+            Dim LGBrx As New LinearGradientBrush(lblInfo.ClientRectangle, temaSelezionato.listvwdarkerBG, temaSelezionato.listvwlighterBG, LinearGradientMode.Vertical)
+            e.Graphics.FillRectangle(LGBrx, lblInfo.ClientRectangle)
+            e.Graphics.DrawString(m_nomestadio, lblInfo.Font, New SolidBrush(lblInfo.ForeColor), lblInfo.ClientRectangle, GLOB_sf_centrato)
+            System.Windows.Forms.ControlPaint.DrawBorder(e.Graphics, lblInfo.DisplayRectangle, Color.DarkGray, ButtonBorderStyle.Solid)
+        Catch ex As Exception
+            Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
+            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+        End Try
     End Sub
 
 End Class
