@@ -501,4 +501,89 @@ Partial Public Class bookladder
             Dim errmsg As String = String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters().[Select](Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Draws the price grid of the selected runner, one row per price tick from m_primariga: the
+    ''' amounts available to back and to lay on their own colours, the price, my unmatched back and
+    ''' lay stakes, and, where those columns are on, the cash-out, the traded volume and the
+    ''' PIQ of each price. The cell under the mouse is outlined.
+    ''' </summary>
+    Private Sub PicGrid_Paint(sender As Object, e As PaintEventArgs) Handles PicGrid.Paint
+        Try
+            e.Graphics.Clear(temaSelezionato.genericBG)
+            If BL_BTmercato Is Nothing OrElse BL_BTmercato.btMarketbook Is Nothing OrElse iBTR_selezionato = 0 Then Exit Sub
+
+            Dim tr As clBT_Runner = BL_BTmercato.BTRunner(iBTR_selezionato)
+            Dim sfondoPunta As New SolidBrush(BTOptions.Colori.COLORESFONDOPUNTA)
+            Dim sfondoBanca As New SolidBrush(BTOptions.Colori.COLORESFONDOBANCA)
+            Dim testoPunta As New SolidBrush(IdealTextColor(BTOptions.Colori.COLORESFONDOPUNTA))
+            Dim testoBanca As New SolidBrush(IdealTextColor(BTOptions.Colori.COLORESFONDOBANCA))
+
+            For r As Integer = 0 To m_numero_righe
+                Dim riga As Long = m_primariga + r
+                If riga < 0 OrElse riga > m_RigaLadderMax OrElse riga > tr.availabletoback.GetUpperBound(0) Then Continue For
+                Dim y As Integer = r * ALTEZZACELLA
+
+                ' Cell c of this row starts after the chart space, LARGHEZZACELLA wide.
+                Dim cella = Function(c As Integer) New Rectangle(m_QuestoSpazioGrafico + c * LARGHEZZACELLA, y, LARGHEZZACELLA, ALTEZZACELLA)
+
+                e.Graphics.FillRectangle(sfondoPunta, cella(COLONNAAVTOBACK))
+                e.Graphics.FillRectangle(sfondoBanca, cella(COLONNAAVTOLAY))
+                If tr.availabletoback(riga) > 0 Then e.Graphics.DrawString(tr.availabletoback(riga).ToString("#0", BTNUMBERFORMAT), m_font8, testoPunta, cella(COLONNAAVTOBACK), GLOB_sf_centrato)
+                If tr.availabletolay(riga) > 0 Then e.Graphics.DrawString(tr.availabletolay(riga).ToString("#0", BTNUMBERFORMAT), m_font8, testoBanca, cella(COLONNAAVTOLAY), GLOB_sf_centrato)
+                ' The best prices to back and to lay get the best-cell border.
+                If riga = tr.BestRowToBack Then e.Graphics.DrawRectangle(m_penback, cella(COLONNAAVTOBACK))
+                If riga = tr.BestRowToLay Then e.Graphics.DrawRectangle(m_penlay, cella(COLONNAAVTOLAY))
+
+                e.Graphics.DrawString(BLGetQuotaDaRiga(riga).ToString("#0.00", BTNUMBERFORMAT), m_font8Bold, temaSelezionato.brush_genericFG, cella(COLONNAPREZZO), GLOB_sf_centrato)
+
+                If tr.Map_OrdiniB(riga) > 0 Then
+                    e.Graphics.FillRectangle(sfondoPunta, cella(COLONNASCOMMESSEBACK))
+                    e.Graphics.DrawString(tr.Map_OrdiniB(riga).ToString("#0.##", BTNUMBERFORMAT), m_font8Bold, testoPunta, cella(COLONNASCOMMESSEBACK), GLOB_sf_centrato)
+                End If
+                If tr.Map_OrdiniL(riga) > 0 Then
+                    e.Graphics.FillRectangle(sfondoBanca, cella(COLONNASCOMMESSELAY))
+                    e.Graphics.DrawString(tr.Map_OrdiniL(riga).ToString("#0.##", BTNUMBERFORMAT), m_font8Bold, testoBanca, cella(COLONNASCOMMESSELAY), GLOB_sf_centrato)
+                End If
+
+                If COLONNACASHOUT >= 0 AndAlso m_cashoutDiRiga IsNot Nothing AndAlso riga <= m_cashoutDiRiga.GetUpperBound(0) AndAlso m_cashoutDiRiga(riga) <> 0 Then
+                    e.Graphics.DrawString(m_cashoutDiRiga(riga).ToString("#0.00", BTNUMBERFORMAT), m_font7, New SolidBrush(getColorFromDecimal(m_cashoutDiRiga(riga), False)), cella(COLONNACASHOUT), GLOB_sf_centrato)
+                End If
+                If COLONNAVOLUMI >= 0 AndAlso tr.Volumi(riga) > 0 Then
+                    e.Graphics.DrawString(tr.Volumi(riga).ToString("#0", BTNUMBERFORMAT), m_font7, temaSelezionato.brush_genericFG, cella(COLONNAVOLUMI), GLOB_sf_centrato)
+                End If
+                If COLONNAPIQ >= 0 AndAlso tr.PIQ(riga) > 0 Then
+                    e.Graphics.DrawString(tr.PIQ(riga).ToString("#0", BTNUMBERFORMAT), m_font7, temaSelezionato.brush_genericFG, cella(COLONNAPIQ), GLOB_sf_centrato)
+                End If
+
+                e.Graphics.DrawLine(m_pennalinealoser, m_QuestoSpazioGrafico, y + ALTEZZACELLA - 1, m_QuestoSpazioGrafico + NUMEROCOLONNE * LARGHEZZACELLA, y + ALTEZZACELLA - 1)
+                If riga = m_rigamouse AndAlso m_colonnamouse >= 0 Then e.Graphics.DrawRectangle(m_penna_bordo_sp2, cella(m_colonnamouse))
+            Next
+
+            sfondoPunta.Dispose()
+            sfondoBanca.Dispose()
+            testoPunta.Dispose()
+            testoBanca.Dispose()
+        Catch ex As Exception
+            Dim mb As System.Reflection.MethodBase = System.Reflection.MethodInfo.GetCurrentMethod()
+            Dim errmsg As String = String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters().[Select](Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Under the matched total, a bar as wide as the runner's share of the market's matched total,
+    ''' which AggiornaLadder keeps in the label's Tag (0 to 1).
+    ''' </summary>
+    Private Sub lblMatched_Paint(sender As Object, e As PaintEventArgs) Handles lblMatched.Paint
+        Try
+            Dim quota As Single = CSng(If(lblMatched.Tag, 0))
+            e.Graphics.Clear(lblMatched.BackColor)
+            e.Graphics.FillRectangle(m_brushsfondofasciatradata, 0, 0, lblMatched.ClientSize.Width * quota, lblMatched.ClientSize.Height)
+            e.Graphics.DrawString(lblMatched.Text, lblMatched.Font, New SolidBrush(lblMatched.ForeColor), lblMatched.ClientRectangle, GLOB_sf_centrato)
+        Catch ex As Exception
+            Dim mb As System.Reflection.MethodBase = System.Reflection.MethodInfo.GetCurrentMethod()
+            Dim errmsg As String = String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters().[Select](Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+        End Try
+    End Sub
+
 End Class
