@@ -111,7 +111,7 @@ Partial Public Class frmMercato
             ' This centres the icon vertically. With a row 24 high and an icon size of 16, the
             ' icon moves down 4.
             iconrect.Y += CInt((rect.Height - ORDINICOLONNAEDIT) / 2)
-            Dim imgsport As Image = getImageBySportId(CType(sender.tag.Split("|"), String())(0))
+            Dim imgsport As System.Drawing.Image = getImageBySportId(CType(sender.tag.Split("|"), String())(0))
             If imgsport IsNot Nothing Then e.Graphics.DrawImage(imgsport, iconrect)
             ' The text starts 26 to the right so it clears the icon drawn at X+3.
             rect.X += 26

@@ -13,6 +13,7 @@ Namespace ScottPlot
         Public Class Configurazione
             Public Property Pan As Boolean = True
             Public Property Zoom As Boolean = True
+            Public Property ScrollWheelZoom As Boolean = True
         End Class
 
         Public ReadOnly Property Plot As New Plot

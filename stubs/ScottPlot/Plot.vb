@@ -250,12 +250,12 @@ Namespace ScottPlot
         Friend Sub Disegna(ByVal g As Graphics, ByVal w As Integer, ByVal h As Integer)
             If Double.IsNaN(xMin) OrElse Double.IsNaN(yMin) Then AxisAuto()
             g.Clear(coloreFigura)
+            Dim torte = oggetti.OfType(Of PiePlot).Any
             Dim sx = If(YAxis.Spessore >= 0, YAxis.Spessore, margini(0)), dx = If(RightAxis.Spessore >= 0, RightAxis.Spessore, margini(1))
             Dim sb = If(XAxis.Spessore >= 0, XAxis.Spessore, margini(2)), sa = If(TopAxis.Spessore >= 0, TopAxis.Spessore, margini(3))
             Dim sp As New Spazio With {.Area = New RectangleF(sx, sa, Math.Max(w - sx - dx, 1), Math.Max(h - sa - sb, 1)),
-                .XMin = xMin, .XMax = If(xMax > xMin, xMax, xMin + 1), .YMin = yMin, .YMax = If(yMax > yMin, yMax, yMin + 1), .ColoreTesto = coloreTesto}
+                .XMin = xMin, .XMax = If(xMax > xMin, xMax, xMin + 1), .YMin = yMin, .YMax = If(yMax > yMin, yMax, yMin + 1), .ColoreTesto = coloreTesto, .ColoreFondo = If(torte, coloreFigura, coloreDati)}
             UltimoSpazio = sp
-            Dim torte = oggetti.OfType(Of PiePlot).Any
             Using bd As New SolidBrush(coloreDati), pg As New Pen(coloreGriglia), pt As New Pen(coloreTesto), bt As New SolidBrush(coloreTesto), f As New Font("Segoe UI", 8)
                 If Not torte Then g.FillRectangle(bd, sp.Area)
                 ' tacche e griglia

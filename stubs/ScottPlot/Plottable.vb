@@ -24,6 +24,12 @@ Namespace ScottPlot.Plottable
 
         Friend MustOverride Sub Disegna(ByVal g As Graphics, ByVal sp As Spazio)
 
+        ''' <summary>Voci che l'oggetto mette in legenda: testo e colore.</summary>
+        Friend Overridable Function VociLegenda() As IEnumerable(Of (testo As String, colore As Color))
+            If String.IsNullOrEmpty(Label) Then Return {}
+            Return {(Label, ColoreLegenda)}
+        End Function
+
         ''' <summary>Limiti dei dati {xmin, xmax, ymin, ymax}; Nothing se non ne ha.</summary>
         Friend Overridable Function Limiti() As Double()
             Return Nothing
@@ -133,6 +139,8 @@ Namespace ScottPlot.Plottable
         Public Property ValueOffsets As Double()
         Public Property Color As Color = Color.SteelBlue
         Public Property BarWidth As Double = 0.8
+        Public Property ShowValuesAboveBars As Boolean
+        Public ReadOnly Property Font As New Carattere
 
         Public Sub New(ByVal xs As Double(), ByVal ys As Double(), ByVal yErr As Double(), ByVal yOffsets As Double())
             Positions = xs
@@ -173,6 +181,13 @@ Namespace ScottPlot.Plottable
                     Dim x1 = sp.PX(Positions(i) - BarWidth / 2), x2 = sp.PX(Positions(i) + BarWidth / 2)
                     Dim y1 = sp.PY(Base(i)), y2 = sp.PY(Base(i) + Values(i))
                     g.FillRectangle(b, Math.Min(x1, x2), Math.Min(y1, y2), Math.Max(Math.Abs(x2 - x1), 1), Math.Abs(y2 - y1))
+                    If ShowValuesAboveBars Then
+                        Using f = Font.CreaFont, bt As New SolidBrush(Font.Color)
+                            Dim testo = Values(i).ToString("G5")
+                            Dim d = g.MeasureString(testo, f)
+                            g.DrawString(testo, f, bt, (x1 + x2 - d.Width) / 2, If(Values(i) >= 0, y2 - d.Height, y2))
+                        End Using
+                    End If
                 Next
             End Using
         End Sub
@@ -191,6 +206,35 @@ Namespace ScottPlot.Plottable
         Public Sub Add(ByVal ohlc As IOHLC)
             OHLCs.Add(ohlc)
         End Sub
+
+        Public Sub AddRange(ByVal ohlcs As IOHLC())
+            Me.OHLCs.AddRange(ohlcs)
+        End Sub
+
+        Public Sub Clear()
+            OHLCs.Clear()
+        End Sub
+
+        ''' <summary>Media mobile semplice delle chiusure su N candele, dalla candela N in poi.</summary>
+        Public Function GetSMA(ByVal N As Integer) As (xs As Double(), ys As Double())
+            Dim b = GetBollingerBands(N, 0)
+            Return (b.xs, b.sma)
+        End Function
+
+        ''' <summary>Media mobile delle chiusure su N candele e bande a sdCoeff deviazioni standard.</summary>
+        Public Function GetBollingerBands(ByVal N As Integer, Optional ByVal sdCoeff As Double = 2) As (xs As Double(), sma As Double(), lower As Double(), upper As Double())
+            Dim xs As New List(Of Double), sma As New List(Of Double), lower As New List(Of Double), upper As New List(Of Double)
+            For i = N To OHLCs.Count - 1
+                Dim chiusure = OHLCs.Skip(i - N).Take(N).Select(Function(o) o.Close).ToArray
+                Dim media = chiusure.Average
+                Dim dev = Math.Sqrt(chiusure.Select(Function(c) (c - media) ^ 2).Sum / N)
+                xs.Add(OHLCs(i).DateTime.ToOADate)
+                sma.Add(media)
+                lower.Add(media - sdCoeff * dev)
+                upper.Add(media + sdCoeff * dev)
+            Next
+            Return (xs.ToArray, sma.ToArray, lower.ToArray, upper.ToArray)
+        End Function
 
         Friend Overrides Function Limiti() As Double()
             If OHLCs.Count = 0 Then Return Nothing
@@ -215,33 +259,58 @@ Namespace ScottPlot.Plottable
         End Sub
     End Class
 
-    ''' <summary>Torta: una fetta per valore, con i colori della tavolozza.</summary>
+    ''' <summary>Torta (o ciambella): una fetta per valore, con le etichette in legenda.</summary>
     Public Class PiePlot
         Inherits Disegnabile
 
         Public Property Values As Double()
         Public Property SliceLabels As String()
         Public Property SliceFillColors As Color()
+        Public Property SliceLabelColors As Color()
+        Public Property DonutSize As Double
+        Public Property DonutLabel As String
+        Public ReadOnly Property CenterFont As New Carattere With {.Bold = True}
+        Public ReadOnly Property SliceFont As New Carattere
+        Public Property OutlineSize As Single
+        Public Property Explode As Boolean
+        Public Property ShowPercentages As Boolean
+        Public Property ShowValues As Boolean
 
         Public Sub New(ByVal values As Double())
             Me.Values = values
             SliceFillColors = Enumerable.Range(0, values.Length).Select(Function(i) Tavolozza.Colore(i)).ToArray
         End Sub
 
+        Friend Overrides Function VociLegenda() As IEnumerable(Of (testo As String, colore As Color))
+            If SliceLabels Is Nothing Then Return {}
+            Return Enumerable.Range(0, Math.Min(SliceLabels.Length, SliceFillColors.Length)).Select(Function(i) (SliceLabels(i), SliceFillColors(i)))
+        End Function
+
         Friend Overrides Sub Disegna(ByVal g As Graphics, ByVal sp As Spazio)
             Dim totale = Values.Where(Function(v) v > 0).Sum
-            If totale <= 0 Then Exit Sub
-            Dim lato = Math.Min(sp.Area.Width, sp.Area.Height) * 0.9F
+            Dim lato = Math.Min(sp.Area.Width, sp.Area.Height) * 0.8F
             Dim r As New RectangleF(sp.Area.X + (sp.Area.Width - lato) / 2, sp.Area.Y + (sp.Area.Height - lato) / 2, lato, lato)
             Dim inizio As Single = -90
             For i = 0 To Values.Length - 1
-                If Values(i) <= 0 Then Continue For
+                If totale <= 0 OrElse Values(i) <= 0 Then Continue For
                 Dim ampiezza = CSng(Values(i) / totale * 360)
-                Using b As New SolidBrush(SliceFillColors(i))
+                Using b As New SolidBrush(SliceFillColors(i Mod SliceFillColors.Length))
                     g.FillPie(b, r.X, r.Y, r.Width, r.Height, inizio, ampiezza)
                 End Using
                 inizio += ampiezza
             Next
+            If DonutSize > 0 Then
+                Dim foro = CSng(lato * DonutSize)
+                Dim rf As New RectangleF(r.X + (lato - foro) / 2, r.Y + (lato - foro) / 2, foro, foro)
+                Using b As New SolidBrush(sp.ColoreFondo)
+                    g.FillEllipse(b, rf)
+                End Using
+                If Not String.IsNullOrEmpty(DonutLabel) Then
+                    Using f = CenterFont.CreaFont, bt As New SolidBrush(sp.ColoreTesto), sf As New StringFormat With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center}
+                        g.DrawString(DonutLabel, f, bt, rf, sf)
+                    End Using
+                End If
+            End If
         End Sub
     End Class
 
@@ -383,6 +452,7 @@ Namespace ScottPlot.Plottable
         Public Property Alignment As Alignment = Alignment.UpperLeft
         Public Property MarginX As Single = 8
         Public Property MarginY As Single = 8
+        Public Property Background As Boolean = True
         Public Property BackgroundColor As Color = Color.Yellow
         Public Property Border As Boolean = True
         Public ReadOnly Property Font As New Carattere
@@ -392,7 +462,7 @@ Namespace ScottPlot.Plottable
                 Dim dim_ = g.MeasureString(Text, f)
                 Dim pt = sp.Angolo(Alignment, dim_, MarginX, MarginY)
                 Using b As New SolidBrush(BackgroundColor), bt As New SolidBrush(Font.Color)
-                    g.FillRectangle(b, pt.X, pt.Y, dim_.Width, dim_.Height)
+                    If Background Then g.FillRectangle(b, pt.X, pt.Y, dim_.Width, dim_.Height)
                     If Border Then g.DrawRectangle(Pens.Black, pt.X, pt.Y, dim_.Width, dim_.Height)
                     g.DrawString(Text, f, bt, pt)
                 End Using

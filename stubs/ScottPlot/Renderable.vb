@@ -19,6 +19,7 @@ Namespace ScottPlot
         Friend Area As RectangleF
         Friend XMin, XMax, YMin, YMax As Double
         Friend ColoreTesto As Color = Color.Black
+        Friend ColoreFondo As Color = Color.White
 
         Friend Function PX(ByVal x As Double) As Single
             Return CSng(Area.Left + (x - XMin) / (XMax - XMin) * Area.Width)
@@ -190,19 +191,19 @@ Namespace ScottPlot.Renderable
         Public Sub UpdateLegendItems(ByVal plot As Plot, Optional ByVal includeHidden As Boolean = False)
         End Sub
 
-        Friend Sub Disegna(ByVal g As Graphics, ByVal sp As Spazio, ByVal voci As IEnumerable(Of Plottable.Disegnabile))
-            Dim lista = voci.Where(Function(p) p.IsVisible AndAlso Not String.IsNullOrEmpty(p.Label)).ToList
+        Friend Sub Disegna(ByVal g As Graphics, ByVal sp As Spazio, ByVal oggetti As IEnumerable(Of Plottable.Disegnabile))
+            Dim lista = oggetti.Where(Function(p) p.IsVisible).SelectMany(Function(p) p.VociLegenda).ToList
             If Not IsVisible OrElse lista.Count = 0 Then Exit Sub
             Using f = Font.CreaFont, bt As New SolidBrush(Font.Color), bf As New SolidBrush(FillColor)
                 Dim alt = g.MeasureString("Ag", f).Height
-                Dim larg = lista.Max(Function(p) g.MeasureString(p.Label, f).Width) + 24
+                Dim larg = lista.Max(Function(v) g.MeasureString(v.testo, f).Width) + 24
                 Dim pt = sp.Angolo(Location, New SizeF(larg, alt * lista.Count), 8, 8)
                 g.FillRectangle(bf, pt.X, pt.Y, larg, alt * lista.Count)
                 For i = 0 To lista.Count - 1
-                    Using bc As New SolidBrush(lista(i).ColoreLegenda)
+                    Using bc As New SolidBrush(lista(i).colore)
                         g.FillRectangle(bc, pt.X + 4, pt.Y + i * alt + alt / 2 - 2, 14, 4)
                     End Using
-                    g.DrawString(lista(i).Label, f, bt, pt.X + 22, pt.Y + i * alt)
+                    g.DrawString(lista(i).testo, f, bt, pt.X + 22, pt.Y + i * alt)
                 Next
             End Using
         End Sub
