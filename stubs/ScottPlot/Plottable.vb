@@ -36,10 +36,14 @@ Namespace ScottPlot.Plottable
         End Function
 
         Friend Shared Function LimitiDi(ByVal xs As IEnumerable(Of Double), ByVal ys As IEnumerable(Of Double)) As Double()
-            Dim vx = xs.Where(Function(v) Not Double.IsNaN(v) AndAlso Not Double.IsInfinity(v)).ToArray
-            Dim vy = ys.Where(Function(v) Not Double.IsNaN(v) AndAlso Not Double.IsInfinity(v)).ToArray
+            Dim vx = xs.Where(AddressOf Finito).ToArray
+            Dim vy = ys.Where(AddressOf Finito).ToArray
             If vx.Length = 0 OrElse vy.Length = 0 Then Return Nothing
             Return {vx.Min, vx.Max, vy.Min, vy.Max}
+        End Function
+
+        Friend Shared Function Finito(ByVal v As Double) As Boolean
+            Return Not Double.IsNaN(v) AndAlso Not Double.IsInfinity(v)
         End Function
 
         Friend Shared Function CreaPenna(ByVal colore As Color, ByVal spessore As Single, ByVal stile As LineStyle) As Pen
@@ -111,7 +115,7 @@ Namespace ScottPlot.Plottable
             Dim tratto As New List(Of PointF)
             Using p = CreaPenna(LineColor, LineWidth, LineStyle), b As New SolidBrush(MarkerColor)
                 For i = 0 To n
-                    Dim valido = i < n AndAlso Not Double.IsNaN(Xs(i)) AndAlso Not Double.IsNaN(Ys(i))
+                    Dim valido = i < n AndAlso Finito(Xs(i)) AndAlso Finito(Ys(i))
                     If valido Then
                         Dim pt As New PointF(sp.PX(Xs(i)), sp.PY(Ys(i)))
                         tratto.Add(pt)
@@ -119,7 +123,7 @@ Namespace ScottPlot.Plottable
                             g.FillEllipse(b, pt.X - MarkerSize / 2, pt.Y - MarkerSize / 2, MarkerSize, MarkerSize)
                         End If
                     End If
-                    ' un NaN con Gap (o la fine dei dati) chiude il tratto di linea
+                    ' un NaN (o infinito) con Gap, o la fine dei dati, chiude il tratto di linea
                     If Not valido AndAlso (i = n OrElse OnNaN = NanBehavior.Gap) Then
                         If LineStyle <> LineStyle.None AndAlso LineWidth > 0 AndAlso tratto.Count > 1 Then g.DrawLines(p, tratto.ToArray)
                         tratto.Clear()
@@ -339,7 +343,7 @@ Namespace ScottPlot.Plottable
 
         Friend Overrides Sub Disegna(ByVal g As Graphics, ByVal sp As Spazio)
             Dim punti = Enumerable.Range(0, Math.Min(Xs.Length, Ys.Length)).
-                Where(Function(i) Not Double.IsNaN(Xs(i)) AndAlso Not Double.IsNaN(Ys(i))).
+                Where(Function(i) Finito(Xs(i)) AndAlso Finito(Ys(i))).
                 Select(Function(i) New PointF(sp.PX(Xs(i)), sp.PY(Ys(i)))).ToArray
             If punti.Length < 3 Then Exit Sub
             Using b As New SolidBrush(FillColor)
