@@ -10,6 +10,16 @@ Partial Public Class clsBTMercato
     'SL
 
     ''' <summary>
+    ''' Criterio di ricerca di uno stop loss per id (byn) da passare a mkt_stopLosses.Find.
+    ''' </summary>
+    Private Class el
+        Public byn As String
+        Public Function byo(sl As clStopLoss) As Boolean
+            Return sl.id = byn
+        End Function
+    End Class
+
+    ''' <summary>
     ''' Creates or edits a conditional order on runner iBTR. An idOrdineDaModificare of "0" means a
     ''' new order, and any other value is looked up in mkt_stopLosses. Returns the low-stake message
     ''' on rejection and "" when the order to edit is not found.

@@ -374,4 +374,20 @@ Partial Public Class clsBTMercato
 
     End Sub
 
+    ''' <summary>
+    ''' Passata l'attesa, carica i gagliardetti dell'evento di calcio di questo mercato dal suo
+    ''' risultato live, che a partita imminente di solito li porta già. Al passaggio in gioco si
+    ''' ricaricano comunque; quelli già caricati restano.
+    ''' </summary>
+    Private Async Sub timer_calcio_imminente_elapsed(attesa As TimeSpan)
+        Try
+            Await Task.Delay(attesa)
+            Dim gl_evento As clGaglEventoCalcio = listaGaglEventiCalcio.Find(Function(g) g.eventId = idEvento)
+            If gl_evento IsNot Nothing Then Await gl_evento.caricaIMGgagliardetti()
+        Catch ex As Exception
+            Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
+            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+        End Try
+    End Sub
+
 End Class

@@ -453,6 +453,21 @@ Public Class frmCashOUTTot
 		End Try
 	End Sub
 
+	''' <summary>
+	''' Una quota scelta a mano nella colonna quota ricalcola subito la tabella. Vale solo mentre
+	''' la quota si sceglie con UD_Quota, e i cambi fatti dal ricalcolo stesso non lo rilanciano.
+	''' </summary>
+	Private Sub DataGridView1_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs)
+		Static inCorso As Boolean
+		If inCorso OrElse e.ColumnIndex <> COLONNAQUOTA OrElse Not UD_Quota.Visible Then Exit Sub
+		inCorso = True
+		Try
+			AggiornaTabella()
+		Finally
+			inCorso = False
+		End Try
+	End Sub
+
 	Private Sub DataGridView1_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellEndEdit
 		Select Case e.ColumnIndex
 			Case COLONNAQUOTA

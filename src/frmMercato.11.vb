@@ -149,6 +149,7 @@ Partial Public Class frmMercato
 
                 'chiude Anim
                 If Not myfrmanimazione Is Nothing Then
+                    UltimaPosEDimDAnimazione = myfrmanimazione.DesktopBounds
                     ' The WebView2 control is disposed before its form is closed.
                     myfrmanimazione.WebView21.Dispose()
                     myfrmanimazione.Close()

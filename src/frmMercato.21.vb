@@ -455,7 +455,7 @@ Partial Public Class frmMercato
                                 Dim mioSL As clStopLoss
                                 ' Editing goes ahead only if a matching stop-loss is found. Its
                                 ' side picks the back or lay mode of the edit.
-                                mioSL = m_btmercato.mkt_stopLosses.Find(AddressOf FindstoplossByIDGO)
+                                mioSL = m_btmercato.mkt_stopLosses.Find(Function(sl) sl.id = hi.Item.Tag)
 
                                 If mioSL IsNot Nothing Then
                                     m_btmercato.GestisciPiazzaScCondizionata(Me, hi.Item.Tag, 0, mioSL.lato = ModApiBetfair.Side.BACK, 0, mioSL.iBTR, False, 0, BTOptions.Trading.SL_INSEGUI,

@@ -577,5 +577,17 @@ Partial Public Class frmMonitorMercati
         End Try
     End Sub
 
+    <System.Runtime.InteropServices.DllImport("user32.dll", EntryPoint:="ShowScrollBar")>
+    Private Shared Function ShowScrollBarWin32(ByVal hWnd As IntPtr, ByVal wBar As Integer, ByVal bShow As Boolean) As Boolean
+    End Function
+
+    ''' <summary>
+    ''' ShowScrollBar di Win32 (wBar 0 barra orizzontale, 1 verticale). Fuori da Windows non c'è
+    ''' user32: non fa nulla e le barre restano quelle che la lista mostra da sé.
+    ''' </summary>
+    Private Shared Function ShowScrollBar(ByVal hWnd As IntPtr, ByVal wBar As Integer, ByVal bShow As Boolean) As Boolean
+        If Environment.OSVersion.Platform <> PlatformID.Win32NT Then Return False
+        Return ShowScrollBarWin32(hWnd, wBar, bShow)
+    End Function
 
 End Class

@@ -4,6 +4,13 @@ Partial Public Module modMain
     Partial Class clGaglEventoCalcio
 
         ''' <summary>
+        ''' Criterio per ListaBTRis.Find: il risultato live di questo evento.
+        ''' </summary>
+        Private Function FindByeventIDeMarketType(ris As mod_RisultatiBT.cls_BTRis) As Boolean
+            Return ris.idevento = eventId
+        End Function
+
+        ''' <summary>
         ''' Fills imageaway and imagehome from the badge URLs of the first ListaBTRis item matched
         ''' by FindByeventIDeMarketType. If no item matches, both images stay as they are.
         ''' </summary>

@@ -7,6 +7,7 @@ Partial Public Module modMain
     Public ExchangeJurisdiction As String = "ES"
     Public SIMULclearedOrders As List(Of ClearedOrderSummary)
     Public MODOXTRADER As Boolean = False
+    Public BFLAG_userid As String = ""   'id utente restituito dall'accesso BFLAG (frmBFLAGLogin)
     Public UPDATEBOOKFREQUENCYNGMONITOR As Decimal = 1
     Public NMercatiAttivi As Integer = 0
 
@@ -351,6 +352,7 @@ Partial Public Module modMain
 
     Public listaRegistroSuoni As List(Of registrosuono)
     Public listaGaglEventiCalcio As List(Of clGaglEventoCalcio)
+    Public UltimaPosEDimDAnimazione As New Rectangle(100, 100, 624, 520)   'posizione e dimensioni dell'ultima finestra animazione chiusa, riprese dalla prossima
     Public listaCFGMonitor As List(Of cl_Configurazione_Monitor)
     Public MappaColonneMonitor As Dictionary(Of String, String)
     Public ValoriMemorizzatiApplicazione As List(Of clBT_StoredValue)

@@ -178,6 +178,72 @@ Partial Public Module modOpzioni
     End Sub
 
     ''' <summary>
+    ''' Applica lo schema colori in vigore a un solo controllo, voce di menu o barra strumenti, e a
+    ''' quanto contiene. I controlli utente non vengono toccati: ognuno applica lo schema da sé nel
+    ''' proprio Load.
+    ''' </summary>
+    Public Sub ApplicaSchemaColoriAControllo(mioControllo As Object)
+        Try
+            If temaSelezionato Is Nothing OrElse mioControllo Is Nothing Then Exit Sub
+            With temaSelezionato
+                If TypeOf mioControllo Is ToolStripItem Then
+                    mioControllo.BackColor = .menuItemBG
+                    mioControllo.ForeColor = .menuItemFG
+                    If TypeOf mioControllo Is ToolStripDropDownItem Then
+                        For Each voce In mioControllo.DropDownItems
+                            ApplicaSchemaColoriAControllo(voce)
+                        Next
+                    End If
+                ElseIf TypeOf mioControllo Is ToolStrip Then
+                    mioControllo.BackColor = If(TypeOf mioControllo Is StatusStrip, .StatusStripBG, .menuItemBG)
+                    mioControllo.ForeColor = .menuItemFG
+                    For Each voce In mioControllo.Items
+                        ApplicaSchemaColoriAControllo(voce)
+                    Next
+                ElseIf TypeOf mioControllo Is UserControl Then
+                ElseIf TypeOf mioControllo Is TextBoxBase Then
+                    mioControllo.BackColor = .txtboxBG
+                    mioControllo.ForeColor = .txtboxFG
+                ElseIf TypeOf mioControllo Is ComboBox Then
+                    mioControllo.BackColor = .comboBG
+                    mioControllo.ForeColor = .comboFG
+                ElseIf TypeOf mioControllo Is UpDownBase Then
+                    mioControllo.BackColor = .UpDownBG
+                    mioControllo.ForeColor = .txtboxFG
+                ElseIf TypeOf mioControllo Is Button Then
+                    mioControllo.BackColor = .buttonBG
+                    mioControllo.ForeColor = .buttonFG
+                ElseIf TypeOf mioControllo Is CheckBox AndAlso mioControllo.Appearance = Appearance.Button Then
+                    mioControllo.BackColor = If(mioControllo.Checked, .buttonBGchecked, .buttonBG)
+                    mioControllo.ForeColor = .buttonFG
+                ElseIf TypeOf mioControllo Is Label Then
+                    mioControllo.BackColor = .labelBG
+                    mioControllo.ForeColor = .labelFG
+                ElseIf TypeOf mioControllo Is ListView Then
+                    mioControllo.BackColor = .listvwSfondo
+                    mioControllo.ForeColor = .listviewTesto
+                ElseIf TypeOf mioControllo Is DataGridView Then
+                    mioControllo.BackgroundColor = .genericBG
+                    mioControllo.DefaultCellStyle.BackColor = .DatagridCellBG
+                    mioControllo.DefaultCellStyle.ForeColor = .DatagridCellFG
+                ElseIf TypeOf mioControllo Is TreeView Then
+                    mioControllo.BackColor = .treeviewBG
+                    mioControllo.ForeColor = .treeviewFG
+                ElseIf TypeOf mioControllo Is Control Then
+                    mioControllo.BackColor = If(TypeOf mioControllo Is TabPage, .tabPagesBG, .genericBG)
+                    mioControllo.ForeColor = .genericFG
+                    For Each figlio In mioControllo.Controls
+                        ApplicaSchemaColoriAControllo(figlio)
+                    Next
+                End If
+            End With
+        Catch ex As Exception
+            Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
+            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' BRUSHSTRATPLAY and BRUSHSTRATSTOP below repeat these colours as brushes. They are separate
     ''' values, so changing one here does not change the brush.
     ''' </summary>
