@@ -45,7 +45,6 @@ Partial Public Class frmEventi
 
             If key = "" Then Exit Sub
             If lista.Groups(key) Is Nothing Then
-                ' In .NET Framework un gruppo non si chiude: resta sempre espanso.
                 Dim grp As New ListViewGroup(key, headertext)
                 ' The default date means "no date". The group then sorts by its header text, so
                 ' dated and undated groups should not be mixed in one list.
