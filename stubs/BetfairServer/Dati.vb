@@ -51,7 +51,7 @@ Public Class Mercato
     Public Property inGioco As Boolean
     Public Property bsp As Boolean
     Public Property inizioMinuti As Integer
-    Public Property chiusuraMinuti As Integer?
+    Public Property chiusuraMinuti As Double?
     Public Property vincitore As Long
     Public Property runners As List(Of Selezione)
     <JsonIgnore> Public Property Ev As Evento

@@ -159,7 +159,7 @@ Public Module Flusso
         Dim rc As New JArray
         For Each r In m.runners
             Dim f As Foto = FotoAttuale(m, r)
-            Dim batb As New JArray(Posizioni(f.atb, True).Select(Function(x) New JArray(x))), batl As New JArray(Posizioni(f.atl, False).Select(Function(x) New JArray(x)))
+            Dim batb As New JArray(Posizioni(f.atb, True).Select(Function(x) New JArray(CInt(x(0)), x(1), x(2)))), batl As New JArray(Posizioni(f.atl, False).Select(Function(x) New JArray(CInt(x(0)), x(1), x(2))))
             Dim j As New JObject From {{"id", r.id}, {"atb", Coppie(f.atb)}, {"atl", Coppie(f.atl)}, {"batb", batb}, {"batl", batl}, {"bdatb", batb.DeepClone()},
                 {"bdatl", batl.DeepClone()}, {"trd", Coppie(f.trd)}, {"tv", f.tv}}
             If f.ltp > 0 Then j("ltp") = f.ltp
@@ -186,7 +186,7 @@ Public Module Flusso
             If i >= nuovo.Count Then
                 d.Add(New JArray(i, 0, 0))
             ElseIf i >= vecchio.Count OrElse vecchio(i)(1) <> nuovo(i)(1) OrElse vecchio(i)(2) <> nuovo(i)(2) Then
-                d.Add(New JArray(nuovo(i)))
+                d.Add(New JArray(i, nuovo(i)(1), nuovo(i)(2)))
             End If
         Next
         Return d
@@ -272,38 +272,46 @@ Public Module Flusso
     Public Sub Orologio()
         Do
             Threading.Thread.Sleep(1000)
-            SyncLock Dati.Blocco
-                Dim adesso As Date = Date.UtcNow
-                For Each m In Dati.D.mercati
-                    If m.stato <> "CLOSED" AndAlso m.chiusura.HasValue AndAlso m.chiusura.Value <= adesso Then
-                        Dati.Liquida(m)
-                        Cambiato(m)
-                    ElseIf FotoMercato(m.id) <> ChiaveDefinizione(m) Then
-                        m.versione += 1
-                        Cambiato(m)
+            Try
+                Passo()
+            Catch ex As Exception
+                Console.WriteLine(ex.ToString())
+            End Try
+        Loop
+    End Sub
+
+    Private Sub Passo()
+        SyncLock Dati.Blocco
+            Dim adesso As Date = Date.UtcNow
+            For Each m In Dati.D.mercati
+                If m.stato <> "CLOSED" AndAlso m.chiusura.HasValue AndAlso m.chiusura.Value <= adesso Then
+                    Dati.Liquida(m)
+                    Cambiato(m)
+                ElseIf FotoMercato(m.id) <> ChiaveDefinizione(m) Then
+                    m.versione += 1
+                    Cambiato(m)
+                End If
+            Next
+            If Scambio.ScadenzaHeartbeat.HasValue AndAlso Scambio.ScadenzaHeartbeat.Value <= adesso Then
+                Scambio.ScadenzaHeartbeat = Nothing
+                Dim aperti = Dati.Ordini.Where(Function(o) o.tipo = "LIMIT" AndAlso o.Rimanente > 0).ToList()
+                For Each o In aperti
+                    o.annullato += o.Rimanente
+                    o.annullatoIl = adesso
+                Next
+                If aperti.Count > 0 Then Scambio.AzioneHeartbeat = "ALL_BETS_CANCELLED"
+                For Each m In aperti.Select(Function(o) o.M).Distinct()
+                    Cambiato(m)
+                Next
+            End If
+            For Each cl In Clienti.ToList()
+                For Each s In {cl.mercati, cl.ordini}
+                    If s IsNot Nothing AndAlso (adesso - s.ultimo).TotalMilliseconds >= s.heartbeatMs Then
+                        Invia(cl, Cambio(If(s Is cl.mercati, "mcm", "ocm"), s, "HEARTBEAT", Nothing, Nothing))
                     End If
                 Next
-                If Scambio.ScadenzaHeartbeat.HasValue AndAlso Scambio.ScadenzaHeartbeat.Value <= adesso Then
-                    Scambio.ScadenzaHeartbeat = Nothing
-                    Dim aperti = Dati.Ordini.Where(Function(o) o.tipo = "LIMIT" AndAlso o.Rimanente > 0).ToList()
-                    For Each o In aperti
-                        o.annullato += o.Rimanente
-                        o.annullatoIl = adesso
-                    Next
-                    If aperti.Count > 0 Then Scambio.AzioneHeartbeat = "ALL_BETS_CANCELLED"
-                    For Each m In aperti.Select(Function(o) o.M).Distinct()
-                        Cambiato(m)
-                    Next
-                End If
-                For Each cl In Clienti.ToList()
-                    For Each s In {cl.mercati, cl.ordini}
-                        If s IsNot Nothing AndAlso (adesso - s.ultimo).TotalMilliseconds >= s.heartbeatMs Then
-                            Invia(cl, Cambio(If(s Is cl.mercati, "mcm", "ocm"), s, "HEARTBEAT", Nothing, Nothing))
-                        End If
-                    Next
-                Next
-            End SyncLock
-        Loop
+            Next
+        End SyncLock
     End Sub
 
 End Module

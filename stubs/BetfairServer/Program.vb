@@ -62,6 +62,10 @@ Module Program
                 If i > 0 Then intestazioni(r.Substring(0, i).Trim()) = r.Substring(i + 1).Trim()
             Next
             Dim lunghezza As Integer = If(intestazioni.ContainsKey("Content-Length"), CInt(intestazioni("Content-Length")), 0)
+            If intestazioni.ContainsKey("Expect") Then
+                Dim continua() As Byte = Encoding.ASCII.GetBytes("HTTP/1.1 100 Continue" & vbCrLf & vbCrLf)
+                s.Write(continua, 0, continua.Length)
+            End If
             Dim corpo(lunghezza - 1) As Byte
             Dim letti As Integer = 0
             While letti < lunghezza

@@ -80,6 +80,8 @@ Public Module Scambio
         Catch ex As ErroreApi
             risposta("error") = New JObject From {{"code", ex.codice}, {"message", ex.Message},
                 {"data", New JObject From {{"APINGException", New JObject From {{"errorCode", ex.Message}, {"errorDetails", ""}, {"requestUUID", Guid.NewGuid().ToString()}}}, {"exceptionname", "APINGException"}}}}
+        Catch ex As Exception
+            risposta("error") = New JObject From {{"code", -32602}, {"message", "INVALID_INPUT_DATA"}}
         End Try
         risposta("id") = If(Campo(r, "id"), New JValue(1))
         Return risposta
@@ -432,32 +434,32 @@ Public Module Scambio
         Return j
     End Function
 
-    ''' <summary>Controlla un'istruzione di placeOrders e ne fa l'ordine; Nothing con il codice d'errore se non valida.</summary>
+    ''' <summary>Fa l'ordine di un'istruzione di placeOrders; errore resta Nothing se l'istruzione è valida.</summary>
     Private Function NuovoOrdine(m As Mercato, i As JToken, rifStrategia As String, ByRef errore As String) As Ordine
         Dim limite = Campo(i, "limitOrder"), chiusura = If(Campo(i, "limitOnCloseOrder"), Campo(i, "marketOnCloseOrder"))
         Dim o As New Ordine With {.betId = Dati.NuovoBetId(), .M = m, .selezione = CLng(Num(Campo(i, "selectionId"))), .handicap = Num(Campo(i, "handicap")),
             .lato = Testo(Campo(i, "side")), .tipo = Testo(Campo(i, "orderType")), .piazzato = Date.UtcNow, .rifOrdine = Testo(Campo(i, "customerOrderRef")), .rifStrategia = rifStrategia}
-        If m.stato <> "OPEN" Then errore = "MARKET_NOT_OPEN_FOR_BETTING" : Return Nothing
-        If Not m.runners.Any(Function(r) r.id = o.selezione AndAlso r.stato = "ACTIVE") Then errore = "INVALID_RUNNER" : Return Nothing
-        If o.lato <> "BACK" AndAlso o.lato <> "LAY" Then errore = "INVALID_BACK_LAY_COMBINATION" : Return Nothing
+        If m.stato <> "OPEN" Then errore = "MARKET_NOT_OPEN_FOR_BETTING" : Return o
+        If Not m.runners.Any(Function(r) r.id = o.selezione AndAlso r.stato = "ACTIVE") Then errore = "INVALID_RUNNER" : Return o
+        If o.lato <> "BACK" AndAlso o.lato <> "LAY" Then errore = "INVALID_BACK_LAY_COMBINATION" : Return o
         If o.tipo = "LIMIT" Then
             o.importo = Math.Round(Num(Campo(limite, "size")), 2)
             o.prezzo = Num(Campo(limite, "price"))
             o.persistenza = If(Testo(Campo(limite, "persistenceType")), "LAPSE")
             If o.persistenza = "" Then o.persistenza = "LAPSE"
-            If o.importo <= 0 Then errore = "INVALID_BET_SIZE" : Return Nothing
-            If Not QuotaValida(o.prezzo) Then errore = "INVALID_ODDS" : Return Nothing
-            If o.persistenza = "MARKET_ON_CLOSE" AndAlso Not m.bsp Then errore = "INVALID_PERSISTENCE_TYPE" : Return Nothing
+            If o.importo <= 0 Then errore = "INVALID_BET_SIZE" : Return o
+            If Not QuotaValida(o.prezzo) Then errore = "INVALID_ODDS" : Return o
+            If o.persistenza = "MARKET_ON_CLOSE" AndAlso Not m.bsp Then errore = "INVALID_PERSISTENCE_TYPE" : Return o
         ElseIf o.tipo = "LIMIT_ON_CLOSE" OrElse o.tipo = "MARKET_ON_CLOSE" Then
-            If Not m.bsp Then errore = "MARKET_NOT_OPEN_FOR_BSP_BETTING" : Return Nothing
+            If Not m.bsp Then errore = "MARKET_NOT_OPEN_FOR_BSP_BETTING" : Return o
             o.responsabilita = Math.Round(Num(Campo(chiusura, "liability")), 2)
             o.importo = o.responsabilita
             o.prezzo = Num(Campo(chiusura, "price"))
             o.persistenza = "MARKET_ON_CLOSE"
-            If o.responsabilita <= 0 Then errore = "INVALID_BET_SIZE" : Return Nothing
-            If o.tipo = "LIMIT_ON_CLOSE" AndAlso Not QuotaValida(o.prezzo) Then errore = "INVALID_ODDS" : Return Nothing
+            If o.responsabilita <= 0 Then errore = "INVALID_BET_SIZE" : Return o
+            If o.tipo = "LIMIT_ON_CLOSE" AndAlso Not QuotaValida(o.prezzo) Then errore = "INVALID_ODDS" : Return o
         Else
-            errore = "INVALID_BID_TYPE" : Return Nothing
+            errore = "INVALID_BID_TYPE" : Return o
         End If
         Return o
     End Function
@@ -506,7 +508,7 @@ Public Module Scambio
             ' placeOrders è atomico: se un'istruzione fallisce non si piazza nessun ordine.
             risultato.Merge(Esito(0, 1, generale))
             risultato("instructionReports") = New JArray(istruzioni.Select(Function(i, k) New JObject From {{"status", "FAILURE"},
-                {"errorCode", If(errori(k), "RELATED_ACTION_FAILED")}, {"instruction", i}}))
+                {"errorCode", If(errori(k), "RELATED_ACTION_FAILED")}, {"instruction", If(nuovi(k) Is Nothing, i, IstruzioneJson(nuovi(k)))}}))
             Return risultato
         End If
         For k As Integer = 0 To nuovi.Count - 1
