@@ -288,6 +288,10 @@ Public Module Flusso
                     Dati.Liquida(m)
                     Cambiato(m)
                 ElseIf FotoMercato(m.id) <> ChiaveDefinizione(m) Then
+                    ' Il mercato va in gioco: il non abbinato con persistenza LAPSE scade.
+                    For Each o In Dati.Ordini.Where(Function(x) x.M Is m AndAlso m.InCorso AndAlso x.tipo = "LIMIT" AndAlso x.persistenza = "LAPSE" AndAlso x.Rimanente > 0)
+                        o.scaduto += o.Rimanente
+                    Next
                     m.versione += 1
                     Cambiato(m)
                 End If
