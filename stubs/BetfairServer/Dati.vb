@@ -245,7 +245,7 @@ Public Module Dati
 
     ''' <summary>
     ''' Abbina un ordine LIMIT contro il libro: prima gli ordini opposti del conto a quel prezzo,
-    ''' poi le offerte degli altri. Con riempiTutto (FILL_OR_KILL) abbina solo se basta per intero.
+    ''' poi le offerte degli altri. Con un minimo (FILL_OR_KILL) abbina solo se il libro lo copre.
     ''' </summary>
     Public Sub Abbina(o As Ordine, Optional minimo As Decimal = 0)
         Dim r As Selezione = o.M.runners.First(Function(x) x.id = o.selezione)
