@@ -88,7 +88,7 @@ Module Program
     End Sub
 
     Private Function Rispondi(metodo As String, url As String, intestazioni As Dictionary(Of String, String), corpo As String, ByRef stato As Integer) As String
-        Dim percorso As String = url.Split("?"c)(0)
+        Dim percorso As String = url.Split("?"c)(0).TrimEnd("/"c)
         Dim appKey As String = If(intestazioni.ContainsKey("X-Application"), intestazioni("X-Application"), "")
         Dim token As String = If(intestazioni.ContainsKey("X-Authentication"), intestazioni("X-Authentication"), "")
         Console.WriteLine(metodo & " " & percorso & " " & If(corpo.Length > 200, corpo.Substring(0, 200) & "...", corpo))

@@ -66,7 +66,12 @@ Public Module Scambio
 #End Region
 
     Public Function JsonRpc(corpo As String, token As String) As String
-        Dim richiesta As JToken = JsonConvert.DeserializeObject(Of JToken)(corpo, New JsonSerializerSettings With {.DateParseHandling = DateParseHandling.None})
+        Dim richiesta As JToken
+        Try
+            richiesta = JsonConvert.DeserializeObject(Of JToken)(corpo, New JsonSerializerSettings With {.DateParseHandling = DateParseHandling.None})
+        Catch ex As JsonException
+            Return "{""jsonrpc"":""2.0"",""error"":{""code"":-32700,""message"":""DSC-0008""},""id"":null}"
+        End Try
         If TypeOf richiesta Is JArray Then
             Return New JArray(richiesta.Select(Function(r) Una(r, token))).ToString(Formatting.None)
         End If
