@@ -136,6 +136,8 @@ Public Class PriceSize
     Public Property size As Single
 End Class
 
+Partial Public Module ModApiBetfair
+
 ''' <summary>
 ''' No JsonProperty attributes here: Newtonsoft matches property names ignoring case, so
 ''' CustomerOrderRef still reads customerOrderRef, but renaming a property breaks its binding.
@@ -160,3 +162,5 @@ Public Class BookOrder
     Public Property CustomerStrategyRef As String
     Public Property lastMatchedDate As Date
 End Class
+
+End Module

@@ -1,3 +1,5 @@
+Partial Public Module ModApiBetfair
+
 ''' <summary>
 ''' See the <see href="https://developer.betfair.com/en/get-started/docs/essentials/">ESA developer docs</see>
 ''' </summary>
@@ -10,3 +12,5 @@ Public Enum MarketStatus
     SUSPENDED
     CLOSED
 End Enum
+
+End Module

@@ -139,6 +139,7 @@ Partial Module ModApiBetfair
             Else
                 url = AESD("6etOAqM6adCOnaSrDjaaPy==KWr1Tl911JvKrL0FH2G4xLHCF+/mdBmnorrLdg/BZ1h1Z4qaQBuUs2nsJuShzzhXP//p+9+X1sqBiPYLPaJ1ry==", API_KEY) & BTOptions.Generale.language & "/navigation/menu.json"
             End If
+            If ServerLocaleBF().Length > 0 Then url = UrlApiBF("/exchange/betting/rest/v1/" & BTOptions.Generale.language & "/navigation/menu.json")
 
             Dim httpClientHandler As HttpClientHandler = New HttpClientHandler()
             ' This matches the Accept-Encoding header below, so the bytes read later are already

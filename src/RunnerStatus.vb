@@ -1,3 +1,5 @@
+Partial Public Module ModApiBetfair
+
 ''' <summary>
 ''' See the <see href="https://developer.betfair.com/en/get-started/docs/essentials/">ESA developer docs</see>
 ''' </summary>
@@ -13,3 +15,5 @@ Public Enum RunnerStatus
     REMOVED
     HIDDEN
 End Enum
+
+End Module
