@@ -14,6 +14,8 @@ Public Enum RunnerStatus
     REMOVED_VACANT
     REMOVED
     HIDDEN
+    ''' <summary>Stato non ancora noto (risultato da definire).</summary>
+    UNKNOWN
 End Enum
 
 End Module
