@@ -1,3 +1,5 @@
+Partial Public Module ModApiBetfair
+
 ''' <summary>
 ''' See the <see href="https://developer.betfair.com/en/get-started/docs/essentials/">ESA developer docs</see>
 ''' </summary>
@@ -12,4 +14,8 @@ Public Enum RunnerStatus
     REMOVED_VACANT
     REMOVED
     HIDDEN
+    ''' <summary>Stato non ancora noto (risultato da definire).</summary>
+    UNKNOWN
 End Enum
+
+End Module
