@@ -102,7 +102,7 @@ Partial Public Class frmMercato
             ReDim m_BlinkaGrigliaBrush(m_numero_runners)
             ReDim m_BlinkaGrigliaLATO(m_numero_runners)
 
-            Dim mybtt As clsTipsters = getTipsterByEventID(mybtm.idEvento)
+            Dim mybtt As clTipsters = getTipsterByEventID(mybtm.idEvento)
             TSB_Tipsters.Visible = Not mybtt Is Nothing
 
 
