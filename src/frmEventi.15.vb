@@ -414,7 +414,7 @@ Partial Public Class frmEventi
             Dim _turnInPlayEnabledvalue As String 'Inplay
             ' Outside Normale search mode, neither the in-play filter nor the my-bets filter is
             ' sent, and linked events are not added.
-            If Me.m_modoricerca = ModoRicercaEventi.Normale Then
+            If Me.m_modoricerca = modoRicerca.normale Then
                 If Me.cmbOperativita.SelectedIndex = 0 Then
                     _turnInPlayEnabledvalue = """turnInPlayEnabled"" : true"
                 ElseIf Me.cmbOperativita.SelectedIndex = 1 Then
@@ -433,7 +433,7 @@ Partial Public Class frmEventi
             Dim listaeventi As New List(Of String)
             listaeventi.Add(ideventodaleggere)
 
-            If Me.m_modoricerca = ModoRicercaEventi.Normale Then
+            If Me.m_modoricerca = modoRicerca.normale Then
                 'modifica 15/08/2019: cambiato da aggregata a multicompetizione
                 If Me.EventiInEventi IsNot Nothing Then
                     If Me.EventiInEventi.ContainsKey(ideventodaleggere) = True Then

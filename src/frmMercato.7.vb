@@ -437,7 +437,7 @@ Partial Public Class frmMercato
             Dim ril As Boolean = False
 
             ' prima nasconde il pannello con il punteggio
-            If modo_FinMercato = EnumModoFinMercato.Finale_Mercato AndAlso m_panelscore.Visible Then
+            If modo_FinMercato = modoFinMercato.normale AndAlso m_panelscore.Visible Then
                 m_panelscore.Visible = False
                 ril = True
             End If

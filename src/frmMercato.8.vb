@@ -119,7 +119,7 @@ Partial Public Class frmMercato
                         If risCalcio.RIS_possperc_away > 0 Then
                             ToolTip1.SetToolTip(lblPossesso, My.Resources.RisorseBT.Possesso_palla & ": " & risCalcio.RIS_possperc_home & " % | " & risCalcio.RIS_possperc_away & " %")
 
-                            If modo_FinMercato = modo_VisFinMercato.grafico Then
+                            If modo_FinMercato = modoFinMercato.normale Then
 
 
                                 If lblPossesso.Visible = False Then

@@ -74,6 +74,46 @@ Partial Public Class frmMonitorMercati
     Public COLONNARACESTATUS As Integer = 39
 
     ''' <summary>
+    ''' Designer widths of the columns, saved in New and used where no saved width is usable.
+    ''' </summary>
+    Private w_COLONNAINPLAY As Integer
+    Private w_COLONNASTATO As Integer
+    Private w_COLONNAPERCPUNTA As Integer
+    Private w_COLONNAPERCBANCA As Integer
+    Private w_COLONNAVOLUMI As Integer
+    Private w_COLONNADELAY As Integer
+    Private w_COLONNAMINPL As Integer
+    Private w_COLONNAMAXPL As Integer
+    Private w_COLONNACASHOUT As Integer
+    Private w_COLONNAPL As Integer
+    Private w_COLONNASCOMM_NA As Integer
+    Private w_COLONNASCOMM_AP As Integer
+    Private w_COLONNASCOMM_A As Integer
+    Private w_COLONNASCOMM_TR As Integer
+    Private w_COLONNASCOMM_SL As Integer
+    Private w_COLONNAHT As Integer
+    Private w_COLONNARIS As Integer
+    Private w_COLONNATEMPO As Integer
+    Private w_COLONNALASTAGG As Integer
+    Private w_COLONNASTRAT As Integer
+    Private w_COLONNASTATOSTRAT As Integer
+    Private w_COLONNALOGSTRAT As Integer
+    Private w_COLONNADATACH As Integer
+    Private w_COLONNAWINNER As Integer
+    Private w_COLONNAFORMULA1 As Integer
+    Private w_COLONNAFORMULA2 As Integer
+    Private w_COLONNAFORMULA3 As Integer
+    Private w_COLONNASEL1 As Integer
+    Private w_COLONNASEL2 As Integer
+    Private w_COLONNASEL3 As Integer
+    Private w_COLONNASEL4 As Integer
+    Private w_COLONNASEL5 As Integer
+    Private w_COLONNACOMPETITION As Integer
+    Private w_COLONNANOTA As Integer
+    Private w_COLONNALASTSUSP As Integer
+    Private w_COLONNARACESTATUS As Integer
+
+    ''' <summary>
     ''' One sort state per column index 0 to 39; COLONNARACESTATUS is 39, so a new column needs a
     ''' longer array.
     ''' </summary>

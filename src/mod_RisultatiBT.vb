@@ -70,8 +70,8 @@ Public Module mod_RisultatiBT
     End Class
 
     ''' <summary>
-    ''' Risultato live di un evento di calcio. I contatori statistici valgono -1 finché nessuna
-    ''' fonte li ha forniti.
+    ''' Risultato live di un evento di calcio. I goal del primo tempo e i contatori statistici
+    ''' valgono -1 finché nessuna fonte li ha forniti.
     ''' </summary>
     Public Class cls_BTRis
         Public Property idevento As String
@@ -88,8 +88,8 @@ Public Module mod_RisultatiBT
 
         Public Property GoalAtt_H As Integer
         Public Property GoalAtt_A As Integer
-        Public Property GoalF1T_H As Integer
-        Public Property GoalF1T_A As Integer
+        Public Property GoalF1T_H As Integer = -1
+        Public Property GoalF1T_A As Integer = -1
         Public Property GoalPenalties_H As Integer
         Public Property GoalPenalties_A As Integer
 
@@ -126,8 +126,8 @@ Public Module mod_RisultatiBT
         Public Property SistemaGiocoA As String
         Public Property urlgagliardettoh As String
         Public Property urlgagliardettoa As String
-        Public Property FormazioneH As List(Of Giocatore)
-        Public Property FormazioneA As List(Of Giocatore)
+        Public Property FormazioneH As List(Of Giocatore) = New List(Of Giocatore)
+        Public Property FormazioneA As List(Of Giocatore) = New List(Of Giocatore)
         Public Property allenatoreH As Giocatore
         Public Property allenatoreA As Giocatore
         Public Property eventi As List(Of EventoNelTempo) = New List(Of EventoNelTempo)
@@ -332,7 +332,7 @@ Public Module mod_RisultatiBT
                     End If
                 Case "HALF_TIME_FULL_TIME"
                     ' tempopartita 1 è il primo tempo; ogni altra fase viene dopo l'intervallo
-                    If ris.tempopartita > 1 Then
+                    If ris.tempopartita > 1 AndAlso ris.GoalF1T_H > -1 AndAlso ris.GoalF1T_A > -1 Then
                         Return SegnoHTFT(idrunnercatb1, True) <> Segno(ris.GoalF1T_H, ris.GoalF1T_A)
                     End If
             End Select
@@ -358,7 +358,7 @@ Public Module mod_RisultatiBT
                         Return gh = ris.GoalAtt_H And ga = ris.GoalAtt_A
                     End If
                 Case "HALF_TIME_FULL_TIME"
-                    Dim segno1T As Integer = If(ris.tempopartita > 1, Segno(ris.GoalF1T_H, ris.GoalF1T_A), Segno(ris.GoalAtt_H, ris.GoalAtt_A))
+                    Dim segno1T As Integer = If(ris.tempopartita > 1 AndAlso ris.GoalF1T_H > -1 AndAlso ris.GoalF1T_A > -1, Segno(ris.GoalF1T_H, ris.GoalF1T_A), Segno(ris.GoalAtt_H, ris.GoalAtt_A))
                     Return SegnoHTFT(idrunnercatb1, True) = segno1T And SegnoHTFT(idrunnercatb1, False) = Segno(ris.GoalAtt_H, ris.GoalAtt_A)
             End Select
             Return False
