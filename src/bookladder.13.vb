@@ -222,7 +222,7 @@ Partial Class bookladder
             End If
 
             ' Dragging starts only in Normal mode.
-            If Me.RIF_frmMercato.modo_FinMercato <> STRTG_modo_Strategia.Normale Then
+            If Me.RIF_frmMercato.modo_FinMercato <> modoFinMercato.normale Then
                 Exit Sub
             End If
 

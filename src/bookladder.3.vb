@@ -71,7 +71,7 @@ Partial Public Class bookladder
                 TSL_Sport.ToolTipText = getSportNameById(BL_BTmercato.idSport)
                 TSL_Titolo.Text = mercato.getTitoloMercato(False)
             End If
-            If BL_BTmercato.btMarketcatalogue.description.priceLadderDescription.type = ModOttimizzato.PriceLadderType.CLASSIC Then
+            If BL_BTmercato.btMarketcatalogue.description.priceLadderDescription.type = PriceLadderType.CLASSIC Then
                 ' ReDim clears any earlier highlighting. The classic ladder gets 350 entries
                 ' (0–349), and any other ladder type gets 99900.
                 ReDim m_evidenziaCOLONNAAVTOLAY(349)

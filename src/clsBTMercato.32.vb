@@ -772,7 +772,7 @@ Partial Public Class clsBTMercato
                     Dim idB0Runner As Integer = BTRunner(i).idB0SuMarketBook
                     ' Runners that are not active are skipped, so their ladder arrays and best
                     ' prices keep their earlier values.
-                    If btMarketbook.runners(idB0Runner).status = RunnerStatusType.ACTIVE Then
+                    If btMarketbook.runners(idB0Runner).status = RunnerStatus.ACTIVE Then
 
                         With BTRunner(i)
                             .availabletoback = New Decimal(RigaLadderMax) {}

@@ -342,7 +342,7 @@ Partial Public Class clsEsecutoreStrat
                 obj = m_mercato
             End If
             Dim perc As Decimal
-            If prms.lato = STRTG_latoPuntaBanca.punta Then
+            If prms.lato = STRTG_tipoLato.Punta Then
                 ' The stored fraction is scaled to percent, so 1.025 becomes 102.5 and is shown as
                 ' 102.5.
                 perc = obj.MKT_PercentualePunta * 100

@@ -313,7 +313,7 @@ Partial Public Class frmDutching
             For i As Integer = 1 To m_numerorunners
                 ' Only ACTIVE runners get a row. Their Boolean entries in RunnerIsActive_BTR stay
                 ' False otherwise.
-                If Me.m_btmkt.btMarketbook.runners.Item(m_btmkt.BTRunner.Item(i).idB0SuMarketBook).status = PossibleRunnerStatus.ACTIVE Then
+                If Me.m_btmkt.btMarketbook.runners.Item(m_btmkt.BTRunner.Item(i).idB0SuMarketBook).status = RunnerStatus.ACTIVE Then
                     Dim IDrunnerMarketcat As Integer = Me.m_btmkt.BTRunner.Item(i).idB0SuMarketCat + 1
                     Dim IDrunnerMarketbook As Integer = Me.m_btmkt.BTRunner.Item(i).idB0SuMarketBook + 1
 

@@ -247,7 +247,7 @@ Partial Public Class frmMercato
             Dim debbodisegnare As Boolean
             ' Highlights exist only while the market is OPEN or SUSPENDED. In any other status all
             ' three are cleared.
-            If m_btmercato.btMarketbook.status = Enums.MarketStatus.OPEN Or m_btmercato.btMarketbook.status = Enums.MarketStatus.SUSPENDED Then
+            If m_btmercato.btMarketbook.status = MarketStatus.OPEN Or m_btmercato.btMarketbook.status = MarketStatus.SUSPENDED Then
                 ' Rows may have been removed since the last move, so an index past the end is
                 ' reset before it is used.
                 If lvordini_riga_cancella_evid >= lvOrdini.Items.Count Then
@@ -287,7 +287,7 @@ Partial Public Class frmMercato
 
                                 ' The edit highlight is updated only while OPEN. While SUSPENDED
                                 ' it keeps whatever value it already had.
-                                If m_btmercato.btMarketbook.status = Enums.MarketStatus.OPEN Then
+                                If m_btmercato.btMarketbook.status = MarketStatus.OPEN Then
                                     If ret.SubItem Is ret.Item.SubItems(ORDINICOLONNAEDIT) And ret.SubItem.Text <> "" Then
                                         If lvordini_riga_edit_evid <> ret.Item.Index Then
                                             lvordini_riga_edit_evid = ret.Item.Index

@@ -175,7 +175,7 @@ Partial Public Class frmMercato
             BarraTempoTSMI.Visible = nuovomodotrading = modoFinMercato.normale
             ' This check runs before any menu item, control or modo_FinMercato changes, so a
             ' refused ladder-only switch leaves the current layout in place.
-            If nuovomodotrading = modoFinMercato.sololadder And m_btmercato.btMarketcatalogue.description.priceLadderDescription.type <> PriceLadderTypeEnum.CLASSIC Then
+            If nuovomodotrading = modoFinMercato.sololadder And m_btmercato.btMarketcatalogue.description.priceLadderDescription.type <> PriceLadderType.CLASSIC Then
                 ShowBT_MSGBOX(Me, My.Resources.RisorseBT.Ladder_Non_Disponibile, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
                 Exit Sub
             End If

@@ -116,7 +116,7 @@ Partial Public Module modMain
             Next
             ' Read only once, here; later changes to Ladder.VolRecentisecondi do not reach an
             ' existing instance.
-            IntervalloSec = Ladder.VolRecentisecondi
+            IntervalloSec = BTOptions.Ladder.VolRecentisecondi
         End Sub
 
 

@@ -1,5 +1,12 @@
-' Stati dell'utente dopo il controllo dell'abbonamento al login e stato del rilogin automatico.
+' Stati dell'utente dopo il controllo dell'abbonamento al login, stato del rilogin automatico,
+' variante personalizzata del programma e costanti dei filtri e delle cancellazioni.
 Partial Public Module modMain
+
+    ''' <summary>
+    ''' Variante personalizzata per un rivenditore (aiuto delle strategie dedicato); falsa nella
+    ''' versione normale, come MODOXTRADER.
+    ''' </summary>
+    Public MODBRIMETIA As Boolean = False
 
     ''' <summary>
     ''' Esito del controllo abbonamento letto in m_StatoUtente: 1 abbonamento attivo, poi abbonamento
@@ -16,6 +23,22 @@ Partial Public Module modMain
     ''' </summary>
     Public Enum StatoRiloginEnum
         nologin = 0
+    End Enum
+
+    ''' <summary>
+    ''' Operatore che unisce i filtri selezioni di un filtro mercati (clFiltroMercati.operatorelogicofiltrisel,
+    ''' indice della scelta AND/OR in frmFiltroSelezioni).
+    ''' </summary>
+    Public Enum FiltriComboLogicOp
+        FILTROCOMBOOP_AND = 0
+        FILTROCOMBOOP_OR = 1
+    End Enum
+
+    ''' <summary>
+    ''' Primo parametro di GestisciCancellaScommesse: 0 cancella su tutte le selezioni.
+    ''' </summary>
+    Public Enum GESTORE_CANCELLA_ORDINI
+        CANCELLA_TUTTI = 0
     End Enum
 
 End Module

@@ -1,5 +1,5 @@
-' Limiti delle strategie applicabili a un mercato e sottotipi delle scommesse non abbinate da
-' cancellare.
+' Limiti delle strategie applicabili a un mercato, sottotipi delle scommesse non abbinate da
+' cancellare, modo di individuare le scommesse da spostare e squadra di riferimento delle condizioni.
 Partial Public Module modStrategie
 
     ''' <summary>
@@ -20,6 +20,25 @@ Partial Public Module modStrategie
         Tutte = 0
         Integre = 1
         ParzialmenteAbbinate = 2
+    End Enum
+
+    ''' <summary>
+    ''' Come l'azione sposta scommessa trova le scommesse (clPA_*.modoIndScommessa): 0 per quota
+    ''' attuale, 1 per tag.
+    ''' </summary>
+    Public Enum STRTG_ModoIndScommessa
+        ByQuotaAttuale = 0
+        ByTag = 1
+    End Enum
+
+    ''' <summary>
+    ''' Squadra a cui si riferisce una condizione sugli eventi della partita
+    ''' (clPC_RiferimentoValore.RiferimentoLng, scelta casa/ospite/totale dell'editor).
+    ''' </summary>
+    Public Enum RisultatoPuntata
+        Casa = 0
+        Ospite = 1
+        Totale = 2
     End Enum
 
 End Module
