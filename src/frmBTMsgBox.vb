@@ -30,7 +30,9 @@ Public Class frmBTMsgBox
         Label1.Width = Panel1.Width - Label1.Left - 20
         Label1.Height = TextRenderer.MeasureText(Label1.Text, Label1.Font, New Size(Label1.Width, 0), TextFormatFlags.WordBreak).Height
         Dim y As Integer = Math.Max(Label1.Bottom, PictureBox1.Bottom) + 10
-        If ComboBox1.Visible Then
+        ' Visible resta False finché la finestra non è mostrata: la casella di scelta è in uso
+        ' quando ha delle voci, quella di spunta quando ha un testo.
+        If ComboBox1.Items.Count > 0 Then
             ComboBox1.Top = y
             y = ComboBox1.Bottom + 10
         End If
@@ -43,8 +45,8 @@ Public Class frmBTMsgBox
     Public Sub ResizeToText()
         resizelabel1()
         Dim fondo As Integer = Math.Max(Label1.Bottom, PictureBox1.Bottom)
-        If ComboBox1.Visible Then fondo = ComboBox1.Bottom
-        If BTMSG_CheckBox.Visible Then fondo = BTMSG_CheckBox.Bottom
+        If ComboBox1.Items.Count > 0 Then fondo = ComboBox1.Bottom
+        If BTMSG_CheckBox.Text.Length > 0 Then fondo = BTMSG_CheckBox.Bottom
         Me.ClientSize = New Size(Me.ClientSize.Width, fondo + 12 + PanelPulsanti.Height)
     End Sub
 
