@@ -323,50 +323,38 @@ Public Module mod_RisultatiBT
     ''' parziale/finale il cui primo tempo è già finito diversamente.
     ''' </summary>
     Public Function ERisultatoImpossibile2(ByRef ris As cls_BTRis, ByVal nomerunner As String, ByVal tipomercato As String, ByVal idrunnercatb1 As Integer) As Boolean
-        Try
-            Dim gh, ga As Integer
-            Select Case tipomercato
-                Case "CORRECT_SCORE", "CORRECT_SCORE_IT"
-                    If LeggiPunteggioRunner(nomerunner, gh, ga) Then
-                        Return gh < ris.GoalAtt_H Or ga < ris.GoalAtt_A
-                    End If
-                Case "HALF_TIME_FULL_TIME"
-                    ' tempopartita 1 è il primo tempo; ogni altra fase viene dopo l'intervallo
-                    If ris.tempopartita > 1 AndAlso ris.GoalF1T_H > -1 AndAlso ris.GoalF1T_A > -1 Then
-                        Return SegnoHTFT(idrunnercatb1, True) <> Segno(ris.GoalF1T_H, ris.GoalF1T_A)
-                    End If
-            End Select
-            Return False
-        Catch ex As Exception
-            Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
-            Return False
-        End Try
+        Dim gh, ga As Integer
+        Select Case tipomercato
+            Case "CORRECT_SCORE", "CORRECT_SCORE_IT"
+                If LeggiPunteggioRunner(nomerunner, gh, ga) Then
+                    Return gh < ris.GoalAtt_H Or ga < ris.GoalAtt_A
+                End If
+            Case "HALF_TIME_FULL_TIME"
+                ' tempopartita 1 è il primo tempo; ogni altra fase viene dopo l'intervallo
+                If ris.tempopartita > 1 AndAlso ris.GoalF1T_H > -1 AndAlso ris.GoalF1T_A > -1 Then
+                    Return SegnoHTFT(idrunnercatb1, True) <> Segno(ris.GoalF1T_H, ris.GoalF1T_A)
+                End If
+        End Select
+        Return False
     End Function
 
     ''' <summary>
     ''' True quando il runner corrisponde al punteggio attuale dell'evento.
     ''' </summary>
     Public Function ERisultatoAttuale(ByVal idevento As String, ByVal nomerunner As String, ByVal tipomercato As String, ByVal idrunnercatb1 As Integer) As Boolean
-        Try
-            Dim ris As cls_BTRis = getRisBTEvento(idevento)
-            If ris Is Nothing Then Return False
-            Dim gh, ga As Integer
-            Select Case tipomercato
-                Case "CORRECT_SCORE", "CORRECT_SCORE_IT"
-                    If LeggiPunteggioRunner(nomerunner, gh, ga) Then
-                        Return gh = ris.GoalAtt_H And ga = ris.GoalAtt_A
-                    End If
-                Case "HALF_TIME_FULL_TIME"
-                    Dim segno1T As Integer = If(ris.tempopartita > 1 AndAlso ris.GoalF1T_H > -1 AndAlso ris.GoalF1T_A > -1, Segno(ris.GoalF1T_H, ris.GoalF1T_A), Segno(ris.GoalAtt_H, ris.GoalAtt_A))
-                    Return SegnoHTFT(idrunnercatb1, True) = segno1T And SegnoHTFT(idrunnercatb1, False) = Segno(ris.GoalAtt_H, ris.GoalAtt_A)
-            End Select
-            Return False
-        Catch ex As Exception
-            Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
-            Return False
-        End Try
+        Dim ris As cls_BTRis = getRisBTEvento(idevento)
+        If ris Is Nothing Then Return False
+        Dim gh, ga As Integer
+        Select Case tipomercato
+            Case "CORRECT_SCORE", "CORRECT_SCORE_IT"
+                If LeggiPunteggioRunner(nomerunner, gh, ga) Then
+                    Return gh = ris.GoalAtt_H And ga = ris.GoalAtt_A
+                End If
+            Case "HALF_TIME_FULL_TIME"
+                Dim segno1T As Integer = If(ris.tempopartita > 1 AndAlso ris.GoalF1T_H > -1 AndAlso ris.GoalF1T_A > -1, Segno(ris.GoalF1T_H, ris.GoalF1T_A), Segno(ris.GoalAtt_H, ris.GoalAtt_A))
+                Return SegnoHTFT(idrunnercatb1, True) = segno1T And SegnoHTFT(idrunnercatb1, False) = Segno(ris.GoalAtt_H, ris.GoalAtt_A)
+        End Select
+        Return False
     End Function
 
     ''' <summary>
