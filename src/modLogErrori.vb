@@ -18,6 +18,10 @@ Public Module modLogErrori
         RegistraErrore(NomeMetodo(metodo) & ": " & ex.Message)
     End Sub
 
+    Public Sub ErrorMsg(ByVal ex As Exception, ByVal metodo As MethodBase)
+        RegistraErrore(NomeMetodo(metodo) & ": " & ex.Message)
+    End Sub
+
     Public Sub RegistraErroreVB(ByVal ex As Exception, ByVal metodo As MethodBase)
         RegistraErrore(NomeMetodo(metodo) & ": " & ex.Message)
     End Sub
