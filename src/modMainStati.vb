@@ -1,5 +1,5 @@
-' Stati dell'utente dopo il controllo dell'abbonamento al login, stato del rilogin automatico,
-' variante personalizzata del programma e costanti dei filtri e delle cancellazioni.
+' Stato del rilogin automatico, variante personalizzata del programma e costanti dei filtri e
+' delle cancellazioni.
 Partial Public Module modMain
 
     ''' <summary>
@@ -7,16 +7,6 @@ Partial Public Module modMain
     ''' versione normale, come MODOXTRADER.
     ''' </summary>
     Public MODBRIMETIA As Boolean = False
-
-    ''' <summary>
-    ''' Esito del controllo abbonamento letto in m_StatoUtente: 1 abbonamento attivo, poi abbonamento
-    ''' mai pagato e abbonamento scaduto.
-    ''' </summary>
-    Public Enum StatoUtenteBTObjectEnum
-        active = 1
-        noinvoice = 2
-        subexpired = 3
-    End Enum
 
     ''' <summary>
     ''' Valori di StatoRilogin: 0 nessun rilogin in corso.
