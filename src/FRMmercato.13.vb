@@ -1267,7 +1267,7 @@ Partial Public Class frmMercato
                                         ' so a 30 s bet placed 12 s ago shows 18.
                                         If m_btmercato.BTRunner(indrunnerBTRunner).Map_OrdiniLQ(rigaquotaladder) = 1 And ScommesseTemporizzate.Count > 0 Then
 
-                                            Dim scomtempo As ScommessaTemporizzata = ScommesseTemporizzate.Find(Function(x) x.scommessa.rigaladder = rigaquotaladder AndAlso x.scommessa.rigabookmaker = indrunnerBTRunner)
+                                            Dim scomtempo As ScommessaTemporizzata = ScommesseTemporizzate.Find(Function(x) x.quotariga = rigaquotaladder AndAlso x.indicerunner_iBTR1 = indrunnerBTRunner)
 
                                             If scomtempo IsNot Nothing Then
                                                 condblink = True
@@ -1441,7 +1441,7 @@ Partial Public Class frmMercato
 
                                         If m_btmercato.BTRunner(indrunnerBTRunner).Map_OrdiniBQ(rigaquotaladder) = 1 And ScommesseTemporizzate.Count > 0 Then
 
-                                            Dim scomtempo As ScommessaTemporizzata = ScommesseTemporizzate.Find(Function(x) x.scommessa.rigaladder = rigaquotaladder AndAlso x.scommessa.rigabookmaker = indrunnerBTRunner)
+                                            Dim scomtempo As ScommessaTemporizzata = ScommesseTemporizzate.Find(Function(x) x.quotariga = rigaquotaladder AndAlso x.indicerunner_iBTR1 = indrunnerBTRunner)
 
                                             If scomtempo IsNot Nothing Then
                                                 e.Graphics.DrawString((scomtempo.temposec - CInt((Now - scomtempo.tempopiazz).TotalSeconds)).ToString, font7small, BRUSHTESTOSCOMM, rigaBox, GLOB_sf_altodx)

@@ -72,7 +72,7 @@ Partial Public Class frmSelettore
                 Dim currentfiltro As clFiltroMercati
                 ' Matches by name and takes the first preset with that name; if none matches,
                 ' nothing on the form changes.
-                currentfiltro = ListaFiltriMercati.Find(Function(o) o.nome = CmbFiltriPredefiniti.SelectedItem)
+                currentfiltro = ListaFiltriMercati.Find(Function(o) o.nomeFiltro = CmbFiltriPredefiniti.SelectedItem)
                 If currentfiltro Is Nothing Then
                     m_selezione_filtro_predef = False
                     Exit Sub

@@ -144,7 +144,7 @@ Partial Class bookladder
 
                         ' One click deletes only the first pending order on this row and side,
                         ' even when several exist.
-                        For Each pendel In BL_BTmercato.mkt_pendingOrders.FindAll(Function(e) e.riga = riga AndAlso e.lato = ModApiBetfair.Side.BACK)
+                        For Each pendel In BL_BTmercato.mkt_pendingOrders.FindAll(Function(e) e.QuotaPendingRiga = riga AndAlso e.lato = ModApiBetfair.Side.BACK)
                             BL_BTmercato.DeletePendingOrder(pendel.id, True, STRTG_tipoLato.Entrambi, -1, 1.01D, 1000D, False)
                             Exit For
                         Next
@@ -153,7 +153,7 @@ Partial Class bookladder
 
                         ' As with pending orders, only the first stop loss or conditional bet on
                         ' the row is touched per click.
-                        For Each slel In BL_BTmercato.mkt_stopLosses.FindAll(Function(e) e.riga = riga AndAlso e.lato = ModApiBetfair.Side.BACK)
+                        For Each slel In BL_BTmercato.mkt_stopLosses.FindAll(Function(e) e.rigaattivazione = riga AndAlso e.lato = ModApiBetfair.Side.BACK)
                             If Ctrello Then
                                 ' Ctrl hands the existing id to GestisciPiazzaScCondizionata and
                                 ' deletes nothing. Placements from the price columns pass "0"
@@ -278,14 +278,14 @@ Partial Class bookladder
 
                     If .MappaPendingLQ(riga) > 0 And AnnullaTrado = False Then
 
-                        For Each pendel In BL_BTmercato.mkt_pendingOrders.FindAll(Function(e) e.riga = riga AndAlso e.lato = ModApiBetfair.Side.LAY)
+                        For Each pendel In BL_BTmercato.mkt_pendingOrders.FindAll(Function(e) e.QuotaPendingRiga = riga AndAlso e.lato = ModApiBetfair.Side.LAY)
                             BL_BTmercato.DeletePendingOrder(pendel.id, True, STRTG_tipoLato.Entrambi, -1, 1.01D, 1000D, False)
                             Exit For
                         Next
                     End If
                     If ((.MappaSL_LQ(riga) > 0) Or (.MappaSC_LQ(riga) > 0)) And AnnullaSl = False Then
 
-                        For Each slel In BL_BTmercato.mkt_stopLosses.FindAll(Function(e) e.riga = riga AndAlso e.lato = ModApiBetfair.Side.LAY)
+                        For Each slel In BL_BTmercato.mkt_stopLosses.FindAll(Function(e) e.rigaattivazione = riga AndAlso e.lato = ModApiBetfair.Side.LAY)
                             If Ctrello Then
                                 BL_BTmercato.GestisciPiazzaScCondizionata(Me.ParentForm, slel.id, 0, False, 0, iBTR_selezionato, False, 0, BTOptions.Trading.SL_INSEGUI, BTOptions.Trading.SL_MANTIENISESOSPESO, BTOptions.Trading.BetTag, "", "")
                             Else

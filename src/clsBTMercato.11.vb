@@ -223,10 +223,10 @@ Partial Public Class clsBTMercato
                                                 End If
 
                                                 VerificaSeDaRipetere(ord.betId)
-                                                ' Any stop loss tied to the fully matched bet is
-                                                ' deleted and listeners are told the pending stop
+                                                ' A stop loss whose last trade-closing bet is the
+                                                ' fully matched one is deleted and listeners are told the pending stop
                                                 ' losses changed.
-                                                Dim sl As modMain.clStopLoss = Me.mkt_stopLosses.Find(Function(s) s.betId = ord.betId)
+                                                Dim sl As modMain.clStopLoss = Me.mkt_stopLosses.Find(Function(s) s.idUltimoOrdineChiusuraTrading = ord.betId)
                                                 If Not sl Is Nothing Then
                                                     DeleteStopLossTrading(sl.id, STRTG_tipoLato.Entrambi, sl.iBTR, 1.01D, 1000, True)
                                                     RaiseEvent EventoVariatiPendingSLMercato(Me)

@@ -114,7 +114,7 @@ Partial Public Class clsBTMercato
                     If cancellaOrdiniRip = True Then
                         ' Find returns only the first repeat order with this parent, so at most
                         ' one is removed per pending order.
-                        Dim rip As clScommessaDaRipetere = mkt_ordinidaripetere.Find(Function(o) o.idOrdinePadre = po.idOrdinePadre)
+                        Dim rip As clScommessaDaRipetere = mkt_ordinidaripetere.Find(Function(o) o.idOrdine = po.idOrdinePadre)
                         If rip IsNot Nothing Then mkt_ordinidaripetere.Remove(rip)
                     End If
                     mkt_pendingOrders.Remove(po)

@@ -180,7 +180,7 @@ Partial Public Class clsBTMercato
                                                                         .tagStrategia = ""
                                                                      })
                             'Cerco lo stopLoss nella lista
-                            Dim sl As clStopLoss = mkt_stopLosses.Find(Function(o) o.idBetGiocata = betid)
+                            Dim sl As clStopLoss = mkt_stopLosses.Find(Function(o) o.idOrdinePadre = betid)
                             If sl IsNot Nothing Then
                                 ' Keeps the stop-loss's parent stake equal to the reduced stake
                                 ' left on the exchange.
@@ -220,7 +220,7 @@ Partial Public Class clsBTMercato
                         ' below. They carry over to the new bet as tick distances, not prices: a
                         ' parent at ladder row 100 with its pending order at row 104 gives 4, so
                         ' the new pending order sits 4 ticks from the new odds.
-                        Dim ordinePending As pendingOrder = Me.mkt_pendingOrders.Find(Function(o) o.betIdGiocataOriginale = betid)
+                        Dim ordinePending As pendingOrder = Me.mkt_pendingOrders.Find(Function(o) o.idOrdinePadre = betid)
                         If Not ordinePending Is Nothing Then
                             PivPendingOrder = True
                             ' Every getRigaQuota call here passes the same flag, RigaLadderMax =
@@ -237,7 +237,7 @@ Partial Public Class clsBTMercato
                         Dim rigaSL_Esecuzione As Integer
                         Dim addInseguimento As Boolean
                         Dim addSmart As Boolean
-                        Dim stoploss As clStopLoss = mkt_stopLosses.Find(Function(o) o.betIdGiocataOriginale = betid)
+                        Dim stoploss As clStopLoss = mkt_stopLosses.Find(Function(o) o.idOrdinePadre = betid)
                         If Not stoploss Is Nothing Then
                             PivStopLoss = True
                             ' Activation and execution are both measured in ladder rows from the

@@ -242,21 +242,21 @@ Partial Public Class clsBTMercato
 
 
     ''' <summary>
-    ''' Looks in the partly-matched list by PrimaryOrderParzAbbinato, or in the fully-matched list
-    ''' by id. Nothing here is DateTime.MinValue, returned when the bet is not found or on any
+    ''' Looks in the partly-matched or in the fully-matched list by betid. Nothing here is
+    ''' DateTime.MinValue, returned when the bet is not found or on any
     ''' error.
     ''' </summary>
     Public Function getExecDate(ByVal idscommessa As String, ByVal parzialmeseg As Boolean) As DateTime
         Try
             If parzialmeseg Then
-                Dim listaorderparz As OrdParzAbb = m_listaOrdParzAbb.Find(Function(ByVal a As OrdParzAbb) a.PrimaryOrderParzAbbinato = idscommessa)
+                Dim listaorderparz As OrdParzAbb = m_listaOrdParzAbb.Find(Function(ByVal a As OrdParzAbb) a.betid = idscommessa)
                 If listaorderparz Is Nothing Then
                     Return Nothing
                 Else
                     Return listaorderparz.datalastabb
                 End If
             Else
-                Dim Scommessaabbinatacomp As OrdTotAbb = m_listaOrdComplAbb.Find(Function(ByVal a As OrdTotAbb) a.id = idscommessa)
+                Dim Scommessaabbinatacomp As OrdTotAbb = m_listaOrdComplAbb.Find(Function(ByVal a As OrdTotAbb) a.betid = idscommessa)
                 If Scommessaabbinatacomp Is Nothing Then
                     Return Nothing
                 Else

@@ -56,12 +56,12 @@ Partial Public Class clsBTMercato
             If listaMarketCatalogueEvento Is Nothing Then Return False
             If listaMarketCatalogueEvento.Count = 0 Then Return False
 
-            ' The catalogue holds every market of the event; the ladder's selected market id picks
+            ' The catalogue holds every market of the event; this market's id picks
             ' one. The result is Nothing when that id is not in the list.
-            btMarketcatalogue = listaMarketCatalogueEvento.Find(Function(z) z.marketId = modMain.GLOB_SelectedMarketIDLadder)
+            btMarketcatalogue = listaMarketCatalogueEvento.Find(Function(z) z.marketId = idMercato)
 
             'se è calcio crea e carica evento in gagl 
-            If Me.idSport = "1" AndAlso listaGaglEventiCalcio.Find(Function(ze) ze.idEvento = Me.idEvento) Is Nothing Then
+            If Me.idSport = "1" AndAlso listaGaglEventiCalcio.Find(Function(ze) ze.eventId = Me.idEvento) Is Nothing Then
                 ' Each football event is added only once. Its timer task is started without being
                 ' awaited.
                 listaGaglEventiCalcio.Add(New clGaglEventoCalcio(Me.idEvento, Me.idSport, btMarketcatalogue.marketStartTime))
@@ -70,7 +70,7 @@ Partial Public Class clsBTMercato
                 Task.Run(Sub() timer_calcio_imminente_elapsed(TimeSpan.FromSeconds(clGaglEventoCalcio.STD_TIMER_imminenza_sec)))
 
                 'cancella tutti gli eventi inferiori al proprio id sport
-                For Each ev As clGaglEventoCalcio In listaGaglEventiCalcio.FindAll(Function(zu) zu.idSport < Me.idSport).ToList
+                For Each ev As clGaglEventoCalcio In listaGaglEventiCalcio.FindAll(Function(zu) zu.sportid < Me.idSport).ToList
                     ' FindAll(...).ToList copies the matches, so removing them does not alter the
                     ' list being iterated. idSport is compared as text, not as a number.
                     listaGaglEventiCalcio.Remove(ev)

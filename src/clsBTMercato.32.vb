@@ -461,7 +461,7 @@ Partial Public Class clsBTMercato
                         ' The date is taken from the first "Match Odds" market of the same parent
                         ' event, and that can be this market itself. If that market has no in-play
                         ' date yet, this one stays Nothing and tries again on the next book.
-                        For Each gl In BTListaMercati.FindAll(Function(y) (y.parentevent.pareventId = Me.parentevent.pareventId) And (y.btMarketcatalogue.marketName = "Match Odds"))
+                        For Each gl In BTListaMercati.FindAll(Function(y) (y.idEvento = Me.idEvento) And (y.btMarketcatalogue.marketName = "Match Odds"))
                             Me.MKT_dataingioco = gl.MKT_dataingioco
                             Exit For
                         Next
@@ -507,7 +507,7 @@ Partial Public Class clsBTMercato
 
                     RaiseEvent MKTPassaInGioco(Me, m_primaelab_book_fatta)
 
-                    Dim gl_evento As clGaglEventoCalcio = listaGaglEventiCalcio.Find(Function(y) (y.idB0 = parentevent.pareventId))
+                    Dim gl_evento As clGaglEventoCalcio = listaGaglEventiCalcio.Find(Function(y) (y.eventId = idEvento))
                     'SE NON è UN EVENTO CALCIO O NON TROVO IL GLEVENTO CALCIO GLI OBBIETTIVI .NETTI NON SONO CALCOLATI
                     If gl_evento IsNot Nothing Then
                         ' This is an Async Sub, so the caller does not wait for it. If this Await

@@ -238,8 +238,8 @@ Partial Public Class clsBTMercato
                                 For Each ordine As ParametriPiazzaOrdine In listaparametriscommesse
                                     Dim iBTR As Integer = Me.getiBTRDaIdeHandicap(ordine.selectionID, ordine.handicap)
                                     ' Every order in the batch needs a result with a matching
-                                    ' idNostro, because the setup below reads risordineBF.idBF.
-                                    Dim risordineBF As clOrdineScommessa = jsonArray.Find(Function(p) p.idNostro = ordine.id)
+                                    ' idBT, because the setup below reads risordineBF.idBF.
+                                    Dim risordineBF As clOrdineScommessa = jsonArray.Find(Function(p) p.idBT = ordine.id)
 
                                     'GESTIONE SEGNALE
                                     If ordine.idSegnale.Length > 0 Then

@@ -58,11 +58,11 @@ Partial Public Class clsBTMercato
 
             ' Completed pending orders keep their state. Only live ones are flagged as having a
             ' parent on the move.
-            For Each oo As pendingOrder In mkt_pendingOrders.FindAll(Function(x) listaidgiocate.Contains(x.BetIDPadre) AndAlso x.statusTrig <> "EXECUTION_COMPLETE")
+            For Each oo As pendingOrder In mkt_pendingOrders.FindAll(Function(x) listaidgiocate.Contains(x.idOrdinePadre) AndAlso x.statusTrig <> "EXECUTION_COMPLETE")
                 oo.ScommessaPadreInSpostamento = True
             Next
 
-            For Each ss As clStopLoss In mkt_stopLosses.FindAll(Function(x) listaidgiocate.Contains(x.betIdPadre))
+            For Each ss As clStopLoss In mkt_stopLosses.FindAll(Function(x) listaidgiocate.Contains(x.idOrdinePadre))
 
                 ss.SLspostamentopadre = True
                 ' The stop losses are shifted before the exchange answers. On no response or
@@ -116,7 +116,7 @@ Partial Public Class clsBTMercato
                 AddLogMercato(idist.ToString, My.Resources.RisorseBT.SPOSTA_SCOMMESSA & ": " & rr.errorCode, temaSelezionato.testoLVrosso, False, BTOptions.Trading.BetTag, "")
                 m_OrdiniFalliti.Add(idist)
                 ' Only the first pending order linked to any of the moved bets is deleted.
-                Dim po As pendingOrder = mkt_pendingOrders.Find(Function(x) listaidgiocate.Contains(x.BetIDPadre))
+                Dim po As pendingOrder = mkt_pendingOrders.Find(Function(x) listaidgiocate.Contains(x.idOrdinePadre))
                 If po IsNot Nothing Then DeletePendingOrder(po.id, True, STRTG_tipoLato.Entrambi, -1, 1.01D, 1000D, False)
                 ScriviLogFile("Trading", sl & " | " & My.Resources.RisorseBT.Errore & ": " & rr.errorCode, idMercato)
             ElseIf rr.status = ModApiBetfair.ExecutionReportStatus.PROCESSED_WITH_ERRORS Then
@@ -140,7 +140,7 @@ Partial Public Class clsBTMercato
                     nuoveListaid.Add(nuovoid)
 
                     ' Only the first live pending order per old bet is updated.
-                    Dim po As pendingOrder = mkt_pendingOrders.Find(Function(x) x.BetIDPadre = vecchioid AndAlso x.statusTrig <> "EXECUTION_COMPLETE")
+                    Dim po As pendingOrder = mkt_pendingOrders.Find(Function(x) x.idOrdinePadre = vecchioid AndAlso x.statusTrig <> "EXECUTION_COMPLETE")
                     If po IsNot Nothing Then
                         po.TriggerIdFuturo = nuovoid
                         po.QuotaPendingRiga += deltaRighe
@@ -153,7 +153,7 @@ Partial Public Class clsBTMercato
                         End If
 
                     End If
-                    Dim ssl As clStopLoss = mkt_stopLosses.Find(Function(x) x.betIdPadre = vecchioid)
+                    Dim ssl As clStopLoss = mkt_stopLosses.Find(Function(x) x.idOrdinePadre = vecchioid)
                     If ssl IsNot Nothing Then
                         ssl.TriggerIdFuturo = nuovoid
                         ssl.prezzooriginale = nuovoPrezzo

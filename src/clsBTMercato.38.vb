@@ -149,11 +149,11 @@ Partial Public Class clsBTMercato
                 For Each idlocale In m_OrdiniDaConfermare.ToList()
                     ' A success is checked first, so an id found in both lists counts as
                     ' confirmed. Ids in neither list stay pending for a later tick.
-                    Dim oc As clOrdineScommessa = m_OrdiniBuonFine.Find(Function(c) c.idLocale = idlocale)
+                    Dim oc As clOrdineScommessa = m_OrdiniBuonFine.Find(Function(c) c.idBT = idlocale)
                     If oc IsNot Nothing Then
                         RaiseEvent EventoOrdineConfermato(Me, idlocale, True, oc.idBF)
 
-                        Dim elemlst As cl_ElementoLogMercato = ListaLog.Find(Function(c) c.IdLocaleOrdine = idlocale)
+                        Dim elemlst As cl_ElementoLogMercato = ListaLog.Find(Function(c) c.idOperazione = idlocale)
                         If elemlst IsNot Nothing Then
                             elemlst.DataOraDiConferma = Now
                             elemlst.coloreTesto = temaSelezionato.testoLVverde
@@ -165,7 +165,7 @@ Partial Public Class clsBTMercato
                     Else
                         If m_OrdiniFalliti.Contains(idlocale) Then
                             RaiseEvent EventoOrdineConfermato(Me, idlocale, False, "")
-                            Dim elemlst As cl_ElementoLogMercato = ListaLog.Find(Function(c) c.IdLocaleOrdine = idlocale)
+                            Dim elemlst As cl_ElementoLogMercato = ListaLog.Find(Function(c) c.idOperazione = idlocale)
                             If elemlst IsNot Nothing Then
                                 elemlst.coloreTesto = temaSelezionato.testoLVrosso
                                 elemlst.BetIdBF = My.Resources.RisorseBT.Fallito

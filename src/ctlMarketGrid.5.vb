@@ -273,11 +273,11 @@ Partial Public Class ctlMarketGrid
 
                                 e.Graphics.DrawString(Me.grid.Rows(e.RowIndex).Cells(e.ColumnIndex).Tag, m_font9Bold, BRUSHTESTOSCOMM, re, GLOB_sf_centrato)
 
-                                ' The timed bet is matched on mktid = idB0, the selection id and
-                                ' this column. The remaining time is temposec minus elapsed whole
+                                ' The timed bet is matched on this market, runner idB0 and the
+                                ' bet id shown in this column. The remaining time is temposec minus elapsed whole
                                 ' seconds. For example, temposec 30 placed 12 seconds ago shows
                                 ' 18.
-                                Dim stc As ScommessaTemporizzata = ScommesseTemporizzate.Find(Function(s) s.mktid = idB0 And s.seliid = CInt(m_mercato_book.BTRunner(idB0).SelectionId) And s.colonna = e.ColumnIndex)
+                                Dim stc As ScommessaTemporizzata = ScommesseTemporizzate.Find(Function(s) s.idmercato = m_mercato_book.btMarketbook.marketId And s.indicerunner_iBTR1 = idB0 And s.idscommessa = CStr(.Value))
                                 If stc IsNot Nothing Then e.Graphics.DrawString((stc.temposec - CInt((Now - stc.tempopiazz).TotalSeconds)).ToString, m_font9, BRUSHTESTOSCOMM, re, GLOB_sf_bassodx)
 
                                 If m_grid_mousec = e.ColumnIndex And m_grid_mouser = e.RowIndex Then

@@ -128,9 +128,9 @@ Partial Public Class frmEventi
             ' Stamped before the filter lookup, so it changes even when no filter matches.
             m_lastAggMercati = Now()
 
-            ' Matched by description against the combo text; with duplicate descriptions the first
+            ' Matched by name against the combo text; with duplicate names the first
             ' one wins.
-            Dim flt As mcf = ListaFiltriMercati.Find(Function(mkt) mkt.descrizione = CmbFiltriPredefiniti.Text)
+            Dim flt As mcf = ListaFiltriMercati.Find(Function(mkt) mkt.nomeFiltro = CmbFiltriPredefiniti.Text)
 
             If flt Is Nothing Then
                 Exit Function

@@ -314,8 +314,8 @@ Partial Public Class frmMarketProcessor
       With listatxt
         ' Index 0 is a placeholder with an empty id, meaning no saved filter.
         .Add(New ElementoComboConTag("<" & My.Resources.RisorseBT.Filtri_Salvati & ">", ""))
-        ' Only filters whose event matches the sport are offered.
-        For Each par In ListaFiltriMercati.FindAll(Function(x) x.idEvento = idsport)
+        ' Only filters of this sport are offered.
+        For Each par In ListaFiltriMercati.FindAll(Function(x) x.tiposport = idsport)
           .Add(New ElementoComboConTag(par.nomeFiltro, par.id))
         Next
       End With

@@ -169,7 +169,7 @@ Partial Public Class frmMarketProcessor
 
         Try
             Dim listaFiltroSelezionato As clFiltroMercati
-            listaFiltroSelezionato = ListaFiltriMercati.Find(Function(x) x.nome = ProcessoreSelezionato.nomefiltro)
+            listaFiltroSelezionato = ListaFiltriMercati.Find(Function(x) x.nomeFiltro = ProcessoreSelezionato.nomefiltro)
             If Not listaFiltroSelezionato Is Nothing Then
                 Dim gioco As String = ""
                 Dim inplay As String = ""

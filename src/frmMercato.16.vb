@@ -222,7 +222,7 @@ Partial Class frmMercato
                                     .Tag = or_row.betId
                                     ' Timed bets get the tag "sct" on the status cell. Every other
                                     ' row gets an empty tag.
-                                    If ScommesseTemporizzate.Find(Function(y As ScommessaTemporizzata) y.id = or_row.betId) IsNot Nothing Then
+                                    If ScommesseTemporizzate.Find(Function(y As ScommessaTemporizzata) y.idscommessa = or_row.betId) IsNot Nothing Then
                                         .SubItems(11).Tag = "sct"
                                     Else
                                         .SubItems(11).Tag = ""

@@ -36,7 +36,7 @@ Partial Public Class frmOpzioni
                         ' Reloading rebuilds the combo entries, so the new entry is found again by
                         ' its full path; if no entry matches, Find returns Nothing.
                         LeggiConfigurazioni()
-                        cmbConfigurazioni.SelectedItem = elementicombo.Find(Function(x) x.SourceTag = nomefile)
+                        cmbConfigurazioni.SelectedItem = elementicombo.Find(Function(x) x.idSelezione = nomefile)
                     End If
                 End If
             End If
@@ -124,7 +124,7 @@ Partial Public Class frmOpzioni
                     File.Delete(nomefile)
                     If SalvaSetOpzioniSuFile(nomefile, set_opzioni) Then
                         LeggiConfigurazioni()
-                        cmbConfigurazioni.SelectedItem = elementicombo.Find(Function(x) x.SourceTag = nomefile)
+                        cmbConfigurazioni.SelectedItem = elementicombo.Find(Function(x) x.idSelezione = nomefile)
                     End If
                 End If
             End If

@@ -493,6 +493,7 @@ Partial Public Module modMain
 
 #Region "Gestione Eventi Calcio"
     Partial Public Class clGaglEventoCalcio
+        Public Const STD_TIMER_imminenza_sec As Integer = 60   'attesa standard prima di verificare se il risultato e' imminente
         Public datainizio As Date
         Public eventId As String
         Public sportid As String

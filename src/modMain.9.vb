@@ -136,6 +136,7 @@ Partial Public Module modMain
         Public Property idmercatostrategia As String = ""
         Public Property slot1a5strategia As Integer
         Public Property nomeregola As String = ""
+        Public Property statusTrig As String = ""   'stato del trigger: le pending eseguite escono dalla lista, quindi non vale mai EXECUTION_COMPLETE
     End Class
 
     Partial Class clStopLoss   'classe opzionale di parametri in piazzaordine per eventuale stop loss da piazzare
