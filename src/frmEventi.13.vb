@@ -125,7 +125,7 @@ Partial Public Class frmEventi
                     Dim m2match As Boolean = False
                     If ModoSIMULAZIONE And Me.chkMieScommesse.Checked Then
                         Dim btm1 As clsBTMercato
-                        btm1 = BTListaMercati.Find(Function(m1) m1.id_Mercato = myMarketCatalogue.marketId)
+                        btm1 = BTListaMercati.Find(Function(m1) m1.idMercato = myMarketCatalogue.marketId)
                         If Not (btm1 Is Nothing) Then
                             ' In simulation with "my bets" checked, only markets with bets counted
                             ' on runner 0 are listed. Otherwise every market is listed.
@@ -547,7 +547,7 @@ Partial Public Class frmEventi
                                     If nscdaabbinare + nscannullate + nscabbinate > 0 Then
                                         btmercato = New clsBTMercato
                                         Dim risultato As Boolean = Task.Run(Function()
-                                                                                Return btmercato.GetBTMaybeLocal(btmercato.id_Mercato, mb)
+                                                                                Return btmercato.GetBTMaybeLocal(mb.marketId, mb)
                                                                             End Function).Result
 
                                         If risultato = True Then

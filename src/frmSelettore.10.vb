@@ -247,7 +247,7 @@ Partial Public Class frmSelettore
                     ' Markets not found there are dropped.
                     If ModoSIMULAZIONE And chkMieScommesse.Checked = True Then
 
-                        Dim objMercato As clsBTMercato = BTListaMercati.Find(Function(m) m.BTMarket.marketId = mktADD.marketId)
+                        Dim objMercato As clsBTMercato = BTListaMercati.Find(Function(m) m.idMercato = mktADD.marketId)
                         If Not objMercato Is Nothing Then
 
                             appIncludi = (objMercato.BTRunner(0).NroScAbbinateParzialmente + objMercato.BTRunner(0).NroScAbbinateTotalmente + objMercato.BTRunner(0).NroScNonAbbinate > 0)
