@@ -90,7 +90,7 @@ Partial Class bookladder
                                     ' Ctrl modifies the most recently placed back order at this
                                     ' price that still has size remaining. On equal placedDate the
                                     ' first one found is kept.
-                                    For Each bColl In lBTOrders.FindAll(Function(e) e.side = ModApiBetfair.Side.BACK And e.sizeRemaining > 0 And e.priceReq = qq)
+                                    For Each bColl In lBTOrders.FindAll(Function(e) e.side = ModApiBetfair.Side.BACK And e.sizeRemaining > 0 And e.price = qq)
                                         If bbook Is Nothing Then
                                             bbook = bColl
                                         Else
@@ -117,7 +117,7 @@ Partial Class bookladder
                                     ' cancelled. It is chosen by placedDate without the
                                     ' sizeRemaining filter, so an order with nothing remaining can
                                     ' be the one picked.
-                                    For Each bColl In lBTOrders.FindAll(Function(e) e.side = ModApiBetfair.Side.BACK And e.priceReq = qq)
+                                    For Each bColl In lBTOrders.FindAll(Function(e) e.side = ModApiBetfair.Side.BACK And e.price = qq)
                                         If bbook Is Nothing Then
                                             bbook = bColl
                                         Else
@@ -236,7 +236,7 @@ Partial Class bookladder
                             End If
                             If Ctrello Then
                                 Dim qq As Decimal = BLGetQuotaDaRiga(riga)
-                                For Each bColl In lBTOrders.FindAll(Function(e) e.side = ModApiBetfair.Side.LAY And e.sizeRemaining > 0 And e.priceReq = qq)
+                                For Each bColl In lBTOrders.FindAll(Function(e) e.side = ModApiBetfair.Side.LAY And e.sizeRemaining > 0 And e.price = qq)
                                     If bbook Is Nothing Then
                                         bbook = bColl
                                     Else
@@ -255,7 +255,7 @@ Partial Class bookladder
                                 BL_BTmercato.CreaPendingDiScommesseSuRiga(riga, ModApiBetfair.Side.LAY, iBTR_selezionato)
                             Else
                                 Dim qq As Decimal = BLGetQuotaDaRiga(riga)
-                                For Each bColl In lBTOrders.FindAll(Function(e) e.side = ModApiBetfair.Side.LAY And e.priceReq = qq)
+                                For Each bColl In lBTOrders.FindAll(Function(e) e.side = ModApiBetfair.Side.LAY And e.price = qq)
                                     If bbook Is Nothing Then
                                         bbook = bColl
                                     Else

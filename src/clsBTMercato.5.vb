@@ -160,13 +160,13 @@ Partial Public Class clsBTMercato
             ' runners' simulated orders, otherwise the market book's own orders.
             If ModoSIMULAZIONE = True Then
                 For iBTR As Int32 = 1 To numero_runners
-                    BTRunner(iBTR).OrdiniSIMULAZIONE = New List(Of ModApiBetfair.BookOrder)
+                    BTRunner(iBTR).OrdiniSIMULAZIONE = New List(Of BookOrder)
                 Next
             Else
                 If btMarketbook IsNot Nothing Then
                     If btMarketbook.runners IsNot Nothing Then
                         For Each r In btMarketbook.runners
-                            r.orders = New List(Of ModApiBetfair.BookOrder)
+                            r.orders = New List(Of BookOrder)
                         Next
                     End If
                 End If

@@ -61,7 +61,7 @@ Partial Public Class frmMercato
                     ' the market book runner at idB0SuMarketBook.
                     If modMain.ModoSIMULAZIONE Then LstOrders = mBTRunner.OrdiniSIMULAZIONE Else LstOrders = m_btmercato.btMarketbook.runners(indexrunnerSM).orders
                     If LstOrders IsNot Nothing Then
-                        Dim corder As BookOrder = LstOrders.Find(Function(x) x.id = fsh)
+                        Dim corder As BookOrder = LstOrders.Find(Function(x) x.betId = fsh)
                         If corder IsNot Nothing Then
                             ' The quick toggle below only swaps LAPSE and PERSIST, so a
                             ' MARKET_ON_CLOSE order always goes through the dialog, as does any
