@@ -241,6 +241,7 @@ Partial Public Module modOpzioni
         ''' together with the object.
         ''' </summary>
         Public AltezzaSchede(4) As Integer
+        Public VELOCITAREAZIONECLICK As Integer = 3   'decimi di secondo per cui resta evidenziata la cella cliccata sul ladder
 
     End Class
     ''' <summary>
