@@ -12,4 +12,5 @@ Public Enum RunnerStatus
     REMOVED_VACANT
     REMOVED
     HIDDEN
+    UNKNOWN     'risultato ancora da definire (mai inviato dal server)
 End Enum

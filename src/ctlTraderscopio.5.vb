@@ -146,7 +146,7 @@ Partial Public Class ctlTraderscopio
                 '****************************************************************
                 Dim listatc = m_TS_listaRectScommesse.FindAll(
                         Function(tc As clTS_ordinetraderscopio)
-                            Return tc.rettangolo.Contains(e.Location)
+                            Return tc.rect.Contains(e.Location)
                         End Function)
                 If listatc IsNot Nothing AndAlso listatc.Count > 0 Then
                     Dim listascommesseacancellare As New List(Of String)

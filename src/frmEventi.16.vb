@@ -352,8 +352,8 @@ Partial Public Class frmEventi
 
 
             ' The over/under panel stays open only for sport id "1" with TabellaOverUnderCalcio on
-            ' and no search mode. Any one condition failing collapses it.
-            SplitContainer2.Panel2Collapsed = (m_idsport <> "1" Or BTOptions.Generale.TabellaOverUnderCalcio = False Or Me.m_modoricerca <> modoRicerca.nessuno)
+            ' and the plain search mode. Any one condition failing collapses it.
+            SplitContainer2.Panel2Collapsed = (m_idsport <> "1" Or BTOptions.Generale.TabellaOverUnderCalcio = False Or Me.m_modoricerca <> modoRicerca.normale)
 
             ' Runs after the column rebuild, so the rows written here line up with the new column
             ' set and the COLONNAMKT indices.

@@ -10,7 +10,7 @@ Partial Public Class frmEventi
     ''' <summary>
     ''' Search mode of the window: plain, hot events or filtered.
     ''' </summary>
-    Private Enum modoRicerca
+    Public Enum modoRicerca
         normale
         hotEvents
         filtro

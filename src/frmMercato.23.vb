@@ -475,10 +475,10 @@ Partial Public Class frmMercato
         Try
             If myfrmanimazione Is Nothing Then
                 myfrmanimazione = New frmVideo
-                ' Spins with DoEvents until the first strip in CONTAINER_VIDEO reports
-                ' videoAGGIUNTO. The loop has no time limit and ends only when that flag turns
+                ' Spins with DoEvents until the new video form reports itself initialised.
+                ' The loop has no time limit and ends only when that flag turns
                 ' true.
-                Do While DirectCast(GLOB_MAINFORM.CONTAINER_VIDEO(0), BTSTRIP).videoAGGIUNTO = False
+                Do While myfrmanimazione.inizializzato = False
                     My.Application.DoEvents()
                 Loop
                 ' DoEvents lets other handlers run during the wait, so the field is checked again

@@ -119,7 +119,7 @@ Partial Public Class frmMercato
             ' Detached ladder windows are refitted after the panel, and only those tied to this
             ' market form.
             For Each frmdet As frmDetached In Application.OpenForms.OfType(Of frmDetached)
-                If frmdet.rifFRMMercato Is Me AndAlso frmdet.tipo = frmDetached.enTipoFormDet.Ladders Then frmdet.RiadattaLarghezzaDaLadder()
+                If frmdet.rifFRMMercato Is Me AndAlso frmdet.tipo = tipoFinestraStaccata.bookladder Then frmdet.RiadattaLarghezzaDaLadder()
             Next
 
         Catch exc As Exception

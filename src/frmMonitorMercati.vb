@@ -1,6 +1,9 @@
 Partial Public Class frmMonitorMercati
     Inherits System.Windows.Forms.Form
 
+    Private components As System.ComponentModel.IContainer
+    Public eratopmost As Boolean
+
     ''' <summary>
     ''' WithEvents lets Handles clauses in this class follow whichever instance the field holds.
     ''' Assigning a new object moves those handlers from the old instance to the new one, and

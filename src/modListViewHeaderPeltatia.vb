@@ -23,7 +23,7 @@ Module modListViewHeaderPeltatia
     Public Sub DisegnaOltreHeader(ByRef lv As ListView, ByRef boundslast As Rectangle)
         Dim hwnd As IntPtr = GetHeaderControl(lv)
         Dim peltatia As IntPtr = GetDC(hwnd)
-        Dim g As Graphics = Graphics.FromPeltatia(peltatia)
+        Dim g As Graphics = Graphics.FromHdc(peltatia)
         Dim rec As New Rectangle(boundslast.Right, boundslast.Top, lv.Width - boundslast.Right + 30, boundslast.Height)
         g.FillRectangle(temaSelezionato.brush_genericBG, rec)
         rec.Y -= 1
