@@ -88,11 +88,11 @@ Public Class clBTRender
                     If e.Vertical Then
                         ' Vertical line at the horizontal centre, from y = 3 to Height - 6. For
                         ' example, width 6 and height 25 give x = 3, from 3 to 19.
-                        e.Graphics.DrawLine(temaSelezionato.menuItemSeparator, e.Item.Width / 2, 3, e.Item.Width / 2, e.Item.Height - 6)
+                        e.Graphics.DrawLine(temaSelezionato.menuItemSeparator, CSng(e.Item.Width / 2), 3, CSng(e.Item.Width / 2), e.Item.Height - 6)
                     Else
                         ' Horizontal line at mid height, inset 4 pixels on each side. For example,
                         ' width 200 and height 6 give y = 3, from x = 4 to 196.
-                        e.Graphics.DrawLine(temaSelezionato.menuItemSeparator, 4, e.Item.Height / 2, e.Item.Width - 4, e.Item.Height / 2)
+                        e.Graphics.DrawLine(temaSelezionato.menuItemSeparator, 4, CSng(e.Item.Height / 2), e.Item.Width - 4, CSng(e.Item.Height / 2))
                     End If
                 Else
                     MyBase.OnRenderSeparator(e)

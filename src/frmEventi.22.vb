@@ -200,7 +200,7 @@ Partial Public Class frmEventi
 
             ' The first query only collects candidate ids; the catalogue shown comes from the
             ' second query, limited to those ids.
-            Dim listamkt As List(Of BAL.MarketCatalogue) = Await ModApiBetfair.ListMarketCatalogue("", New List(Of String) From {m_idsport}, Nothing, Nothing, flt.listanazioni, flt.listacompetizioni, flt.listacompetizioni, flt.listamarkettypes, miabetting, flt.BSP, inplaytext, mieladate, flt.miescommesse, False, False, False, "", 1000, flt.listabetdelaymodels, flt.listaRaceTypes, flt.segnali, False)
+            Dim listamkt As List(Of MarketCatalogue) = Await ModApiBetfair.ListMarketCatalogue("", New List(Of String) From {m_idsport}, Nothing, Nothing, flt.listanazioni, flt.listacompetizioni, flt.listacompetizioni, flt.listamarkettypes, miabetting, flt.BSP, inplaytext, mieladate, flt.miescommesse, False, False, False, "", 1000, flt.listabetdelaymodels, flt.listaRaceTypes, flt.segnali, False)
 
             listaIDm = New List(Of String)
             If Not listamkt Is Nothing Then
@@ -225,7 +225,7 @@ Partial Public Class frmEventi
             End If
 
             ' The second query runs even when no id passed the filters, with an empty id list.
-            Dim nuovamkt As List(Of BAL.MarketCatalogue) = Await ModApiBetfair.ListMarketCatalogue("", New List(Of String) From {m_idsport}, Nothing, listaIDm, flt.listanazioni, flt.listacompetizioni, flt.listacompetizioni, flt.listamarkettypes, miabetting, flt.BSP, inplaytext, mieladate, flt.miescommesse, False, True, False, "", 1000, flt.listabetdelaymodels, flt.listaRaceTypes, flt.segnali, True)
+            Dim nuovamkt As List(Of MarketCatalogue) = Await ModApiBetfair.ListMarketCatalogue("", New List(Of String) From {m_idsport}, Nothing, listaIDm, flt.listanazioni, flt.listacompetizioni, flt.listacompetizioni, flt.listamarkettypes, miabetting, flt.BSP, inplaytext, mieladate, flt.miescommesse, False, True, False, "", 1000, flt.listabetdelaymodels, flt.listaRaceTypes, flt.segnali, True)
 
             Call SR_ScriviListaCatalogoMercati(False, nuovamkt, "")
         Catch ex As Exception

@@ -15,7 +15,7 @@ Partial Public Class frmMercato
             ' Subfolders are added before any strategy, so in every menu level the folders appear
             ' above the strategies. A folder gets a menu entry even when it holds no usable
             ' strategy.
-            For Each dir In IO.Directory.GetDirectories(cartella)
+            For Each dir As String In IO.Directory.GetDirectories(cartella)
                 Dim tsdd As ToolStripMenuItem = dditems.Add(IO.Path.GetFileName(dir))
                 tsdd.Image = My.Resources.RisorseBT._16_folder
                 tsdd.ForeColor = temaSelezionato.menuItemFG

@@ -17,7 +17,7 @@ Partial Public Class frmSelettore
             Exit Sub
         End If
 
-        If Not StatoConnessioneInternet() Then
+        If Not StatoConnessioneInternet Then
             Exit Sub
         End If
 

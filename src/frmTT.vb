@@ -810,7 +810,7 @@ Public Class frmTT
         If GLOB_ISTEMASCURO Then
             '   disegna un separatore più corto del normale
             e.Graphics.FillRectangle(New SolidBrush(sender.backcolor), e.ClipRectangle)
-            e.Graphics.DrawLine(temaSelezionato.menuItemSeparator, e.ClipRectangle.Width / 2, 4, e.ClipRectangle.Width / 2, e.ClipRectangle.Height - 8)
+            e.Graphics.DrawLine(temaSelezionato.menuItemSeparator, CSng(e.ClipRectangle.Width / 2), 4, CSng(e.ClipRectangle.Width / 2), e.ClipRectangle.Height - 8)
         End If
     End Sub
 
