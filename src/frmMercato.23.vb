@@ -247,7 +247,7 @@ Partial Public Class frmMercato
             Dim debbodisegnare As Boolean
             ' Highlights exist only while the market is OPEN or SUSPENDED. In any other status all
             ' three are cleared.
-            If m_btmercato.btMarketbook.status = Enums.MarketStatus.OPEN Or m_btmercato.btMarketbook.status = Enums.MarketStatus.SUSPENDED Then
+            If m_btmercato.btMarketbook.status = MarketStatus.OPEN Or m_btmercato.btMarketbook.status = MarketStatus.SUSPENDED Then
                 ' Rows may have been removed since the last move, so an index past the end is
                 ' reset before it is used.
                 If lvordini_riga_cancella_evid >= lvOrdini.Items.Count Then
@@ -287,7 +287,7 @@ Partial Public Class frmMercato
 
                                 ' The edit highlight is updated only while OPEN. While SUSPENDED
                                 ' it keeps whatever value it already had.
-                                If m_btmercato.btMarketbook.status = Enums.MarketStatus.OPEN Then
+                                If m_btmercato.btMarketbook.status = MarketStatus.OPEN Then
                                     If ret.SubItem Is ret.Item.SubItems(ORDINICOLONNAEDIT) And ret.SubItem.Text <> "" Then
                                         If lvordini_riga_edit_evid <> ret.Item.Index Then
                                             lvordini_riga_edit_evid = ret.Item.Index
@@ -385,7 +385,7 @@ Partial Public Class frmMercato
             If SaveFileDialog1.ShowDialog = DialogResult.OK Then
 
                 ' CreateText replaces any existing file with the chosen name.
-                outfile = File.CreateText(SaveFileDialog1.FileName)
+                outfile = System.IO.File.CreateText(SaveFileDialog1.FileName)
 
                 outfile.WriteLine(m_btmercato.getTitoloMercato(False))
                 outfile.WriteLine()
@@ -475,10 +475,10 @@ Partial Public Class frmMercato
         Try
             If myfrmanimazione Is Nothing Then
                 myfrmanimazione = New frmVideo
-                ' Spins with DoEvents until the first strip in CONTAINER_VIDEO reports
-                ' videoAGGIUNTO. The loop has no time limit and ends only when that flag turns
+                ' Spins with DoEvents until the new video form reports itself initialised.
+                ' The loop has no time limit and ends only when that flag turns
                 ' true.
-                Do While DirectCast(GLOB_MAINFORM.CONTAINER_VIDEO(0), BTSTRIP).videoAGGIUNTO = False
+                Do While myfrmanimazione.inizializzato = False
                     My.Application.DoEvents()
                 Loop
                 ' DoEvents lets other handlers run during the wait, so the field is checked again
