@@ -380,7 +380,7 @@ Partial Public Class bookladder
                 ' e.X=30 gives i=2 because 23 < 30 < 45, and e.X=23 hits no slot. Indices are
                 ' 1-based, while EsecutoriStrategia is 0-based.
                 If ((e.X > 1 + ((i - 1) * 22)) And (e.X < 1 + (i * 22))) And ((e.Y > 1) And (e.Y < 19)) Then
-                    If BL_BTmercato.EsecutoriStrategia(i - 1).Item(False) Is Nothing Then
+                    If BL_BTmercato.EsecutoriStrategia(i - 1).Strategia(False) Is Nothing Then
                         m_AS_SlotVuotoMouse = i
                     Else
                         m_AS_SlotOccupatoMouse = i
@@ -428,7 +428,7 @@ Partial Public Class bookladder
                     If m_AS_SlotOccupatoMouse > 0 Then
                         'se c'è uno strategy executor nello slot 
                         With BL_BTmercato.EsecutoriStrategia(m_AS_SlotOccupatoMouse - 1)
-                            If .Item(False) IsNot Nothing Then
+                            If .Strategia(False) IsNot Nothing Then
                                 ' A right click takes two steps: an active strategy is first
                                 ' deactivated, and only a second right click on the inactive
                                 ' strategy removes it from the slot.
@@ -439,7 +439,7 @@ Partial Public Class bookladder
 
                                 Else
                                     'se non e attiva, eliminala
-                                    .Item(False) = Nothing
+                                    .Strategia(False) = Nothing
 
                                 End If
 
@@ -459,7 +459,7 @@ Partial Public Class bookladder
 
                         With BL_BTmercato.EsecutoriStrategia(m_AS_SlotOccupatoMouse - 1)
 
-                            If .Item(False) IsNot Nothing Then
+                            If .Strategia(False) IsNot Nothing Then
                                 If .StatoStrategia = True Then
                                 Else
                                     .StatoStrategia = True
@@ -473,7 +473,7 @@ Partial Public Class bookladder
                         ' A left click on an empty slot opens the strategy menu at the click
                         ' point.
                         If m_AS_SlotVuotoMouse > 0 Then
-                            If BL_BTmercato.EsecutoriStrategia(m_AS_SlotVuotoMouse - 1).Item(False) Is Nothing Then
+                            If BL_BTmercato.EsecutoriStrategia(m_AS_SlotVuotoMouse - 1).Strategia(False) Is Nothing Then
                                 MostraMenuStrategieLad(m_AS_SlotVuotoMouse, e.Location)
                             End If
                         End If

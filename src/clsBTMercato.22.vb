@@ -69,7 +69,7 @@ Partial Public Class clsBTMercato
                     oStoredvalue.tipo = tipo
                     oStoredvalue.nota = nota
                     oStoredvalue.dataoramod = Now
-                    oStoredvalue.modificatoda = esecutorechiamante.nome
+                    oStoredvalue.modificatoda = esecutorechiamante.Strategia(False).nome
                     Return False
                 Else
                     oStoredvalue = New clBT_StoredValue With {
@@ -97,7 +97,7 @@ Partial Public Class clsBTMercato
                     End Select
 
                     oStoredvalue.dataoramod = Now
-                    oStoredvalue.modificatoda = esecutorechiamante.nome
+                    oStoredvalue.modificatoda = esecutorechiamante.Strategia(False).nome
                     ' Creation happens only when Find fails, so through this method each name
                     ' appears at most once per store. Strategy values belong to the calling
                     ' executor's own list.
@@ -138,7 +138,7 @@ Partial Public Class clsBTMercato
                     oStoredvalue.tipo = tipo
                     oStoredvalue.nota = nota
                     oStoredvalue.dataoramod = Now
-                    oStoredvalue.modificatoda = esecutorechiamante.nome
+                    oStoredvalue.modificatoda = esecutorechiamante.Strategia(False).nome
                     Return False
                 Else
                     oStoredvalue = New clBT_StoredValue With {
@@ -166,7 +166,7 @@ Partial Public Class clsBTMercato
                     End Select
 
                     oStoredvalue.dataoramod = Now
-                    oStoredvalue.modificatoda = esecutorechiamante.nome
+                    oStoredvalue.modificatoda = esecutorechiamante.Strategia(False).nome
                     ValoriMemorizzatiApplicazione.Add(oStoredvalue)
 
                 End If
@@ -212,7 +212,7 @@ Partial Public Class clsBTMercato
                         oStoredvalue.tipo = tipo
                         oStoredvalue.nota = nota
                         oStoredvalue.dataoramod = Now
-                        oStoredvalue.modificatoda = esecutorechiamante.nome
+                        oStoredvalue.modificatoda = esecutorechiamante.Strategia(False).nome
 
                         ' The event's Boolean is True for a changed value and False for a new one.
                         ' It is raised only for market and runner values.
@@ -246,7 +246,7 @@ Partial Public Class clsBTMercato
                         End Select
 
                         oStoredvalue.dataoramod = Now
-                        oStoredvalue.modificatoda = esecutorechiamante.nome
+                        oStoredvalue.modificatoda = esecutorechiamante.Strategia(False).nome
                         MarketStoredValues.Add(oStoredvalue)
 
                         RaiseEvent EV_AUTOM_VariatoSV_MKT_SEL_FMKT(Me, esecutorechiamante, False, oStoredvalue, runnerid)
@@ -289,7 +289,7 @@ Partial Public Class clsBTMercato
                         oStoredvalue.tipo = tipo
                         oStoredvalue.nota = nota
                         oStoredvalue.dataoramod = Now
-                        oStoredvalue.modificatoda = esecutorechiamante.nome
+                        oStoredvalue.modificatoda = esecutorechiamante.Strategia(False).nome
 
                         If memsustrategia = False And memsuapplicazione = False Then RaiseEvent EV_AUTOM_VariatoSV_MKT_SEL_FMKT(Me, esecutorechiamante, True, oStoredvalue, runnerid)
 
@@ -318,7 +318,7 @@ Partial Public Class clsBTMercato
                         End Select
 
                         oStoredvalue.dataoramod = Now
-                        oStoredvalue.modificatoda = esecutorechiamante.nome
+                        oStoredvalue.modificatoda = esecutorechiamante.Strategia(False).nome
 
                         BTRunner(runnerid).Runner_Stored_Values.Add(oStoredvalue)
 

@@ -209,7 +209,7 @@ Partial Public Class clsBTMercato
             If soloinesec Then
                 Return EsecutoriStrategia.Any(Function(p) p.StatoStrategia = True)
             Else
-                Return EsecutoriStrategia.Any(Function(p) p.LeggiECaricaStrategia(False) IsNot Nothing)
+                Return EsecutoriStrategia.Any(Function(p) p.Strategia(False) IsNot Nothing)
             End If
         Catch ex As Exception
             Return False
@@ -228,9 +228,9 @@ Partial Public Class clsBTMercato
                 ' Duplicate rule: the same FileName is already applied if the strategy needs no
                 ' start selection, or if it needs one and both id and handicap match. And binds
                 ' tighter than OrElse here.
-                If esec.LeggiECaricaStrategia(False) IsNot Nothing AndAlso esec.LeggiECaricaStrategia(False).FileName = strategia.FileName Then
-                        If esec.LeggiECaricaStrategia(False).StrategiaRichiedeStartDaSelezione = False OrElse
-                            esec.LeggiECaricaStrategia(False).ESEC_StartSelectionId = strategia.ESEC_StartSelectionId And esec.LeggiECaricaStrategia(False).ESEC_StartSelectionHandicap = strategia.ESEC_StartSelectionHandicap Then
+                If esec.Strategia(False) IsNot Nothing AndAlso esec.Strategia(False).FileName = strategia.FileName Then
+                        If esec.Strategia(False).StrategiaRichiedeStartDaSelezione = False OrElse
+                            esec.Strategia(False).ESEC_StartSelectionId = strategia.ESEC_StartSelectionId And esec.Strategia(False).ESEC_StartSelectionHandicap = strategia.ESEC_StartSelectionHandicap Then
                             If Not silente Then
                                 Call MessaggioErroreTemporizzato(My.Resources.RisorseBT.Strategia_Gia_Applicata, 300, 220, 5000, -1, -1, False)
                             End If
@@ -241,8 +241,8 @@ Partial Public Class clsBTMercato
 
             ' A positive slot targets that slot only. 0 or less searches every slot in list order.
             If slot1to5 > 0 Then
-                If EsecutoriStrategia(slot1to5 - 1).LeggiECaricaStrategia(False) Is Nothing Then
-                    EsecutoriStrategia(slot1to5 - 1).LeggiECaricaStrategia(Not silente) = strategia
+                If EsecutoriStrategia(slot1to5 - 1).Strategia(False) Is Nothing Then
+                    EsecutoriStrategia(slot1to5 - 1).Strategia(Not silente) = strategia
                     If esegui Then EsecutoriStrategia(slot1to5 - 1).StatoStrategia = True
                     GLOB_PrenotaMonitorAggLista = True : Return slot1to5
                 Else
@@ -252,8 +252,8 @@ Partial Public Class clsBTMercato
                         EsecutoriStrategia(slot1to5 - 1).StatoStrategia = False
                         ' The slot is emptied before the new strategy is set, so the setter never
                         ' goes straight from one strategy to another.
-                        EsecutoriStrategia(slot1to5 - 1).LeggiECaricaStrategia(Not silente) = Nothing
-                        EsecutoriStrategia(slot1to5 - 1).LeggiECaricaStrategia(Not silente) = strategia
+                        EsecutoriStrategia(slot1to5 - 1).Strategia(Not silente) = Nothing
+                        EsecutoriStrategia(slot1to5 - 1).Strategia(Not silente) = strategia
                         If esegui Then EsecutoriStrategia(slot1to5 - 1).StatoStrategia = True
                         GLOB_PrenotaMonitorAggLista = True : Return slot1to5
                     End If
@@ -262,8 +262,8 @@ Partial Public Class clsBTMercato
                 ' Empty slots are always preferred. Stopped slots are reused only afterwards, and
                 ' only if replacement is allowed.
                 For Each esec As clsEsecutoreStrat In EsecutoriStrategia
-                    If esec.LeggiECaricaStrategia(False) Is Nothing Then
-                        esec.LeggiECaricaStrategia(Not silente) = strategia
+                    If esec.Strategia(False) Is Nothing Then
+                        esec.Strategia(Not silente) = strategia
                         If esegui Then esec.StatoStrategia = True
                         GLOB_PrenotaMonitorAggLista = True : Return esec.indiceEsecutore1to5
                     End If
@@ -271,8 +271,8 @@ Partial Public Class clsBTMercato
                 If seslotfermosostituisci Then
                     For Each esec As clsEsecutoreStrat In EsecutoriStrategia
                         If esec.StatoStrategia = False Then
-                            esec.LeggiECaricaStrategia(Not silente) = Nothing
-                            esec.LeggiECaricaStrategia(Not silente) = strategia
+                            esec.Strategia(Not silente) = Nothing
+                            esec.Strategia(Not silente) = strategia
                             If esegui Then esec.StatoStrategia = True
                             GLOB_PrenotaMonitorAggLista = True : Return esec.indiceEsecutore1to5
                         End If
@@ -306,7 +306,7 @@ Partial Public Class clsBTMercato
         Try
             Dim contaSlotVuoti As Integer
             For Each esec As clsEsecutoreStrat In EsecutoriStrategia
-                If esec.LeggiECaricaStrategia(False) Is Nothing Then contaSlotVuoti += 1
+                If esec.Strategia(False) Is Nothing Then contaSlotVuoti += 1
             Next
             Return contaSlotVuoti
         Catch ex As Exception

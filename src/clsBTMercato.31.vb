@@ -43,7 +43,7 @@ Partial Public Class clsBTMercato
                         ' Strategies run after the book is processed, and only those with an
                         ' assigned strategy and StatoStrategia set.
                         For Each evStrat As clsEsecutoreStrat In EsecutoriStrategia
-                            If evStrat.StrategiaAssegnata(False) IsNot Nothing Then
+                            If evStrat.Strategia(False) IsNot Nothing Then
                                 If evStrat.StatoStrategia Then evStrat.STRTG_EseguiAutomazione()
                             End If
                         Next
@@ -67,7 +67,7 @@ Partial Public Class clsBTMercato
                     M_ElaboraMarketBook()
 
                     For Each evStrat As clsEsecutoreStrat In EsecutoriStrategia
-                        If evStrat.StrategiaAssegnata(False) IsNot Nothing Then
+                        If evStrat.Strategia(False) IsNot Nothing Then
                             If evStrat.StatoStrategia Then evStrat.STRTG_EseguiAutomazione()
                         End If
                     Next

@@ -433,15 +433,15 @@ Partial Public Class clsBTMercato
             'ES: ELIMINO ESECUTORI STRAT SPENTI MA SE TERMIANTI A CHIUSURA MERCATO
             If m_status = MarketStatus.CLOSED Then
                 For Each es In EsecutoriStrategia
-                    If es.StratEntrata IsNot Nothing Then
-                        If es.StratEntrata.DisapplicaSeChiuso Then
+                    If es.Strategia(False) IsNot Nothing Then
+                        If es.Strategia(False).DisapplicaSeChiuso Then
                             ' A Date set to Nothing equals DateTime.MinValue, so the check skips
                             ' markets with no recorded close time. The strategy is turned off only
                             ' after DeltaTDisapplica has passed since the close, and this is
                             ' checked again on every closed book.
-                            If MKT_datachiusura <> Nothing AndAlso Now - MKT_datachiusura > es.StratEntrata.DeltaTDisapplica Then
+                            If MKT_datachiusura <> Nothing AndAlso Now - MKT_datachiusura > es.Strategia(False).DeltaTDisapplica Then
                                 es.StatoStrategia = False
-                                es.StratEntrata = Nothing
+                                es.Strategia(False) = Nothing
                             End If
                         End If
                     End If

@@ -19,7 +19,7 @@ Partial Public Class clsBTMercato
     ''' </summary>
     Public Function FillVariabiliEmail(ByVal testo As String, ByRef mktesecuzione As clsBTMercato, ByRef esecutorestrat As clsEsecutoreStrat) As String
         Try
-            testo = testo.Replace(My.Resources.RisorseBT.VARIABILI_EMAIL_NOME_STRATEGIA, esecutorestrat.R.nome)
+            testo = testo.Replace(My.Resources.RisorseBT.VARIABILI_EMAIL_NOME_STRATEGIA, esecutorestrat.Strategia(False).nome)
             testo = testo.Replace(My.Resources.RisorseBT.VARIABILI_EMAIL_DATA_ATTUALE, Now.ToString("d", modMain.BTDATEFORMAT))
             testo = testo.Replace(My.Resources.RisorseBT.VARIABILI_EMAIL_ORA_ATTUALE, Now.ToString("T", modMain.BTDATEFORMAT))
             testo = testo.Replace(My.Resources.RisorseBT.VARIABILI_EMAIL_NOME_MERCATO, Me.btMarketcatalogue.marketName)

@@ -29,7 +29,7 @@ Partial Public Class clsEsecutoreStrat
     Public ESE_CalcioAGoalPrec As Integer = -1
 
 
-    Public Property Strategia(forzamsg As Boolean) As clStrategia
+    Default Public Property Strategia(forzamsg As Boolean) As clStrategia
         Get
             Return m_strategiaMercato
         End Get

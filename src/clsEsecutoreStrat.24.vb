@@ -85,8 +85,8 @@ Partial Public Class clsEsecutoreStrat
             ' decides the result, and later executors are not examined. An empty inizionome
             ' matches any applied strategy.
             For Each esec As clsEsecutoreStrat In obj.EsecutoriStrategia
-                If esec.StrategiaApplicata(False) IsNot Nothing Then
-                    Dim inizio As String = esec.StrategiaApplicata(False).nome
+                If esec.Strategia(False) IsNot Nothing Then
+                    Dim inizio As String = esec.Strategia(False).nome
                     If inizio.StartsWith(prms.inizionome) Then
                         ' With inesecuzione set, the strategy must also be running. Otherwise,
                         ' being applied is enough.

@@ -49,7 +49,7 @@ Public Class frmLogStrategia
             Me.Text = My.Resources.RisorseBT.Strategia & " " &
                       IDESECUTORE1to5.ToString & " | " &
                       My.Resources.RisorseBT.Log_Strategia & " | " &
-                      m_BTMercato.EsecutoriStrategia(IDESECUTORE1to5 - 1).nome & " --> [" & m_BTMercato.getTitoloMercato(False) & "]"
+                      m_BTMercato.EsecutoriStrategia(IDESECUTORE1to5 - 1).Strategia(False).nome & " --> [" & m_BTMercato.getTitoloMercato(False) & "]"
 
             ' Play and Stop are always in opposite states, both taken from StatoStrategia.
             TSB_Play.Enabled = Not m_BTMercato.EsecutoriStrategia(IDESECUTORE1to5 - 1).StatoStrategia
@@ -137,7 +137,7 @@ Public Class frmLogStrategia
                     Me.Text = My.Resources.RisorseBT.Strategia & " " &
                               IDESECUTORE1to5.ToString & " | " &
                               My.Resources.RisorseBT.Log_Strategia & " | " &
-                              m_BTMercato.EsecutoriStrategia(IDESECUTORE1to5 - 1).nome & " --> [" & m_BTMercato.getTitoloMercato(False) & "]"
+                              m_BTMercato.EsecutoriStrategia(IDESECUTORE1to5 - 1).Strategia(False).nome & " --> [" & m_BTMercato.getTitoloMercato(False) & "]"
 
                     If m_BTMercato.EsecutoriStrategia(IDESECUTORE1to5 - 1).StatoStrategia Then
                         Me.TSL_StatoStrat.Text = My.Resources.RisorseBT.Strategia_In_Esecuzione

@@ -246,9 +246,9 @@ Partial Public Class frmMercato
 
                                 For Each es As clsEsecutoreStrat In m_btmercato.EsecutoriStrategia
                                     If es IsNot Nothing Then
-                                        If es.StratCaricate(False) IsNot Nothing Then
+                                        If es.Strategia(False) IsNot Nothing Then
                                             ' The file names are compared without regard to case.
-                                            If es.StratCaricate(False).FileName.ToLower = GLOB_strategieImmediate(i).ToLower Then
+                                            If es.Strategia(False).FileName.ToLower = GLOB_strategieImmediate(i).ToLower Then
                                                 started = True
                                                 Exit For
                                             End If

@@ -211,7 +211,7 @@ Partial Public Class frmMonitorMercati
 
                     For Each esa As clsEsecutoreStrat In btMercato.EsecutoriStrategia
                         If StratSelected = False Or esa.indiceEsecutore1to5 = m_currentStrategySlot Then
-                            If esa.StrategiaLoaded IsNot Nothing Then
+                            If esa.Strategia(False) IsNot Nothing Then
                                 ' Only stopped strategies are switched on, so running ones are
                                 ' left untouched.
                                 If esa.StatoStrategia = False Then
@@ -262,7 +262,7 @@ Partial Public Class frmMonitorMercati
 
                     For Each esa As clsEsecutoreStrat In btMercato.EsecutoriStrategia
 
-                        If esa.StrategiaLoaded IsNot Nothing Then
+                        If esa.Strategia(False) IsNot Nothing Then
                             If (StratSelected = False Or esa.indiceEsecutore1to5 = m_currentStrategySlot) Then
                                 If esa.StatoStrategia = True Then
 

@@ -98,16 +98,15 @@ Partial Public Class frmMonitorMercati
                             End If
                         ElseIf e.Button = Windows.Forms.MouseButtons.Middle Then    'toggle status strategia = ON < né ATTIVA NE DISATTIVATA
                             ' Middle button toggles: a running strategy is set False; otherwise it
-                            ' is started through AvviaStrategia.
+                            ' is started.
                             If btmkt.EsecutoriStrategia(Me.m_currentStrategySlot - 1).StatoStrategia Then
                                 btmkt.EsecutoriStrategia(Me.m_currentStrategySlot - 1).StatoStrategia = False
                             Else
-                                btmkt.EsecutoriStrategia(Me.m_currentStrategySlot - 1).AvviaStrategia()
+                                btmkt.EsecutoriStrategia(Me.m_currentStrategySlot - 1).StatoStrategia = True
                             End If
                         ElseIf e.Button = Windows.Forms.MouseButtons.Right Then  ' strategia in standby
-                            ' Unlike the middle button, this sets the state to True directly
-                            ' without AvviaStrategia, and does nothing when the state is already
-                            ' True.
+                            ' This only starts the strategy, and does nothing when the state is
+                            ' already True.
                             If btmkt.EsecutoriStrategia(Me.m_currentStrategySlot - 1).StatoStrategia = False Then
                                 btmkt.EsecutoriStrategia(Me.m_currentStrategySlot - 1).StatoStrategia = True
                             End If
@@ -129,7 +128,7 @@ Partial Public Class frmMonitorMercati
         Try
             'metto focus e visibile la combobox
             Dim btmc As clsBTMercato = getBTMercatobyID(idmercato)
-            If btmc.EsecutoriStrategia(Me.m_currentStrategySlot - 1).StrategiaID IsNot Nothing Then
+            If btmc.EsecutoriStrategia(Me.m_currentStrategySlot - 1).Strategia(False) IsNot Nothing Then
                 Dim idx As Integer
                 cmbSelezioni.BeginUpdate()
                 cmbSelezioni.Hide()

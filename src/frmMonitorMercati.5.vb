@@ -66,7 +66,7 @@ Partial Public Class frmMonitorMercati
                                         ' events are unhooked.
                                         For Each stratx As clsEsecutoreStrat In .EsecutoriStrategia
                                             stratx.StatoStrategia = False
-                                            stratx.StratAssociata(False) = Nothing
+                                            stratx.Strategia(False) = Nothing
                                         Next
                                         'tolgo di mezzo con segnalazioni pendenti
                                         .monitor = False
@@ -112,7 +112,7 @@ Partial Public Class frmMonitorMercati
                     'sono nella situazione di visualizzare i risultati di una strategia
                     Dim estrat As clsEsecutoreStrat = mercato.EsecutoriStrategia(m_currentStrategySlot - 1)
                     ' With no strategy attached, the name, state and log cells are cleared.
-                    If estrat.StratAssociata(False) Is Nothing Then
+                    If estrat.Strategia(False) Is Nothing Then
                         If COLONNASTRAT > -1 Then
                             SetLVSubItem(lvi.SubItems(COLONNASTRAT), "", Nothing, Nothing, [in_grassetto]:=False)
                             lvi.SubItems(COLONNASTRAT).Tag = ""
@@ -143,7 +143,7 @@ Partial Public Class frmMonitorMercati
                             End If
                         End If
                         If COLONNASTRAT > -1 Then
-                            SetLVSubItem(lvi.SubItems(COLONNASTRAT), estrat.StratAssociata(False)?.nome, Nothing, Nothing, [in_grassetto]:=False)
+                            SetLVSubItem(lvi.SubItems(COLONNASTRAT), estrat.Strategia(False)?.nome, Nothing, Nothing, [in_grassetto]:=False)
                         End If
                         If COLONNALOGSTRAT > -1 Then
                             ' Only the newest log entry is shown.

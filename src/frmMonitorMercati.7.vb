@@ -160,7 +160,7 @@ Partial Public Class frmMonitorMercati
                                     ' for authorised order cancellation. The strategy columns are
                                     ' blanked either way.
                                     For Each mystrategia In mkt.EsecutoriStrategia
-                                        If mystrategia.StrategiaAssociata(False) IsNot Nothing Then mystrategia.StrategiaAssociata(False) = Nothing
+                                        If mystrategia.Strategia(False) IsNot Nothing Then mystrategia.Strategia(False) = Nothing
                                     Next
                                     For Each myitem As ListViewItem In lvmonitor.Items
                                         If myitem.SubItems(3).Tag = mychiave Then

@@ -187,8 +187,8 @@ Partial Public Class frmMonitorMercati
                 If bm.btMarketbook.status = MarketStatus.CLOSED Then
                     For Each es As clsEsecutoreStrat In bm.EsecutoriStrategia
                         es.StatoStrategia = False
-                        If es.primaEntrata(False) IsNot Nothing Then
-                            es.primaEntrata(False) = Nothing
+                        If es.Strategia(False) IsNot Nothing Then
+                            es.Strategia(False) = Nothing
                         End If
                     Next
                     ' Each strategy column is cleared only if it exists, since a negative index

@@ -52,7 +52,7 @@ Public Module modApplicatoreStrat
 
                 ' An empty slot (es(False) is Nothing) gets only a grey outline, yet it still
                 ' advances the column.
-                For Each es As Esecutore.clsEsecutoreStrat In mercato.EsecutoriStrategia
+                For Each es As clsEsecutoreStrat In mercato.EsecutoriStrategia
                     If es(False) IsNot Nothing Then
 
                         ' Names are stored lowercased for the Contains checks on the preset
