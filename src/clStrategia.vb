@@ -36,8 +36,8 @@ Partial Public Module modStrategie
 
                             ' These condition kinds are checked on the manual choice alone; any
                             ' whole-market flag on the parameters is not consulted.
-                            Case STRTG_tipoCondizione.ValoreStartelloBack,
-                                 STRTG_tipoCondizione.ValoreStartelloLay,
+                            Case STRTG_tipoCondizione.QuotaPrimoLivBook,
+                                 STRTG_tipoCondizione.SpreadPuntaBancaSelezione,
                                  STRTG_tipoCondizione.PosizioneTradingSelezione,
                                  STRTG_tipoCondizione.PosizioneMieScommesse,
                                  STRTG_tipoCondizione.ErisultatoImpossibile,
@@ -295,8 +295,8 @@ Partial Public Module modStrategie
                     For Each condizione In regola.GetListaCondizioniRegola
                         Select Case condizione.tipo
 
-                            Case STRTG_tipoCondizione.ValoreStartelloBack,
-                                 STRTG_tipoCondizione.ValoreStartelloLay,
+                            Case STRTG_tipoCondizione.QuotaPrimoLivBook,
+                                 STRTG_tipoCondizione.SpreadPuntaBancaSelezione,
                                  STRTG_tipoCondizione.PosizioneTradingSelezione,
                                  STRTG_tipoCondizione.PosizioneMieScommesse,
                                  STRTG_tipoCondizione.ErisultatoImpossibile,

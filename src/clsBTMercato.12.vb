@@ -206,7 +206,7 @@ Partial Public Class clsBTMercato
                         ' (Entrambi matches both sides). A non-zero sottotipo must also equal Val
                         ' of the last character of customerStrategyRef, e.g. "ABC3" gives 3. A
                         ' non-digit gives 0, which never matches.
-                        For Each ordcor In listaOrdini.FindAll(Function(m) m.orderType = OrderType.LIMIT AndAlso m.status = OrderStatus.EXECUTABLE AndAlso ((latoSTRTG = STRTG_tipoLato.Entrambi AndAlso (sottotipo = 0 OrElse sottotipo = Val(m.customerStrategyRef.Substring(m.customerStrategyRef.Length - 1)))) OrElse (m.side = If(latoSTRTG = STRTG_tipoLato.Lay, ModApiBetfair.Side.LAY, ModApiBetfair.Side.BACK) AndAlso (sottotipo = 0 OrElse sottotipo = Val(m.customerStrategyRef.Substring(m.customerStrategyRef.Length - 1))))) AndAlso m.priceSize.price >= minquota AndAlso m.priceSize.price <= maxquota)
+                        For Each ordcor In listaOrdini.FindAll(Function(m) m.orderType = OrderType.LIMIT AndAlso m.status = OrderStatus.EXECUTABLE AndAlso ((latoSTRTG = STRTG_tipoLato.Entrambi AndAlso (sottotipo = 0 OrElse sottotipo = Val(m.customerStrategyRef.Substring(m.customerStrategyRef.Length - 1)))) OrElse (m.side = If(latoSTRTG = STRTG_tipoLato.Banca, ModApiBetfair.Side.LAY, ModApiBetfair.Side.BACK) AndAlso (sottotipo = 0 OrElse sottotipo = Val(m.customerStrategyRef.Substring(m.customerStrategyRef.Length - 1))))) AndAlso m.priceSize.price >= minquota AndAlso m.priceSize.price <= maxquota)
                             ' With solosetag set, only orders that ceOrdineTaggato reports as
                             ' carrying that tag are cancelled.
                             If solosetag = "" OrElse ceOrdineTaggato(ordcor.betId, solosetag) > 0 Then

@@ -123,7 +123,7 @@ Partial Public Class clsBTMercato
                 If FRM_Chiamante IsNot Nothing Then
 
                     Select Case BTOptions.CashOut.TipoQuotaCashout
-                        Case modStrategie.STRTG_tipoQuoteCashoutGlob.STRTG_tipoCQGlob_MigliorPrezzo
+                        Case modStrategie.STRTG_tipoQuoteCashoutGlob.quotadisponibile
                             'ok si fa
                         Case Else
                     End Select

@@ -162,7 +162,7 @@ Partial Public Class clsBTMercato
                 If sv IsNot Nothing Then
                     If sv.tipo = STRTG_TipoStoredValue.tipo_decimal Then
                         espressione = espressione.Replace(prefisso & "[" & nomevar & "]", (sv.valoredec).ToString.Replace(ladsep, "."))
-                    ElseIf sv.tipo = STRTG_TipoStoredValue.tipo_int Then
+                    ElseIf sv.tipo = STRTG_TipoStoredValue.tipo_integer Then
                         espressione = espressione.Replace(prefisso & "[" & nomevar & "]", sv.valoreint.ToString)
                     ElseIf sv.tipo = STRTG_TipoStoredValue.tipo_odd Then
                         espressione = espressione.Replace(prefisso & "[" & nomevar & "]", (sv.valoreodd).ToString.Replace(ladsep, "."))

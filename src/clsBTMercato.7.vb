@@ -333,7 +333,7 @@ Partial Public Class clsBTMercato
               ' Numbers use "." as decimal point, and dates go between '#' marks as A.NOW does.
               espressione = espressione.Replace("M.[" & tipovariabileSV & "]", valoreSV.valoredec.ToString.Replace(OldPointSeparator, "."))
 
-            ElseIf valoreSV.tipo = STRTG_TipoStoredValue.tipo_intero Then
+            ElseIf valoreSV.tipo = STRTG_TipoStoredValue.tipo_integer Then
               espressione = espressione.Replace("M.[" & tipovariabileSV & "]", valoreSV.valoreint.ToString)
             ElseIf valoreSV.tipo = STRTG_TipoStoredValue.tipo_odd Then
               espressione = espressione.Replace("M.[" & tipovariabileSV & "]", valoreSV.valoreodd.ToString.Replace(OldPointSeparator, "."))
@@ -370,7 +370,7 @@ Partial Public Class clsBTMercato
             If valoreSTQ IsNot Nothing Then 'esiste
               If valoreSTQ.tipo = STRTG_TipoStoredValue.tipo_decimal Then
                 espressione = espressione.Replace("S.[" & tipovariabileSV & "]", valoreSTQ.valoredec.ToString.Replace(OldPointSeparator, "."))
-              ElseIf valoreSTQ.tipo = STRTG_TipoStoredValue.tipo_intero Then
+              ElseIf valoreSTQ.tipo = STRTG_TipoStoredValue.tipo_integer Then
                 espressione = espressione.Replace("S.[" & tipovariabileSV & "]", valoreSTQ.valoreint.ToString)
               ElseIf valoreSTQ.tipo = STRTG_TipoStoredValue.tipo_odd Then
                 espressione = espressione.Replace("S.[" & tipovariabileSV & "]", valoreSTQ.valoreodd.ToString.Replace(OldPointSeparator, "."))
@@ -403,7 +403,7 @@ Partial Public Class clsBTMercato
           If valoreSV IsNot Nothing Then 'esiste
             If valoreSV.tipo = STRTG_TipoStoredValue.tipo_decimal Then
               espressione = espressione.Replace("A.[" & tipovariabileSV & "]", valoreSV.valoredec.ToString.Replace(OldPointSeparator, "."))
-            ElseIf valoreSV.tipo = STRTG_TipoStoredValue.tipo_intero Then
+            ElseIf valoreSV.tipo = STRTG_TipoStoredValue.tipo_integer Then
               espressione = espressione.Replace("A.[" & tipovariabileSV & "]", valoreSV.valoreint.ToString)
             ElseIf valoreSV.tipo = STRTG_TipoStoredValue.tipo_odd Then
               espressione = espressione.Replace("A.[" & tipovariabileSV & "]", valoreSV.valoreodd.ToString.Replace(OldPointSeparator, "."))

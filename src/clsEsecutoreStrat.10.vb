@@ -93,7 +93,7 @@ Partial Public Class clsEsecutoreStrat
                             'Quota rientra tra i limiti del segnale
                             Dim stake As Decimal
 
-                            If parpiazza.stakepunta.tipostake = STRTG_tipoStake.stakecass Then
+                            If parpiazza.stakepunta.tipostake = STRTG_tipoStake.fisso Then
                                 stake = parpiazza.stakepunta.stake
                             ElseIf parpiazza.stakepunta.tipostake = STRTG_tipoStake.perccassa Then
                                 ' The percentage is taken of exposure plus balance. For example, 5
@@ -201,7 +201,7 @@ Partial Public Class clsEsecutoreStrat
                             Dim stake As Decimal
 
                             'Quota rientra tra i limiti del segnale
-                            If parpiazza.stakebanca.tipostake = STRTG_tipoStake.stakecass Then
+                            If parpiazza.stakebanca.tipostake = STRTG_tipoStake.fisso Then
                                 stake = parpiazza.stakebanca.stake
                             ElseIf parpiazza.stakebanca.tipostake = STRTG_tipoStake.perccassa Then
                                 stake = Math.Round((parpiazza.stakebanca.stake / 100) * (GLOB_AccountEsposizione + GLOB_AccountSaldo), 2)

@@ -92,7 +92,7 @@ Partial Public Class clsEsecutoreStrat
 
                         Dim nTicksSL_A As Integer
                         If parazione.trading Then
-                            If parazione.tradingdeltaTipo = STRTG_tipoDeltaQuota.quanti_tick Then
+                            If parazione.tradingdeltaTipo = STRTG_tipoDeltaQuota.ticks Then
                                 nTicksTradingEFF = parazione.tradingNTicks
                             ElseIf parazione.tradingdeltaTipo = STRTG_tipoDeltaQuota.quota Then
                                 Dim nQuotaTradingProv As Decimal
@@ -133,7 +133,7 @@ Partial Public Class clsEsecutoreStrat
                             End If
                         End If
                         If parazione.SL_attivo Then
-                            If parazione.Attiva_A_deltaTipo = STRTG_tipoDeltaQuota.quanti_tick Then
+                            If parazione.Attiva_A_deltaTipo = STRTG_tipoDeltaQuota.ticks Then
                                 nTicksSL_DA = parazione.SL_Attiva_A
                             ElseIf parazione.Attiva_A_deltaTipo = STRTG_tipoDeltaQuota.quota Then
                                 Dim nQuotaTradingProv As Decimal
@@ -166,7 +166,7 @@ Partial Public Class clsEsecutoreStrat
                                     nTicksSL_DA = getRigaQuota(quota, prezzoAgressivo) - getRigaQuota(nQuotaTradingProv, prezzoAgressivo)
                                 End If
                             End If
-                            If parazione.Piazza_A_deltaTipo = STRTG_tipoDeltaQuota.quanti_tick Then
+                            If parazione.Piazza_A_deltaTipo = STRTG_tipoDeltaQuota.ticks Then
                                 nTicksSL_A = parazione.SL_Piazza_A
                             ElseIf parazione.Piazza_A_deltaTipo = STRTG_tipoDeltaQuota.quota Then
                                 Dim nQuotaTradingProv As Decimal
@@ -199,7 +199,7 @@ Partial Public Class clsEsecutoreStrat
                         End If
                         '***** CALCOLO LO STAKE
                         Dim stake As Decimal
-                        If parazione.tipostake = STRTG_tipoStake.valore Then
+                        If parazione.tipostake = STRTG_tipoStake.fisso Then
                             stake = parazione.stake
                         ElseIf parazione.tipostake = STRTG_tipoStake.perccassa Then
                             ' Percent of exposure plus balance, rounded to cents. For example,

@@ -225,7 +225,7 @@ Partial Public Class clsEsecutoreStrat
                     stopparegola = True
                     Return False
                 End If
-                If avm.deltaTipo = STRTG_tipoDeltaQuota.tick Then
+                If avm.deltaTipo = STRTG_tipoDeltaQuota.ticks Then
                     Dim quotanewrow As Long = modLadder.getRigaQuota(qDutch, lad)
                     quotanewrow = quotanewrow - avm.deltaticks
                     ' The shifted row must lie between 0 and the top ladder row, otherwise the
@@ -327,7 +327,7 @@ Partial Public Class clsEsecutoreStrat
 
             'compute minimum profit sui winners
             Dim minprofit As Decimal
-            If avm.tipoDutching = STRTG_tipoDutching.NonModificareStake Then
+            If avm.tipoDutching = STRTG_tipoDutching.StakeDisponibile Then
                 ' With this mode the stakes below add up to stk: the total stake is kept and
                 ' spread by price.
                 minprofit = stk

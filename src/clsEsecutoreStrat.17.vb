@@ -16,7 +16,7 @@ Partial Public Class clsEsecutoreStrat
         Try
 
             ' Any odds means the full range from 1.01 to 1000, with no lookups and no shifting.
-            If par.tipoRangeQuote = modStrategie.STRTG_tipoRangeQuote.QuotaQualsiasi Then
+            If par.tipoRangeQuote = modStrategie.STRTG_tipoRangeQuote.Qualsiasi Then
                 'Quota Qualsiasi
                 quota_min = 1.01D
                 quota_max = 1000D

@@ -51,7 +51,7 @@ Partial Public Class clsEsecutoreStrat
             Dim rlquotaFiltro_lay As Decimal = 1000D
             Dim disponibilita_Filtrata As Decimal = 0
             If ParCond.tuttoilmercato Then
-                If ParCond.tipoRangeQuote <> STRTG_tipoRangeQuote.nessuno Then
+                If ParCond.tipoRangeQuote <> STRTG_tipoRangeQuote.Qualsiasi Then
                     Dim err As String = ""
                     ' Passing 0 asks for the range of the whole market. The per-selection
                     ' calls pass the runner number instead.
@@ -77,7 +77,7 @@ Partial Public Class clsEsecutoreStrat
                 Dim Ladder_Dec As Integer
                 Ladder_lay = getRigaQuota(rlquotaFiltro_lay, ladderebft)
                 Ladder_Dec = getRigaQuota(rlquotaFiltro_dec, ladderebft)
-                ' Banca sums availabletoback and Puntata sums availabletolay. Any other side
+                ' Banca sums availabletoback and Punta sums availabletolay. Any other side
                 ' value adds nothing, so the total stays 0 and is compared as such.
                 If ParCond.lato = STRTG_tipoLato.Banca Then
                     For sid As Integer = 1 To bt_mkt.numero_runners
@@ -88,7 +88,7 @@ Partial Public Class clsEsecutoreStrat
                             disponibilita_Filtrata += bt_mkt.BTRunner(sid).availabletoback(r)
                         Next
                     Next
-                ElseIf ParCond.lato = STRTG_tipoLato.Puntata Then
+                ElseIf ParCond.lato = STRTG_tipoLato.Punta Then
                     For sid As Integer = 1 To bt_mkt.numero_runners
                         For r As Integer = Ladder_lay To Ladder_Dec
                             disponibilita_Filtrata += bt_mkt.BTRunner(sid).availabletolay(r)
@@ -158,7 +158,7 @@ Partial Public Class clsEsecutoreStrat
                         ' With no range type the bounds are never touched, so every runner
                         ' uses 1.01 to 1000. With a range they are recomputed for each runner,
                         ' since the range can depend on the runner.
-                        If ParCond.tipoRangeQuote <> STRTG_tipoRangeQuote.nessuno Then
+                        If ParCond.tipoRangeQuote <> STRTG_tipoRangeQuote.Qualsiasi Then
                             Dim err As String = ""
                             If Cond_GetQuoteDaRangeLiqVol(ParCond, bt_mkt, sid, rlquotaFiltro_dec, rlquotaFiltro_lay, err, nomeregola) Then 'Determina i valori delle quote di filtro (...Filtro_dec..Filtro_lay)
                                 'ad es. se la condizione è 2.0 - 2.8 gli assegna  rlquotaFiltro_dec = 2.0 e rlquotaFiltro_lay =2.8
@@ -284,7 +284,7 @@ Partial Public Class clsEsecutoreStrat
             Dim rlquotaFiltro_lay As Decimal = 1000D
             If ParCond.tuttoilmercato Then
                 Dim volumeFiltrato As Decimal = 0
-                If ParCond.tipoRangeQuote = STRTG_tipoRangeQuote.nessuno Then
+                If ParCond.tipoRangeQuote = STRTG_tipoRangeQuote.Qualsiasi Then
                     ' The market-wide matched total is used as is when no odds range narrows
                     ' it.
                     volumeFiltrato = bt_mkt.btMarketbook.totalMatched
@@ -358,7 +358,7 @@ Partial Public Class clsEsecutoreStrat
 
 
                     If ParCond.sceltaSelezione = STRTG_tipoSelezione.Qualsiasi_VM Or Sel.Contains(runnerid) Then
-                        If ParCond.tipoRangeQuote = STRTG_tipoRangeQuote.nessuno Then
+                        If ParCond.tipoRangeQuote = STRTG_tipoRangeQuote.Qualsiasi Then
                             ' Runner numbers here run from 1 and need not match the order of
                             ' runners in the market book, so the runner's stored index picks
                             ' its entry there.

@@ -35,7 +35,7 @@ Partial Public Class clsEsecutoreStrat
         Try
 
             ' With no range type the whole ladder from 1.01 to 1000 is accepted.
-            If par.tipoRangeQuote = STRTG_tipoRangeQuote.NulVO Then
+            If par.tipoRangeQuote = STRTG_tipoRangeQuote.Qualsiasi Then
                 quota_min = 1.01
                 quota_max = 1000
 
@@ -94,7 +94,7 @@ Partial Public Class clsEsecutoreStrat
                 ' is positive, so 0 (no price available) stays 0.
                 If par.tipoquota_1 <> STRTG_tipoQuotaScommessa.QuotaFissa Then
                     If quota_min > 0 Then
-                        If par.deltaTipo_1 = STRTG_tipoDeltaQuota.TickLadder Then
+                        If par.deltaTipo_1 = STRTG_tipoDeltaQuota.ticks Then
                             Dim idxriga = getRigaQuota(quota_min, mercatoCalcQuote.RigaLadderMax = 349I)
                             ' Subtracting deltaticks moves toward lower row indexes. A result
                             ' outside 0..RigaLadderMax gives 0 instead of a clamped value.
@@ -176,7 +176,7 @@ Partial Public Class clsEsecutoreStrat
                 End Select
                 If par.tipoquota_2 <> STRTG_tipoQuotaScommessa.QuotaFissa Then
                     If quota_max > 0 Then
-                        If par.deltaTipo_2 = STRTG_tipoDeltaQuota.TickLadder Then
+                        If par.deltaTipo_2 = STRTG_tipoDeltaQuota.ticks Then
                             Dim idxriga = getRigaQuota(quota_max, mercatoCalcQuote.RigaLadderMax = 349I)
                             idxriga = idxriga - par.deltaticks_2
                             ' The same row-bound and zero-on-overflow rule as for quota_min

@@ -20,8 +20,8 @@ Partial Public Class clsEsecutoreStrat
                     ' All of these condition types keep their selection in clPC_RiferimentoValore.
                     ' A new condition type that can use a manual selection must be added to one of
                     ' these cases, or it will pass unchecked.
-                    Case modStrategie.STRTG_tipoCondizione.QuotaSelezione,
-                         modStrategie.STRTG_tipoCondizione.RangeQuotaSelezione,
+                    Case modStrategie.STRTG_tipoCondizione.QuotaPrimoLivBook,
+                         modStrategie.STRTG_tipoCondizione.SpreadPuntaBancaSelezione,
                          modStrategie.STRTG_tipoCondizione.ErisultatoImpossibile,
                          modStrategie.STRTG_tipoCondizione.ProfittoPerdita,
                          modStrategie.STRTG_tipoCondizione.CashoutDisponibile,

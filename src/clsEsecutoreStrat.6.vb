@@ -64,7 +64,7 @@ Partial Public Class clsEsecutoreStrat
             ' them.
             For Each idselez In idSelezioni
                 Dim stake As Decimal
-                If axp.tipostake = modStrategie.STRTG_tipoStake.stake Then
+                If axp.tipostake = modStrategie.STRTG_tipoStake.fisso Then
                     stake = axp.stake
                 ElseIf axp.tipostake = modStrategie.STRTG_tipoStake.perccassa Then
                     ' Percentage of exposure plus balance, rounded to cents. For example, stake 5

@@ -17,7 +17,7 @@ Partial Public Class clsEsecutoreStrat
     Private Function Cond_GetQuoteDaRangeConta(par As clPC_ContaScommesse, mercatoCalcQuote As clsBTMercato, idrunner As Integer, ByRef quota_min As Decimal, ByRef quota_max As Decimal, ByRef testoerrore As String, nomeregola As String) As Boolean
         Try
             ' Any odds means the whole range from 1.01 to 1000, with no lookup or shift.
-            If par.tipoRangeQuote = STRTG_tipoRangeQuote.SingolaOQualunque Then
+            If par.tipoRangeQuote = STRTG_tipoRangeQuote.Qualsiasi Then
                 quota_min = 1.01D
                 quota_max = 1000
             Else
@@ -90,7 +90,7 @@ Partial Public Class clsEsecutoreStrat
                         ' A zero bound means no price was available, so it stays zero and is not
                         ' shifted.
                         If quota_min > 0 Then
-                            If par.deltaTipo_1 = STRTG_TipoDeltaQuota.tick Then
+                            If par.deltaTipo_1 = STRTG_TipoDeltaQuota.ticks Then
                                 Dim oldriga As Long
                                 oldriga = getRigaQuota(quota_min, mercatoCalcQuote.RigaLadderMax = 349)
                                 ' The shift is applied to the ladder row index, so a positive
@@ -181,7 +181,7 @@ Partial Public Class clsEsecutoreStrat
                     ' parameters.
                     If par.tipoquota_2 <> STRTG_tipoQuotaScommessa.QuotaFissa Then
                         If quota_max > 0 Then
-                            If par.deltaTipo_2 = STRTG_TipoDeltaQuota.tick Then
+                            If par.deltaTipo_2 = STRTG_TipoDeltaQuota.ticks Then
                                 Dim oldriga As Long
                                 oldriga = getRigaQuota(quota_max, mercatoCalcQuote.RigaLadderMax = 349)
                                 oldriga -= par.deltaticks_2

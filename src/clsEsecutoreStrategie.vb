@@ -176,7 +176,7 @@ Partial Public Class clsEsecutoreStrat
                 If (cont.sceltaSelezione = STRTG_tipoSelezione.Qualsiasi_VM Or listaselid.Contains(x)) Or cont.tuttoilmercato Then
                     ' condizioni sulle quote
                     If cont.tuttoilmercato Then ' Tutto il mercato
-                        If cont.tipoRangeQuote <> STRTG_tipoRangeQuote.alluscita Then
+                        If cont.tipoRangeQuote <> STRTG_tipoRangeQuote.Qualsiasi Then
                             Dim msg As String = ""
 
                             If Cond_GetQuoteDaRangeConta(cont, merc, 0, qtamin, qtamax, msg, nomeregola) Then
@@ -193,7 +193,7 @@ Partial Public Class clsEsecutoreStrat
                                 Return False
                             End If
                         End If
-                    ElseIf cont.tipoRangeQuote <> STRTG_tipoRangeQuote.alluscita Then
+                    ElseIf cont.tipoRangeQuote <> STRTG_tipoRangeQuote.Qualsiasi Then
                         Dim msg As String = ""
 
                         ' The price range is recomputed for each selection x. qtamin/qtamax carry

@@ -759,7 +759,7 @@ Public Class frmAutomazioneExec
                             stratnode.ForeColor = temaSelezionato.testoLVverde
                         End If
                     End If
-                ElseIf tipovariazione = eventiVariazioneStrategia.donefinita Then
+                ElseIf tipovariazione = eventiVariazioneStrategia.arrestata Then
                     TS_Strat_Stop.Enabled = False
                     TS_Strat_Play.Enabled = True
                     If Not m_nascosta Then

@@ -141,7 +141,7 @@ Partial Public Class frmGestStrategie
                             ' stored flag says. The save side applies the same rule.
                             If azPS.NRO_Rip = 0 Then EditForm.chkRipetiSuccesso.Checked = False
                             EditForm.CmbDeltaTipoTrading.SelectedIndex = azPS.tradingdeltaTipo
-                            If azPS.tradingdeltaTipo = modStrategie.STRTG_tipoDeltaQuota.deltaticks Then
+                            If azPS.tradingdeltaTipo = modStrategie.STRTG_tipoDeltaQuota.ticks Then
                                 ' In ticks mode a stored 0 or negative count is shown as 1.
                                 EditForm.NUP_TicksTrading.Value = Math.Max(1, azPS.tradingNTicks)
                                 EditForm.NUP_TicksTrading.Visible = True
@@ -161,7 +161,7 @@ Partial Public Class frmGestStrategie
                         EditForm.chkStopLoss.Checked = azPS.SL_attivo
                         If azPS.SL_attivo Then
                             EditForm.CmbDeltaTipoAttivaA.SelectedIndex = azPS.Attiva_A_deltaTipo
-                            If azPS.Attiva_A_deltaTipo = modStrategie.STRTG_tipoDeltaQuota.deltaticks Then
+                            If azPS.Attiva_A_deltaTipo = modStrategie.STRTG_tipoDeltaQuota.ticks Then
                                 ' In ticks mode a stored 0 or negative activation distance shows
                                 ' as 1. The placement distance below follows the same rule.
                                 EditForm.NUP_SL_ATTIVA.Value = Math.Max(1, azPS.SL_Attiva_A)
@@ -176,7 +176,7 @@ Partial Public Class frmGestStrategie
                             End If
 
                             EditForm.CmbDeltaTipoPiazzaA.SelectedIndex = azPS.Piazza_A_deltaTipo
-                            If azPS.Piazza_A_deltaTipo = modStrategie.STRTG_tipoDeltaQuota.deltaticks Then
+                            If azPS.Piazza_A_deltaTipo = modStrategie.STRTG_tipoDeltaQuota.ticks Then
                                 EditForm.NUP_SL_PIAZZA.Value = Math.Max(1, azPS.SL_Piazza_A)
                                 EditForm.NUP_SL_PIAZZA.Visible = True
                                 EditForm.NUD_Dec_Piazza_A.Visible = False
@@ -255,7 +255,7 @@ Partial Public Class frmGestStrategie
                                     EditForm.RangeQuoteCancella.CmbSVDove1.SelectedIndex = azCA.svDove_1
                                 End If
                                 EditForm.RangeQuoteCancella.CmbDeltaTipo1.SelectedIndex = azCA.deltaTipo_1
-                                If azCA.deltaTipo_1 = modStrategie.STRTG_tipoDeltaQuota.deltaticks Then
+                                If azCA.deltaTipo_1 = modStrategie.STRTG_tipoDeltaQuota.ticks Then
                                     EditForm.RangeQuoteCancella.NUP_Ticks_1.Value = Math.Abs(azCA.deltaticks_1)
                                     EditForm.RangeQuoteCancella.NUP_Ticks_1.Visible = True
                                     EditForm.RangeQuoteCancella.NUP_Dec_1.Visible = False
@@ -318,7 +318,7 @@ Partial Public Class frmGestStrategie
                                     EditForm.RangeQuoteCancella.CmbSVDove2.SelectedIndex = azCA.svDove_2
                                 End If
                                 EditForm.RangeQuoteCancella.CmbDeltaTipo2.SelectedIndex = azCA.deltaTipo_2
-                                If azCA.deltaTipo_2 = modStrategie.STRTG_tipoDeltaQuota.deltaticks Then
+                                If azCA.deltaTipo_2 = modStrategie.STRTG_tipoDeltaQuota.ticks Then
                                     EditForm.RangeQuoteCancella.NUP_Ticks_2.Value = Math.Abs(azCA.deltaticks_2)
                                     EditForm.RangeQuoteCancella.NUP_Ticks_2.Visible = True
                                     EditForm.RangeQuoteCancella.NUP_Dec_2.Visible = False
@@ -458,7 +458,7 @@ Partial Public Class frmGestStrategie
                                 EditForm.Quota_Attivazione.CmbSVDove.SelectedIndex = AzPC.svDove_A
                             End If
                             EditForm.Quota_Attivazione.CmbDeltaTipo.SelectedIndex = AzPC.deltaTipo_A
-                            If AzPC.deltaTipo_A = modStrategie.STRTG_tipoDeltaQuota.deltaticks Then
+                            If AzPC.deltaTipo_A = modStrategie.STRTG_tipoDeltaQuota.ticks Then
                                 EditForm.Quota_Attivazione.NUP_Ticks.Value = Math.Abs(AzPC.deltaticks_A)
                                 EditForm.Quota_Attivazione.NUP_Ticks.Visible = True
                                 EditForm.Quota_Attivazione.NUP_Dec.Visible = False
@@ -516,7 +516,7 @@ Partial Public Class frmGestStrategie
                             End If
 
                             EditForm.Quota_Piazzamento.CmbDeltaTipo.SelectedIndex = AzPC.deltaTipo_P
-                            If AzPC.deltaTipo_P = modStrategie.STRTG_tipoDeltaQuota.deltaticks Then
+                            If AzPC.deltaTipo_P = modStrategie.STRTG_tipoDeltaQuota.ticks Then
                                 EditForm.Quota_Piazzamento.NUP_Ticks.Value = Math.Abs(AzPC.deltaticks_P)
                                 EditForm.Quota_Piazzamento.NUP_Ticks.Visible = True
                                 EditForm.Quota_Piazzamento.NUP_Dec.Visible = False
@@ -571,7 +571,7 @@ Partial Public Class frmGestStrategie
                         EditForm.CmbDeltaTipo.SelectedIndex = azDUT.deltaTipo
                         ' This uses the same ticks/decimal split as the odds selectors: magnitude
                         ' in NUP_Ticks or NUP_Dec and sign in CmbPiuMeno.
-                        If azDUT.deltaTipo = modStrategie.STRTG_tipoDeltaQuota.deltaticks Then
+                        If azDUT.deltaTipo = modStrategie.STRTG_tipoDeltaQuota.ticks Then
                             EditForm.NUP_Ticks.Value = Math.Abs(azDUT.deltaticks)
                             EditForm.NUP_Ticks.Visible = True
                             EditForm.NUP_Dec.Visible = False
@@ -901,7 +901,7 @@ Partial Public Class frmGestStrategie
                             ' Only the field for the chosen delta mode is kept and the other is
                             ' zeroed. Ticks mode stores a count with 0 decimal, and decimal mode
                             ' does the reverse.
-                            If azPS.tradingdeltaTipo = modStrategie.STRTG_tipoDeltaQuota.deltaticks Then
+                            If azPS.tradingdeltaTipo = modStrategie.STRTG_tipoDeltaQuota.ticks Then
                                 azPS.tradingNTicks = CInt(EditForm.NUP_TicksTrading.Value)
 
                                 azPS.tradingdeltadec = 0
@@ -920,7 +920,7 @@ Partial Public Class frmGestStrategie
                         ' unchecked, they keep the new object's defaults.
                         If EditForm.chkStopLoss.Checked Then
                             azPS.Attiva_A_deltaTipo = EditForm.CmbDeltaTipoAttivaA.SelectedIndex
-                            If azPS.Attiva_A_deltaTipo = modStrategie.STRTG_tipoDeltaQuota.deltaticks Then
+                            If azPS.Attiva_A_deltaTipo = modStrategie.STRTG_tipoDeltaQuota.ticks Then
                                 azPS.SL_Attiva_A = CInt(EditForm.NUP_SL_ATTIVA.Value)
                                 azPS.Attiva_A_deltadec = 0
                             Else
@@ -929,7 +929,7 @@ Partial Public Class frmGestStrategie
                             End If
 
                             azPS.Piazza_A_deltaTipo = EditForm.CmbDeltaTipoPiazzaA.SelectedIndex
-                            If azPS.Piazza_A_deltaTipo = modStrategie.STRTG_tipoDeltaQuota.deltaticks Then
+                            If azPS.Piazza_A_deltaTipo = modStrategie.STRTG_tipoDeltaQuota.ticks Then
                                 azPS.SL_Piazza_A = CInt(EditForm.NUP_SL_PIAZZA.Value)
                                 azPS.Piazza_A_deltadec = 0
                             Else
@@ -1044,7 +1044,7 @@ Partial Public Class frmGestStrategie
                                 azPC.svDove_P = EditForm.Quota_Piazzamento.CmbSVDove.SelectedIndex
                             End If
                             azPC.deltaTipo_P = EditForm.Quota_Piazzamento.CmbDeltaTipo.SelectedIndex
-                            If azPC.deltaTipo_P = modStrategie.STRTG_tipoDeltaQuota.deltaticks Then
+                            If azPC.deltaTipo_P = modStrategie.STRTG_tipoDeltaQuota.ticks Then
                                 azPC.deltaticks_P = EditForm.Quota_Piazzamento.NUP_Ticks.Value
                                 azPC.deltaDec_P = 0
                                 If EditForm.Quota_Piazzamento.CmbPiuMeno.SelectedIndex = 1 Then azPC.deltaticks_P *= -1
@@ -1083,7 +1083,7 @@ Partial Public Class frmGestStrategie
                         azDUT.deltaTipo = EditForm.CmbDeltaTipo.SelectedIndex
                         ' Only the field for the chosen delta mode is non-zero after save. The
                         ' sign is applied from CmbPiuMeno.
-                        If azDUT.deltaTipo = modStrategie.STRTG_tipoDeltaQuota.deltaticks Then
+                        If azDUT.deltaTipo = modStrategie.STRTG_tipoDeltaQuota.ticks Then
                             azDUT.deltaticks = CInt(EditForm.NUP_Ticks.Value)
                             azDUT.deltaDec = 0
                             If EditForm.CmbPiuMeno.SelectedIndex = 1 Then azDUT.deltaticks *= -1
@@ -1194,7 +1194,7 @@ Partial Public Class frmGestStrategie
                                     azCA.svDove_1 = EditForm.RangeQuoteCancella.CmbSVDove1.SelectedIndex
                                 End If
                                 azCA.deltaTipo_1 = EditForm.RangeQuoteCancella.CmbDeltaTipo1.SelectedIndex
-                                If azCA.deltaTipo_1 = modStrategie.STRTG_tipoDeltaQuota.deltaticks Then
+                                If azCA.deltaTipo_1 = modStrategie.STRTG_tipoDeltaQuota.ticks Then
                                     azCA.deltaticks_1 = EditForm.RangeQuoteCancella.NUP_Ticks_1.Value
                                     azCA.deltaDec_1 = 0
                                     ' The sign is put back on save, so a value of 3 with
@@ -1253,7 +1253,7 @@ Partial Public Class frmGestStrategie
                                 End If
 
                                 azCA.deltaTipo_2 = EditForm.RangeQuoteCancella.CmbDeltaTipo2.SelectedIndex
-                                If azCA.deltaTipo_2 = modStrategie.STRTG_tipoDeltaQuota.deltaticks Then
+                                If azCA.deltaTipo_2 = modStrategie.STRTG_tipoDeltaQuota.ticks Then
                                     azCA.deltaticks_2 = EditForm.RangeQuoteCancella.NUP_Ticks_2.Value
                                     azCA.deltaDec_2 = 0
                                     If EditForm.RangeQuoteCancella.CmbPiuMeno2.SelectedIndex = 1 Then azCA.deltaticks_2 *= -1

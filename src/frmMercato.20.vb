@@ -85,7 +85,7 @@ Partial Public Class frmMercato
             ElseIf motivo = modStrategie.eventiVariazioneStrategia.avviata Then
                 CompilaLVStoredValues()
                 BTN_strat.BackColor = COLORESTRATPLAY
-            ElseIf motivo = modStrategie.eventiVariazioneStrategia.fermata Then
+            ElseIf motivo = modStrategie.eventiVariazioneStrategia.arrestata Then
                 BTN_strat.BackColor = COLORESTRATSTOP
             ElseIf motivo = modStrategie.eventiVariazioneStrategia.annullata Then
                 ' A cancelled slot goes back to the theme background and the generic "[Strategy

@@ -1249,7 +1249,7 @@ Partial Public Module modStrategie
                         End If
                     End If
                     strScrivi = strScrivi & pc.nome & " "
-                    If pc.tipovalore = STRTG_TipoStoredValue.tipo_intero Then
+                    If pc.tipovalore = STRTG_TipoStoredValue.tipo_integer Then
                         strScrivi = strScrivi & GetEnumDescription(pc.operatore) & " " & pc.valorerifint.ToString & vbCrLf
                     ElseIf pc.tipovalore = STRTG_TipoStoredValue.tipo_decimal Then
                         strScrivi = strScrivi & GetEnumDescription(pc.operatore) & " " & pc.valorerifdec.ToString & vbCrLf

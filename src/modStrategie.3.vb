@@ -591,7 +591,7 @@ Partial Public Module modStrategie
                     If ParametriMemVal.tipoValoreSelezione = STRTG_tipoSV_Selezione.Fisso Then
                         If ParametriMemVal.tipovalore = STRTG_TipoStoredValue.tipo_decimal Then
                             s &= ParametriMemVal.valorefissoDec.ToString & " [dec]" & vbCrLf
-                        ElseIf ParametriMemVal.tipovalore = STRTG_TipoStoredValue.tipo_intero Then
+                        ElseIf ParametriMemVal.tipovalore = STRTG_TipoStoredValue.tipo_integer Then
                             s &= ParametriMemVal.valorefissoInt.ToString & " [int]" & vbCrLf
                         ElseIf ParametriMemVal.tipovalore = STRTG_TipoStoredValue.tipo_string Then
                             s &= ParametriMemVal.valorefissoStr & " [txt]" & vbCrLf
@@ -617,7 +617,7 @@ Partial Public Module modStrategie
                     If ParametriMemVal.tipoValoreMercato = STRTG_tipoSV_Mercato.Fisso Then
                         If ParametriMemVal.tipovalore = STRTG_TipoStoredValue.tipo_decimal Then
                             s &= ParametriMemVal.valorefissoDec.ToString & " [dec]" & vbCrLf
-                        ElseIf ParametriMemVal.tipovalore = STRTG_TipoStoredValue.tipo_intero Then
+                        ElseIf ParametriMemVal.tipovalore = STRTG_TipoStoredValue.tipo_integer Then
                             s &= ParametriMemVal.valorefissoInt.ToString & " [int]" & vbCrLf
                         ElseIf ParametriMemVal.tipovalore = STRTG_TipoStoredValue.tipo_string Then
                             s &= ParametriMemVal.valorefissoStr & " [txt]" & vbCrLf

@@ -15,8 +15,8 @@ Partial Public Module modStrategie
         If vp IsNot Nothing Then
             ScriviTXTDescr(txtbox, RisorseBT.Tipo & ":" & vbTab & vbTab & GetEnumDescriptionLoc(vp.tipo), True, False, temaSelezionato.genericFG, 10)
             ScriviTXTDescr(txtbox, RisorseBT.Nome & ":" & vbTab & vbTab & vp.nome, True, False, temaSelezionato.genericFG, 10)
-            ' Informazione values are plain numbers, and every other type is shown as currency.
-            If vp.tipo = STRTG_tipoValorePredef.Informazione Then
+            ' Quota values are plain numbers, and every other type is shown as currency.
+            If vp.tipo = STRTG_tipoValorePredef.Quota Then
                 ScriviTXTDescr(txtbox, RisorseBT.Valore & ":" & vbTab & vp.valoredec.ToString(), True, False, temaSelezionato.genericFG, 10)
             Else
                 ScriviTXTDescr(txtbox, RisorseBT.Valore & ":" & vbTab & vp.valoredec.ToString("C2", BTNUMBERFORMAT), True, False, temaSelezionato.genericFG, 10)
@@ -31,12 +31,12 @@ Partial Public Module modStrategie
         ScriviTXTDescr(txtbox, "", True, False, temaSelezionato.genericFG, 10)
         ScriviTXTDescr(txtbox, RisorseBT.Numero_Valori_Predefiniti & ":" & vbTab & strategia.ValoriPredefiniti.Count.ToString(), True, False, temaSelezionato.genericFG, 10)
         ScriviTXTDescr(txtbox, "", True, False, temaSelezionato.genericFG, 10)
-        ' Only Stake and Informazione entries are listed, so other types add to the total above
+        ' Only Stake and Quota entries are listed, so other types add to the total above
         ' but get no line of their own.
         For Each vp As clValorePredefinito In strategia.ValoriPredefiniti
             If vp.tipo = STRTG_tipoValorePredef.Stake Then
                 ScriviTXTDescr(txtbox, GetEnumDescriptionLoc(vp.tipo) & vbTab & vbTab & vp.nome & " = " & vp.valoredec.ToString("C2", BTNUMBERFORMAT), True, False, temaSelezionato.testoLVrosso, 10)
-            ElseIf vp.tipo = STRTG_tipoValorePredef.Informazione Then
+            ElseIf vp.tipo = STRTG_tipoValorePredef.Quota Then
                 ' The & operator converts valoredec with the current culture's default format,
                 ' while Stake uses two-decimal currency in BTNUMBERFORMAT.
                 ScriviTXTDescr(txtbox, GetEnumDescriptionLoc(vp.tipo) & vbTab & vbTab & vp.nome & " = " & vp.valoredec, True, False, temaSelezionato.testoLVverde, 10)

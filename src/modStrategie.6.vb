@@ -271,7 +271,7 @@ Partial Public Module modStrategie
 
             'aggiunta profitto su responsabilità
             If par.profittoresponsabilita Then
-                If lato = STRTG_tipoLato.pun Then
+                If lato = STRTG_tipoLato.Punta Then
                     descr += " (" + My.Resources.RisorseBT.Profitto + ")" + vbCrLf
                 Else
                     descr += " (" + My.Resources.RisorseBT.Responsabilità + ")" + vbCrLf
