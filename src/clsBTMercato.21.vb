@@ -451,13 +451,13 @@ Partial Public Class clsBTMercato
             ' An idrunner of 0 selects the market-level list. Only the first value with a matching
             ' name is removed, and a missing name does nothing.
             If idrunner = 0 Then
-                Dim x As modStrategie.clBT_StoredValue = MarketStoredValues.Find(Function(oProperty As modStrategie.clBT_StoredValue) oProperty.valuename = nome)
+                Dim x As modStrategie.clBT_StoredValue = MarketStoredValues.Find(Function(oProperty As modStrategie.clBT_StoredValue) oProperty.nome = nome)
                 If x IsNot Nothing Then
                     MarketStoredValues.Remove(x)
                 End If
 
             Else
-                Dim x As modStrategie.clBT_StoredValue = BTRunner(idrunner).Runner_Stored_Values.Find(Function(oProperty As modStrategie.clBT_StoredValue) oProperty.valuename = nome)
+                Dim x As modStrategie.clBT_StoredValue = BTRunner(idrunner).Runner_Stored_Values.Find(Function(oProperty As modStrategie.clBT_StoredValue) oProperty.nome = nome)
                 If x IsNot Nothing Then
                     BTRunner(idrunner).Runner_Stored_Values.Remove(x)
                 End If

@@ -326,7 +326,7 @@ Partial Public Class clsBTMercato
 
           tipovariabileSV = tipovariabileSV.Substring(0, tipovariabileSV.IndexOf("]"))
           'cerca nella lista stored values del mercato se esiste lo stored value con nome tipovariabileSV
-          Dim valoreSV As clBT_StoredValue = MarketStoredValues.Find(Function(x) x.nomevariabile = tipovariabileSV)
+          Dim valoreSV As clBT_StoredValue = MarketStoredValues.Find(Function(x) x.nome = tipovariabileSV)
           If valoreSV IsNot Nothing Then 'esiste
 
             If valoreSV.tipo = STRTG_TipoStoredValue.tipo_decimal Then
@@ -366,7 +366,7 @@ Partial Public Class clsBTMercato
           If esecutorechiamante IsNot Nothing Then
             ' With no calling executor every S.[...] token becomes 0; the same holds for PV[...]
             ' below.
-            Dim valoreSTQ As clBT_StoredValue = esecutorechiamante.ValoriMemorizzatiStrategia.Find(Function(x) x.nomevariabile = tipovariabileSV)
+            Dim valoreSTQ As clBT_StoredValue = esecutorechiamante.ValoriMemorizzatiStrategia.Find(Function(x) x.nome = tipovariabileSV)
             If valoreSTQ IsNot Nothing Then 'esiste
               If valoreSTQ.tipo = STRTG_TipoStoredValue.tipo_decimal Then
                 espressione = espressione.Replace("S.[" & tipovariabileSV & "]", valoreSTQ.valoredec.ToString.Replace(OldPointSeparator, "."))
@@ -399,7 +399,7 @@ Partial Public Class clsBTMercato
 
           tipovariabileSV = tipovariabileSV.Substring(0, tipovariabileSV.IndexOf("]"))
           'cerca nella lista stored values dell'applicazione se esiste lo stored value con nome tipovariabileSV
-          Dim valoreSV As clBT_StoredValue = ValoriMemorizzatiApplicazione.Find(Function(x) x.nomevariabile = tipovariabileSV)
+          Dim valoreSV As clBT_StoredValue = ValoriMemorizzatiApplicazione.Find(Function(x) x.nome = tipovariabileSV)
           If valoreSV IsNot Nothing Then 'esiste
             If valoreSV.tipo = STRTG_TipoStoredValue.tipo_decimal Then
               espressione = espressione.Replace("A.[" & tipovariabileSV & "]", valoreSV.valoredec.ToString.Replace(OldPointSeparator, "."))

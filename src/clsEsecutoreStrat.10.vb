@@ -103,10 +103,9 @@ Partial Public Class clsEsecutoreStrat
                                 ' The percentage is taken of the current balance alone.
                                 stake = Math.Round((parpiazza.stakepunta.stake / 100) * GLOB_AccountSaldo, 2)
                             ElseIf parpiazza.stakepunta.tipostake = STRTG_tipoStake.valorepredefinito Then
-                                Dim valpredef As clValorePredefinito = m_strategiaMercato.ValoriPredefiniti.Find(Function(x) x.chiave.ToLower = parpiazza.stakepunta.valPredefStake.ToLower)
+                                Dim valpredef As clValorePredefinito = m_strategiaMercato.ValoriPredefiniti.Find(Function(x) x.id = parpiazza.stakepunta.idStakePredef)
                                 ' If the predefined value is not found, the whole action ends here
-                                ' without stopping the rule. Keys are compared without regard to
-                                ' case.
+                                ' without stopping the rule.
                                 If valpredef IsNot Nothing Then stake = valpredef.valoredec Else sintesi = My.Resources.RisorseBT.VP_Non_Trovato_STRTG : Return False
                             ElseIf parpiazza.stakepunta.tipostake = STRTG_tipoStake.formula Then
                                 stake = Math.Round(DecimalDaFormula(ValutaEspressione(mk.SostituisciVariabiliEspressione(parpiazza.stakepunta.formulaStake, Me))), 2)
@@ -119,13 +118,13 @@ Partial Public Class clsEsecutoreStrat
                                 Dim svalore As clBT_StoredValue = Nothing
                                 Select Case parpiazza.stakepunta.svStakeDove
                                     Case STRTG_SVDove.selezione
-                                        svalore = mk.BTRunner(iBTR).Runner_Stored_Values.Find(Function(x) x.StoredTipo = parpiazza.stakepunta.svStake)
+                                        svalore = mk.BTRunner(iBTR).Runner_Stored_Values.Find(Function(x) x.nome = parpiazza.stakepunta.svStakeNome)
                                     Case STRTG_SVDove.mercato
-                                        svalore = mk.MarketStoredValues.Find(Function(x) x.StoredTipo = parpiazza.stakepunta.svStake)
+                                        svalore = mk.MarketStoredValues.Find(Function(x) x.nome = parpiazza.stakepunta.svStakeNome)
                                     Case STRTG_SVDove.strategia
-                                        svalore = ValoriMemorizzatiStrategia.Find(Function(x) x.StoredTipo = parpiazza.stakepunta.svStake)
+                                        svalore = ValoriMemorizzatiStrategia.Find(Function(x) x.nome = parpiazza.stakepunta.svStakeNome)
                                     Case STRTG_SVDove.applicazione
-                                        svalore = ValoriMemorizzatiApplicazione.Find(Function(x) x.StoredTipo = parpiazza.stakepunta.svStake)
+                                        svalore = ValoriMemorizzatiApplicazione.Find(Function(x) x.nome = parpiazza.stakepunta.svStakeNome)
                                 End Select
                                 ' If no stored value is found, stake stays 0. In plain mode that
                                 ' gives stakeBF 0, which then stops the rule with StakeBasso.
@@ -209,7 +208,7 @@ Partial Public Class clsEsecutoreStrat
                                 stake = Math.Round((parpiazza.stakebanca.stake / 100) * GLOB_AccountSaldo, 2)
 
                             ElseIf parpiazza.stakebanca.tipostake = STRTG_tipoStake.valorepredefinito Then
-                                Dim valpredef As clValorePredefinito = m_strategiaMercato.ValoriPredefiniti.Find(Function(x) x.chiave.ToLower = parpiazza.stakebanca.valPredefStake.ToLower)
+                                Dim valpredef As clValorePredefinito = m_strategiaMercato.ValoriPredefiniti.Find(Function(x) x.id = parpiazza.stakebanca.idStakePredef)
                                 If valpredef IsNot Nothing Then stake = valpredef.valoredec Else sintesi = My.Resources.RisorseBT.VP_Non_Trovato_STRTG : Return False
                             ElseIf parpiazza.stakebanca.tipostake = STRTG_tipoStake.formula Then
                                 stake = Math.Round(DecimalDaFormula(ValutaEspressione(mk.SostituisciVariabiliEspressione(parpiazza.stakebanca.formulaStake, Me))), 2)
@@ -219,13 +218,13 @@ Partial Public Class clsEsecutoreStrat
                                 Dim svalore As clBT_StoredValue = Nothing
                                 Select Case parpiazza.stakebanca.svStakeDove
                                     Case STRTG_SVDove.selezione
-                                        svalore = mk.BTRunner(iBTR).Runner_Stored_Values.Find(Function(x) x.StoredTipo = parpiazza.stakebanca.svStake)
+                                        svalore = mk.BTRunner(iBTR).Runner_Stored_Values.Find(Function(x) x.nome = parpiazza.stakebanca.svStakeNome)
                                     Case STRTG_SVDove.mercato
-                                        svalore = mk.MarketStoredValues.Find(Function(x) x.StoredTipo = parpiazza.stakebanca.svStake)
+                                        svalore = mk.MarketStoredValues.Find(Function(x) x.nome = parpiazza.stakebanca.svStakeNome)
                                     Case STRTG_SVDove.strategia
-                                        svalore = ValoriMemorizzatiStrategia.Find(Function(x) x.StoredTipo = parpiazza.stakebanca.svStake)
+                                        svalore = ValoriMemorizzatiStrategia.Find(Function(x) x.nome = parpiazza.stakebanca.svStakeNome)
                                     Case STRTG_SVDove.applicazione
-                                        svalore = ValoriMemorizzatiApplicazione.Find(Function(x) x.StoredTipo = parpiazza.stakebanca.svStake)
+                                        svalore = ValoriMemorizzatiApplicazione.Find(Function(x) x.nome = parpiazza.stakebanca.svStakeNome)
                                 End Select
                                 If svalore IsNot Nothing Then stake = svalore.valoredec
                             End If

@@ -212,7 +212,7 @@ Partial Public Class clsEsecutoreStrat
                         Else
                             '***** se VALORE PREDEFINITO
                             If parazione.tipostake = STRTG_tipoStake.valorepredefinito Then
-                                Dim vpp As clValorePredefinito = m_strategiaMercato.ValoriPredefiniti.Find(Function(vp As clValorePredefinito) vp.nome = parazione.valorepredfinitoStake)
+                                Dim vpp As clValorePredefinito = m_strategiaMercato.ValoriPredefiniti.Find(Function(vp As clValorePredefinito) vp.id = parazione.idStakePredef)
                                 If vpp IsNot Nothing Then
                                     stake = vpp.valoredec
                                 Else

@@ -338,16 +338,14 @@ Partial Public Class clsEsecutoreStrat
         End Try
     End Function
     ''' <summary>
-    ''' Zeroes both execution counters of the first rule in this strategy whose name matches
-    ''' exactly. An unknown name sets stopparegola and returns without the True result.
+    ''' Zeroes both execution counters of the rule in this strategy with the given id. An unknown
+    ''' id sets stopparegola and returns without the True result.
     ''' </summary>
     Private Function Azione_ResettaRegola(ByRef az As clAzione, ByRef stopparegola As Boolean, ByRef sintesi As String) As Boolean
         Try
 
             Dim mypar As clPA_ResettaEsecRegola = az.ParametriAz
-            ' The match is on the whole name, so a partial or differently trimmed name finds
-            ' nothing.
-            Dim reg As clRegola = m_strategiaMercato.regole.Find(Function(x) x.nome = mypar.nomeRegola)
+            Dim reg As clRegola = m_strategiaMercato.regole.Find(Function(x) x.id = mypar.idregola)
             If reg IsNot Nothing Then
                 reg.ESEC_NumeroEsecEffettive = 0
                 reg.ESEC_NumeroEsecEffettiveFalse = 0

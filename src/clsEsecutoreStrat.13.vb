@@ -13,7 +13,7 @@ Partial Public Class clsEsecutoreStrat
             ' Strategy and application values are looked up before the market is resolved, so
             ' AltroMercato has no effect on them.
             If par.MemSuStrategia Then
-                sv = ValoriMemorizzatiStrategia.Find(Function(x) (x.idGruppoVM = par.IdVM))
+                sv = ValoriMemorizzatiStrategia.Find(Function(x) (x.nome = par.nome))
                 If sv Is Nothing Then
                     addLogStrategia(My.Resources.RisorseBT.MSGERR_ValoreMemorizzato_NomeNonT, nomeregola)
                     stopparegola = True
@@ -21,7 +21,7 @@ Partial Public Class clsEsecutoreStrat
                 End If
                 Return Cond_ValoreMemorizzatoSV(Nothing, sv, par, sintesi)
             ElseIf par.MemSuApplicazione Then
-                sv = modMain.ValoriMemorizzatiApplicazione.Find(Function(x) (x.idGruppoVM = par.IdVM))
+                sv = modMain.ValoriMemorizzatiApplicazione.Find(Function(x) (x.nome = par.nome))
                 If sv Is Nothing Then
                     addLogStrategia(My.Resources.RisorseBT.MSGERR_ValoreMemorizzato_NomeNonT, nomeregola)
                     stopparegola = True
@@ -43,7 +43,7 @@ Partial Public Class clsEsecutoreStrat
             ' A market-level value is tested once. Otherwise the value is tested on each chosen
             ' runner.
             If par.valoredelmercato Then
-                sv = mercatoBT.MarketStoredValues.Find(Function(x) (x.idGruppoVM = par.IdVM))
+                sv = mercatoBT.MarketStoredValues.Find(Function(x) (x.nome = par.nome))
                 If sv Is Nothing Then
                     addLogStrategia(My.Resources.RisorseBT.MSGERR_ValoreMemorizzato_NomeNonT, nomeregola)
                     stopparegola = True
@@ -72,7 +72,7 @@ Partial Public Class clsEsecutoreStrat
                 For i As Integer = 1 To mercatoBT.numero_runners
                     'verifica delle condizioni impostate per ogni runner del mercato: le condizioni sono verificata per ogni runner
                     If par.sceltaSelezione = modStrategie.STRTG_tipoSelezione.Qualsiasi_VM Or selids.Contains(i) Then
-                        sv = mercatoBT.BTRunner(i).Runner_Stored_Values.Find(Function(x) (x.idGruppoVM = par.IdVM))
+                        sv = mercatoBT.BTRunner(i).Runner_Stored_Values.Find(Function(x) (x.nome = par.nome))
                         ' Runners without this stored value are skipped and do not fail the check.
                         If sv IsNot Nothing Then
                             Dim sint As String = ""

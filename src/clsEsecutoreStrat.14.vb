@@ -44,7 +44,7 @@ Partial Public Class clsEsecutoreStrat
                 valprevisto = pc.RiferimentoDec
             ElseIf pc.RiferimentoInt2 = 1 Then
                 'verificare valore predefinito
-                Dim vp = m_strategiaMercato.ValoriPredefiniti.Find(Function(x) x.variabilenome = pc.RiferimentoFormula)
+                Dim vp = m_strategiaMercato.ValoriPredefiniti.Find(Function(x) x.id = pc.idrif)
                 If Not (vp Is Nothing) Then
                     valprevisto = vp.valoredec
                 Else
@@ -236,7 +236,7 @@ Partial Public Class clsEsecutoreStrat
                 valprevisto = pc.RiferimentoDec
             ElseIf pc.RiferimentoInt2 = 1 Then
                 'verificare valore predefinito
-                Dim vp = m_strategiaMercato.ValoriPredefiniti.Find(Function(x) x.variabilenome = pc.RiferimentoFormula)
+                Dim vp = m_strategiaMercato.ValoriPredefiniti.Find(Function(x) x.id = pc.idrif)
                 If Not (vp Is Nothing) Then
                     valprevisto = vp.valoredec
                 Else

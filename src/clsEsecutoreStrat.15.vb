@@ -34,9 +34,8 @@ Partial Public Class clsEsecutoreStrat
                 rif = p.RiferimentoDec
             ElseIf p.RiferimentoInt2 = 1 Then
                 Dim vp As modStrategie.clValorePredefinito
-                ' The predefined value is matched by reference, not by value.
-                ' p.RiferimentoCostante must be the same object held in ValoriPredefiniti.
-                vp = m_strategiaMercato.ValoriPredefiniti.Find(Function(ByVal val As modStrategie.clValorePredefinito) val Is p.RiferimentoCostante)
+                ' The predefined value is matched by its id, held in p.idrif.
+                vp = m_strategiaMercato.ValoriPredefiniti.Find(Function(ByVal val As modStrategie.clValorePredefinito) val.id = p.idrif)
                 If Not vp Is Nothing Then
                     rif = vp.valoredec
                 Else

@@ -288,8 +288,8 @@ Partial Public Class clsEsecutoreStrat
             ElseIf avm.tipostake = STRTG_tipoStake.percsaldo Then
                 stk = Math.Round((avm.valorestake / 100) * GLOB_AccountSaldo, 2)
             ElseIf avm.tipostake = STRTG_tipoStake.valorepredefinito Then
-                ' Like matches the name as a wildcard pattern; the first matching entry wins.
-                Dim vp As clValorePredefinito = m_strategiaMercato.ValoriPredefiniti.Find(Function(x) x.nome Like avm.valorepredefinito)
+                ' The predefined value is matched by its id.
+                Dim vp As clValorePredefinito = m_strategiaMercato.ValoriPredefiniti.Find(Function(x) x.id = avm.idStakePredef)
                 If vp IsNot Nothing Then
                     stk = vp.valoredec
                 Else

@@ -72,23 +72,23 @@ Partial Public Class clsEsecutoreStrat
 
                         Case modStrategie.STRTG_tipoQuotaScommessa.ValorePredefinito
                             Dim vpre As modStrategie.clValorePredefinito
-                            vpre = m_strategiaMercato.ValoriPredefiniti.Find(Function(x) x.ID = par.valorepredefinito_1)
+                            vpre = m_strategiaMercato.ValoriPredefiniti.Find(Function(x) x.ID = par.idQuotaPredef_1)
                             quota_min = (vpre?.valoredec)
 
                         Case modStrategie.STRTG_tipoQuotaScommessa.ValoreMemorizzato
                             Dim spre As modStrategie.clBT_StoredValue = Nothing
                             Select Case par.svDove_1
                                 Case modStrategie.STRTG_SVDove.selezione
-                                    spre = mercatoCalcQuote.BTRunner(idrunner).Runner_Stored_Values.Find(Function(x) x.ID = par.valorememorizzato_1)
+                                    spre = mercatoCalcQuote.BTRunner(idrunner).Runner_Stored_Values.Find(Function(x) x.nome = par.svNome_1)
 
                                 Case modStrategie.STRTG_SVDove.mercato
-                                    spre = mercatoCalcQuote.MarketStoredValues.Find(Function(x) x.ID = par.valorememorizzato_1)
+                                    spre = mercatoCalcQuote.MarketStoredValues.Find(Function(x) x.nome = par.svNome_1)
 
                                 Case modStrategie.STRTG_SVDove.strategia
-                                    spre = ValoriMemorizzatiStrategia.Find(Function(x) x.ID = par.valorememorizzato_1)
+                                    spre = ValoriMemorizzatiStrategia.Find(Function(x) x.nome = par.svNome_1)
 
                                 Case modStrategie.STRTG_SVDove.applicazione
-                                    spre = modMain.ValoriMemorizzatiApplicazione.Find(Function(x) x.ID = par.valorememorizzato_1)
+                                    spre = modMain.ValoriMemorizzatiApplicazione.Find(Function(x) x.nome = par.svNome_1)
 
                             End Select
                             ' If no stored value has this ID in the chosen scope, List.Find
@@ -187,23 +187,23 @@ Partial Public Class clsEsecutoreStrat
 
                         Case modStrategie.STRTG_tipoQuotaScommessa.ValorePredefinito
                             Dim vpre As modStrategie.clValorePredefinito
-                            vpre = m_strategiaMercato.ValoriPredefiniti.Find(Function(x) x.ID = par.valorepredefinito_2)
+                            vpre = m_strategiaMercato.ValoriPredefiniti.Find(Function(x) x.ID = par.idQuotaPredef_2)
                             quota_max = (vpre?.valoredec)
 
                         Case modStrategie.STRTG_tipoQuotaScommessa.ValoreMemorizzato
                             Dim spre As modStrategie.clBT_StoredValue = Nothing
                             Select Case par.svDove_2
                                 Case modStrategie.STRTG_SVDove.selezione
-                                    spre = mercatoCalcQuote.BTRunner(idrunner).Runner_Stored_Values.Find(Function(x) x.ID = par.valorememorizzato_2)
+                                    spre = mercatoCalcQuote.BTRunner(idrunner).Runner_Stored_Values.Find(Function(x) x.nome = par.svNome_2)
 
                                 Case modStrategie.STRTG_SVDove.mercato
-                                    spre = mercatoCalcQuote.MarketStoredValues.Find(Function(x) x.ID = par.valorememorizzato_2)
+                                    spre = mercatoCalcQuote.MarketStoredValues.Find(Function(x) x.nome = par.svNome_2)
 
                                 Case modStrategie.STRTG_SVDove.strategia
-                                    spre = ValoriMemorizzatiStrategia.Find(Function(x) x.ID = par.valorememorizzato_2)
+                                    spre = ValoriMemorizzatiStrategia.Find(Function(x) x.nome = par.svNome_2)
 
                                 Case modStrategie.STRTG_SVDove.applicazione
-                                    spre = modMain.ValoriMemorizzatiApplicazione.Find(Function(x) x.ID = par.valorememorizzato_2)
+                                    spre = modMain.ValoriMemorizzatiApplicazione.Find(Function(x) x.nome = par.svNome_2)
 
                             End Select
                             ' A missing stored value leaves quota_max unchanged, which for

@@ -70,19 +70,19 @@ Partial Public Class clsEsecutoreStrat
                     Case STRTG_tipoQuotaScommessa.QuotaMediaScBanca
                         quota_min = mercatoCalcQuote.GetPrezzoDiCaricoBanca(idrunner)
                     Case STRTG_tipoQuotaScommessa.ValorePredefinito
-                        Dim vPreDec = m_strategiaMercato.ValoriPredefiniti.Find(Function(x) x.NomeVariabile = par.varvalpredefQuota_1)
+                        Dim vPreDec = m_strategiaMercato.ValoriPredefiniti.Find(Function(x) x.id = par.idQuotaPredef_1)
                         quota_min = vPreDec?.valoredec
                     Case STRTG_tipoQuotaScommessa.ValoreMemorizzato
                         Dim vMemDbl As clBT_StoredValue = Nothing
                         Select Case par.svDove_1
                             Case STRTG_SVDove.selezione
-                                vMemDbl = mercatoCalcQuote.BTRunner(idrunner).Runner_Stored_Values.Find(Function(x) x.NomeVariabile = par.varvalmemQuota_1)
+                                vMemDbl = mercatoCalcQuote.BTRunner(idrunner).Runner_Stored_Values.Find(Function(x) x.nome = par.svNome_1)
                             Case STRTG_SVDove.mercato
-                                vMemDbl = mercatoCalcQuote.MarketStoredValues.Find(Function(x) x.NomeVariabile = par.varvalmemQuota_1)
+                                vMemDbl = mercatoCalcQuote.MarketStoredValues.Find(Function(x) x.nome = par.svNome_1)
                             Case STRTG_SVDove.strategia
-                                vMemDbl = ValoriMemorizzatiStrategia.Find(Function(x) x.NomeVariabile = par.varvalmemQuota_1)
+                                vMemDbl = ValoriMemorizzatiStrategia.Find(Function(x) x.nome = par.svNome_1)
                             Case STRTG_SVDove.applicazione
-                                vMemDbl = ValoriMemorizzatiApplicazione.Find(Function(x) x.NomeVariabile = par.varvalmemQuota_1)
+                                vMemDbl = ValoriMemorizzatiApplicazione.Find(Function(x) x.nome = par.svNome_1)
                         End Select
                         ' When the named stored value is not found, quota_min is left untouched
                         ' and keeps whatever value the caller passed in by reference.
@@ -154,19 +154,19 @@ Partial Public Class clsEsecutoreStrat
                     Case STRTG_tipoQuotaScommessa.QuotaMediaScBanca
                         quota_max = mercatoCalcQuote.GetPrezzoDiCaricoBanca(idrunner)
                     Case STRTG_tipoQuotaScommessa.ValorePredefinito
-                        Dim vPreDec = m_strategiaMercato.ValoriPredefiniti.Find(Function(x) x.NomeVariabile = par.varvalpredefQuota_2)
+                        Dim vPreDec = m_strategiaMercato.ValoriPredefiniti.Find(Function(x) x.id = par.idQuotaPredef_2)
                         quota_max = vPreDec?.valoredec
                     Case STRTG_tipoQuotaScommessa.ValoreMemorizzato
                         Dim vMemDbl As clBT_StoredValue = Nothing
                         Select Case par.svDove_2
                             Case STRTG_SVDove.selezione
-                                vMemDbl = mercatoCalcQuote.BTRunner(idrunner).Runner_Stored_Values.Find(Function(x) x.NomeVariabile = par.varvalmemQuota_2)
+                                vMemDbl = mercatoCalcQuote.BTRunner(idrunner).Runner_Stored_Values.Find(Function(x) x.nome = par.svNome_2)
                             Case STRTG_SVDove.mercato
-                                vMemDbl = mercatoCalcQuote.MarketStoredValues.Find(Function(x) x.NomeVariabile = par.varvalmemQuota_2)
+                                vMemDbl = mercatoCalcQuote.MarketStoredValues.Find(Function(x) x.nome = par.svNome_2)
                             Case STRTG_SVDove.strategia
-                                vMemDbl = ValoriMemorizzatiStrategia.Find(Function(x) x.NomeVariabile = par.varvalmemQuota_2)
+                                vMemDbl = ValoriMemorizzatiStrategia.Find(Function(x) x.nome = par.svNome_2)
                             Case STRTG_SVDove.applicazione
-                                vMemDbl = ValoriMemorizzatiApplicazione.Find(Function(x) x.NomeVariabile = par.varvalmemQuota_2)
+                                vMemDbl = ValoriMemorizzatiApplicazione.Find(Function(x) x.nome = par.svNome_2)
                         End Select
                         ' As with quota_min, a missing stored value leaves quota_max at the
                         ' caller's incoming value.

@@ -277,8 +277,8 @@ Partial Public Class clsEsecutoreStrat
     Private Function Azione_SospendiRegola(ByRef az As modStrategie.clAzione, ByRef stopparegola As Boolean, ByRef sintesi As String) As Boolean
         Try
             Dim PAR As modStrategie.clPA_SospendiRegola = az.ParametriAz
-            ' Lookup is by GUID text and only among this strategy's rules.
-            Dim regctrl As modStrategie.clRegola = Me.m_strategiaMercato.regole.Find(Function(x) x.guid.ToString = PAR.GUID_regola)
+            ' Lookup is by rule id and only among this strategy's rules.
+            Dim regctrl As modStrategie.clRegola = Me.m_strategiaMercato.regole.Find(Function(x) x.id = PAR.idregola)
             If regctrl IsNot Nothing Then
                 ' Each call replaces the deadline instead of extending it. For example, pausa_ms
                 ' 1500 sets the deadline 1.5 s from now and the summary shows 1.5, formatted by
@@ -301,8 +301,8 @@ Partial Public Class clsEsecutoreStrat
     Private Function Azione_AttivaDisattivaRegola(ByRef az As modStrategie.clAzione, ByRef stopparegola As Boolean, ByRef sintesi As String) As Boolean
         Try
             Dim PAR As modStrategie.clPA_ResettaEsecRegola = az.ParametriAz
-            ' Same GUID lookup as the pause action; a missing rule stops the calling rule.
-            Dim regctrl As modStrategie.clRegola = Me.m_strategiaMercato.regole.Find(Function(x) x.guid.ToString = PAR.GUID_regola)
+            ' Same id lookup as the pause action; a missing rule stops the calling rule.
+            Dim regctrl As modStrategie.clRegola = Me.m_strategiaMercato.regole.Find(Function(x) x.id = PAR.idregola)
             If regctrl IsNot Nothing Then
                 ' Switches the rule on or off by PAR.stato, unlike the pause action, which sets no
                 ' deadline.

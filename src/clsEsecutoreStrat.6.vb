@@ -73,7 +73,7 @@ Partial Public Class clsEsecutoreStrat
                 ElseIf axp.tipostake = modStrategie.STRTG_tipoStake.percsaldo Then
                     stake = Math.Round((axp.stake / 100) * GLOB_AccountSaldo, 2)
                 ElseIf axp.tipostake = modStrategie.STRTG_tipoStake.valorepredefinito Then
-                    Dim vp = m_strategiaMercato.ValoriPredefiniti.Find(Function(v As modStrategie.clValorePredefinito) v.id = axp.idvpVar_stake)
+                    Dim vp = m_strategiaMercato.ValoriPredefiniti.Find(Function(v As modStrategie.clValorePredefinito) v.id = axp.idStakePredef)
                     If vp IsNot Nothing Then
                         stake = vp.valoredec
                     Else
@@ -94,13 +94,13 @@ Partial Public Class clsEsecutoreStrat
                     Dim sv As modStrategie.clBT_StoredValue = Nothing
                     Select Case axp.svStakeDove
                         Case modStrategie.STRTG_SVDove.selezione
-                            sv = cmercato.BTRunner(idselez).Runner_Stored_Values.Find(Function(s) s.id = axp.svStakeId)
+                            sv = cmercato.BTRunner(idselez).Runner_Stored_Values.Find(Function(s) s.nome = axp.svStakeNome)
                         Case modStrategie.STRTG_SVDove.mercato
-                            sv = cmercato.MarketStoredValues.Find(Function(s) s.id = axp.svStakeId)
+                            sv = cmercato.MarketStoredValues.Find(Function(s) s.nome = axp.svStakeNome)
                         Case modStrategie.STRTG_SVDove.strategia
-                            sv = ValoriMemorizzatiStrategia.Find(Function(s) s.id = axp.svStakeId)
+                            sv = ValoriMemorizzatiStrategia.Find(Function(s) s.nome = axp.svStakeNome)
                         Case modStrategie.STRTG_SVDove.applicazione
-                            sv = ValoriMemorizzatiApplicazione.Find(Function(s) s.id = axp.svStakeId)
+                            sv = ValoriMemorizzatiApplicazione.Find(Function(s) s.nome = axp.svStakeNome)
                     End Select
                     ' When no stored value matches, stake is not assigned here.
                     If sv IsNot Nothing Then stake = sv.valoredec
@@ -234,7 +234,7 @@ Partial Public Class clsEsecutoreStrat
                 ' silently skipped.
                 Case modStrategie.STRTG_tipoQuotaScommessa.ValorePredefinito
                     'prende il valore della strategia del mercato 
-                    Dim vp = m_strategiaMercato.ValoriPredefiniti.Find(Function(v As modStrategie.clValorePredefinito) v.id = par.idvpVar_Qa)
+                    Dim vp = m_strategiaMercato.ValoriPredefiniti.Find(Function(v As modStrategie.clValorePredefinito) v.id = par.idQuotaPredef_A)
                     If vp IsNot Nothing Then
                         quotaAttiva = vp.valoredec
                     Else
@@ -245,13 +245,13 @@ Partial Public Class clsEsecutoreStrat
                     Dim sv As modStrategie.clBT_StoredValue = Nothing
                     Select Case par.svDove_A
                         Case modStrategie.STRTG_SVDove.selezione
-                            sv = mercatoCalcQuote.BTRunner(idrunner).Runner_Stored_Values.Find(Function(s) s.id = par.svId_A)
+                            sv = mercatoCalcQuote.BTRunner(idrunner).Runner_Stored_Values.Find(Function(s) s.nome = par.svNome_A)
                         Case modStrategie.STRTG_SVDove.mercato
-                            sv = mercatoCalcQuote.MarketStoredValues.Find(Function(s) s.id = par.svId_A)
+                            sv = mercatoCalcQuote.MarketStoredValues.Find(Function(s) s.nome = par.svNome_A)
                         Case modStrategie.STRTG_SVDove.strategia
-                            sv = ValoriMemorizzatiStrategia.Find(Function(s) s.id = par.svId_A)
+                            sv = ValoriMemorizzatiStrategia.Find(Function(s) s.nome = par.svNome_A)
                         Case modStrategie.STRTG_SVDove.applicazione
-                            sv = ValoriMemorizzatiApplicazione.Find(Function(s) s.id = par.svId_A)
+                            sv = ValoriMemorizzatiApplicazione.Find(Function(s) s.nome = par.svNome_A)
                     End Select
                     ' Odds read valoreodd from a stored value, while the stake reads valoredec.
                     If sv IsNot Nothing Then quotaAttiva = sv.valoreodd
@@ -322,7 +322,7 @@ Partial Public Class clsEsecutoreStrat
                     quotapiazza = mercatoCalcQuote.GetPrezzoDiCaricoBanca(idrunner)
                 Case modStrategie.STRTG_tipoQuotaScommessa.ValorePredefinito
                     'prende il valore della strategia del mercato 
-                    Dim vp = m_strategiaMercato.ValoriPredefiniti.Find(Function(v As modStrategie.clValorePredefinito) v.id = par.idvpVar_Qp)
+                    Dim vp = m_strategiaMercato.ValoriPredefiniti.Find(Function(v As modStrategie.clValorePredefinito) v.id = par.idQuotaPredef_P)
                     If vp IsNot Nothing Then
                         quotapiazza = vp.valoredec
                     Else
@@ -334,13 +334,13 @@ Partial Public Class clsEsecutoreStrat
                     Dim sv As modStrategie.clBT_StoredValue = Nothing
                     Select Case par.svDove_P
                         Case modStrategie.STRTG_SVDove.selezione
-                            sv = mercatoCalcQuote.BTRunner(idrunner).Runner_Stored_Values.Find(Function(s) s.id = par.svId_P)
+                            sv = mercatoCalcQuote.BTRunner(idrunner).Runner_Stored_Values.Find(Function(s) s.nome = par.svNome_P)
                         Case modStrategie.STRTG_SVDove.mercato
-                            sv = mercatoCalcQuote.MarketStoredValues.Find(Function(s) s.id = par.svId_P)
+                            sv = mercatoCalcQuote.MarketStoredValues.Find(Function(s) s.nome = par.svNome_P)
                         Case modStrategie.STRTG_SVDove.strategia
-                            sv = ValoriMemorizzatiStrategia.Find(Function(s) s.id = par.svId_P)
+                            sv = ValoriMemorizzatiStrategia.Find(Function(s) s.nome = par.svNome_P)
                         Case modStrategie.STRTG_SVDove.applicazione
-                            sv = ValoriMemorizzatiApplicazione.Find(Function(s) s.id = par.svId_P)
+                            sv = ValoriMemorizzatiApplicazione.Find(Function(s) s.nome = par.svNome_P)
                     End Select
                     If sv IsNot Nothing Then quotapiazza = sv.valoreodd
             End Select

@@ -56,9 +56,9 @@ Partial Public Class clsEsecutoreStrat
                             quota_min = mercatoCalcQuote.GetPrezzoDiCaricoBanca(idrunner)
                         Case STRTG_tipoQuotaScommessa.ValorePredefinito
                             Dim vp As clValorePredefinito
-                            ' Preset values are matched by name. If none is found, the method
+                            ' Preset values are matched by id. If none is found, the method
                             ' stops and no maximum is worked out.
-                            vp = m_strategiaMercato.ValoriPredefiniti.Find(Function(x) x.nome = par.vdp)
+                            vp = m_strategiaMercato.ValoriPredefiniti.Find(Function(x) x.id = par.idQuotaPredef_1)
                             If vp IsNot Nothing Then
                                 quota_min = vp.valoredec
                             Else
@@ -71,13 +71,13 @@ Partial Public Class clsEsecutoreStrat
                             ' treated like a key that was not found.
                             Select Case par.svDove_1
                                 Case STRTG_SVDove.selezione
-                                    sv = mercatoCalcQuote.BTRunner.Item(idrunner).Runner_Stored_Values.Find(Function(x) x.chiave = par.id_chiaveSV)
+                                    sv = mercatoCalcQuote.BTRunner.Item(idrunner).Runner_Stored_Values.Find(Function(x) x.nome = par.svNome_1)
                                 Case STRTG_SVDove.mercato
-                                    sv = mercatoCalcQuote.MarketStoredValues.Find(Function(x) x.chiave = par.id_chiaveSV)
+                                    sv = mercatoCalcQuote.MarketStoredValues.Find(Function(x) x.nome = par.svNome_1)
                                 Case STRTG_SVDove.strategia
-                                    sv = ValoriMemorizzatiStrategia.Find(Function(x) x.chiave = par.id_chiaveSV)
+                                    sv = ValoriMemorizzatiStrategia.Find(Function(x) x.nome = par.svNome_1)
                                 Case STRTG_SVDove.applicazione
-                                    sv = ValoriMemorizzatiApplicazione.Find(Function(x) x.chiave = par.id_chiaveSV)
+                                    sv = ValoriMemorizzatiApplicazione.Find(Function(x) x.nome = par.svNome_1)
                             End Select
                             ' A stored value that is not found gives no error, and quota_min stays
                             ' unchanged.
@@ -152,7 +152,7 @@ Partial Public Class clsEsecutoreStrat
                             quota_max = mercatoCalcQuote.GetPrezzoDiCaricoBanca(idrunner)
                         Case STRTG_tipoQuotaScommessa.ValorePredefinito
                             Dim vp As clValorePredefinito
-                            vp = m_strategiaMercato.ValoriPredefiniti.Find(Function(x) x.nome = par.vdp2)
+                            vp = m_strategiaMercato.ValoriPredefiniti.Find(Function(x) x.id = par.idQuotaPredef_2)
                             If vp IsNot Nothing Then
                                 quota_max = vp.valoredec
                             Else
@@ -165,13 +165,13 @@ Partial Public Class clsEsecutoreStrat
                             Dim sv As clBT_StoredValue = Nothing
                             Select Case par.svDove_2
                                 Case STRTG_SVDove.selezione
-                                    sv = mercatoCalcQuote.BTRunner.Item(idrunner).Runner_Stored_Values.Find(Function(x) x.chiave = par.id_chiaveSV2)
+                                    sv = mercatoCalcQuote.BTRunner.Item(idrunner).Runner_Stored_Values.Find(Function(x) x.nome = par.svNome_2)
                                 Case STRTG_SVDove.mercato
-                                    sv = mercatoCalcQuote.MarketStoredValues.Find(Function(x) x.chiave = par.id_chiaveSV2)
+                                    sv = mercatoCalcQuote.MarketStoredValues.Find(Function(x) x.nome = par.svNome_2)
                                 Case STRTG_SVDove.strategia
-                                    sv = ValoriMemorizzatiStrategia.Find(Function(x) x.chiave = par.id_chiaveSV2)
+                                    sv = ValoriMemorizzatiStrategia.Find(Function(x) x.nome = par.svNome_2)
                                 Case STRTG_SVDove.applicazione
-                                    sv = ValoriMemorizzatiApplicazione.Find(Function(x) x.chiave = par.id_chiaveSV2)
+                                    sv = ValoriMemorizzatiApplicazione.Find(Function(x) x.nome = par.svNome_2)
                             End Select
                             If sv IsNot Nothing Then
                                 quota_max = sv.valoreodd

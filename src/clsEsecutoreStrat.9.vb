@@ -79,13 +79,13 @@ Partial Public Class clsEsecutoreStrat
                     Dim sv As clBT_StoredValue = Nothing
                     Select Case par.svDove
 
-                        Case clBT_StoredValue.SvDove.sp_runner
+                        Case STRTG_SVDove.selezione
                             sv = mercatoBT.BTRunner(id_BTrunner).Runner_Stored_Values.Find(Function(o As clBT_StoredValue) o.Nome = par.svDoveNome)
-                        Case clBT_StoredValue.SvDove.sp_mercato
+                        Case STRTG_SVDove.mercato
                             sv = mercatoBT.MarketStoredValues.Find(Function(o As clBT_StoredValue) o.Nome = par.svDoveNome)
-                        Case clBT_StoredValue.SvDove.sp_strategia
+                        Case STRTG_SVDove.strategia
                             sv = ValoriMemorizzatiStrategia.Find(Function(o As clBT_StoredValue) o.Nome = par.svDoveNome)
-                        Case clBT_StoredValue.SvDove.sp_applicazione
+                        Case STRTG_SVDove.applicazione
                             sv = ValoriMemorizzatiApplicazione.Find(Function(o As clBT_StoredValue) o.Nome = par.svDoveNome)
                     End Select
                     ' If the stored value is not found, the result stays at the default 0 and

@@ -414,7 +414,7 @@ Partial Public Class clsEsecutoreStrat
             Dim cpel As clPC_RiferimentoValore = co.ParametriCond
 
             ' Cerca la regola da valutare
-            Dim regola As clRegola = Me.m_strategiaMercato.regole.Find(Function(x) x.nome = cpel.RiferimentoStr)
+            Dim regola As clRegola = Me.m_strategiaMercato.regole.Find(Function(x) x.id = cpel.idrif)
 
             If Not regola Is Nothing Then ' Se trova la regola la valuta 
 

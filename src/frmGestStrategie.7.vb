@@ -73,9 +73,9 @@ Partial Public Class frmGestStrategie
             frmecc.RangeQuoteLiq.cmbQuotaVP2.Items.Add("<" & My.Resources.RisorseBT.Selezionare & ">")
             frmecc.RangeQuoteConta.cmbQuotaVP1.Items.Add("<" & My.Resources.RisorseBT.Selezionare & ">")
             frmecc.RangeQuoteConta.cmbQuotaVP2.Items.Add("<" & My.Resources.RisorseBT.Selezionare & ">")
-            ' Only decimal-type predefined values go into these seven combos. Their ids are kept
+            ' Only Quota-type predefined values go into these seven combos. Their ids are kept
             ' in listaIDvalpred, in the same order as the combo items.
-            For Each vpred As clValorePredefinito In GESTSTRTG_strategia.ValoriPredefiniti.FindAll(Function(x) x.TipoValore = STRTG_TipoStoredValue.tipo_decimal)
+            For Each vpred As clValorePredefinito In GESTSTRTG_strategia.ValoriPredefiniti.FindAll(Function(x) x.tipo = STRTG_tipoValorePredef.Quota)
 
                 frmecc.CtlbtRefValue1.cmbValorePredef.Items.Add(vpred.nome & " | " & vpred.valoredec)
                 frmecc.RangeQuoteVol.cmbQuotaVP1.Items.Add(vpred.nome & " | " & vpred.valoredec)
@@ -103,10 +103,10 @@ Partial Public Class frmGestStrategie
             frmecc.CtlbtRefValuePL_Pot.cmbValorePredef.Items.Add("<" & My.Resources.RisorseBT.Selezionare & ">")
             frmecc.CtlbtRefValueValSc.cmbValorePredef.Items.Add("<" & My.Resources.RisorseBT.Selezionare & ">")
 
-            ' Odd-type predefined values feed the cashout, profit/loss and traded-value reference
+            ' Stake-type predefined values feed the cashout, profit/loss and traded-value reference
             ' controls. Their ids go into the separate listaIDvalpred2, which those three cases
             ' index instead of listaIDvalpred.
-            For Each vpred As clValorePredefinito In GESTSTRTG_strategia.ValoriPredefiniti.FindAll(Function(x) x.TipoValore = STRTG_TipoStoredValue.tipo_odd)
+            For Each vpred As clValorePredefinito In GESTSTRTG_strategia.ValoriPredefiniti.FindAll(Function(x) x.tipo = STRTG_tipoValorePredef.Stake)
                 frmecc.CtlbtRefValueCO.cmbValorePredef.Items.Add(vpred.nome & " | " & vpred.valoredec)
                 frmecc.CtlbtRefValuePL_Pot.cmbValorePredef.Items.Add(vpred.nome & " | " & vpred.valoredec)
                 frmecc.CtlbtRefValueValSc.cmbValorePredef.Items.Add(vpred.nome & " | " & vpred.valoredec)
@@ -177,7 +177,7 @@ Partial Public Class frmGestStrategie
                                     Exit For
                                 End If
                             Next
-                            ' If the stored id is no longer among the decimal-type predefined
+                            ' If the stored id is no longer among the Quota-type predefined
                             ' values, the placeholder stays selected. Saving without choosing an
                             ' entry then fails at the index lookup.
                             If Not trovato Then frmecc.CtlbtRefValue1.cmbValorePredef.SelectedIndex = 0
@@ -461,7 +461,7 @@ Partial Public Class frmGestStrategie
                         ElseIf rv.RiferimentoInt2 = 1 Then
                             Dim trovato As Boolean
                             For iik As Integer = 0 To listaIDvalpred2.Count - 1
-                                ' Predefined references for cashout are odd-type values, so the id
+                                ' Predefined references for cashout are Stake-type values, so the id
                                 ' is looked up in listaIDvalpred2 and read from idrif.
                                 If listaIDvalpred2(iik) = rv.idrif Then
                                     frmecc.CtlbtRefValueCO.cmbValorePredef.SelectedIndex = iik + 1
@@ -667,7 +667,7 @@ Partial Public Class frmGestStrategie
                         frmecc.CtlbtRefValuePL_Pot.rbFormula.Checked = (rv.RiferimentoInt2 = 2)
                         ' Only the field that matches RiferimentoInt2 is loaded. For fixed values
                         ' the amount comes from RiferimentoDec, and for predefined ones the
-                        ' odd-type id comes from idrif.
+                        ' Stake-type id comes from idrif.
                         If rv.RiferimentoInt2 = 0 Then
                             frmecc.CtlbtRefValuePL_Pot.NUD_ValoreRiferimento.Value = rv.RiferimentoDec
                         ElseIf rv.RiferimentoInt2 = 1 Then
@@ -1745,7 +1745,7 @@ Partial Public Class frmGestStrategie
                             rv.RiferimentoDec = frmecc.CtlbtRefValueCO.NUD_ValoreRiferimento.Value
                         ElseIf frmecc.CtlbtRefValueCO.rbValorePredefinito.Checked Then
                             rv.RiferimentoInt2 = 1
-                            ' The cashout predefined reference comes from the odd-type list, so
+                            ' The cashout predefined reference comes from the Stake-type list, so
                             ' listaIDvalpred2 is indexed and the id goes into idrif.
                             rv.idrif = listaIDvalpred2(frmecc.CtlbtRefValueCO.cmbValorePredef.SelectedIndex - 1)
                         ElseIf frmecc.CtlbtRefValueCO.rbFormula.Checked Then

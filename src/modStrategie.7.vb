@@ -24,7 +24,7 @@ Public Module modStrategie
             End If
         End Sub
         Public Function getRegolaById(ByVal idregola As String) As clRegola
-            Return regole.Find(Function(x) x.idRegola = idregola)
+            Return regole.Find(Function(x) x.id = idregola)
         End Function
         ''' <param name="chiedipw">Indica se la routine può richiedere la pw nel caso di stato non definibile</param>
         Public Function PWprotected(ByVal chiedipw As Boolean) As STRTG_protectionStatus
@@ -144,7 +144,7 @@ Public Module modStrategie
         Private Function RicercaRicorsivaCondInNodoCond(ByVal idcond As String, ByRef nodo As clNodoCondizioni) As clCondizione
             Try
                 'ricerca in nodo
-                Dim temp As clCondizione = nodo.condizioni.Find(Function(x) x.idcondizione = idcond)
+                Dim temp As clCondizione = nodo.condizioni.Find(Function(x) x.id = idcond)
                 If temp Is Nothing = False Then Return temp
 
                 'ricerca nei nodi interni
