@@ -284,7 +284,7 @@ Partial Public Module ModApiBetfair
                     ' Loop over a copy because removing items from lmc while enumerating lmc
                     ' itself would throw InvalidOperationException.
                     For Each mt As MarketCatalogue In lmc.ToList
-                        Dim alertsegnali As modSegnali.cl_Segnale = modSegnali.GLOB_GestoreSegnali.getListaSegnali.Find(Function(x) x.ID_Mercato = mt.marketId)
+                        Dim alertsegnali As modSegnali.cl_Segnale = modSegnali.GLOB_GestoreSegnali.getListaSegnali.Find(Function(x) x.marketID = mt.marketId)
                         If alertsegnali Is Nothing Then 'qui dentro ci arriva los mercato senza segnali
                             lmc.Remove(mt)
                         End If

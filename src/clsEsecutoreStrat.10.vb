@@ -62,9 +62,9 @@ Partial Public Class clsEsecutoreStrat
             'Scorri tutti i segnali
             With GLOB_GestoreSegnali
 
-                ' Only signals with Used = False are read here, and this action never marks them
-                ' as used.
-                For Each sgn As cl_Segnale In .getListaSegnali.FindAll(Function(x) x.Used = False)
+                ' Only signals with no bet yet (empty betID) are read here. The betID is written
+                ' when the order placed from the signal is confirmed.
+                For Each sgn As cl_Segnale In .getListaSegnali.FindAll(Function(x) x.betID = "")
 
                     ' The same setting is read again for every signal.
                     Dim MODULASTAKEXQUOTA As Boolean = parpiazza.modulastakepoints

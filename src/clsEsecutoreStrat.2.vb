@@ -366,7 +366,7 @@ Partial Public Class clsEsecutoreStrat
                 ' Multi-line text becomes one entry per line, each with the same rule name. Only
                 ' the full CR+LF pair splits, so a lone LF stays inside one entry.
                 If testo.Contains(vbCrLf) Then
-                    Dim ss = testo.Split(vbCrLf, StringSplitOptions.None)
+                    Dim ss = testo.Split({vbCrLf}, StringSplitOptions.None)
                     For Each s In ss
                         ' Empty pieces are skipped here. Whitespace-only pieces recurse and are
                         ' then dropped by the check above.

@@ -23,7 +23,7 @@ Partial Class ctlStakeSelector
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         cmbTipoStake = New ComboBox()
-        txtNomeSVStake = New TextBox()
+        txtNomeSVStake = New ctlTextBoxSuggerimento()
         cmbStakeVP = New ComboBox()
         cmbStake = New ComboBox()
         CmbSVDoveStake = New ComboBox()
@@ -125,7 +125,7 @@ Partial Class ctlStakeSelector
     End Sub
 
     Friend WithEvents cmbTipoStake As ComboBox
-    Friend WithEvents txtNomeSVStake As TextBox
+    Friend WithEvents txtNomeSVStake As ctlTextBoxSuggerimento
     Friend WithEvents cmbStakeVP As ComboBox
     Friend WithEvents cmbStake As ComboBox
     Friend WithEvents CmbSVDoveStake As ComboBox

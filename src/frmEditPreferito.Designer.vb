@@ -25,7 +25,7 @@ Partial Class frmEditPreferito
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmEditPreferito))
         Me.BtnAnnulla = New System.Windows.Forms.Button()
         Me.BtnOk = New System.Windows.Forms.Button()
-        Me.txtNota = New System.Windows.Forms.TextBox()
+        Me.txtNota = New ctlTextBoxSuggerimento()
         Me.chkPromemoria = New System.Windows.Forms.CheckBox()
         Me.NUD_Secondi = New System.Windows.Forms.NumericUpDown()
         Me.Label1 = New System.Windows.Forms.Label()
@@ -95,7 +95,7 @@ Partial Class frmEditPreferito
 
     Friend WithEvents BtnAnnulla As Button
     Friend WithEvents BtnOk As Button
-    Friend WithEvents txtNota As TextBox
+    Friend WithEvents txtNota As ctlTextBoxSuggerimento
     Friend WithEvents chkPromemoria As CheckBox
     Friend WithEvents NUD_Secondi As NumericUpDown
     Friend WithEvents Label1 As Label

@@ -45,8 +45,7 @@ Partial Public Class frmEventi
 
             If key = "" Then Exit Sub
             If lista.Groups(key) Is Nothing Then
-                Dim grp As New ListViewGroup(key, headertext) _
-                    With {.CollapsedState = ListViewGroupCollapsedState.Expanded}
+                Dim grp As New ListViewGroup(key, headertext)
                 ' The default date means "no date". The group then sorts by its header text, so
                 ' dated and undated groups should not be mixed in one list.
                 If datainizio <> #12:00:00 AM# Then

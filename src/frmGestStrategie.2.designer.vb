@@ -12,7 +12,7 @@ Partial Class frmGestStrategie
         Me.tree = New System.Windows.Forms.TreeView()
         Me.lblProtected = New System.Windows.Forms.Label()
         Me.SplitContainerDescr = New System.Windows.Forms.SplitContainer()
-        Me.txtdescrizionestrategia = New System.Windows.Forms.TextBox()
+        Me.txtdescrizionestrategia = New ctlTextBoxSuggerimento()
         Me.txtDescrizione = New System.Windows.Forms.RichTextBox()
         Me.SplitContainerTot = New System.Windows.Forms.SplitContainer()
         Me.chkNomiFiles = New System.Windows.Forms.CheckBox()

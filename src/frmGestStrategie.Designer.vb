@@ -48,7 +48,7 @@ Partial Class frmGestStrategie
     Friend WithEvents TSB_ClonaStrat As ToolStripButton
     Friend WithEvents TSS_Nomefile As ToolStripStatusLabel
     Friend WithEvents SplitContainerDescr As SplitContainer
-    Friend WithEvents txtdescrizionestrategia As TextBox
+    Friend WithEvents txtdescrizionestrategia As ctlTextBoxSuggerimento
     Friend WithEvents HelpProvider1 As HelpProvider
     Friend WithEvents CopiaToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents IncollaRegolaToolStripMenuItem As ToolStripMenuItem

@@ -23,7 +23,7 @@ Partial Public Class frmMain
                 If favsStr.Length > 0 Then
                     ' With StringSplitOptions.None a doubled comma leaves an empty entry: "1,,7"
                     ' gives "1", "" and "7".
-                    favs = favsStr.Split(",", StringSplitOptions.None)
+                    favs = favsStr.Split({","}, StringSplitOptions.None)
                     If favs.Count > 0 Then
                         .FavEventTypeIds = favs.ToList
                     Else

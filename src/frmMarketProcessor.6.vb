@@ -22,7 +22,7 @@ Partial Public Class frmMarketProcessor
         Try
 
             'cerco il filtro
-            Dim filtromercato As clFiltroMercati = ListaFiltriMercati.Find(Function(r) r.nomeFiltro = processore.nomefiltro)
+            Dim filtromercato As clFiltroMercati = ListaFiltriMercati.Find(Function(r) r.id = processore.idFiltro)
             If filtromercato IsNot Nothing Then
                 processore.creaElementoLog(Now, String.Format(My.Resources.RisorseBT.Processor_Nome_Filtro, filtromercato.nomeFiltro))
 

@@ -21,7 +21,7 @@ Partial Public Class frmMarketProcessor
             Dim appstrat As Integer = 0
             Dim contaappmkt As Integer = 0
             Dim StratPartita As Boolean
-            For Each sgn As cl_Segnale In GLOB_GestoreSegnali.getListaSegnali.FindAll(Function(x) x.processorId = processore.ProcessorID)
+            For Each sgn As cl_Segnale In GLOB_GestoreSegnali.getListaSegnali.FindAll(Function(x) x.provider = processore.provider)
                 mkt += 1
                 ' This limit counter lives on the processor, so it carries over between runs. It
                 ' is raised whenever a market is handled, even if applying the strategy fails.
@@ -163,13 +163,13 @@ Partial Public Class frmMarketProcessor
     ''' <summary>
     ''' Shows how many markets the selected filter finds right now. As an Async Sub, it catches its
     ''' own exceptions, and the label keeps its old text if anything throws or no filter matches by
-    ''' name.
+    ''' id.
     ''' </summary>
     Private Async Sub TEST_Filtro()
 
         Try
             Dim listaFiltroSelezionato As clFiltroMercati
-            listaFiltroSelezionato = ListaFiltriMercati.Find(Function(x) x.nome = ProcessoreSelezionato.nomefiltro)
+            listaFiltroSelezionato = ListaFiltriMercati.Find(Function(x) x.id = ProcessoreSelezionato.idFiltro)
             If Not listaFiltroSelezionato Is Nothing Then
                 Dim gioco As String = ""
                 Dim inplay As String = ""

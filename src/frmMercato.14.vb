@@ -203,7 +203,7 @@ Partial Public Class frmMercato
                 rB.ForeColor = IdealTextColor(rB.BackColor)
                 rB.FlatStyle = FlatStyle.Flat
                 rB.Font = font9bold
-                rB.TextAlign = ContentAlignment.MiddleCenter
+                rB.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
                 rB.Height = PanelStakeGriglia.Height - 4
             Next
 

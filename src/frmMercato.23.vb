@@ -385,7 +385,7 @@ Partial Public Class frmMercato
             If SaveFileDialog1.ShowDialog = DialogResult.OK Then
 
                 ' CreateText replaces any existing file with the chosen name.
-                outfile = File.CreateText(SaveFileDialog1.FileName)
+                outfile = System.IO.File.CreateText(SaveFileDialog1.FileName)
 
                 outfile.WriteLine(m_btmercato.getTitoloMercato(False))
                 outfile.WriteLine()

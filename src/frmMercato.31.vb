@@ -189,6 +189,7 @@ Partial Public Class frmMercato
                         .Range("B5").NumberFormat = ChrW("&HA3") & "#0.00"
                     End If
 
+                    Dim io As Integer
                     For i = 1 To m_numero_runners
 
                         ' Runner i owns rows 11 + (i - 1) * 2 and the row below; runner 2 uses

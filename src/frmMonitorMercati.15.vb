@@ -200,7 +200,7 @@ Partial Public Class frmMonitorMercati
                             'cosnenta le informazioni essenziali per monitorare un mercato: idevento event_namenomemercato idmercato marketname
                             'formattate in questo modo:
                             '<MKT>"~"<idsport>"~"<idevento>"~"<idmercato>"~"<descr_evento>"~"<marketname>
-                            Dim operanda() As String = strdrag.Split("~", StringSplitOptions.None)
+                            Dim operanda() As String = strdrag.Split({"~"}, StringSplitOptions.None)
                             If operanda.Length = 6 Then
                                 Dim tempArr As New List(Of clSimpleMarketIDS)
                                 tempArr.Add(New clSimpleMarketIDS With {.idevento = operanda(2), .idmercato = operanda(3), .idSport = operanda(1), .descr_evento = operanda(4), .descr_mercato = operanda(5)})

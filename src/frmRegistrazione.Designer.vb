@@ -26,7 +26,7 @@ Partial Class frmRegistrazione
         Me.BtnAnnulla = New System.Windows.Forms.Button()
         Me.BtnOk = New System.Windows.Forms.Button()
         Me.Label1 = New System.Windows.Forms.Label()
-        Me.txtRegCode = New System.Windows.Forms.TextBox()
+        Me.txtRegCode = New ctlTextBoxSuggerimento()
         Me.picwarning = New System.Windows.Forms.PictureBox()
         Me.lbldisclaimer = New System.Windows.Forms.Label()
         CType(Me.picwarning, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -87,7 +87,7 @@ Partial Class frmRegistrazione
     Friend WithEvents BtnAnnulla As Button
     Friend WithEvents BtnOk As Button
     Friend WithEvents Label1 As Label
-    Friend WithEvents txtRegCode As TextBox
+    Friend WithEvents txtRegCode As ctlTextBoxSuggerimento
     Friend WithEvents picwarning As PictureBox
     Friend WithEvents lbldisclaimer As Label
 End Class

@@ -79,7 +79,7 @@ Partial Public Class frmSegnaliLista
                         itm.SubItems.Add(My.Resources.RisorseBT.NO)
                     End If
 
-                    If fonte.metodoriconosc = SEGNALI_Riconoscimento.marketid_selectionid Then
+                    If fonte.metodoriconosc = SEGNALI_Riconoscimento.idmkt_idsel Then
                         itm.SubItems.Add("MarketId,SelectionId")
                     ElseIf fonte.metodoriconosc = SEGNALI_Riconoscimento.eventname_mkttype_selname Then
                         itm.SubItems.Add("EventName,MarketType,SelectionName")

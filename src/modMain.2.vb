@@ -374,10 +374,10 @@ Partial Public Module modMain
         ' errormsg is cleared.
         Try
             Dim logfile As IO.StreamWriter
-            If IO.File.Exists(nomefile) Then
-                logfile = IO.File.AppendText(nomefile)
+            If System.IO.File.Exists(nomefile) Then
+                logfile = System.IO.File.AppendText(nomefile)
             Else
-                logfile = IO.File.CreateText(nomefile)
+                logfile = System.IO.File.CreateText(nomefile)
             End If
 
             ' The message is split on CRLF. An empty message still yields one empty entry, so

@@ -632,7 +632,7 @@ Public Module modSegnali
             Dim contaimportati As Integer
             Try
                 If righe.Count > 1 Then
-                    Dim intest() = righe(0).Split(",", StringSplitOptions.None)
+                    Dim intest() = righe(0).Split({","}, StringSplitOptions.None)
                     For nriga = 1 To righe.Count - 1
                         If righe(nriga).Trim.Length > 0 Then
                             Dim campi As String() = SplitCsvLine(righe(nriga))
@@ -1033,7 +1033,7 @@ Public Module modSegnali
                                             Next
                                             Dim selectionname As String = sg.selectionName.Replace(" v ", " - ")
                                             If Not sg.selectionName.Contains(" - ") AndAlso sg.selectionName.Contains(" ") Then
-                                                Dim splttd = sg.selectionName.Split(" ", StringSplitOptions.None)
+                                                Dim splttd = sg.selectionName.Split({" "}, StringSplitOptions.None)
                                                 If splttd.Length = 2 Then selectionname = splttd(1)
                                             End If
 
