@@ -184,7 +184,7 @@ Partial Public Class clsBTMercato
         Catch e1 As Exception
         End Try
     End Sub
-    Public Function GestisciCancellaScommesse(iBTR As Integer, latoSTRTG As STRTG_tipoLato, minquota As Decimal, maxquota As Decimal, sottotipo As Integer, Optional ByVal solosetag As String = "") As String
+    Public Function GestisciCancellaScommesse(iBTR As Integer, latoSTRTG As STRTG_tipoLato, minquota As Decimal, maxquota As Decimal, Optional sottotipo As Integer = 0, Optional ByVal solosetag As String = "") As String
         Try
             Dim ritorno As String
             Dim listaidsbetDACANCELLARE As New List(Of String)

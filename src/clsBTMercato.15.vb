@@ -95,7 +95,7 @@ Partial Public Class clsBTMercato
 
     End Sub
 
-    Public Sub DeletePendingOrder(id_ordine As String, cancellaOrdiniRip As Boolean, lato As STRTG_tipoLato, iBTR As Integer, minquota As Decimal, maxquota As Decimal, nolog As Boolean)
+    Public Sub DeletePendingOrder(id_ordine As String, cancellaOrdiniRip As Boolean, lato As STRTG_tipoLato, iBTR As Integer, minquota As Decimal, maxquota As Decimal, Optional nolog As Boolean = False)
 
 
         Try
@@ -139,7 +139,7 @@ Partial Public Class clsBTMercato
 
     End Sub
 
-    Public Sub DeleteStopLossTrading(id_ordine As String, latoSTRTG As STRTG_tipoLato, idrunner As Integer, minquota As Decimal, maxquota As Decimal, nolog As Boolean)
+    Public Sub DeleteStopLossTrading(id_ordine As String, Optional latoSTRTG As STRTG_tipoLato = STRTG_tipoLato.Entrambi, Optional idrunner As Integer = -1, Optional minquota As Decimal = 1.01D, Optional maxquota As Decimal = 1000D, Optional nolog As Boolean = False)
 
         Try
             Dim trovato As Boolean = False
@@ -240,7 +240,7 @@ Partial Public Class clsBTMercato
         Return 0
     End Function
 
-    Public Sub DeleteScommessaCond(id_ordine As String, tranneMantieniSosp As Boolean, lato As STRTG_tipoLato, idrunner As Integer, minquota As Decimal, maxquota As Decimal, nolog As Boolean, tagAutomazione As String)
+    Public Sub DeleteScommessaCond(id_ordine As String, Optional tranneMantieniSosp As Boolean = False, Optional lato As STRTG_tipoLato = STRTG_tipoLato.Entrambi, Optional idrunner As Integer = -1, Optional minquota As Decimal = 1.01D, Optional maxquota As Decimal = 1000D, Optional nolog As Boolean = False, Optional tagAutomazione As String = "")
 
         Try
             Dim trovato As Boolean = False

@@ -330,9 +330,9 @@ Partial Public Class clsBTMercato
                                             ' is always 0.
                                             If BTOptions.Trading.RIP_INSEGUI Then
                                                 If .lato = ModApiBetfair.Side.BACK Then
-                                                    .deltaTicksInseguimentoRip = CInt(Me.getBestRowAvToBack(iBTR) - getRigaQuota(ordine.quota, Me.RigaLadderMax = 349))
+                                                    .deltaTicksInseguimentoRip = CInt(Me.getBestRowAvToBack(iBTR, False) - getRigaQuota(ordine.quota, Me.RigaLadderMax = 349))
                                                 Else
-                                                    .deltaTicksInseguimentoRip = CInt(getRigaQuota(ordine.quota, Me.RigaLadderMax = 349) - Me.getBestRowAvToLay(iBTR))
+                                                    .deltaTicksInseguimentoRip = CInt(getRigaQuota(ordine.quota, Me.RigaLadderMax = 349) - Me.getBestRowAvToLay(iBTR, False))
                                                 End If
                                             Else
                                                 .deltaTicksInseguimentoRip = 0

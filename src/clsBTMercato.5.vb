@@ -154,7 +154,7 @@ Partial Public Class clsBTMercato
             m_ordiniStratTaggati = New List(Of clPiazzateStrat)
             For Each s In EsecutoriStrategia
                 s.StatoStrategia = False
-                s.Strategia = Nothing
+                s.Strategia(False) = Nothing
             Next
             ' Only the order lists for the current mode are cleared. In simulation these are the
             ' runners' simulated orders, otherwise the market book's own orders.
@@ -274,7 +274,7 @@ Partial Public Class clsBTMercato
                     If ES.CoinvolgeMercato(idMercato) Then
                         listamercaticoinvolgimento.Add(b.idMercato)
                         descrizionecoinvolgimento &= My.Resources.RisorseBT.Strategia & ":" & vbCrLf &
-                                                        ES.Strategia.nome & vbCrLf &
+                                                        ES.Strategia(False).nome & vbCrLf &
                                                         My.Resources.RisorseBT.Mercato & ":" & vbCrLf &
                                                         b.btMarketcatalogue.marketName & vbCrLf & vbCrLf
                         coinvoltointrat = True
@@ -337,7 +337,7 @@ Partial Public Class clsBTMercato
 #Enable Warning CC0004 ' Block all exceptions from being ignored
     End Function
 
-    Public Sub AddLogMercato(idOperazione As String, descrizione As String, coloreTesto As Color, confermaimmediata As Boolean, tagDescrittivo As String, betidBF As String)
+    Public Sub AddLogMercato(idOperazione As String, descrizione As String, coloreTesto As Color, Optional confermaimmediata As Boolean = False, Optional tagDescrittivo As String = "", Optional betidBF As String = "")
 #Disable Warning CC0004 ' Block all exceptions from being ignored
         Try
 

@@ -76,7 +76,7 @@ Partial Public Class ctlTraderscopio
                 Dim strat As clStrategia = LeggiStrategiaDaFile(nfstr)
                 ' A file is left out when it cannot be read, when it is locked, or when it is
                 ' hidden from the application menu.
-                If strat IsNot Nothing AndAlso strat.PWprotected <> STRTG_protectionStatus.Locked AndAlso strat.NascondiDaMenuApplicazione = False Then
+                If strat IsNot Nothing AndAlso strat.PWprotected(False) <> STRTG_protectionStatus.Locked AndAlso strat.NascondiDaMenuApplicazione = False Then
                     If strat.StrategiaRichiedeStartDaSelezione Then
                         ' A trailing comma marks strategies that need a start from a selection. A
                         ' file path never ends with a comma, so the marker is stripped safely when

@@ -95,9 +95,9 @@ Partial Public Class frmDutching
 
                         Dim idrunnercatalog As Integer = m_btmkt.BTRunner(r).idB0SuMarketCat
 
-                        bestpx = m_btmkt.getBestAvToBack(idrunnercatalog + 1)
+                        bestpx = m_btmkt.getBestAvToBack(idrunnercatalog + 1, False)
                         aggCella(DataGridView1, RigaGridDiRunner_BTR(r), 2, bestpx.ToString("#0.##", BTNUMBERFORMAT))
-                        bestpx = m_btmkt.getBestAvToLay(idrunnercatalog + 1)
+                        bestpx = m_btmkt.getBestAvToLay(idrunnercatalog + 1, False)
                         aggCella(DataGridView1, RigaGridDiRunner_BTR(r), 3, bestpx.ToString("#0.##", BTNUMBERFORMAT))
                     End If
                 End If

@@ -451,7 +451,7 @@ error_end:
             ' Preferiti                                      '
             '************************************************'
 
-            Call PREF_LeggiPreferiti(GLOBAL_cartellafilescomuni & "pref.dat")
+            Call PREF_LeggiPreferiti(GLOBAL_cartellafilescomuni & "pref.dat", "", False)
 
             ' The API call queues are reset before any client that uses them is created.
             NGapicallsQueue = New Queue

@@ -498,7 +498,7 @@ Partial Public Class frmMercato
                         .WindowState = FormWindowState.Normal
                         .DesktopBounds = UltimaPosEDimDAnimazione
                     End With
-                    myfrmanimazione.gonavigateAnimazione()
+                    myfrmanimazione.gonavigateAnimazione(2)
                 End If
             Else
                 ' An existing animation window is reused and restored instead of being created

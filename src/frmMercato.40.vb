@@ -32,7 +32,7 @@ Partial Public Class frmMercato
                 If LvHitTest.Item.SubItems(11).Text = My.Resources.RisorseBT.In_Attesa_SP Then
                     UnTopMostAll()
                     If Await m_btmercato.MKT_gestisciModificaScommessaSP(CType(LvHitTest.Item.Tag, String)) Then
-                        CompilaLVOrdini()
+                        CompilaLVOrdini(False)
                     End If
                     ReTopMostAll(Me)
                 Else
@@ -165,7 +165,7 @@ Partial Public Class frmMercato
             ' balanced.
             Dim marketStartTime As String = """marketStartTime"" : {""from"":""" & ModApiBetfair.daDataAStringa(fsDa) & """,""to"":""" & ModApiBetfair.daDataAStringa(fsA) & """}"
 
-            Dim lstMercatiG = Await ModApiBetfair.ListMarketCatalogue("", New List(Of String) From {m_btmercato.idSport}, , , , , , listmsec, , 0, , marketStartTime)
+            Dim lstMercatiG = Await ModApiBetfair.ListMarketCatalogue("", New List(Of String) From {m_btmercato.idSport}, Nothing, Nothing, Nothing, Nothing, Nothing, listmsec, "", 0, "", marketStartTime, False, False, False, False)
             Dim trovato As Boolean = False
             If lstMercatiG IsNot Nothing Then
                 ' Sorting by start time makes the Find below return the earliest later market.

@@ -39,7 +39,7 @@ Partial Public Class frmMonitorMercati
                                     If BTOptions.Trading.CONFERMA_SCOMMESSA Then
                                         btmkt.DoCashoutTotale(BTOptions.CashOut.TipoQuotaCashout, Me)
                                     Else
-                                        btmkt.DoCashoutTotaleSilent("", Nothing, , , BTOptions.CashOut.TipoQuotaCashout, BTOptions.CashOut.Cancella_Sc_Cash_Out,,,1)
+                                        btmkt.DoCashoutTotaleSilent("", Nothing, "", "", BTOptions.CashOut.TipoQuotaCashout, BTOptions.CashOut.Cancella_Sc_Cash_Out, "", "", 1)
                                     End If
                                 End If
                             End If    'eseguo il cashout

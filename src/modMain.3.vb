@@ -35,7 +35,7 @@ Partial Public Module modMain 'inizializzazioni
     ''' Each entry is timestamp, tag and market id separated by tabs. Continuation lines of
     ''' multi-line text get blank columns of the same widths so the text lines up.
     ''' </summary>
-    Public Sub ScriviLogFile(tag As String, testo As String, idmercato As String)
+    Public Sub ScriviLogFile(tag As String, testo As String, Optional idmercato As String = "")
         Try
             If BTOptions.Log.LogAttivo Then
                 If NomeFileLog.Length = 0 Then
