@@ -305,7 +305,7 @@ Partial Public Class frmEditAzione
 
         ' Names are sorted as strings, so the list is alphabetical whatever the numeric order of
         ' the enum. A member added to STRTG_tipoMercato appears here in its sorted place.
-        For Each strTitolo As String In [Enum].GetNames(Of modStrategie.STRTG_tipoMercato)().OrderBy(Function(x) x.ToString)
+        For Each strTitolo As String In [Enum].GetNames(GetType(modStrategie.STRTG_tipoMercato)).OrderBy(Function(x) x.ToString)
             ' Skipped because NONSELEZIONATO already sits at index 0 as the placeholder.
             If strTitolo <> "NONSELEZIONATO" Then
                 lTipoMkt.Add(New ElementoComboConTag(strTitolo & " (" & TraduciMarketType(strTitolo) & ")", strTitolo))

@@ -9,7 +9,7 @@ Partial Public Class frmGestStrategie
     ''' Each case sets the full set of items again, because the same menu serves every node type and
     ''' earlier settings would otherwise carry over from the last node opened.
     ''' </summary>
-    Private Sub MenuStripNodo_Opening(sender As Object, e As CancelEventArgs) Handles MenuStripNodo.Opening
+    Private Sub MenuStripNodo_Opening(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles MenuStripNodo.Opening
         Try
             ' The node's ImageKey tells which node type it is. A null SelectedNode throws here and
             ' goes to the Catch, so the items keep their visibility from the previous opening.

@@ -65,7 +65,7 @@ Public Module modApplicatoreStrat
                         ' the handicap match. An id of zero or less draws the strategy in every
                         ' row.
                         If es(False).ESEC_StartSelectionId > 0 Then
-                            If es(False).ESEC_StartSelectionId() = mercato.btMarketcatalogue.runners(iBTR_dadisegnare - 1).selectionId() Then
+                            If es(False).ESEC_StartSelectionId = mercato.btMarketcatalogue.runners(iBTR_dadisegnare - 1).selectionId Then
                                 ' Handicaps are compared as Doubles with exact equality, so the
                                 ' stored handicap must convert to exactly the catalogue value.
                                 If Convert.ToDouble(es(False).ESEC_StartSelectionHandicap) = mercato.btMarketcatalogue.runners(iBTR_dadisegnare - 1).handicap Then

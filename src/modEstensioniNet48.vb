@@ -1,5 +1,7 @@
 ' Estensioni usate dal programma che .NET Framework 4.8 non ha: Enumerable.TakeLast (arrivata
-' con .NET Core 2.0) e MethodBase.GetFullName (il nome completo del metodo per i log degli errori).
+' con .NET Core 2.0), HttpContent.ReadAsStreamAsync con il token di annullamento (arrivata con
+' .NET 5) e MethodBase.GetFullName (il nome completo del metodo per i log degli errori).
+Imports System.Net.Http
 Imports System.Reflection
 Imports System.Runtime.CompilerServices
 
@@ -13,6 +15,16 @@ Public Module modEstensioniNet48
     Public Function TakeLast(Of T)(sorgente As IEnumerable(Of T), quanti As Integer) As IEnumerable(Of T)
         Dim lista As List(Of T) = sorgente.ToList()
         Return lista.Skip(Math.Max(0, lista.Count - quanti))
+    End Function
+
+    ''' <summary>
+    ''' Il contenuto come flusso, come HttpContent.ReadAsStreamAsync(CancellationToken): un token già
+    ''' annullato fa fallire la lettura prima di iniziarla.
+    ''' </summary>
+    <Extension>
+    Public Function ReadAsStreamAsync(contenuto As HttpContent, token As Threading.CancellationToken) As Task(Of IO.Stream)
+        token.ThrowIfCancellationRequested()
+        Return contenuto.ReadAsStreamAsync()
     End Function
 
     ''' <summary>
