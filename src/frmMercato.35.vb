@@ -111,7 +111,7 @@ Partial Public Class frmMercato
             ' This centres the icon vertically. With a row 24 high and an icon size of 16, the
             ' icon moves down 4.
             iconrect.Y += CInt((rect.Height - ORDINICOLONNAEDIT) / 2)
-            Dim imgsport As Image = getImageBySportId(CType(sender.tag.Split("|"), String())(0))
+            Dim imgsport As System.Drawing.Image = getImageBySportId(CType(sender.tag.Split("|"), String())(0))
             If imgsport IsNot Nothing Then e.Graphics.DrawImage(imgsport, iconrect)
             ' The text starts 26 to the right so it clears the icon drawn at X+3.
             rect.X += 26
@@ -175,7 +175,7 @@ Partial Public Class frmMercato
             BarraTempoTSMI.Visible = nuovomodotrading = modoFinMercato.normale
             ' This check runs before any menu item, control or modo_FinMercato changes, so a
             ' refused ladder-only switch leaves the current layout in place.
-            If nuovomodotrading = modoFinMercato.sololadder And m_btmercato.btMarketcatalogue.description.priceLadderDescription.type <> PriceLadderTypeEnum.CLASSIC Then
+            If nuovomodotrading = modoFinMercato.sololadder And m_btmercato.btMarketcatalogue.description.priceLadderDescription.type <> PriceLadderType.CLASSIC Then
                 ShowBT_MSGBOX(Me, My.Resources.RisorseBT.Ladder_Non_Disponibile, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
                 Exit Sub
             End If

@@ -102,7 +102,7 @@ Partial Public Class frmMercato
             ReDim m_BlinkaGrigliaBrush(m_numero_runners)
             ReDim m_BlinkaGrigliaLATO(m_numero_runners)
 
-            Dim mybtt As clsTipsters = getTipsterByEventID(mybtm.idEvento)
+            Dim mybtt As clTipsters = getTipsterByEventID(mybtm.idEvento)
             TSB_Tipsters.Visible = Not mybtt Is Nothing
 
 
@@ -554,7 +554,7 @@ Partial Public Class frmMercato
 
                 ' Selections are indexed 1..m_numero_runners in BTRunner.
                 For cx = 1 To m_numero_runners
-                    Me.chkLBSelezioni.Items.Add(m_btmercato.BTRunner.Item(cx).selectionNameWH, True)
+                    Me.chkLBSelezioni.Items.Add(m_btmercato.BTRunner(cx).selectionNameWH, True)
                 Next
 
                 m_predictorAttivo = True
