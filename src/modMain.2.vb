@@ -1,4 +1,5 @@
 Imports System.IO
+Imports IO = System.IO
 Imports System.Net.Http
 Imports System.Runtime.InteropServices
 Imports System.Web
