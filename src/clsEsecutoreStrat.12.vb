@@ -134,7 +134,7 @@ Partial Public Class clsEsecutoreStrat
                     mymarket = m_mercato
 
                 End If
-                Dim r As clRiga = mymarket.RigaLadderMax
+                Dim r As Long = mymarket.RigaLadderMax
                 ' Suspended and closed markets return False without touching stopparegola, so the
                 ' rule is not stopped by market state alone.
                 If mymarket.btMarketbook.status = ESAClient.Enums.MarketStatus.SUSPENDED Then

@@ -38,6 +38,14 @@ Public Module modLogErrori
         RegistraErrore(testo)
     End Sub
 
+    Public Sub Log(ByVal ex As Exception, ByVal metodo As MethodBase)
+        RegistraErrore(NomeMetodo(metodo) & ": " & ex.Message)
+    End Sub
+
+    Public Sub Log(ByVal frame As StackFrame, ByVal ex As Exception)
+        RegistraErrore(NomeMetodo(frame.GetMethod()) & ": " & ex.Message)
+    End Sub
+
     Public Sub BTLogWrite(ByVal ex As Exception, ByVal descrizione As String)
         RegistraErrore(descrizione & ": " & ex.Message)
     End Sub
