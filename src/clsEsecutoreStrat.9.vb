@@ -66,9 +66,9 @@ Partial Public Class clsEsecutoreStrat
 
                 Case STRTG_tipoQuotaScommessa.ValorePredefinito
                     Dim vp As clValorePredefinito
-                    ' The first preset whose name matches is used. If none matches, sintesi is set
+                    ' The preset whose id matches is used. If none matches, sintesi is set
                     ' and the method returns at once, skipping the offset step.
-                    vp = m_strategiaMercato.ValoriPredefiniti.Find(Function(o As clValorePredefinito) o.nome = par.svDove)
+                    vp = m_strategiaMercato.ValoriPredefiniti.Find(Function(o As clValorePredefinito) o.id = par.idQuotaPredef)
                     If vp IsNot Nothing Then
                         GetQuotaFromParam = vp.valoredec
                     Else
@@ -80,13 +80,13 @@ Partial Public Class clsEsecutoreStrat
                     Select Case par.svDove
 
                         Case STRTG_SVDove.selezione
-                            sv = mercatoBT.BTRunner(id_BTrunner).Runner_Stored_Values.Find(Function(o As clBT_StoredValue) o.Nome = par.svDoveNome)
+                            sv = mercatoBT.BTRunner(id_BTrunner).Runner_Stored_Values.Find(Function(o As clBT_StoredValue) o.Nome = par.svNome)
                         Case STRTG_SVDove.mercato
-                            sv = mercatoBT.MarketStoredValues.Find(Function(o As clBT_StoredValue) o.Nome = par.svDoveNome)
+                            sv = mercatoBT.MarketStoredValues.Find(Function(o As clBT_StoredValue) o.Nome = par.svNome)
                         Case STRTG_SVDove.strategia
-                            sv = ValoriMemorizzatiStrategia.Find(Function(o As clBT_StoredValue) o.Nome = par.svDoveNome)
+                            sv = ValoriMemorizzatiStrategia.Find(Function(o As clBT_StoredValue) o.Nome = par.svNome)
                         Case STRTG_SVDove.applicazione
-                            sv = ValoriMemorizzatiApplicazione.Find(Function(o As clBT_StoredValue) o.Nome = par.svDoveNome)
+                            sv = ValoriMemorizzatiApplicazione.Find(Function(o As clBT_StoredValue) o.Nome = par.svNome)
                     End Select
                     ' If the stored value is not found, the result stays at the default 0 and
                     ' sintesi is left unchanged.
