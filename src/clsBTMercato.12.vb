@@ -184,7 +184,7 @@ Partial Public Class clsBTMercato
         Catch e1 As Exception
         End Try
     End Sub
-    Public Function GestisciCancellaScommesse(iBTR As Integer, latoSTRTG As STRTG_tipoLato, minquota As Decimal, maxquota As Decimal, sottotipo As Integer, Optional ByVal solosetag As String = "") As String
+    Public Function GestisciCancellaScommesse(iBTR As Integer, latoSTRTG As STRTG_tipoLato, minquota As Decimal, maxquota As Decimal, Optional sottotipo As Integer = 0, Optional ByVal solosetag As String = "") As String
         Try
             Dim ritorno As String
             Dim listaidsbetDACANCELLARE As New List(Of String)
@@ -206,7 +206,7 @@ Partial Public Class clsBTMercato
                         ' (Entrambi matches both sides). A non-zero sottotipo must also equal Val
                         ' of the last character of customerStrategyRef, e.g. "ABC3" gives 3. A
                         ' non-digit gives 0, which never matches.
-                        For Each ordcor In listaOrdini.FindAll(Function(m) m.orderType = OrderType.LIMIT AndAlso m.status = OrderStatus.EXECUTABLE AndAlso ((latoSTRTG = STRTG_tipoLato.Entrambi AndAlso (sottotipo = 0 OrElse sottotipo = Val(m.customerStrategyRef.Substring(m.customerStrategyRef.Length - 1)))) OrElse (m.side = If(latoSTRTG = STRTG_tipoLato.Lay, ModApiBetfair.Side.LAY, ModApiBetfair.Side.BACK) AndAlso (sottotipo = 0 OrElse sottotipo = Val(m.customerStrategyRef.Substring(m.customerStrategyRef.Length - 1))))) AndAlso m.price >= minquota AndAlso m.price <= maxquota)
+                        For Each ordcor In listaOrdini.FindAll(Function(m) m.orderType = OrderType.LIMIT AndAlso m.status = OrderStatus.EXECUTABLE AndAlso ((latoSTRTG = STRTG_tipoLato.Entrambi AndAlso (sottotipo = 0 OrElse sottotipo = Val(m.customerStrategyRef.Substring(m.customerStrategyRef.Length - 1)))) OrElse (m.side = If(latoSTRTG = STRTG_tipoLato.Banca, ModApiBetfair.Side.LAY, ModApiBetfair.Side.BACK) AndAlso (sottotipo = 0 OrElse sottotipo = Val(m.customerStrategyRef.Substring(m.customerStrategyRef.Length - 1))))) AndAlso m.price >= minquota AndAlso m.price <= maxquota)
                             ' With solosetag set, only orders that ceOrdineTaggato reports as
                             ' carrying that tag are cancelled.
                             If solosetag = "" OrElse ceOrdineTaggato(ordcor.betId, solosetag) > 0 Then

@@ -35,7 +35,7 @@ Partial Public Class clsEsecutoreStrat
         Try
 
             ' With no range type the whole ladder from 1.01 to 1000 is accepted.
-            If par.tipoRangeQuote = STRTG_tipoRangeQuote.NulVO Then
+            If par.tipoRangeQuote = STRTG_tipoRangeQuote.Qualsiasi Then
                 quota_min = 1.01
                 quota_max = 1000
 
@@ -70,19 +70,19 @@ Partial Public Class clsEsecutoreStrat
                     Case STRTG_tipoQuotaScommessa.QuotaMediaScBanca
                         quota_min = mercatoCalcQuote.GetPrezzoDiCaricoBanca(idrunner)
                     Case STRTG_tipoQuotaScommessa.ValorePredefinito
-                        Dim vPreDec = m_strategiaMercato.ValoriPredefiniti.Find(Function(x) x.NomeVariabile = par.varvalpredefQuota_1)
+                        Dim vPreDec = m_strategiaMercato.ValoriPredefiniti.Find(Function(x) x.id = par.idQuotaPredef_1)
                         quota_min = vPreDec?.valoredec
                     Case STRTG_tipoQuotaScommessa.ValoreMemorizzato
                         Dim vMemDbl As clBT_StoredValue = Nothing
                         Select Case par.svDove_1
                             Case STRTG_SVDove.selezione
-                                vMemDbl = mercatoCalcQuote.BTRunner(idrunner).Runner_Stored_Values.Find(Function(x) x.NomeVariabile = par.varvalmemQuota_1)
+                                vMemDbl = mercatoCalcQuote.BTRunner(idrunner).Runner_Stored_Values.Find(Function(x) x.nome = par.svNome_1)
                             Case STRTG_SVDove.mercato
-                                vMemDbl = mercatoCalcQuote.MarketStoredValues.Find(Function(x) x.NomeVariabile = par.varvalmemQuota_1)
+                                vMemDbl = mercatoCalcQuote.MarketStoredValues.Find(Function(x) x.nome = par.svNome_1)
                             Case STRTG_SVDove.strategia
-                                vMemDbl = ValoriMemorizzatiStrategia.Find(Function(x) x.NomeVariabile = par.varvalmemQuota_1)
+                                vMemDbl = ValoriMemorizzatiStrategia.Find(Function(x) x.nome = par.svNome_1)
                             Case STRTG_SVDove.applicazione
-                                vMemDbl = ValoriMemorizzatiApplicazione.Find(Function(x) x.NomeVariabile = par.varvalmemQuota_1)
+                                vMemDbl = ValoriMemorizzatiApplicazione.Find(Function(x) x.nome = par.svNome_1)
                         End Select
                         ' When the named stored value is not found, quota_min is left untouched
                         ' and keeps whatever value the caller passed in by reference.
@@ -94,7 +94,7 @@ Partial Public Class clsEsecutoreStrat
                 ' is positive, so 0 (no price available) stays 0.
                 If par.tipoquota_1 <> STRTG_tipoQuotaScommessa.QuotaFissa Then
                     If quota_min > 0 Then
-                        If par.deltaTipo_1 = STRTG_tipoDeltaQuota.TickLadder Then
+                        If par.deltaTipo_1 = STRTG_tipoDeltaQuota.ticks Then
                             Dim idxriga = getRigaQuota(quota_min, mercatoCalcQuote.RigaLadderMax = 349I)
                             ' Subtracting deltaticks moves toward lower row indexes. A result
                             ' outside 0..RigaLadderMax gives 0 instead of a clamped value.
@@ -154,19 +154,19 @@ Partial Public Class clsEsecutoreStrat
                     Case STRTG_tipoQuotaScommessa.QuotaMediaScBanca
                         quota_max = mercatoCalcQuote.GetPrezzoDiCaricoBanca(idrunner)
                     Case STRTG_tipoQuotaScommessa.ValorePredefinito
-                        Dim vPreDec = m_strategiaMercato.ValoriPredefiniti.Find(Function(x) x.NomeVariabile = par.varvalpredefQuota_2)
+                        Dim vPreDec = m_strategiaMercato.ValoriPredefiniti.Find(Function(x) x.id = par.idQuotaPredef_2)
                         quota_max = vPreDec?.valoredec
                     Case STRTG_tipoQuotaScommessa.ValoreMemorizzato
                         Dim vMemDbl As clBT_StoredValue = Nothing
                         Select Case par.svDove_2
                             Case STRTG_SVDove.selezione
-                                vMemDbl = mercatoCalcQuote.BTRunner(idrunner).Runner_Stored_Values.Find(Function(x) x.NomeVariabile = par.varvalmemQuota_2)
+                                vMemDbl = mercatoCalcQuote.BTRunner(idrunner).Runner_Stored_Values.Find(Function(x) x.nome = par.svNome_2)
                             Case STRTG_SVDove.mercato
-                                vMemDbl = mercatoCalcQuote.MarketStoredValues.Find(Function(x) x.NomeVariabile = par.varvalmemQuota_2)
+                                vMemDbl = mercatoCalcQuote.MarketStoredValues.Find(Function(x) x.nome = par.svNome_2)
                             Case STRTG_SVDove.strategia
-                                vMemDbl = ValoriMemorizzatiStrategia.Find(Function(x) x.NomeVariabile = par.varvalmemQuota_2)
+                                vMemDbl = ValoriMemorizzatiStrategia.Find(Function(x) x.nome = par.svNome_2)
                             Case STRTG_SVDove.applicazione
-                                vMemDbl = ValoriMemorizzatiApplicazione.Find(Function(x) x.NomeVariabile = par.varvalmemQuota_2)
+                                vMemDbl = ValoriMemorizzatiApplicazione.Find(Function(x) x.nome = par.svNome_2)
                         End Select
                         ' As with quota_min, a missing stored value leaves quota_max at the
                         ' caller's incoming value.
@@ -176,7 +176,7 @@ Partial Public Class clsEsecutoreStrat
                 End Select
                 If par.tipoquota_2 <> STRTG_tipoQuotaScommessa.QuotaFissa Then
                     If quota_max > 0 Then
-                        If par.deltaTipo_2 = STRTG_tipoDeltaQuota.TickLadder Then
+                        If par.deltaTipo_2 = STRTG_tipoDeltaQuota.ticks Then
                             Dim idxriga = getRigaQuota(quota_max, mercatoCalcQuote.RigaLadderMax = 349I)
                             idxriga = idxriga - par.deltaticks_2
                             ' The same row-bound and zero-on-overflow rule as for quota_min
