@@ -153,6 +153,10 @@ Namespace ScottPlot
             End Select
         End Sub
 
+        Public Sub Style(ByVal figura As Color, ByVal dati As Color, ByVal griglia As Color)
+            coloreFigura = figura : coloreDati = dati : coloreGriglia = griglia
+        End Sub
+
         Public Sub Title(ByVal label As String, Optional ByVal bold As Boolean = True, Optional ByVal color As Color? = Nothing)
             titolo = label
             coloreTitolo = color
