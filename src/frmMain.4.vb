@@ -291,6 +291,9 @@ Partial Public Class frmMain
 
 
             TSSTimerSessione.Text = My.Resources.RisorseBT.Eseguire_Accesso
+            ' Called before Panel1 is collapsed: a distance set on a collapsed panel is lost when
+            ' the panel opens again under Mono.
+            tryLoadAndSetSplitter()
             GLOB_frmeventi = New frmEventi
 
             With GLOB_frmeventi
@@ -311,8 +314,6 @@ Partial Public Class frmMain
                 .Show()
             End With
 
-            ' Called while Panel1 is still collapsed, before the window is shown.
-            tryLoadAndSetSplitter()
             setInterfaccia(False)
             Me.Show()
 
