@@ -326,14 +326,14 @@ Partial Public Class clsBTMercato
 
           tipovariabileSV = tipovariabileSV.Substring(0, tipovariabileSV.IndexOf("]"))
           'cerca nella lista stored values del mercato se esiste lo stored value con nome tipovariabileSV
-          Dim valoreSV As clBT_StoredValue = MarketStoredValues.Find(Function(x) x.nomevariabile = tipovariabileSV)
+          Dim valoreSV As clBT_StoredValue = MarketStoredValues.Find(Function(x) x.nome = tipovariabileSV)
           If valoreSV IsNot Nothing Then 'esiste
 
             If valoreSV.tipo = STRTG_TipoStoredValue.tipo_decimal Then
               ' Numbers use "." as decimal point, and dates go between '#' marks as A.NOW does.
               espressione = espressione.Replace("M.[" & tipovariabileSV & "]", valoreSV.valoredec.ToString.Replace(OldPointSeparator, "."))
 
-            ElseIf valoreSV.tipo = STRTG_TipoStoredValue.tipo_intero Then
+            ElseIf valoreSV.tipo = STRTG_TipoStoredValue.tipo_integer Then
               espressione = espressione.Replace("M.[" & tipovariabileSV & "]", valoreSV.valoreint.ToString)
             ElseIf valoreSV.tipo = STRTG_TipoStoredValue.tipo_odd Then
               espressione = espressione.Replace("M.[" & tipovariabileSV & "]", valoreSV.valoreodd.ToString.Replace(OldPointSeparator, "."))
@@ -366,11 +366,11 @@ Partial Public Class clsBTMercato
           If esecutorechiamante IsNot Nothing Then
             ' With no calling executor every S.[...] token becomes 0; the same holds for PV[...]
             ' below.
-            Dim valoreSTQ As clBT_StoredValue = esecutorechiamante.ValoriMemorizzatiStrategia.Find(Function(x) x.nomevariabile = tipovariabileSV)
+            Dim valoreSTQ As clBT_StoredValue = esecutorechiamante.ValoriMemorizzatiStrategia.Find(Function(x) x.nome = tipovariabileSV)
             If valoreSTQ IsNot Nothing Then 'esiste
               If valoreSTQ.tipo = STRTG_TipoStoredValue.tipo_decimal Then
                 espressione = espressione.Replace("S.[" & tipovariabileSV & "]", valoreSTQ.valoredec.ToString.Replace(OldPointSeparator, "."))
-              ElseIf valoreSTQ.tipo = STRTG_TipoStoredValue.tipo_intero Then
+              ElseIf valoreSTQ.tipo = STRTG_TipoStoredValue.tipo_integer Then
                 espressione = espressione.Replace("S.[" & tipovariabileSV & "]", valoreSTQ.valoreint.ToString)
               ElseIf valoreSTQ.tipo = STRTG_TipoStoredValue.tipo_odd Then
                 espressione = espressione.Replace("S.[" & tipovariabileSV & "]", valoreSTQ.valoreodd.ToString.Replace(OldPointSeparator, "."))
@@ -399,11 +399,11 @@ Partial Public Class clsBTMercato
 
           tipovariabileSV = tipovariabileSV.Substring(0, tipovariabileSV.IndexOf("]"))
           'cerca nella lista stored values dell'applicazione se esiste lo stored value con nome tipovariabileSV
-          Dim valoreSV As clBT_StoredValue = ValoriMemorizzatiApplicazione.Find(Function(x) x.nomevariabile = tipovariabileSV)
+          Dim valoreSV As clBT_StoredValue = ValoriMemorizzatiApplicazione.Find(Function(x) x.nome = tipovariabileSV)
           If valoreSV IsNot Nothing Then 'esiste
             If valoreSV.tipo = STRTG_TipoStoredValue.tipo_decimal Then
               espressione = espressione.Replace("A.[" & tipovariabileSV & "]", valoreSV.valoredec.ToString.Replace(OldPointSeparator, "."))
-            ElseIf valoreSV.tipo = STRTG_TipoStoredValue.tipo_intero Then
+            ElseIf valoreSV.tipo = STRTG_TipoStoredValue.tipo_integer Then
               espressione = espressione.Replace("A.[" & tipovariabileSV & "]", valoreSV.valoreint.ToString)
             ElseIf valoreSV.tipo = STRTG_TipoStoredValue.tipo_odd Then
               espressione = espressione.Replace("A.[" & tipovariabileSV & "]", valoreSV.valoreodd.ToString.Replace(OldPointSeparator, "."))
