@@ -241,7 +241,7 @@ Public Module Flusso
     Private Function OrdiniMercato(m As Mercato) As JObject
         Dim orc As New JArray
         For Each g In Dati.Ordini.Where(Function(o) o.M Is m).GroupBy(Function(o) o.selezione)
-            Dim visibili = g.Where(Function(o) Not o.liquidato AndAlso (o.Abbinato > 0 OrElse o.Rimanente > 0)).ToList()
+            Dim visibili = g.Where(Function(o) Not o.liquidato).ToList()
             Dim abbinati = Function(lato As String) New JArray(visibili.Where(Function(o) o.lato = lato).SelectMany(Function(o) o.abbinamenti).GroupBy(Function(a) a.prezzo).Select(
                 Function(p) New JArray(p.Key, p.Sum(Function(a) a.importo))))
             orc.Add(New JObject From {{"id", g.Key}, {"fullImage", True}, {"uo", New JArray(visibili.Select(Function(o) OrdineFlusso(o)))},
