@@ -304,7 +304,7 @@ Public Module Scambio
                 If proiezioneAbbinamenti <> "" Then jr("matches") = Abbinamenti(suoi, proiezioneAbbinamenti)
                 corridori.Add(jr)
             Next
-            Dim jm As New JObject From {{"marketId", m.id}, {"isMarketDataDelayed", False}, {"status", m.stato}, {"betDelay", 0}, {"betDelayModels", New JArray()}, {"bspReconciled", m.stato = "CLOSED"},
+            Dim jm As New JObject From {{"marketId", m.id}, {"isMarketDataDelayed", False}, {"status", m.stato}, {"betDelay", 0}, {"bspReconciled", m.stato = "CLOSED"},
                 {"complete", True}, {"inplay", m.InCorso}, {"numberOfWinners", m.vincitori}, {"numberOfRunners", m.runners.Count},
                 {"numberOfActiveRunners", m.runners.Count}, {"totalMatched", m.Abbinato},
                 {"totalAvailable", m.runners.Sum(Function(r) r.dispPunta.Values.Sum() + r.dispBanca.Values.Sum())},
