@@ -179,6 +179,38 @@ Public Class AmbienteProva
         CreateClientBFAccount()
     End Sub
 
+    ''' <summary>
+    ''' Apre la finestra del mercato come dall'elenco eventi (creaFinestraMercato della finestra
+    ''' principale) e restituisce il mercato del programma.
+    ''' </summary>
+    Public Function Mercato(idsport As String, idevento As String, idmercato As String) As clsBTMercato
+        Accedi()
+        Dim f As frmMain = FormPrincipale()
+        If Not SuUIAttendi(Function() f.creaFinestraMercato(idsport, idevento, idmercato)) Then Throw New Exception("Mercato " & idmercato & " non aperto")
+        Return getBTMercatobyID(idmercato)
+    End Function
+
+    ''' <summary>Rilegge dal sostituto il libro del mercato (quote, ordini, posizioni).</summary>
+    Public Shared Sub AggiornaLibro(m As clsBTMercato)
+        SuUIAttendi(Function() m.M_AggiornaDATIbookAsync(False))
+    End Sub
+
+    ''' <summary>Gli ordini del programma su una selezione, dal libro del mercato.</summary>
+    Public Shared Function Ordini(m As clsBTMercato, iBTR As Integer) As List(Of BookOrder)
+        Return If(m.btMarketbook.runners(m.BTRunner(iBTR).idB0SuMarketBook).orders, New List(Of BookOrder))
+    End Function
+
+    ''' <summary>Rilegge il libro finché la condizione non è vera (al più 20 s).</summary>
+    Public Shared Function AttendiLibro(m As clsBTMercato, condizione As Func(Of Boolean)) As Boolean
+        Dim limite As Date = Now.AddSeconds(20)
+        Do
+            AggiornaLibro(m)
+            If SuUI(condizione) Then Return True
+            Thread.Sleep(200)
+        Loop While Now < limite
+        Return False
+    End Function
+
     ''' <summary>Scrive un INI di prova nella cartella comune (valori [sezione] chiave=valore).</summary>
     Public Shared Sub ScriviINI(sezione As String, chiave As String, valore As String)
         ImpostaCartella()

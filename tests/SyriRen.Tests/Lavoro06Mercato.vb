@@ -1,0 +1,63 @@
+' Lavoro 6: la finestra del mercato (frmMercato) aperta come dall'elenco eventi, con le quote del
+' sostituto; le regole della scala delle quote (righe, tick, arrotondamento) e degli stake.
+Imports SyriRen
+
+<Collection("Betfair")>
+Public Class Lavoro06Mercato
+    Private ReadOnly amb As AmbienteProva
+
+    Public Sub New(a As AmbienteProva)
+        amb = a
+        CreaMappeRighePrezzo()
+    End Sub
+
+    <Fact>
+    Public Sub FinestraMercatoConQuote()
+        Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
+        Assert.NotNull(m)
+        Assert.True(AmbienteProva.SuUI(Function() Application.OpenForms.OfType(Of frmMercato).Any(Function(f) f.FRMMKT_idMercato = "1.200000001")))
+        Assert.Equal(3, m.numero_runners)
+        Assert.Equal(349, m.RigaLadderMax)
+        ' Inter: migliore punta 2,1 e migliore banca 2,12 (dati.json)
+        Assert.Equal(2.1D, m.getBestAvToBack(1, False))
+        Assert.Equal(2.12D, m.getBestAvToLay(1, False))
+        Assert.Contains("Inter", m.BTRunner(1).selectionNameWH)
+    End Sub
+
+    <Fact>
+    Public Sub ScalaClassicaRigheETick()
+        Assert.Equal(1000D, getQuotaRiga(0, True))
+        Assert.Equal(1.01D, getQuotaRiga(349, True))
+        Assert.Equal(250L, getRigaQuota(2D, True))
+        Assert.Equal(3D, getQuotaRiga(200, True))
+        ' un tick sopra e sotto, attraverso i cambi di passo
+        Assert.Equal(2.02D, getQuotaConOffset(2D, 1, 349))
+        Assert.Equal(1.99D, getQuotaConOffset(2D, -1, 349))
+        Assert.Equal(3.05D, getQuotaConOffset(3D, 1, 349))
+        Assert.Equal(2.98D, getQuotaConOffset(3D, -1, 349))
+        Assert.Equal(6.2D, getQuotaConOffset(6D, 1, 349))
+        ' oltre i limiti della scala: 0
+        Assert.Equal(0D, getQuotaConOffset(1000D, 1, 349))
+        Assert.Equal(0D, getQuotaConOffset(1.01D, -1, 349))
+        ' scala fine: passi di 0,01
+        Assert.Equal(3.01D, getQuotaConOffset(3D, 1, 99899))
+    End Sub
+
+    <Fact>
+    Public Sub QuotaValidaPiuVicinaArrotonda()
+        Assert.Equal(2D, QuotaValidaPiuVicina(2.01D, True))
+        Assert.Equal(4.1D, QuotaValidaPiuVicina(4.07D, True))
+        Assert.Equal(3.05D, QuotaValidaPiuVicina(3.04D, True))
+        Assert.Equal(1000D, QuotaValidaPiuVicina(5000D, True))
+        Assert.Equal(1.01D, QuotaValidaPiuVicina(0.5D, True))
+        Assert.Equal(4.07D, QuotaValidaPiuVicina(4.071D, False))
+    End Sub
+
+    <Fact>
+    Public Sub StakeDaResponsabilita()
+        Assert.Equal(5D, getStakeXResponsabilita(3D, 10D))
+        Assert.Equal(20D, getStakeXResponsabilita(1.5D, 10D))
+        Assert.Equal(0D, getStakeXResponsabilita(1D, 10D))
+    End Sub
+
+End Class

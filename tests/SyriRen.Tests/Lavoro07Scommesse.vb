@@ -1,0 +1,33 @@
+' Lavoro 7: le scommesse. Una puntata singola dalla funzione d'ordine del mercato
+' (MKT_gestisciPiazzaScommessa, come senza finestra di conferma) resta non abbinata sul sostituto e
+' si annulla dalla sua riga della scala; una bancata a quota disponibile si abbina subito.
+Imports SyriRen
+
+<Collection("Betfair")>
+Public Class Lavoro07Scommesse
+    Private ReadOnly amb As AmbienteProva
+
+    Public Sub New(a As AmbienteProva)
+        amb = a
+    End Sub
+
+    <Fact>
+    Public Sub PuntataNonAbbinataPoiAnnullata()
+        Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
+        ' Inter punta 2 € a 3,0: sopra la migliore quota 2,1, resta in attesa
+        AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 3D, ModApiBetfair.Side.BACK, 2D, 1, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True))
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 1).Any(Function(o) o.price = 3 AndAlso o.side = ModApiBetfair.Side.BACK AndAlso o.sizeRemaining = 2)), AmbienteProva.UscitaServer())
+
+        AmbienteProva.SuUI(Sub() m.CancellaScommesseSuRiga(CInt(getRigaQuota(3D, True)), ModApiBetfair.Side.BACK, 1))
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() Not AmbienteProva.Ordini(m, 1).Any(Function(o) o.price = 3 AndAlso o.sizeRemaining > 0)))
+    End Sub
+
+    <Fact>
+    Public Sub BancataAQuotaDisponibileAbbinata()
+        Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
+        ' Pareggio banca 2 € a 3,5: c'è chi punta a 3,5, si abbina subito
+        AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 3.5D, ModApiBetfair.Side.LAY, 2D, 3, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True))
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 3).Any(Function(o) o.side = ModApiBetfair.Side.LAY AndAlso o.sizeMatched = 2)), AmbienteProva.UscitaServer())
+    End Sub
+
+End Class

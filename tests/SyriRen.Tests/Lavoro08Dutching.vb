@@ -1,0 +1,42 @@
+' Lavoro 8: il dutching (frmDutching) su Under/Over: con stake totale fisso gli stake vanno in
+' proporzione inversa alle quote (stessa vincita su ogni esito) e sommano il totale; le puntate
+' della griglia partono con LanciaDutching come dopo OK.
+Imports SyriRen
+
+<Collection("Betfair")>
+Public Class Lavoro08Dutching
+    Private ReadOnly amb As AmbienteProva
+
+    Public Sub New(a As AmbienteProva)
+        amb = a
+    End Sub
+
+    <Fact>
+    Public Sub StakeDelDutchingEPiazzamento()
+        Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000002")
+        Dim righe = AmbienteProva.SuUI(Function()
+                                           Dim f As New frmDutching
+                                           f.rbPunta.Checked = True
+                                           f.SetDati(m, True)
+                                           f.Show()
+                                           f.cmbTipoDutching.SelectedIndex = 0
+                                           f.UDStake1.Value = 10D
+                                           Dim r = f.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(x) New With {
+                                                   .iBTR = CInt(x.Tag),
+                                                   .quota = ValoreDecDaTXT(CStr(x.Cells(f.COLONNAQUOTA).Value)),
+                                                   .stake = ValoreDecDaTXT(CStr(x.Cells(f.COLONNASTAKE).Value))}).ToList()
+                                           f.Close()
+                                           Return r
+                                       End Function)
+        Assert.Equal(2, righe.Count)
+        ' Under 1,95 e Over 2,02: 5,09 e 4,91
+        Assert.Equal({1.95D, 2.02D}, righe.Select(Function(r) r.quota).ToArray())
+        Assert.Equal({5.09D, 4.91D}, righe.Select(Function(r) r.stake).ToArray())
+        Assert.InRange(Math.Abs(righe(0).stake * righe(0).quota - righe(1).stake * righe(1).quota), 0D, 0.02D)
+
+        Dim esito As String = AmbienteProva.SuUI(Function() m.LanciaDutching(False, righe.Select(Function(r) r.iBTR).ToList(), True, righe.Select(Function(r) r.stake).ToList(), righe.Select(Function(r) r.quota).ToList(), "", 0, "", "", "", ModApiBetfair.PersistenceType.LAPSE, False))
+        Assert.Equal("", esito)
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 1).Any(Function(o) o.size = 5.09F) AndAlso AmbienteProva.Ordini(m, 2).Any(Function(o) o.size = 4.91F)), AmbienteProva.UscitaServer())
+    End Sub
+
+End Class

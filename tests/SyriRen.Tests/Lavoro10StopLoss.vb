@@ -1,0 +1,39 @@
+' Lavoro 10: lo stop-loss. Su una puntata abbinata lo stop-loss creato dalla riga della scala è una
+' bancata sopra la quota di ingresso (tick di attivazione e di piazzamento delle opzioni); sulla stessa
+' riga una seconda volta lo toglie.
+Imports SyriRen
+
+<Collection("Betfair")>
+Public Class Lavoro10StopLoss
+    Private ReadOnly amb As AmbienteProva
+
+    Public Sub New(a As AmbienteProva)
+        amb = a
+    End Sub
+
+    <Fact>
+    Public Sub StopLossSullaRigaDellaPuntata()
+        Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
+        ' Milan punta 2 € a 3,9 (abbinata)
+        AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 3.9D, ModApiBetfair.Side.BACK, 2D, 2, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True))
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 2).Any(Function(o) o.price = 3.9F AndAlso o.sizeMatched > 0)), AmbienteProva.UscitaServer())
+
+        BTOptions.Trading.SL_TICKS_ATTIVA = 2
+        BTOptions.Trading.SL_TICKS_PIAZZA = 3
+        Dim riga As Integer = CInt(getRigaQuota(3.9D, True))
+        Dim prima As Integer = AmbienteProva.SuUI(Function() m.ContaStopLossTrading())
+        AmbienteProva.SuUI(Sub() m.CreaSLDiScommesseSuRiga(riga, ModApiBetfair.Side.BACK, 2))
+        Assert.Equal(prima + 1, AmbienteProva.SuUI(Function() m.ContaStopLossTrading()))
+        Dim sl As clStopLoss = m.mkt_stopLosses.Last()
+        Assert.Equal(ModApiBetfair.Side.LAY, sl.lato)
+        Assert.Equal(riga - 2, sl.rigaattivazione)
+        Assert.Equal(riga - 3, sl.rigaesecuzione)
+        ' 3,9 + 2 e 3 tick: 4,0 e 4,1
+        Assert.Equal(4D, getQuotaRiga(sl.rigaattivazione, True))
+        Assert.Equal(4.1D, getQuotaRiga(sl.rigaesecuzione, True))
+
+        AmbienteProva.SuUI(Sub() m.CreaSLDiScommesseSuRiga(riga, ModApiBetfair.Side.BACK, 2))
+        Assert.Equal(prima, AmbienteProva.SuUI(Function() m.ContaStopLossTrading()))
+    End Sub
+
+End Class

@@ -1,0 +1,40 @@
+' Lavoro 11: la finestra degli ordini (frmOrdini). Una puntata in attesa compare tra le scommesse
+' aperte lette con listCurrentOrders; "cancella tutte" (CancellaTutte) la annulla.
+Imports SyriRen
+
+<Collection("Betfair")>
+Public Class Lavoro11Ordini
+    Private ReadOnly amb As AmbienteProva
+
+    Public Sub New(a As AmbienteProva)
+        amb = a
+    End Sub
+
+    <Fact>
+    Public Sub OrdineApertoInElencoPoiCancellaTutte()
+        Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
+        ' Inter punta 2 € a 5,0: resta in attesa
+        AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 5D, ModApiBetfair.Side.BACK, 2D, 1, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True))
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 1).Any(Function(o) o.price = 5 AndAlso o.sizeRemaining = 2)), AmbienteProva.UscitaServer())
+        Dim betId As String = AmbienteProva.SuUI(Function() AmbienteProva.Ordini(m, 1).First(Function(o) o.price = 5 AndAlso o.sizeRemaining = 2).betId)
+
+        Dim f As frmOrdini = AmbienteProva.SuUI(Function()
+                                                    Dim fo As New frmOrdini
+                                                    fo.Show()
+                                                    fo.LeggiScommesseAperte()
+                                                    Return fo
+                                                End Function)
+        Try
+            Assert.True(AmbienteProva.Attendi(Function() f.listAttuali.Items.Cast(Of ListViewItem).Any(Function(i) CStr(i.Tag) = betId)), AmbienteProva.UscitaServer())
+            Dim riga As ListViewItem = AmbienteProva.SuUI(Function() f.listAttuali.Items.Cast(Of ListViewItem).First(Function(i) CStr(i.Tag) = betId))
+            Assert.Equal(My.Resources.RisorseBT.OrderStatus_EXECUTABLE, AmbienteProva.SuUI(Function() riga.SubItems(11).Text))
+
+            Assert.True(AmbienteProva.SuUIAttendi(Function() CancellaTutte()) >= 1)
+            AmbienteProva.SuUI(Sub() f.LeggiScommesseAperte())
+            Assert.True(AmbienteProva.Attendi(Function() Not f.listAttuali.Items.Cast(Of ListViewItem).Any(Function(i) CStr(i.Tag) = betId)))
+        Finally
+            AmbienteProva.SuUI(Sub() f.Close())
+        End Try
+    End Sub
+
+End Class

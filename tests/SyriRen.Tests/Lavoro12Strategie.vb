@@ -1,0 +1,62 @@
+' Lavoro 12: le strategie. Le condizioni si valutano sul mercato aperto con l'esecutore del mercato
+' (verificaSingolaCondizione, come il tester delle condizioni): formula con le variabili del
+' mercato, numero di selezioni, negazione. Una strategia salvata su file si rilegge uguale.
+Imports SyriRen
+Imports SyriRen.modStrategie
+
+<Collection("Betfair")>
+Public Class Lavoro12Strategie
+    Private ReadOnly amb As AmbienteProva
+
+    Public Sub New(a As AmbienteProva)
+        amb = a
+    End Sub
+
+    Private Shared Function Verifica(ese As clsEsecutoreStrat, co As clCondizione, Optional ByRef sintesi As String = "") As Boolean
+        Return AmbienteProva.SuUI(Function()
+                                      Dim s As String = ""
+                                      Dim r As Boolean = ese.verificaSingolaCondizione(co, s)
+                                      sintesi = s
+                                      Return r
+                                  End Function)
+    End Function
+
+    <Fact>
+    Public Sub CondizioniSulMercato()
+        Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
+        Dim ese As clsEsecutoreStrat = m.EsecutoriStrategia(0)
+
+        Dim formula As New clCondizione With {.tipo = STRTG_tipoCondizione.Formula, .ParametriCond = New clPC_Formula With {.formula = "M.N = 3"}}
+        Dim sintesi As String = ""
+        Assert.True(Verifica(ese, formula, sintesi))
+        Assert.Contains("3 = 3", sintesi)
+        formula.nega = True
+        Assert.False(Verifica(ese, formula))
+        formula.nega = False
+        CType(formula.ParametriCond, clPC_Formula).formula = "M.N > 3"
+        Assert.False(Verifica(ese, formula))
+
+        Dim nsel As New clCondizione With {.tipo = STRTG_tipoCondizione.NumeroSelezioniMercato,
+            .ParametriCond = New clPC_RiferimentoValore With {.operatore = STRTG_tipoOperatoreConfronto.Uguale, .RiferimentoInt = 3}}
+        Assert.True(Verifica(ese, nsel))
+        CType(nsel.ParametriCond, clPC_RiferimentoValore).operatore = STRTG_tipoOperatoreConfronto.Minore
+        Assert.False(Verifica(ese, nsel))
+    End Sub
+
+    <Fact>
+    Public Sub StrategiaSalvataERiletta()
+        Dim s As New clStrategia With {.nome = "Prova", .descrizione = "punta sotto 2"}
+        Dim r As New clRegola With {.nome = "Regola 1"}
+        r.nodoCondizioniRegola.condizioni.Add(New clCondizione With {.nome = "formula", .tipo = STRTG_tipoCondizione.Formula, .ParametriCond = New clPC_Formula With {.formula = "1 < 2"}})
+        s.regole.Add(r)
+        Dim file As String = IO.Path.Combine(AmbienteProva.Cartella, "prova.str")
+        Assert.True(SalvaStrategiaSuFile(file, s))
+        Dim letta As clStrategia = LeggiStrategiaDaFile(file)
+        Assert.Equal("Prova", letta.nome)
+        Assert.Equal("Regola 1", letta.regole.Single().nome)
+        Dim co As clCondizione = letta.regole(0).nodoCondizioniRegola.condizioni.Single()
+        Assert.Equal(STRTG_tipoCondizione.Formula, co.tipo)
+        Assert.Equal("1 < 2", CType(co.ParametriCond, clPC_Formula).formula)
+    End Sub
+
+End Class
