@@ -21,7 +21,7 @@ Public Class AmbienteProva
     Public Shared ReadOnly Property Porta As Integer
     Public Shared ReadOnly Property Cartella As String
     Private Shared server As Process
-    Private Shared ReadOnly uscitaServer As New Text.StringBuilder
+    Private Shared ReadOnly registroServer As New Text.StringBuilder
     Private Shared contestoUI As SynchronizationContext
     Private Shared principale As frmMain
 
@@ -61,11 +61,11 @@ Public Class AmbienteProva
         Return r
     End Function
 
-    Public Shared Sub SuUI(a As Action)
+    Public Shared Sub SuUI(a As Action, Optional secondi As Integer = 60)
         SuUI(Function()
                  a()
                  Return True
-             End Function)
+             End Function, secondi)
     End Sub
 
     ''' <summary>Avvia sul thread d'interfaccia una funzione asincrona del programma e ne attende il risultato.</summary>
@@ -138,8 +138,8 @@ Public Class AmbienteProva
             .UseShellExecute = False, .RedirectStandardOutput = True, .CreateNoWindow = True}
         server = Process.Start(psi)
         AddHandler server.OutputDataReceived, Sub(s, e)
-                                                  SyncLock uscitaServer
-                                                      If uscitaServer.Length < 200000 Then uscitaServer.AppendLine(e.Data)
+                                                  SyncLock registroServer
+                                                      If registroServer.Length < 200000 Then registroServer.AppendLine(e.Data)
                                                   End SyncLock
                                               End Sub
         server.BeginOutputReadLine()
@@ -159,8 +159,8 @@ Public Class AmbienteProva
 
     ''' <summary>Le righe scritte dal sostituto finora (le richieste ricevute), per i messaggi dei test.</summary>
     Public Shared Function UscitaServer() As String
-        SyncLock uscitaServer
-            Return uscitaServer.ToString()
+        SyncLock registroServer
+            Return registroServer.ToString()
         End SyncLock
     End Function
 

@@ -12,13 +12,10 @@ Public Class Lavoro12Strategie
         amb = a
     End Sub
 
-    Private Shared Function Verifica(ese As clsEsecutoreStrat, co As clCondizione, Optional ByRef sintesi As String = "") As Boolean
-        Return AmbienteProva.SuUI(Function()
-                                      Dim s As String = ""
-                                      Dim r As Boolean = ese.verificaSingolaCondizione(co, s)
-                                      sintesi = s
-                                      Return r
-                                  End Function)
+    Private Shared sintesi As String
+
+    Private Shared Function Verifica(ese As clsEsecutoreStrat, co As clCondizione) As Boolean
+        Return AmbienteProva.SuUI(Function() ese.verificaSingolaCondizione(co, sintesi))
     End Function
 
     <Fact>
@@ -27,8 +24,7 @@ Public Class Lavoro12Strategie
         Dim ese As clsEsecutoreStrat = m.EsecutoriStrategia(0)
 
         Dim formula As New clCondizione With {.tipo = STRTG_tipoCondizione.Formula, .ParametriCond = New clPC_Formula With {.formula = "M.N = 3"}}
-        Dim sintesi As String = ""
-        Assert.True(Verifica(ese, formula, sintesi))
+        Assert.True(Verifica(ese, formula))
         Assert.Contains("3 = 3", sintesi)
         formula.nega = True
         Assert.False(Verifica(ese, formula))
