@@ -28,7 +28,7 @@ Public Class Lavoro02Login
     Public Sub PasswordErrataRifiutata()
         Dim errore As String = ""
         Assert.False(BFSessionLogin("demo", "sbagliata", errore))
-        Assert.Equal(My.Resources.RisorseBT.ERR_LOGIN_INVALID_USERNAME_OR_PASSWORD, errore)
+        Assert.Equal(SyriRen.My.Resources.RisorseBT.ERR_LOGIN_INVALID_USERNAME_OR_PASSWORD, errore)
     End Sub
 
     <Fact>

@@ -50,7 +50,7 @@ Public Class Lavoro05Eventi
         Try
             sessToken = ""
             AmbienteProva.SuUIAttendi(Function() ev.SR_LeggiListaEventi())
-            Assert.Equal(My.Resources.RisorseBT.Sessione_terminata, AmbienteProva.SuUI(Function() ev.lblTitoloEventi.Text))
+            Assert.Equal(SyriRen.My.Resources.RisorseBT.Sessione_terminata, AmbienteProva.SuUI(Function() ev.lblTitoloEventi.Text))
         Finally
             sessToken = vecchio
         End Try

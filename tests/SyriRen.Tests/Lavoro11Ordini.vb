@@ -27,7 +27,7 @@ Public Class Lavoro11Ordini
         Try
             Assert.True(AmbienteProva.Attendi(Function() f.listAttuali.Items.Cast(Of ListViewItem).Any(Function(i) CStr(i.Tag) = betId)), AmbienteProva.UscitaServer())
             Dim riga As ListViewItem = AmbienteProva.SuUI(Function() f.listAttuali.Items.Cast(Of ListViewItem).First(Function(i) CStr(i.Tag) = betId))
-            Assert.Equal(My.Resources.RisorseBT.OrderStatus_EXECUTABLE, AmbienteProva.SuUI(Function() riga.SubItems(11).Text))
+            Assert.Equal(SyriRen.My.Resources.RisorseBT.OrderStatus_EXECUTABLE, AmbienteProva.SuUI(Function() riga.SubItems(11).Text))
 
             Assert.True(AmbienteProva.SuUIAttendi(Function() CancellaTutte()) >= 1)
             AmbienteProva.SuUI(Sub() f.LeggiScommesseAperte())
