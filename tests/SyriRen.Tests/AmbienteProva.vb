@@ -30,16 +30,19 @@ Public Class AmbienteProva
         _Cartella = Path.Combine(Path.GetTempPath(), "SyriRenProva" & Process.GetCurrentProcess().Id) & Path.DirectorySeparatorChar
         Directory.CreateDirectory(_Cartella)
         ImpostaCartella()
+        ' Il thread non tocca i campi Shared della classe: il costruttore Shared è ancora in corso.
         Dim pronto As New ManualResetEvent(False)
+        Dim contesto As SynchronizationContext = Nothing
         Dim t As New Thread(Sub()
-                                contestoUI = New WindowsFormsSynchronizationContext()
-                                SynchronizationContext.SetSynchronizationContext(contestoUI)
+                                contesto = New WindowsFormsSynchronizationContext()
+                                SynchronizationContext.SetSynchronizationContext(contesto)
                                 pronto.Set()
                                 Application.Run()
                             End Sub) With {.IsBackground = True, .Name = "UI"}
         t.SetApartmentState(ApartmentState.STA)
         t.Start()
         pronto.WaitOne()
+        contestoUI = contesto
     End Sub
 
     ''' <summary>Esegue f sul thread d'interfaccia e ne restituisce il risultato (eccezioni comprese).</summary>
@@ -126,7 +129,7 @@ Public Class AmbienteProva
     End Sub
 
     Private Shared Sub AvviaServer()
-        Dim base As String = AppDomain.CurrentDomain.BaseDirectory
+        Dim base As String = Path.GetDirectoryName(GetType(AmbienteProva).Assembly.Location)
         Dim configurazione As String = New DirectoryInfo(base).Parent.Name
         Dim exe As String = Path.GetFullPath(Path.Combine(base, "..", "..", "..", "..", "..", "stubs", "BetfairServer", "bin", configurazione, "net48", "BetfairServer.exe"))
         Dim l As New TcpListener(IPAddress.Loopback, 0)

@@ -8,7 +8,6 @@ Public Class Lavoro06Mercato
 
     Public Sub New(a As AmbienteProva)
         amb = a
-        CreaMappeRighePrezzo()
     End Sub
 
     <Fact>
@@ -22,6 +21,14 @@ Public Class Lavoro06Mercato
         Assert.Equal(2.1D, m.getBestAvToBack(1, False))
         Assert.Equal(2.12D, m.getBestAvToLay(1, False))
         Assert.Contains("Inter", m.BTRunner(1).selectionNameWH)
+    End Sub
+
+End Class
+
+Public Class Lavoro06Scala
+
+    Public Sub New()
+        CreaMappeRighePrezzo()
     End Sub
 
     <Fact>
