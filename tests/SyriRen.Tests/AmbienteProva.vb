@@ -102,7 +102,9 @@ Public Class AmbienteProva
             SuUI(Sub()
                      Dim nome As String = If(ExchangeJurisdiction = "IT", "SyriRen", If(ExchangeJurisdiction = "ES", "SyriRen España", "SyriRen International"))
                      Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\" & nome & "\")
-                     Dim f As New frmMain
+                     ' l'istanza predefinita (My.Forms), come la finestra principale all'avvio: il codice
+                     ' del programma che nomina frmMain trova questa e non ne crea un'altra
+                     Dim f As frmMain = SyriRen.My.MyProject.Forms.frmMain
                      GLOBAL_cartellafilescomuni = Cartella
                      f.Show()
                      principale = f
