@@ -182,6 +182,33 @@ Public Class AmbienteProva
         If Not BFSessionLogin("demo", "demo", errore) Then Throw New Exception("Login sul sostituto fallito: " & errore)
         CreateClientBF()
         CreateClientBFAccount()
+        If BTListaMercati Is Nothing Then AvviaServizi()
+    End Sub
+
+    ''' <summary>
+    ''' Lo stato che DoLogin prepara dopo il controllo dell'abbonamento ("qui iniziano i servizi"):
+    ''' il sostituto rifiuta sempre l'abbonamento, quindi i test lo preparano come fa DoLogin.
+    ''' </summary>
+    Private Shared Sub AvviaServizi()
+        BTListaMercati = New List(Of clsBTMercato)()
+        ListaMKTMonitorati = New List(Of String)()
+        ListaBTRis = New List(Of mod_RisultatiBT.cls_BTRis)
+        BTListaTipsters = New List(Of clTipsters)
+        BTListaH2H = New List(Of BT_H2HDiEvento)
+        listaTerminate = New List(Of mod_RisultatiBT.cls_BTRisTerminate)
+        listaGaglEventiCalcio = New List(Of clGaglEventoCalcio)
+        ScommesseTemporizzate = New List(Of ScommessaTemporizzata)
+        listaIDFinestreMercato = New List(Of String)
+        listaIDLadderTabellone = New List(Of String)
+        idMercatiLambdaNotificati = New List(Of String)
+        SIMULclearedOrders = New List(Of ModApiBetfair.ClearedOrderSummary)
+        listaRegistroSuoni = New List(Of registrosuono)
+        NGapicallsQueue = New Queue
+        NGapicallsdateQueue = New Queue
+        ESAapicallsQueue = New Queue
+        ESAapicallsdateQueue = New Queue
+        SuUI(Sub() GLOB_GestoreSegnali = New modSegnali.clGestoreSegnali())
+        ListEventTypes()
     End Sub
 
     ''' <summary>

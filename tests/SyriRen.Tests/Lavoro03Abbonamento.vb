@@ -20,6 +20,7 @@ Public Class Lavoro03Abbonamento
     Public Sub RegistrazioneOkSoloConDatiValidi()
         AmbienteProva.SuUI(Sub()
                                Using f As New frmRegistrazioneBT
+                                   f.Show()
                                    f.rbToken.Checked = True
                                    f.chkConferma.Enabled = True
                                    f.chkConferma.Checked = True

@@ -23,6 +23,7 @@ Public Class Lavoro05Eventi
                                ListEventTypes()
                                ev.SR_ElencaSports(False)
                                ev.txtFiltro.Text = ""
+                               ev.rbIngiocoEntrambi.Checked = True
                            End Sub)
         AmbienteProva.SuUIAttendi(Function() ev.SR_LeggiListaEventi())
         Dim eventi As List(Of String) = AmbienteProva.SuUI(Function() Nomi(ev.lvEventi, 1))
