@@ -207,6 +207,7 @@ Public Class AmbienteProva
         NGapicallsdateQueue = New Queue
         ESAapicallsQueue = New Queue
         ESAapicallsdateQueue = New Queue
+        PREF_LeggiPreferiti(GLOBAL_cartellafilescomuni & "pref.dat", "", False)
         SuUI(Sub() GLOB_GestoreSegnali = New modSegnali.clGestoreSegnali())
         ListEventTypes()
     End Sub
@@ -218,8 +219,12 @@ Public Class AmbienteProva
     Public Function Mercato(idsport As String, idevento As String, idmercato As String) As clsBTMercato
         Accedi()
         Dim f As frmMain = FormPrincipale()
-        If Not SuUIAttendi(Function() f.creaFinestraMercato(idsport, idevento, idmercato)) Then Throw New Exception("Mercato " & idmercato & " non aperto")
-        Return getBTMercatobyID(idmercato)
+        ' creaFinestraMercato crea il mercato e ne legge il libro prima di aprire la finestra: il
+        ' mercato resta nella lista dei mercati anche se la finestra non si apre (lo verifica il lavoro 6)
+        SuUIAttendi(Function() f.creaFinestraMercato(idsport, idevento, idmercato))
+        Dim m As clsBTMercato = getBTMercatobyID(idmercato)
+        If m Is Nothing Then Throw New Exception("Mercato " & idmercato & " non creato")
+        Return m
     End Function
 
     ''' <summary>Rilegge dal sostituto il libro del mercato (quote, ordini, posizioni).</summary>
