@@ -37,13 +37,13 @@ Partial Public Class clsBTMercato
                     """ , ""instructions"":[{""selectionId"": """ & parametri.selectionID.ToString & """,""handicap"": """ & parametri.handicap.ToString("#.##").Replace(",", ".") &
                     """,""side"": """ & parametri.betside.ToString & """,""orderType"": ""LIMIT_ON_CLOSE"",""limitOnCloseOrder"":{""price"":""" & parametri.quota.ToString.Replace(",", ".") &
                     """,""liability"":""" & parametri.liability.ToString("#.##").Replace(",", ".") & """},""customerOrderRef"":""" &
-                    parametri.customerOrderRef & """}}]" & paramVersion & paramStrategy & "},""id"": 1 }"
+                    parametri.customerOrderRef & """}]" & paramVersion & paramStrategy & "},""id"": 1 }"
 
             ElseIf parametri.tipoOrdine = OrderType.MARKET_ON_CLOSE Then
                 sRequest = "{""jsonrpc"": ""2.0"",""method"": ""SportsAPING/v1.0/placeOrders"",""params"": {""marketId"": """ & idMercato &
                     """ , ""instructions"":[{""selectionId"": """ & parametri.selectionID.ToString & """,""handicap"": """ & parametri.handicap.ToString("#.##").Replace(",", ".") &
                     """,""side"": """ & parametri.betside.ToString & """,""orderType"": ""MARKET_ON_CLOSE"",""marketOnCloseOrder"":{""liability"":""" & parametri.liability.ToString("#.##").Replace(",", ".") &
-                    """ },""customerOrderRef"":""" & parametri.customerOrderRef & """}}]" & paramVersion & paramStrategy & "},""id"": 1 }"
+                    """ },""customerOrderRef"":""" & parametri.customerOrderRef & """}]" & paramVersion & paramStrategy & "},""id"": 1 }"
 
             ElseIf parametri.tipoOrdine = OrderType.LIMIT Then
                 sRequest = "{""jsonrpc"": ""2.0"",""method"": ""SportsAPING/v1.0/placeOrders"",""params"": {""marketId"": """ & idMercato &

@@ -32,7 +32,7 @@ Partial Public Module modMain
         Public Property deltaticks As Long 'Se pending: inteso come scarto quote con lo stesso segno della giocata (tradottosudisplay come 0 se Aggrega). Se StopLoss: inteso come in display. In pratica se Stop tradua a inverso dello scarto display.
         Public Property eventualestop As clStopLoss 'If appropriato, contiene i parametri dello stop da piaazare
         Public Property customerOrderRef As String
-        Public Property customerStrategyRef As String
+        Public Property customerStrategyRef As String = ""
         Public Property SCDaRipetere As Boolean
         Public Property NRORipetizioni As Integer
         Public Property fokistantaneo As Boolean 'è true quando non c'è da aspettare la fine del Fill or kill per spostare il pending (Spiegazione: se le quote vanno troppo forte e c'è un ordine fok attivo, si può procedere a togliere subito comunque il SL per evitare di avere il doppio delle strategie sul book e salti imprevisti)
