@@ -279,7 +279,7 @@ Partial Public Class frmEventi
                             End If
                             ' When the favourite is stored, its start time and display name are
                             ' refreshed from the catalogue.
-                            pref = PREF_GetPreferito(mc.marketId, mc.[event].id)
+                            pref = PREF_GetPreferito(mc.[event].id, mc.marketId)
                             If pref Is Nothing Then
                                 lvwItem.SubItems.Add("")
                             Else
