@@ -51,7 +51,8 @@ Public Class frmBTMsgBox
     End Sub
 
     Private Sub BtnOk_Click(sender As Object, e As EventArgs) Handles BtnOk.Click
-        risposta = MsgBoxResult.Ok
+        ' Con la casella spuntata la risposta è Yes (come la legge AddMarketsToMonitor).
+        risposta = If(BTMSG_CheckBox.Checked, MsgBoxResult.Yes, MsgBoxResult.Ok)
         Me.DialogResult = DialogResult.OK
     End Sub
 
