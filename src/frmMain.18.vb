@@ -122,7 +122,9 @@ Partial Public Class frmMain
 
                 .ProbBar1.btmkt = btmkt
 
-                .MdiParent = Me
+                ' Mono refuses to add a form with an MDI parent to a panel's controls: there the
+                ' window is only made a child control, as the MDI parent would make it.
+                If Type.GetType("Mono.Runtime") Is Nothing Then .MdiParent = Me Else .TopLevel = False
                 .FRMMKT_ideventoRIS = ideventoRIS
 
                 .SetMarketItem(btmkt, nomeTabPresel)
