@@ -1,0 +1,120 @@
+' AmbienteProva: ambiente comune dei test. Una cartella temporanea fa da cartella dei file comuni
+' del programma (con il suo INI); il sostituto dei server di Betfair (stubs/BetfairServer) gira come
+' processo su una porta libera di 127.0.0.1 per tutta l'esecuzione e la chiave INI
+' [BetFair] ServerLocale vi punta il programma. Utente del sostituto: demo / demo.
+Imports System.Diagnostics
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports SyriRen
+
+' I test toccano lo stato globale del programma (moduli, INI, sessione): uno alla volta.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Public Class AmbienteProva
+    Implements IDisposable
+
+    Public Shared ReadOnly Property Porta As Integer
+    Public Shared ReadOnly Property Cartella As String
+    Private Shared server As Process
+    Private Shared ReadOnly uscitaServer As New Text.StringBuilder
+
+    Shared Sub New()
+        ' La cartella dei file comuni termina col separatore: il programma vi accoda i nomi.
+        _Cartella = Path.Combine(Path.GetTempPath(), "SyriRenProva" & Process.GetCurrentProcess().Id) & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(_Cartella)
+        ImpostaCartella()
+    End Sub
+
+    ''' <summary>Punta il programma sulla cartella temporanea e prepara le opzioni come all'avvio.</summary>
+    Public Shared Sub ImpostaCartella()
+        GLOBAL_cartellafilescomuni = Cartella
+        GLOBAL_nomefileini = "SyriRen.ini"
+        If BTOptions Is Nothing Then
+            BTOptions = New SetOpzioni
+            BTOptions.Generale.language = "it"
+        End If
+    End Sub
+
+    Public Sub New()
+        ImpostaCartella()
+        If server Is Nothing Then AvviaServer()
+        scriviChiaveINI("BetFair", "ServerLocale", "127.0.0.1:" & Porta)
+        If ApiKey = "" Then ApiKey = "chiaveprova"
+    End Sub
+
+    Private Shared Sub AvviaServer()
+        Dim base As String = AppDomain.CurrentDomain.BaseDirectory
+        Dim configurazione As String = New DirectoryInfo(base).Parent.Name
+        Dim exe As String = Path.GetFullPath(Path.Combine(base, "..", "..", "..", "..", "..", "stubs", "BetfairServer", "bin", configurazione, "net48", "BetfairServer.exe"))
+        Dim l As New TcpListener(IPAddress.Loopback, 0)
+        l.Start()
+        _Porta = CType(l.LocalEndpoint, IPEndPoint).Port
+        l.Stop()
+        Dim su_mono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+        Dim psi As New ProcessStartInfo(If(su_mono, "mono", exe), If(su_mono, """" & exe & """ ", "") & Porta) With {
+            .UseShellExecute = False, .RedirectStandardOutput = True, .CreateNoWindow = True}
+        server = Process.Start(psi)
+        AddHandler server.OutputDataReceived, Sub(s, e)
+                                                  SyncLock uscitaServer
+                                                      If uscitaServer.Length < 200000 Then uscitaServer.AppendLine(e.Data)
+                                                  End SyncLock
+                                              End Sub
+        server.BeginOutputReadLine()
+        Dim limite As Date = Now.AddSeconds(30)
+        Do
+            Try
+                Using c As New TcpClient()
+                    c.Connect(IPAddress.Loopback, Porta)
+                End Using
+                Exit Do
+            Catch ex As SocketException
+                If Now > limite OrElse server.HasExited Then Throw New Exception("Il sostituto dei server di Betfair non parte: " & exe)
+                Threading.Thread.Sleep(200)
+            End Try
+        Loop
+    End Sub
+
+    ''' <summary>Le righe scritte dal sostituto finora (le richieste ricevute), per i messaggi dei test.</summary>
+    Public Shared Function UscitaServer() As String
+        SyncLock uscitaServer
+            Return uscitaServer.ToString()
+        End SyncLock
+    End Function
+
+    ''' <summary>
+    ''' Login demo/demo con la funzione del programma e client delle chiamate come dopo DoLogin;
+    ''' se la sessione è già aperta la riusa.
+    ''' </summary>
+    Public Sub Accedi()
+        If sessToken <> "" AndAlso HTTPClientBF IsNot Nothing Then
+            Dim e As String = ""
+            If KeepAlive(e) Then Return
+        End If
+        Dim errore As String = ""
+        If Not BFSessionLogin("demo", "demo", errore) Then Throw New Exception("Login sul sostituto fallito: " & errore)
+        CreateClientBF()
+        CreateClientBFAccount()
+    End Sub
+
+    ''' <summary>Scrive un INI di prova nella cartella comune (valori [sezione] chiave=valore).</summary>
+    Public Shared Sub ScriviINI(sezione As String, chiave As String, valore As String)
+        ImpostaCartella()
+        scriviChiaveINI(sezione, chiave, valore)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Try
+            If server IsNot Nothing AndAlso Not server.HasExited Then server.Kill()
+        Catch
+        End Try
+        server = Nothing
+    End Sub
+
+End Class
+
+''' <summary>I test che parlano col sostituto di Betfair condividono un solo server.</summary>
+<CollectionDefinition("Betfair")>
+Public Class CollezioneBetfair
+    Implements ICollectionFixture(Of AmbienteProva)
+End Class
