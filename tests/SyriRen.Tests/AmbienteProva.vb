@@ -2,10 +2,14 @@
 ' del programma (con il suo INI); il sostituto dei server di Betfair (stubs/BetfairServer) gira come
 ' processo su una porta libera di 127.0.0.1 per tutta l'esecuzione e la chiave INI
 ' [BetFair] ServerLocale vi punta il programma. Utente del sostituto: demo / demo.
+' Form e chiamate asincrone del programma girano su un solo thread d'interfaccia con il suo ciclo
+' di messaggi (SuUI, SuUIAttendi), come nel programma: le continuazioni tornano su quel thread.
 Imports System.Diagnostics
 Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
+Imports System.Runtime.ExceptionServices
+Imports System.Threading
 Imports SyriRen
 
 ' I test toccano lo stato globale del programma (moduli, INI, sessione): uno alla volta.
@@ -18,13 +22,91 @@ Public Class AmbienteProva
     Public Shared ReadOnly Property Cartella As String
     Private Shared server As Process
     Private Shared ReadOnly uscitaServer As New Text.StringBuilder
+    Private Shared contestoUI As SynchronizationContext
+    Private Shared principale As frmMain
 
     Shared Sub New()
         ' La cartella dei file comuni termina col separatore: il programma vi accoda i nomi.
         _Cartella = Path.Combine(Path.GetTempPath(), "SyriRenProva" & Process.GetCurrentProcess().Id) & Path.DirectorySeparatorChar
         Directory.CreateDirectory(_Cartella)
         ImpostaCartella()
+        Dim pronto As New ManualResetEvent(False)
+        Dim t As New Thread(Sub()
+                                contestoUI = New WindowsFormsSynchronizationContext()
+                                SynchronizationContext.SetSynchronizationContext(contestoUI)
+                                pronto.Set()
+                                Application.Run()
+                            End Sub) With {.IsBackground = True, .Name = "UI"}
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        pronto.WaitOne()
     End Sub
+
+    ''' <summary>Esegue f sul thread d'interfaccia e ne restituisce il risultato (eccezioni comprese).</summary>
+    Public Shared Function SuUI(Of T)(f As Func(Of T), Optional secondi As Integer = 60) As T
+        Dim r As T
+        Dim errore As Exception = Nothing
+        Dim fatto As New ManualResetEvent(False)
+        contestoUI.Post(Sub()
+                            Try
+                                r = f()
+                            Catch ex As Exception
+                                errore = ex
+                            Finally
+                                fatto.Set()
+                            End Try
+                        End Sub, Nothing)
+        If Not fatto.WaitOne(TimeSpan.FromSeconds(secondi)) Then Throw New TimeoutException("Il thread d'interfaccia non ha risposto (finestra modale aperta?)")
+        If errore IsNot Nothing Then ExceptionDispatchInfo.Capture(errore).Throw()
+        Return r
+    End Function
+
+    Public Shared Sub SuUI(a As Action)
+        SuUI(Function()
+                 a()
+                 Return True
+             End Function)
+    End Sub
+
+    ''' <summary>Avvia sul thread d'interfaccia una funzione asincrona del programma e ne attende il risultato.</summary>
+    Public Shared Function SuUIAttendi(Of T)(f As Func(Of Task(Of T)), Optional secondi As Integer = 60) As T
+        Dim compito As Task(Of T) = SuUI(f)
+        If Not compito.Wait(TimeSpan.FromSeconds(secondi)) Then Throw New TimeoutException("Chiamata asincrona non terminata")
+        Return compito.Result
+    End Function
+
+    Public Shared Sub SuUIAttendi(f As Func(Of Task), Optional secondi As Integer = 60)
+        Dim compito As Task = SuUI(f)
+        If Not compito.Wait(TimeSpan.FromSeconds(secondi)) Then Throw New TimeoutException("Chiamata asincrona non terminata")
+    End Sub
+
+    ''' <summary>Attende che la condizione, valutata sul thread d'interfaccia, diventi vera.</summary>
+    Public Shared Function Attendi(condizione As Func(Of Boolean), Optional secondi As Integer = 20) As Boolean
+        Dim limite As Date = Now.AddSeconds(secondi)
+        Do
+            If SuUI(condizione) Then Return True
+            Thread.Sleep(100)
+        Loop While Now < limite
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' La finestra principale del programma, creata e mostrata una volta come all'avvio. Il costruttore
+    ''' vuole la cartella comune del programma (la crea se manca), poi i test tornano alla loro.
+    ''' </summary>
+    Public Shared Function FormPrincipale() As frmMain
+        If principale Is Nothing Then
+            SuUI(Sub()
+                     Dim nome As String = If(ExchangeJurisdiction = "IT", "SyriRen", If(ExchangeJurisdiction = "ES", "SyriRen España", "SyriRen International"))
+                     Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\" & nome & "\")
+                     Dim f As New frmMain
+                     GLOBAL_cartellafilescomuni = Cartella
+                     f.Show()
+                     principale = f
+                 End Sub, 120)
+        End If
+        Return principale
+    End Function
 
     ''' <summary>Punta il programma sulla cartella temporanea e prepara le opzioni come all'avvio.</summary>
     Public Shared Sub ImpostaCartella()
