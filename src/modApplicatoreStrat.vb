@@ -52,7 +52,7 @@ Public Module modApplicatoreStrat
 
                 ' An empty slot (es(False) is Nothing) gets only a grey outline, yet it still
                 ' advances the column.
-                For Each es As Esecutore.clsEsecutoreStrat In mercato.EsecutoriStrategia
+                For Each es As clsEsecutoreStrat In mercato.EsecutoriStrategia
                     If es(False) IsNot Nothing Then
 
                         ' Names are stored lowercased for the Contains checks on the preset
@@ -65,7 +65,7 @@ Public Module modApplicatoreStrat
                         ' the handicap match. An id of zero or less draws the strategy in every
                         ' row.
                         If es(False).ESEC_StartSelectionId > 0 Then
-                            If es(False).ESEC_StartSelectionId() = mercato.btMarketcatalogue.runners(iBTR_dadisegnare - 1).selectionId() Then
+                            If es(False).ESEC_StartSelectionId = mercato.btMarketcatalogue.runners(iBTR_dadisegnare - 1).selectionId Then
                                 ' Handicaps are compared as Doubles with exact equality, so the
                                 ' stored handicap must convert to exactly the catalogue value.
                                 If Convert.ToDouble(es(False).ESEC_StartSelectionHandicap) = mercato.btMarketcatalogue.runners(iBTR_dadisegnare - 1).handicap Then
