@@ -21,7 +21,7 @@ Public Class AmbienteProva
     Public Shared ReadOnly Property Porta As Integer
     Public Shared ReadOnly Property Cartella As String
     Private Shared server As Process
-    Private Shared ReadOnly uscitaServer As New Text.StringBuilder
+    Private Shared ReadOnly registroServer As New Text.StringBuilder
     Private Shared contestoUI As SynchronizationContext
     Private Shared principale As frmMain
 
@@ -61,11 +61,11 @@ Public Class AmbienteProva
         Return r
     End Function
 
-    Public Shared Sub SuUI(a As Action)
+    Public Shared Sub SuUI(a As Action, Optional secondi As Integer = 60)
         SuUI(Function()
                  a()
                  Return True
-             End Function)
+             End Function, secondi)
     End Sub
 
     ''' <summary>Avvia sul thread d'interfaccia una funzione asincrona del programma e ne attende il risultato.</summary>
@@ -138,8 +138,8 @@ Public Class AmbienteProva
             .UseShellExecute = False, .RedirectStandardOutput = True, .CreateNoWindow = True}
         server = Process.Start(psi)
         AddHandler server.OutputDataReceived, Sub(s, e)
-                                                  SyncLock uscitaServer
-                                                      If uscitaServer.Length < 200000 Then uscitaServer.AppendLine(e.Data)
+                                                  SyncLock registroServer
+                                                      If registroServer.Length < 200000 Then registroServer.AppendLine(e.Data)
                                                   End SyncLock
                                               End Sub
         server.BeginOutputReadLine()
@@ -159,8 +159,8 @@ Public Class AmbienteProva
 
     ''' <summary>Le righe scritte dal sostituto finora (le richieste ricevute), per i messaggi dei test.</summary>
     Public Shared Function UscitaServer() As String
-        SyncLock uscitaServer
-            Return uscitaServer.ToString()
+        SyncLock registroServer
+            Return registroServer.ToString()
         End SyncLock
     End Function
 
@@ -178,6 +178,38 @@ Public Class AmbienteProva
         CreateClientBF()
         CreateClientBFAccount()
     End Sub
+
+    ''' <summary>
+    ''' Apre la finestra del mercato come dall'elenco eventi (creaFinestraMercato della finestra
+    ''' principale) e restituisce il mercato del programma.
+    ''' </summary>
+    Public Function Mercato(idsport As String, idevento As String, idmercato As String) As clsBTMercato
+        Accedi()
+        Dim f As frmMain = FormPrincipale()
+        If Not SuUIAttendi(Function() f.creaFinestraMercato(idsport, idevento, idmercato)) Then Throw New Exception("Mercato " & idmercato & " non aperto")
+        Return getBTMercatobyID(idmercato)
+    End Function
+
+    ''' <summary>Rilegge dal sostituto il libro del mercato (quote, ordini, posizioni).</summary>
+    Public Shared Sub AggiornaLibro(m As clsBTMercato)
+        SuUIAttendi(Function() m.M_AggiornaDATIbookAsync(False))
+    End Sub
+
+    ''' <summary>Gli ordini del programma su una selezione, dal libro del mercato.</summary>
+    Public Shared Function Ordini(m As clsBTMercato, iBTR As Integer) As List(Of BookOrder)
+        Return If(m.btMarketbook.runners(m.BTRunner(iBTR).idB0SuMarketBook).orders, New List(Of BookOrder))
+    End Function
+
+    ''' <summary>Rilegge il libro finché la condizione non è vera (al più 20 s).</summary>
+    Public Shared Function AttendiLibro(m As clsBTMercato, condizione As Func(Of Boolean)) As Boolean
+        Dim limite As Date = Now.AddSeconds(20)
+        Do
+            AggiornaLibro(m)
+            If SuUI(condizione) Then Return True
+            Thread.Sleep(200)
+        Loop While Now < limite
+        Return False
+    End Function
 
     ''' <summary>Scrive un INI di prova nella cartella comune (valori [sezione] chiave=valore).</summary>
     Public Shared Sub ScriviINI(sezione As String, chiave As String, valore As String)
