@@ -31,15 +31,18 @@ Public Class AmbienteProva
         Directory.CreateDirectory(_Cartella)
         ImpostaCartella()
         Dim pronto As New ManualResetEvent(False)
+        ' Il thread non tocca i campi Shared: attenderebbe la fine di questo costruttore (stallo).
+        Dim contesto As SynchronizationContext = Nothing
         Dim t As New Thread(Sub()
-                                contestoUI = New WindowsFormsSynchronizationContext()
-                                SynchronizationContext.SetSynchronizationContext(contestoUI)
+                                contesto = New WindowsFormsSynchronizationContext()
+                                SynchronizationContext.SetSynchronizationContext(contesto)
                                 pronto.Set()
                                 Application.Run()
                             End Sub) With {.IsBackground = True, .Name = "UI"}
         t.SetApartmentState(ApartmentState.STA)
         t.Start()
         pronto.WaitOne()
+        contestoUI = contesto
     End Sub
 
     ''' <summary>Esegue f sul thread d'interfaccia e ne restituisce il risultato (eccezioni comprese).</summary>
