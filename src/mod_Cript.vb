@@ -85,7 +85,7 @@ Public Module mod_Cript
             Dim encryptor As ICryptoTransform = aesAlg.CreateEncryptor()
             Dim bytes As Byte() = Encoding.ASCII.GetBytes(plaintext)
             Dim encryptedBase64String As String = Convert.ToBase64String(encryptor.TransformFinalBlock(bytes, 0, bytes.Length))
-            AESE = Convert.ToBase64String(aesAlg.IV) & Convert.ToBase64String(encryptor.TransformFinalBlock(bytes, 0, bytes.Length))
+            AESE = Convert.ToBase64String(aesAlg.IV) & encryptedBase64String
         Catch ex As Exception
             ' On failure the exception message is returned in place of cipher text.
             Return ex.Message
