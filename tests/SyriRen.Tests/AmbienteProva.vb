@@ -129,7 +129,7 @@ Public Class AmbienteProva
     End Sub
 
     Private Shared Sub AvviaServer()
-        Dim base As String = AppDomain.CurrentDomain.BaseDirectory
+        Dim base As String = Path.GetDirectoryName(GetType(AmbienteProva).Assembly.Location)
         Dim configurazione As String = New DirectoryInfo(base).Parent.Name
         Dim exe As String = Path.GetFullPath(Path.Combine(base, "..", "..", "..", "..", "..", "stubs", "BetfairServer", "bin", configurazione, "net48", "BetfairServer.exe"))
         Dim l As New TcpListener(IPAddress.Loopback, 0)

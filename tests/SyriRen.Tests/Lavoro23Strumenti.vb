@@ -92,7 +92,7 @@ Public Class Lavoro23Strumenti
                                            f.Close()
                                            Return r
                                        End Function)
-        Assert.EndsWith(GetType(frmMain).Assembly.GetName().Version.ToString(), testi(0))
+        Assert.EndsWith(Reflection.Assembly.GetEntryAssembly().GetName().Version.ToString(), testi(0))
         Assert.Contains("Mario", testi(1))
     End Sub
 
