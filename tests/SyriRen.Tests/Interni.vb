@@ -71,4 +71,15 @@ Public Module Interni
         Return f
     End Function
 
+    ''' <summary>
+    ''' La finestra principale dei test, fatta anche istanza predefinita (frmMain.X nel codice del
+    ''' programma), così nessun modulo ne crea una seconda.
+    ''' </summary>
+    Public Function Principale() As frmMain
+        Dim f = AmbienteProva.FormPrincipale()
+        AmbienteProva.SuUI(Sub() ImpostaCampo(Global.SyriRen.My.MyProject.Forms, "m_frmMain", f))
+        AmbienteProva.ImpostaCartella()
+        Return f
+    End Function
+
 End Module
