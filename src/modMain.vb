@@ -284,7 +284,7 @@ Partial Public Module modMain
     Public Function GetLVItembyTag(ByRef lv As ListView, ByVal tag As String) As ListViewItem
         Try
             'raggruppo le discipline e i mercati
-            Dim collection = From item As ListViewItem In lv.Items.Cast(Of ListViewItem) Where item.Tag Is tag Select item
+            Dim collection = From item As ListViewItem In lv.Items.Cast(Of ListViewItem) Where Equals(item.Tag, tag) Select item
 
             If collection.Any Then
                 Return collection.FirstOrDefault
