@@ -30,8 +30,8 @@ Public Class AmbienteProva
         _Cartella = Path.Combine(Path.GetTempPath(), "SyriRenProva" & Process.GetCurrentProcess().Id) & Path.DirectorySeparatorChar
         Directory.CreateDirectory(_Cartella)
         ImpostaCartella()
+        ' Il thread non tocca i campi Shared della classe: il costruttore Shared è ancora in corso.
         Dim pronto As New ManualResetEvent(False)
-        ' Il thread non tocca i campi Shared: attenderebbe la fine di questo costruttore (stallo).
         Dim contesto As SynchronizationContext = Nothing
         Dim t As New Thread(Sub()
                                 contesto = New WindowsFormsSynchronizationContext()
@@ -102,7 +102,9 @@ Public Class AmbienteProva
             SuUI(Sub()
                      Dim nome As String = If(ExchangeJurisdiction = "IT", "SyriRen", If(ExchangeJurisdiction = "ES", "SyriRen España", "SyriRen International"))
                      Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\" & nome & "\")
-                     Dim f As New frmMain
+                     ' l'istanza predefinita (My.Forms), come la finestra principale all'avvio: il codice
+                     ' del programma che nomina frmMain trova questa e non ne crea un'altra
+                     Dim f As frmMain = SyriRen.My.MyProject.Forms.frmMain
                      GLOBAL_cartellafilescomuni = Cartella
                      f.Show()
                      principale = f
@@ -180,6 +182,34 @@ Public Class AmbienteProva
         If Not BFSessionLogin("demo", "demo", errore) Then Throw New Exception("Login sul sostituto fallito: " & errore)
         CreateClientBF()
         CreateClientBFAccount()
+        If BTListaMercati Is Nothing Then AvviaServizi()
+    End Sub
+
+    ''' <summary>
+    ''' Lo stato che DoLogin prepara dopo il controllo dell'abbonamento ("qui iniziano i servizi"):
+    ''' il sostituto rifiuta sempre l'abbonamento, quindi i test lo preparano come fa DoLogin.
+    ''' </summary>
+    Private Shared Sub AvviaServizi()
+        BTListaMercati = New List(Of clsBTMercato)()
+        ListaMKTMonitorati = New List(Of String)()
+        ListaBTRis = New List(Of mod_RisultatiBT.cls_BTRis)
+        BTListaTipsters = New List(Of clTipsters)
+        BTListaH2H = New List(Of BT_H2HDiEvento)
+        listaTerminate = New List(Of mod_RisultatiBT.cls_BTRisTerminate)
+        listaGaglEventiCalcio = New List(Of clGaglEventoCalcio)
+        ScommesseTemporizzate = New List(Of ScommessaTemporizzata)
+        listaIDFinestreMercato = New List(Of String)
+        listaIDLadderTabellone = New List(Of String)
+        idMercatiLambdaNotificati = New List(Of String)
+        SIMULclearedOrders = New List(Of ModApiBetfair.ClearedOrderSummary)
+        listaRegistroSuoni = New List(Of registrosuono)
+        NGapicallsQueue = New Queue
+        NGapicallsdateQueue = New Queue
+        ESAapicallsQueue = New Queue
+        ESAapicallsdateQueue = New Queue
+        PREF_LeggiPreferiti(GLOBAL_cartellafilescomuni & "pref.dat", "", False)
+        SuUI(Sub() GLOB_GestoreSegnali = New modSegnali.clGestoreSegnali())
+        ListEventTypes()
     End Sub
 
     ''' <summary>
@@ -189,8 +219,12 @@ Public Class AmbienteProva
     Public Function Mercato(idsport As String, idevento As String, idmercato As String) As clsBTMercato
         Accedi()
         Dim f As frmMain = FormPrincipale()
-        If Not SuUIAttendi(Function() f.creaFinestraMercato(idsport, idevento, idmercato)) Then Throw New Exception("Mercato " & idmercato & " non aperto")
-        Return getBTMercatobyID(idmercato)
+        ' creaFinestraMercato crea il mercato e ne legge il libro prima di aprire la finestra: il
+        ' mercato resta nella lista dei mercati anche se la finestra non si apre (lo verifica il lavoro 6)
+        SuUIAttendi(Function() f.creaFinestraMercato(idsport, idevento, idmercato))
+        Dim m As clsBTMercato = getBTMercatobyID(idmercato)
+        If m Is Nothing Then Throw New Exception("Mercato " & idmercato & " non creato")
+        Return m
     End Function
 
     ''' <summary>Rilegge dal sostituto il libro del mercato (quote, ordini, posizioni).</summary>
