@@ -71,25 +71,10 @@ Public Module Interni
         Return f
     End Function
 
-    ''' <summary>
-    ''' La finestra principale dei test, fatta anche istanza predefinita (frmMain.X nel codice del
-    ''' programma), così nessun modulo ne crea una seconda.
-    ''' </summary>
+    ''' <summary>La finestra principale (istanza predefinita del programma), con la cartella dei test.</summary>
     Public Function Principale() As frmMain
         Dim f = AmbienteProva.FormPrincipale()
-        AmbienteProva.SuUI(Sub() ImpostaCampo(Global.SyriRen.My.MyProject.Forms, "m_frmMain", f))
         AmbienteProva.ImpostaCartella()
-        ' gli elenchi che il programma crea dopo il login (frmMain, "qui iniziano i servizi")
-        If BTListaMercati Is Nothing Then BTListaMercati = New List(Of clsBTMercato)
-        If ListaBTRis Is Nothing Then ListaBTRis = New List(Of mod_RisultatiBT.cls_BTRis)
-        If listaGaglEventiCalcio Is Nothing Then listaGaglEventiCalcio = New List(Of clGaglEventoCalcio)
-        If listaIDFinestreMercato Is Nothing Then listaIDFinestreMercato = New List(Of String)
-        If listaRegistroSuoni Is Nothing Then listaRegistroSuoni = New List(Of registrosuono)
-        If ListaMKTMonitorati Is Nothing Then ListaMKTMonitorati = New List(Of String)
-        If listaIDLadderTabellone Is Nothing Then listaIDLadderTabellone = New List(Of String)
-        If idMercatiLambdaNotificati Is Nothing Then idMercatiLambdaNotificati = New List(Of String)
-        If BTListaTipsters Is Nothing Then BTListaTipsters = New List(Of clTipsters)
-        If listaTerminate Is Nothing Then listaTerminate = New List(Of cls_BTRisTerminate)
         Return f
     End Function
 

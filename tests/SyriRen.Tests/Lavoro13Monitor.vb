@@ -33,7 +33,6 @@ Public Class Lavoro13Monitor
                                            f.inizializzaForm(Nothing)
                                            f.MonitorAggiornaLista()
                                            Dim r = f.lvmonitor.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "|" & i.SubItems(3).Text).ToList()
-                                           f.Dispose()
                                            Return r
                                        End Function)
         Assert.Equal({"Inter - Milan|Under/Over 2,5 gol"}, righe)
