@@ -13,15 +13,16 @@ Partial Public Class ctlMarketGrid
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
             If disposing AndAlso components IsNot Nothing Then
-                ' Graphics resources are released only on an explicit Dispose while the component
-                ' container exists; a finalizer pass, where disposing is False, skips them.
-                Me.DisposeGraphicsResources()
                 components.Dispose()
             End If
         Finally
-            ' Sitting in Finally, the base Dispose still runs if releasing the graphics resources
-            ' or the components throws.
+            ' Sitting in Finally, the base Dispose still runs if releasing the components throws.
             MyBase.Dispose(disposing)
+            ' Graphics resources are released after the controls, only on an explicit Dispose while
+            ' the component container exists (a finalizer pass, where disposing is False, skips them):
+            ' under Mono the tool strip items still measure their text with these fonts while they
+            ' are disposed.
+            If disposing AndAlso components IsNot Nothing Then Me.DisposeGraphicsResources()
         End Try
     End Sub
 

@@ -19,15 +19,15 @@ Partial Class ctlTraderscopio
             ' InitializeComponent always assigns components, so this guard only fails if Dispose
             ' runs before it. In that case ReleaseGraphicsResources is skipped as well.
             If disposing AndAlso components IsNot Nothing Then
-                ' Graphics resources are released before the designer components, and only on the
-                ' disposing path, never during finalization.
-                ReleaseGraphicsResources()
                 components.Dispose()
             End If
         Finally
-            ' Finally makes the base Dispose run even when releasing graphics resources or
-            ' components throws.
+            ' Finally makes the base Dispose run even when releasing the components throws.
             MyBase.Dispose(disposing)
+            ' Graphics resources are released after the controls, and only on the disposing path,
+            ' never during finalization: under Mono the tool strip items still measure their text
+            ' with these fonts while they are disposed.
+            If disposing AndAlso components IsNot Nothing Then ReleaseGraphicsResources()
         End Try
     End Sub
 
