@@ -692,7 +692,8 @@ Partial Public Class frmMercato
                     End If
                     ' The value is written on every paint, so the cell value follows the last
                     ' traded price even when the market is neither OPEN nor SUSPENDED.
-                    griglia.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = runner.lastPriceTraded
+                    ' Written only when it changes: under Mono a written value repaints the cell, and so this paint again.
+                    If Not Equals(griglia.Rows(e.RowIndex).Cells(e.ColumnIndex).Value, runner.lastPriceTraded) Then griglia.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = runner.lastPriceTraded
 
                 Case GRIGLIACOLONNAGRAFICO
 
@@ -988,7 +989,7 @@ Partial Public Class frmMercato
                                 rigainteraBTRunner.Width = parz
                                 e.Graphics.DrawString(formattaVolumeK(pcav) & vbNewLine & (pcav / ptot * 100).ToString("#0.0", BTNUMBERFORMAT) & "%", griglia.DefaultCellStyle.Font, temaSelezionato.brush_genericFG, rigainteraBTRunner, GLOB_sf_centrato)
                             End If
-                            griglia.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = pcav
+                            If Not Equals(griglia.Rows(e.RowIndex).Cells(e.ColumnIndex).Value, pcav) Then griglia.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = pcav
 
                         End If
                     End If
@@ -1124,7 +1125,7 @@ Partial Public Class frmMercato
                                 ' WOM is shown only for active runners. The value is stored in the
                                 ' cell and displayed with no decimals.
                                 If runner.status = RunnerStatus.ACTIVE Then
-                                    griglia.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = m_btmercato.BTRunner(indrunnerBTRunner).WOM
+                                    If Not Equals(griglia.Rows(e.RowIndex).Cells(e.ColumnIndex).Value, m_btmercato.BTRunner(indrunnerBTRunner).WOM) Then griglia.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = m_btmercato.BTRunner(indrunnerBTRunner).WOM
 
                                     Dim RIgawom As New Rectangle(e.CellBounds.X + 2, e.CellBounds.Y + 2, e.CellBounds.Width - 5, e.CellBounds.Height - 5)
 
