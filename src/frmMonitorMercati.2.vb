@@ -345,8 +345,9 @@ Partial Public Class frmMonitorMercati
             HelpProvider1.HelpNamespace = AESD("A+azVYrpSv5D7AW82jUFmC==glBd4vN/etYLkd9fONpAcCrzrOAUss0T8XubyZ8neIZIJ2cRkC0GBqUw4Ggqi1wgcfdoUbPy6rOllAoPxGYwuj9j1237OJegiZRLV3rhpHDW3UNa6GBDmpO15++7VcXdpgaRkRMqmiGXEPySifHliI==", API_KEY)
         End If
 
-        ' Panel2 keeps its size when the window is resized, and Panel1 takes up the change.
-        SplitContainer1.FixedPanel = FixedPanel.Panel2
+        ' Panel2 keeps its size when the window is resized, and Panel1 takes up the change. Not
+        ' under Mono, where a fixed Panel2 that was collapsed opens again at its minimum size.
+        If Type.GetType("Mono.Runtime") Is Nothing Then SplitContainer1.FixedPanel = FixedPanel.Panel2
 
         ' The totals timer starts last, once columns, formulas and theme are in place.
         tmr_totali.Start()
