@@ -122,7 +122,8 @@ Partial Public Class frmMain
 
                 .ProbBar1.btmkt = btmkt
 
-                .MdiParent = Me
+                ' Mono refuses to move an MDI child into a panel: there the window is a plain child form.
+                If Type.GetType("Mono.Runtime") Is Nothing Then .MdiParent = Me Else .TopLevel = False
                 .FRMMKT_ideventoRIS = ideventoRIS
 
                 .SetMarketItem(btmkt, nomeTabPresel)
