@@ -14,18 +14,19 @@ Partial Public Class frmDutching
     End Sub
 
     Private Sub BtnAnnulla_Click(sender As Object, e As EventArgs) Handles btnAnnulla.Click
-        Me.DialogResult = DialogResult.Cancel
         ' The flag is cleared before the reference is dropped, since it cannot be reached
-        ' afterwards.
+        ' afterwards. Mono closes a modal form as soon as DialogResult is set, and its Closing
+        ' handler drops the reference, so the flag comes first.
         m_btmkt.StatoPrevisioneVincita = False
+        Me.DialogResult = DialogResult.Cancel
         m_btmkt = Nothing
         Me.Hide()
     End Sub
 
     Private Sub BtnOk_Click(sender As Object, e As EventArgs) Handles btnOk.Click
-        Me.DialogResult = DialogResult.OK
         ' Unlike Cancel, OK keeps m_btmkt and its event subscription attached.
         m_btmkt.StatoPrevisioneVincita = False
+        Me.DialogResult = DialogResult.OK
         Me.Hide()
     End Sub
 
