@@ -120,9 +120,9 @@ Partial Public Class clsBTMercato
                             listaPerRicerca = btMarketbook.runners(BTRunner(bvo.iBTR).idB0SuMarketBook).orders
                         End If
                         If listaPerRicerca IsNot Nothing Then
-                            ' The parent is matched by customerOrderRef, in the simulated list or
+                            ' The parent is matched by its bet id, in the simulated list or
                             ' in the market book runner at idB0SuMarketBook.
-                            Dim ordinePadreSuExchange As BookOrder = listaPerRicerca.Find(Function(o) o.customerOrderRef = bvo.idOrdinePadre)
+                            Dim ordinePadreSuExchange As BookOrder = listaPerRicerca.Find(Function(o) o.betId = bvo.idOrdinePadre)
 
                             If ordinePadreSuExchange IsNot Nothing Then
                                 ' The stakes follow the parent's matched size on every pass.
@@ -157,10 +157,13 @@ Partial Public Class clsBTMercato
                                 End If
                             End If
                             Dim SIPARTE As Boolean = False
+                            ' A stop-loss fires when the price has moved against the parent up to
+                            ' the activation price: a LAY when the best lay has risen to it, a
+                            ' BACK when the best back has fallen to it.
                             If bvo.lato = ModApiBetfair.Side.LAY Then
-                                SIPARTE = bvo.prezzoattivazione >= BTRunner(bvo.iBTR).BestAvToLay And BTRunner(bvo.iBTR).BestAvToLay > 0
+                                SIPARTE = BTRunner(bvo.iBTR).BestAvToLay >= bvo.prezzoattivazione And BTRunner(bvo.iBTR).BestAvToLay > 0
                             Else
-                                SIPARTE = bvo.prezzoattivazione <= BTRunner(bvo.iBTR).BestAvToBack And BTRunner(bvo.iBTR).BestAvToBack > 0
+                                SIPARTE = BTRunner(bvo.iBTR).BestAvToBack <= bvo.prezzoattivazione And BTRunner(bvo.iBTR).BestAvToBack > 0
                             End If
                             If SIPARTE Then
                                 Dim tmpstakeDaPiazzare As Decimal
