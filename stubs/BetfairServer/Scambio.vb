@@ -43,10 +43,10 @@ Public Module Scambio
         Return Testo(t).ToLower() = "true"
     End Function
 
-    ''' <summary>Nothing se il campo manca o la lista è vuota (nessun filtro).</summary>
+    ''' <summary>Nothing se il campo manca o la lista è vuota o ha solo voci vuote (nessun filtro).</summary>
     Public Function Lista(o As JToken, nome As String) As List(Of String)
         Dim a = TryCast(Campo(o, nome), JArray)
-        If a Is Nothing OrElse a.Count = 0 Then Return Nothing
+        If a Is Nothing OrElse a.All(Function(x) Testo(x) = "") Then Return Nothing
         Return a.Select(Function(x) Testo(x)).ToList()
     End Function
 
