@@ -122,7 +122,8 @@ Partial Public Class frmMain
 
                 .ProbBar1.btmkt = btmkt
 
-                ' Mono refuses to move an MDI child into a panel: there the window is a plain child form.
+                ' Mono refuses to add a form with an MDI parent to a panel's controls: there the
+                ' window is only made a child control, as the MDI parent would make it.
                 If Type.GetType("Mono.Runtime") Is Nothing Then .MdiParent = Me Else .TopLevel = False
                 .FRMMKT_ideventoRIS = ideventoRIS
 
