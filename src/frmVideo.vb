@@ -53,8 +53,8 @@ Public Class frmVideo
         End Try
     End Sub
     ''' <summary>
-    ''' inizializzato becomes True only when a CoreWebView2 exists, and it gates every size change
-    ''' from the menu.
+    ''' inizializzato becomes True here only when a CoreWebView2 exists, and it gates every size
+    ''' change from the menu.
     ''' </summary>
     Private Sub WebView21_CoreWebView2InitializationCompleted(sender As Object, e As CoreWebView2InitializationCompletedEventArgs) Handles WebView21.CoreWebView2InitializationCompleted
         Try
@@ -231,7 +231,9 @@ Public Class frmVideo
     ''' <summary>
     ''' Called from the constructor as Async Sub, so it returns at the first Await and the
     ''' constructor ends before the WebView is ready. That is why the size handlers check
-    ''' inizializzato. Failures are only logged, and the flag stays False.
+    ''' inizializzato. On a failure (no WebView2 runtime) the error is logged, the browser
+    ''' is hidden, as it cannot paint, and the flag is set so the callers waiting on it
+    ''' show the window without a page.
     ''' </summary>
     Private Async Sub InizializzaWebView()
         Try
@@ -244,6 +246,8 @@ Public Class frmVideo
             WebView21.CoreWebView2.Settings.AreDefaultContextMenusEnabled = False
         Catch ex As Exception
             ScriviLogFile("Error", ex.Message, "")
+            WebView21.Visible = False
+            inizializzato = True
         End Try
     End Sub
     ''' <summary>
