@@ -350,7 +350,12 @@ Partial Public Class clsBTMercato
                                     btMarketcatalogue.event.name & vbCrLf & starttime & vbCrLf & nr & vbCrLf & msg & vbCrLf & comm & vbCrLf & ente
 
             'serve per forzare il riconoscimento della classe microsoft edge che verrà usata solo su richiesta di questo particolare user control
-            Await frminfo.WebView21.EnsureCoreWebView2Async(Nothing, Nothing)
+            Try
+                Await frminfo.WebView21.EnsureCoreWebView2Async(Nothing, Nothing)
+            Catch ex As Exception
+                ' Without the WebView2 runtime the dialog opens with the description only.
+                ScriviLogFile("Error", ex.Message, "")
+            End Try
 
             ' recupera dal bm.description.rules la descrizione in html
             If frminfo.WebView21.CoreWebView2 IsNot Nothing Then

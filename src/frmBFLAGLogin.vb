@@ -34,8 +34,12 @@ Public Class frmBFLAGLogin
 
     Private Async Sub InizializzaWebView()
         Try
+            ' The browser stays hidden until its runtime has started: without it (no WebView2
+            ' runtime) the control cannot paint.
+            WebView21.Visible = False
             Dim env As CoreWebView2Environment = Await CoreWebView2Environment.CreateAsync(Nothing, GLOBAL_cartellafilescomuni, Nothing)
             Await WebView21.EnsureCoreWebView2Async(env)
+            WebView21.Visible = True
             Me.WebView21.CoreWebView2.Settings.IsWebMessageEnabled = True
             Dim script As String = "window.addEventListener('message', (event) => {
                                                     window.chrome.webview.postMessage(event.data);

@@ -30,12 +30,15 @@ Public Class frmInfoMercato
     Private Async Sub InizializzaWebView()
         Dim env As CoreWebView2Environment
         Try
-
+            ' The browser stays hidden until its runtime has started: without it (no WebView2
+            ' runtime) the control cannot paint.
+            WebView21.Visible = False
 
             ' Browser user data goes in GLOBAL_cartellafilescomuni. On failure the error is only
             ' logged and WebView21 stays uninitialized.
             env = Await CoreWebView2Environment.CreateAsync(Nothing, GLOBAL_cartellafilescomuni, Nothing)
             Await WebView21.EnsureCoreWebView2Async(env)
+            WebView21.Visible = True
         Catch ex As Exception
             ScriviLogFile("Error", ex.Message, "")
         End Try

@@ -86,10 +86,14 @@ Public Class frmXTraderLogin
     ''' </summary>
     Private Async Sub InizializzaWebView()
         Try
+            ' The browser stays hidden until its runtime has started: without it (no WebView2
+            ' runtime) the control cannot paint.
+            WebView21.Visible = False
             ' The second argument is the user data folder, where WebView2 keeps cookies between
             ' runs.
             Dim Env = Await Microsoft.Web.WebView2.Core.CoreWebView2Environment.CreateAsync(Nothing, GLOBAL_cartellafilescomuni)
             Await WebView21.EnsureCoreWebView2Async(Env)
+            WebView21.Visible = True
 
             WebView21.CoreWebView2.Settings.IsWebMessageEnabled = True
 
