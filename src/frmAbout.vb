@@ -98,10 +98,13 @@ Public Class frmAbout
         End If
         ' Passing the URL to explorer.exe through the shell opens it in the user's default
         ' browser.
-        Process.Start(New ProcessStartInfo() With {
-                    .UseShellExecute = True,
-                    .FileName = "explorer.exe",
-                    .Arguments = myUrl
-                            })
+        Try
+            Process.Start(New ProcessStartInfo() With {
+                        .UseShellExecute = True,
+                        .FileName = "explorer.exe",
+                        .Arguments = myUrl
+                                })
+        Catch ex As Exception
+        End Try
     End Sub
 End Class

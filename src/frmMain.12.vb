@@ -209,14 +209,20 @@ Partial Public Class frmMain
         ' Each user action stamps LASTACTIVITYTIME.
         LASTACTIVITYTIME = Now
         url = "https://guida.vendor.example"
-        Process.Start(New ProcessStartInfo With {.UseShellExecute = True, .FileName = "explorer.exe", .Arguments = url})
+        Try
+            Process.Start(New ProcessStartInfo With {.UseShellExecute = True, .FileName = "explorer.exe", .Arguments = url})
+        Catch ex As Exception
+        End Try
     End Sub
 
     Private Sub InformazioniBFTSMI_Click(sender As Object, e As EventArgs) Handles InformazioniBFTSMI.Click
         Dim url As String
         LASTACTIVITYTIME = Now
         url = "https://info.vendor.example"
-        Process.Start(New ProcessStartInfo With {.UseShellExecute = True, .FileName = "explorer.exe", .Arguments = url})
+        Try
+            Process.Start(New ProcessStartInfo With {.UseShellExecute = True, .FileName = "explorer.exe", .Arguments = url})
+        Catch ex As Exception
+        End Try
 
     End Sub
 
@@ -224,7 +230,10 @@ Partial Public Class frmMain
         Dim url As String
         LASTACTIVITYTIME = Now
         url = "https://www.betfair.it/aboutUs/giocoresponsabile/"
-        Process.Start(New ProcessStartInfo With {.UseShellExecute = True, .FileName = "explorer.exe", .Arguments = url})
+        Try
+            Process.Start(New ProcessStartInfo With {.UseShellExecute = True, .FileName = "explorer.exe", .Arguments = url})
+        Catch ex As Exception
+        End Try
     End Sub
 
     Private Sub SelettoreMercatiToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TSMI_MarketsFilter.Click
@@ -375,7 +384,10 @@ Partial Public Class frmMain
             args = """" & AESD("veYQJ1D5ob/fQ53tpAXUQZ==rrlROh4DO4naSOMkVBLQeTJ/kLvK+xpao9BKRhFgV1C0FkYkNenNXgoLfD34QlJE0xX0mPV0hhTVhSI1QeJARw==", API_KEY) & modApiBetfairVendor.vendorClientid & """"
         End If
         url = args
-        Process.Start(New ProcessStartInfo With {.UseShellExecute = True, .FileName = "explorer.exe", .Arguments = url})
+        Try
+            Process.Start(New ProcessStartInfo With {.UseShellExecute = True, .FileName = "explorer.exe", .Arguments = url})
+        Catch ex As Exception
+        End Try
 
     End Sub
 

@@ -28,7 +28,10 @@ Partial Public Class frmMain
 		pinfo.UseShellExecute = True
 		pinfo.FileName = "explorer.exe"
 		pinfo.Arguments = sito
-		Process.Start(pinfo)
+		Try
+			Process.Start(pinfo)
+		Catch ex As Exception
+		End Try
 	End Sub
 
 	Private Sub TSStatoDati_Click(sender As Object, e As EventArgs) Handles TSStatoDati.Click
@@ -95,7 +98,10 @@ Partial Public Class frmMain
 		pinfo.UseShellExecute = True
 		pinfo.FileName = "explorer.exe"
 		pinfo.Arguments = sito
-		Process.Start(pinfo)
+		Try
+			Process.Start(pinfo)
+		Catch ex As Exception
+		End Try
 	End Sub
 
 

@@ -221,11 +221,14 @@ Partial Public Class frmMain
     ElseIf ExchangeJurisdiction = "COM" Then
       mystr = AESD("eXHGNDLI9Z9UwPNKELAfMS==IR2nh1gBrma1fQnUivHrEXO2QNC82ksVWX2lvipWOsBFPKPiNhwgYTXNsgMT/Tdp", API_KEY)
     End If
-    System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo With {
-          .UseShellExecute = True,
-          .FileName = "explorer.exe",
-          .Arguments = mystr
-          })
+    Try
+      System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo With {
+            .UseShellExecute = True,
+            .FileName = "explorer.exe",
+            .Arguments = mystr
+            })
+    Catch ex As Exception
+    End Try
   End Sub
 
   Private Sub AreaClientiToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AreaClientiToolStripMenuItem.Click
@@ -242,11 +245,14 @@ Partial Public Class frmMain
     ElseIf ExchangeJurisdiction = "COM" Then
       mystr = AESD("vzYphFch1I3CLLMQhVG5TN==7neTGJ1Zv/tRyO/BnKZfV9qHLC3yRmlEyQixiVl/1fVh1+dnoGZzl/Zr8KSBWQp2", API_KEY)
     End If
-    System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo With {
-          .UseShellExecute = True,
-          .FileName = "explorer.exe",
-          .Arguments = mystr
-          })
+    Try
+      System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo With {
+            .UseShellExecute = True,
+            .FileName = "explorer.exe",
+            .Arguments = mystr
+            })
+    Catch ex As Exception
+    End Try
   End Sub
 
   Private Sub BetfairChargesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BetfairChargesToolStripMenuItem.Click
@@ -263,7 +269,10 @@ Partial Public Class frmMain
     ElseIf ExchangeJurisdiction = "COM" Then
       psi.Arguments = AESD("NYxOgmnwIkhB1NFO2L9qdA==vQELlXyiwOMzJ0YEooOS5QagxM7tNUTjntc5iC2bWGtDVP4qVbY5FuxrRbTve3VWpgN1Wle48Wm2ACkucu8H/Q==", API_KEY)
     End If
-    System.Diagnostics.Process.Start(psi)
+    Try
+      System.Diagnostics.Process.Start(psi)
+    Catch ex As Exception
+    End Try
   End Sub
 
   Private Sub MoneyManagementToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TSMI_MM.Click
