@@ -25,8 +25,8 @@ Public Class Lavoro07Scommesse
     <Fact>
     Public Sub BancataAQuotaDisponibileAbbinata()
         Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
-        ' Pareggio banca 2 € a 3,5: c'è chi punta a 3,5, si abbina subito
-        AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 3.5D, ModApiBetfair.Side.LAY, 2D, 3, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True))
+        ' Pareggio banca 2 € a 3,55, la migliore quota disponibile per bancare: si abbina subito
+        AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 3.55D, ModApiBetfair.Side.LAY, 2D, 3, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True))
         Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 3).Any(Function(o) o.side = ModApiBetfair.Side.LAY AndAlso o.sizeMatched = 2)), AmbienteProva.UscitaServer())
     End Sub
 
