@@ -1,0 +1,70 @@
+' Lavoro 16, opzioni: le opzioni correnti entrano nella finestra frmOpzioni e ne escono con il
+' salvataggio nell'INI (DaSetOpzioniAFRMOpzioni e DaFRMOpzioniASetOpzioni, come doOpzioni dopo OK);
+' la lettura del programma all'avvio (ConfigLeggiPreForm e ConfigLeggi di frmMain) le ritrova.
+' Il tema di colori scelto al login si rilegge dall'INI.
+Imports SyriRen
+
+<Collection("Betfair")>
+Public Class Lavoro16Opzioni
+
+    <Fact>
+    Public Sub OpzioniSalvateDallaFinestraERilette()
+        Dim f = Principale()
+        Dim prima As SetOpzioni = BTOptions
+        Dim vecchi = (prima.Generale.NMAXmktMonitor, prima.FinestraMercato.mostraStato, prima.Trading.TRADING_TICKS, prima.Trading.Maximum_Liability)
+        Try
+            AmbienteProva.SuUI(Sub()
+                                   BTOptions.Generale.NMAXmktMonitor = 77
+                                   BTOptions.FinestraMercato.mostraStato = False
+                                   BTOptions.Trading.TRADING_TICKS = 5
+                                   BTOptions.Trading.Maximum_Liability = 250.5D
+                                   Dim opz As New frmOpzioni
+                                   opz.Inizializza()
+                                   DaSetOpzioniAFRMOpzioni(opz, BTOptions)
+                                   DaFRMOpzioniASetOpzioni(opz, BTOptions, True)
+                                   opz.Dispose()
+                                   ImpostaCampo(f, "m_lettaconfig", False)
+                                   Chiama(f, "ConfigLeggiPreForm")
+                                   Chiama(f, "ConfigLeggi")
+                               End Sub)
+            ' letture nuove (ConfigLeggiPreForm crea il SetOpzioni), giunte fino in fondo
+            Assert.NotSame(prima, BTOptions)
+            Assert.True(CBool(Campo(f, "m_lettaconfig")))
+            Assert.Equal(77, BTOptions.Generale.NMAXmktMonitor)
+            Assert.False(BTOptions.FinestraMercato.mostraStato)
+            Assert.Equal(5, BTOptions.Trading.TRADING_TICKS)
+            Assert.Equal(250.5D, BTOptions.Trading.Maximum_Liability)
+        Finally
+            BTOptions = prima
+            With prima
+                .Generale.NMAXmktMonitor = vecchi.Item1
+                .FinestraMercato.mostraStato = vecchi.Item2
+                .Trading.TRADING_TICKS = vecchi.Item3
+                .Trading.Maximum_Liability = vecchi.Item4
+            End With
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TemaScuroDallINI()
+        Dim f = Principale()
+        Dim prima As SetOpzioni = BTOptions
+        Try
+            AmbienteProva.ScriviINI("Colors", "ColorTheme", "1")
+            AmbienteProva.SuUI(Sub() Chiama(f, "ConfigLeggiPreForm"))
+            Assert.Same(temaScuro, temaSelezionato)
+            Assert.True(GLOB_ISTEMASCURO)
+            Assert.Equal(clOPT_Colors.TipiSchemaColori.Scuro, BTOptions.Colori.SchemaColori)
+
+            AmbienteProva.ScriviINI("Colors", "ColorTheme", "0")
+            AmbienteProva.SuUI(Sub() Chiama(f, "ConfigLeggiPreForm"))
+            Assert.Same(temaStandard, temaSelezionato)
+            Assert.False(GLOB_ISTEMASCURO)
+        Finally
+            BTOptions = prima
+            temaSelezionato = temaStandard
+            GLOB_ISTEMASCURO = False
+        End Try
+    End Sub
+
+End Class
