@@ -6,9 +6,16 @@ Imports SyriRen
 
 <Collection("Betfair")>
 Public Class Lavoro16Opzioni
+    Private ReadOnly amb As AmbienteProva
+
+    Public Sub New(a As AmbienteProva)
+        amb = a
+    End Sub
 
     <Fact>
     Public Sub OpzioniSalvateDallaFinestraERilette()
+        ' le opzioni si aprono dopo il login (la finestra legge gli sport dell'utente)
+        amb.Accedi()
         Dim f = Principale()
         Dim prima As SetOpzioni = BTOptions
         Dim vecchi = (prima.Generale.NMAXmktMonitor, prima.FinestraMercato.mostraStato, prima.Trading.TRADING_TICKS, prima.Trading.Maximum_Liability)
