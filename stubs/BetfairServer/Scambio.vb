@@ -308,7 +308,7 @@ Public Module Scambio
                 {"complete", True}, {"inplay", m.InCorso}, {"numberOfWinners", m.vincitori}, {"numberOfRunners", m.runners.Count},
                 {"numberOfActiveRunners", m.runners.Count}, {"totalMatched", m.Abbinato},
                 {"totalAvailable", m.runners.Sum(Function(r) r.dispPunta.Values.Sum() + r.dispBanca.Values.Sum())},
-                {"crossMatching", False}, {"runnersVoidable", False}, {"version", m.versione}, {"runners", corridori}}
+                {"crossMatching", False}, {"runnersVoidable", False}, {"version", m.versione}, {"betDelayModels", New JArray}, {"runners", corridori}}
             If m.ultimoAbbinamento.HasValue Then jm("lastMatchTime") = m.ultimoAbbinamento.Value
             risultato.Add(jm)
         Next
