@@ -255,6 +255,10 @@ Public Class AmbienteProva
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        ' All'uscita Mono interrompe il thread d'interfaccia anche mentre disegna: con la sessione
+        ' chiusa il gestore delle eccezioni non gestite del programma non apre la finestra modale
+        ' del logout, che terrebbe vivo il processo.
+        sessToken = ""
         Try
             If server IsNot Nothing AndAlso Not server.HasExited Then server.Kill()
         Catch
