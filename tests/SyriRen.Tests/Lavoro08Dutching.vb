@@ -14,13 +14,20 @@ Public Class Lavoro08Dutching
     <Fact>
     Public Sub StakeDelDutchingEPiazzamento()
         Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000002")
+        ' Come ApriFrmDutching del mercato: le righe nascono senza spunta, l'utente sceglie le
+        ' selezioni (menu Tutte) e la griglia prende le quote dal libro che arriva.
+        Dim f As frmDutching = AmbienteProva.SuUI(Function()
+                                                      Dim d As New frmDutching
+                                                      d.rbPunta.Checked = True
+                                                      d.SetDati(m, True)
+                                                      d.Show()
+                                                      d.cmbTipoDutching.SelectedIndex = 0
+                                                      d.UDStake1.Value = 10D
+                                                      d.TutteToolStripMenuItem.PerformClick()
+                                                      Return d
+                                                  End Function)
+        AmbienteProva.AggiornaLibro(m)
         Dim righe = AmbienteProva.SuUI(Function()
-                                           Dim f As New frmDutching
-                                           f.rbPunta.Checked = True
-                                           f.SetDati(m, True)
-                                           f.Show()
-                                           f.cmbTipoDutching.SelectedIndex = 0
-                                           f.UDStake1.Value = 10D
                                            Dim r = f.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(x) New With {
                                                    .iBTR = CInt(x.Tag),
                                                    .quota = ValoreDecDaTXT(CStr(x.Cells(f.COLONNAQUOTA).Value)),
@@ -35,7 +42,8 @@ Public Class Lavoro08Dutching
         Assert.InRange(Math.Abs(righe(0).stake * righe(0).quota - righe(1).stake * righe(1).quota), 0D, 0.02D)
 
         Dim esito As String = AmbienteProva.SuUI(Function() m.LanciaDutching(False, righe.Select(Function(r) r.iBTR).ToList(), True, righe.Select(Function(r) r.stake).ToList(), righe.Select(Function(r) r.quota).ToList(), "", 0, "", "", "", ModApiBetfair.PersistenceType.LAPSE, False))
-        Assert.Equal("", esito)
+        ' LanciaDutching restituisce il testo del registro (una riga per puntata), "" solo se fallisce
+        Assert.Contains("Dutching 2/2", esito)
         Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 1).Any(Function(o) o.size = 5.09F) AndAlso AmbienteProva.Ordini(m, 2).Any(Function(o) o.size = 4.91F)), AmbienteProva.UscitaServer())
     End Sub
 
