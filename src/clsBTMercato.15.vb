@@ -245,7 +245,7 @@ Partial Public Class clsBTMercato
         Try
             Dim trovato As Boolean = False
             'Cerca scommessa condizionata da uno stop Loss da rimuovere      
-            For Each slt In mkt_stopLosses.FindAll(Function(o) o.idOrdinePadre = id_ordine).ToList
+            For Each slt In mkt_stopLosses.FindAll(Function(o) o.idOrdinePadre = id_ordine OrElse o.id = id_ordine).ToList
                 ' With tranneMantieniSosp True, entries flagged SCCond_MantieniSeSospeso are kept;
                 ' otherwise that flag is ignored.
                 If (tranneMantieniSosp = False Or slt.SCCond_MantieniSeSospeso = False) AndAlso (slt.lato = Side.BACK And lato = STRTG_tipoLato.Punta Or slt.lato = Side.LAY And lato = STRTG_tipoLato.Banca Or lato = STRTG_tipoLato.Entrambi) AndAlso (slt.iBTR = idrunner Or idrunner = -1) AndAlso (slt.prezzoattivazione >= minquota And slt.prezzoattivazione <= maxquota) Then
