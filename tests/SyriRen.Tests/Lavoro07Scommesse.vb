@@ -1,6 +1,7 @@
 ' Lavoro 7: le scommesse. Una puntata singola dalla funzione d'ordine del mercato
 ' (MKT_gestisciPiazzaScommessa, come senza finestra di conferma) resta non abbinata sul sostituto e
-' si annulla dalla sua riga della scala; una bancata a quota disponibile si abbina subito.
+' si annulla dalla sua riga della scala; una bancata a quota disponibile si abbina subito. Una
+' scommessa condizionata già raggiunta dal libro parte una volta sola e lascia la lista del mercato.
 Imports SyriRen
 
 <Collection("Betfair")>
@@ -28,6 +29,22 @@ Public Class Lavoro07Scommesse
         ' Pareggio banca 2 € a 3,55, la migliore quota disponibile per bancare: si abbina subito
         AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 3.55D, ModApiBetfair.Side.LAY, 2D, 3, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True))
         Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 3).Any(Function(o) o.side = ModApiBetfair.Side.LAY AndAlso o.sizeMatched = 2)), AmbienteProva.UscitaServer())
+    End Sub
+
+    <Fact>
+    Public Sub CondizionataParteUnaVolta()
+        Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
+        ' Inter punta 2 € a 6,0 quando la migliore quota per puntare è almeno 2,0: lo è già (2,1)
+        AmbienteProva.SuUI(Function() m.GestisciPiazzaScCondizionata(Nothing, "0", 2D, True, 2D, 1, True, 6D))
+        Dim sc As clStopLoss = AmbienteProva.SuUI(Function() m.mkt_stopLosses.Last())
+        ' tre aggiornamenti del libro come dal timer del mercato: il primo la fa partire
+        For i As Integer = 1 To 3
+            AmbienteProva.SuUIAttendi(Function() m.AggiornaMarkeBook())
+            Threading.Thread.Sleep(300)
+        Next
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 1).Any(Function(o) o.price = 6)), AmbienteProva.UscitaServer())
+        Assert.Equal(1, AmbienteProva.SuUI(Function() AmbienteProva.Ordini(m, 1).FindAll(Function(o) o.price = 6 AndAlso o.side = ModApiBetfair.Side.BACK).Count))
+        Assert.DoesNotContain(sc, AmbienteProva.SuUI(Function() m.mkt_stopLosses.ToList()))
     End Sub
 
 End Class
