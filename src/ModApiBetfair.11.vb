@@ -76,7 +76,9 @@ Partial Public Module ModApiBetfair
                 client.DefaultRequestHeaders.TryAddWithoutValidation("Accept", "application/json")
                 client.DefaultRequestHeaders.Add("X-Application", ApiKey)
                 client.DefaultRequestHeaders.Add("X-Authentication", sessToken)
-                Dim risposta As String = client.PostAsync(url, New StringContent("")).Result.Content.ReadAsStringAsync().Result
+                ' Sent from a pool thread: waited on from the interface thread (the keep-alive and logout
+                ' timers), Mono would post the reply back to that same blocked thread.
+                Dim risposta As String = Task.Run(Function() client.PostAsync(url, New StringContent("")).Result.Content.ReadAsStringAsync()).Result
                 Dim esito As Dictionary(Of String, Object) = JsonConvert.DeserializeObject(Of Dictionary(Of String, Object))(risposta)
                 If CStr(esito("status")) = "SUCCESS" Then Return True
                 errore = CStr(esito("error"))
