@@ -44,6 +44,12 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub LogDebugToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LogDebugToolStripMenuItem.Click
+        If GLOB_Log_Debug Is Nothing Then
+            GLOB_Log_Debug = New frmLogStrategia
+            GLOB_Log_Debug.LogDebug = True
+        End If
+        GLOB_Log_Debug.Show()
+        GLOB_Log_Debug.BringToFront()
     End Sub
 
     Private Sub tmr1secSCT_Tick(sender As Object, e As EventArgs) Handles tmr1secSCT.Tick

@@ -1,6 +1,6 @@
 ' Lavoro 23, strumenti: cifratura e decifratura (AESE/AESD, con una chiave dei test), file di log,
 ' monitor delle chiamate API (conteggio delle richieste al sostituto di Betfair e grafico di
-' frmApiCalls), test di connessione (ping), finestra Informazioni.
+' frmApiCalls), test di connessione (ping), finestra Informazioni, log debug.
 Imports System.IO
 Imports SyriRen
 
@@ -94,6 +94,18 @@ Public Class Lavoro23Strumenti
                                        End Function)
         Assert.EndsWith(Reflection.Assembly.GetEntryAssembly().GetName().Version.ToString(), testi(0))
         Assert.Contains("Mario", testi(1))
+    End Sub
+
+    <Fact>
+    Public Sub LogDebug_ElencaGliErrori()
+        Dim principale = AmbienteProva.FormPrincipale()
+        Dim righe = AmbienteProva.SuUI(Function()
+                                           CType(Campo(principale, "LogDebugToolStripMenuItem"), ToolStripMenuItem).PerformClick()
+                                           ErrHandler(New Exception("errore di prova 23"), Reflection.MethodBase.GetCurrentMethod())
+                                           Dim lv = CType(Campo(GLOB_Log_Debug, "ListView1"), ListView)
+                                           Return lv.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(2).Text).ToList()
+                                       End Function)
+        Assert.Contains(righe, Function(t) t.EndsWith(": errore di prova 23"))
     End Sub
 
 End Class
