@@ -1,5 +1,6 @@
 ' Sostituto dei server di Betfair: i dati dell'exchange (conto, sport, eventi, mercati, quote,
-' ordini) letti da dati.json accanto al programma, e lo stato che cambia con le richieste.
+' ordini, e la sezione del server risultati) letti da dati.json accanto al programma, e lo stato
+' che cambia con le richieste.
 Imports Newtonsoft.Json
 Imports Newtonsoft.Json.Linq
 
@@ -17,6 +18,7 @@ Public Class DatiExchange
     Public Property competizioni As List(Of Competizione)
     Public Property eventi As List(Of Evento)
     Public Property mercati As List(Of Mercato)
+    Public Property risultati As JObject
 End Class
 
 Public Class Sport

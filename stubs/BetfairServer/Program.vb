@@ -1,6 +1,7 @@
 ' Sostituto in stubs/ dei server di Betfair (login, JSON-RPC scommesse e account, menu di
-' navigazione, stream), su 127.0.0.1 alla porta data sulla riga di comando. Una sola porta: una
-' connessione il cui primo byte è '{' è lo stream, ogni altra è HTTP/1.1.
+' navigazione, stream) e del server risultati del programma (GET /, Risultati.vb), su 127.0.0.1 alla
+' porta data sulla riga di comando. Una sola porta: una connessione il cui primo byte è '{' è lo
+' stream, ogni altra è HTTP/1.1.
 ' Avvio: mono BetfairServer.exe PORTA [dati.json]
 Imports System.Net
 Imports System.Net.Sockets
@@ -105,6 +106,7 @@ Module Program
             If percorso.StartsWith("/exchange/") AndAlso percorso.EndsWith("/json-rpc/v1") AndAlso metodo = "POST" Then
                 Return Scambio.JsonRpc(corpo, token)
             End If
+            If percorso = "" AndAlso metodo = "GET" Then Return Risultati.Documento()
         End SyncLock
         stato = 404
         Return "{}"

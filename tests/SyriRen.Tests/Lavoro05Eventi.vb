@@ -27,8 +27,8 @@ Public Class Lavoro05Eventi
                            End Sub)
         AmbienteProva.SuUIAttendi(Function() ev.SR_LeggiListaEventi())
         Dim eventi As List(Of String) = AmbienteProva.SuUI(Function() Nomi(ev.lvEventi, 1))
-        Assert.Contains("Inter - Milan", eventi)
-        Assert.Contains("Juventus - Napoli", eventi)
+        Assert.Contains("Inter v Milan", eventi)
+        Assert.Contains("Juventus v Napoli", eventi)
         Assert.DoesNotContain("Sinner - Alcaraz", eventi)
 
         AmbienteProva.SuUIAttendi(Function() ev.SR_LeggiCatalogoMercati(False, "33000001"))
@@ -39,7 +39,7 @@ Public Class Lavoro05Eventi
         ' filtro per nome, senza distinzione di maiuscole
         AmbienteProva.SuUI(Sub() ev.txtFiltro.Text = "JUVE")
         AmbienteProva.SuUIAttendi(Function() ev.SR_LeggiListaEventi())
-        Assert.Equal({"Juventus - Napoli"}, AmbienteProva.SuUI(Function() Nomi(ev.lvEventi, 1)))
+        Assert.Equal({"Juventus v Napoli"}, AmbienteProva.SuUI(Function() Nomi(ev.lvEventi, 1)))
         AmbienteProva.SuUI(Sub() ev.txtFiltro.Text = "")
     End Sub
 

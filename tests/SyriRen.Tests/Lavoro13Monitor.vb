@@ -35,7 +35,7 @@ Public Class Lavoro13Monitor
                                            Dim r = f.lvmonitor.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "|" & i.SubItems(3).Text).ToList()
                                            Return r
                                        End Function)
-        Assert.Equal({"Inter - Milan|Under/Over 2,5 gol"}, righe)
+        Assert.Equal({"Inter v Milan|Under/Over 2,5 gol"}, righe)
     End Sub
 
     <Fact>

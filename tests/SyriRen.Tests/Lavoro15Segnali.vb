@@ -41,7 +41,7 @@ Public Class Lavoro15Segnali
         Assert.Equal(2, g.ContaSegnaliValidiMercato("1.200000001"))
         Dim inter = segnali.Find(Function(s) s.selectionID = 44790)
         Assert.True(inter.valido)
-        Assert.Equal("Inter - Milan", inter.eventName)
+        Assert.Equal("Inter v Milan", inter.eventName)
         Assert.Equal("Inter", inter.selectionName)
         ' il segnale su un mercato che il sostituto non conosce è tolto, quello senza lato resta non valido
         Assert.Null(segnali.Find(Function(s) s.marketID = "1.299999999"))

@@ -1,73 +1,42 @@
 ' Lavoro 19, risultati live: il ricevitore del programma (cl_ricevitoreRIS) con [General]
-' ServerRisultati puntato su un piccolo server HTTP del test, che a ogni GET risponde come il server
-' risultati (Base64 di gzip di "intestazione#####corpo#####scontri diretti"): i suggerimenti dei
-' tipster e gli scontri diretti arrivano nelle liste del programma. Poi le regole dei risultati
-' esatti (ERisultatoImpossibile, ERisultatoAttuale, ERisultatoProssimo) sul punteggio live.
-Imports System.IO
-Imports System.IO.Compression
-Imports System.Net
-Imports System.Net.Sockets
-Imports System.Text
+' ServerRisultati puntato sul sostituto dei server di Betfair, che risponde anche come server
+' risultati con i dati di dati.json: risultato live, tipster, classifica ed eventi terminati
+' arrivano nelle liste del programma. Poi le regole dei risultati esatti (ERisultatoImpossibile,
+' ERisultatoAttuale, ERisultatoProssimo) sul punteggio live.
 Imports SyriRen
 Imports SyriRen.mod_RisultatiBT
 
 <Collection("Betfair")>
 Public Class Lavoro19Risultati
 
-    ''' <summary>Un server HTTP minimo su 127.0.0.1: a ogni richiesta risponde 200 con corpo.</summary>
-    Private Shared Function ServerHTTP(corpo As String) As TcpListener
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        Task.Run(Sub()
-                     Try
-                         Do
-                             Using c = l.AcceptTcpClient(), s = c.GetStream(), r As New StreamReader(s, Encoding.ASCII, False, 1024, True)
-                                 Do While r.ReadLine() <> ""
-                                 Loop
-                                 Dim b = Encoding.ASCII.GetBytes(corpo)
-                                 Dim testa = Encoding.ASCII.GetBytes("HTTP/1.1 200 OK" & vbCrLf & "Content-Type: text/plain" & vbCrLf & "Content-Length: " & b.Length & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
-                                 s.Write(testa, 0, testa.Length)
-                                 s.Write(b, 0, b.Length)
-                             End Using
-                         Loop
-                     Catch
-                     End Try
-                 End Sub)
-        Return l
-    End Function
+    Private ReadOnly amb As AmbienteProva
 
-    Private Shared Function Compresso(testo As String) As String
-        Using ms As New MemoryStream()
-            Using gz As New GZipStream(ms, CompressionMode.Compress, True), w As New StreamWriter(gz)
-                w.Write(testo)
-            End Using
-            Return Convert.ToBase64String(ms.ToArray())
-        End Using
-    End Function
+    Public Sub New(a As AmbienteProva)
+        amb = a
+    End Sub
 
     <Fact>
-    Public Sub TipsterEScontriDirettiDalServerRisultati()
-        Dim dati = "{""dataris"":""2026-01-01T10:00:00"",""aggfreqsec"":600}#####" &
-                   "[{""idevento"":""33000001"",""perc1"":""45%"",""advice"":""Vince Inter""}]#####" &
-                   "[{""idevento"":""33000001"",""listah2h"":[{""goalH"":2,""goalA"":1}]}]"
-        Dim server = ServerHTTP(Compresso(dati))
+    Public Sub RisultatiTipsterClassificaETerminateDalSostituto()
+        amb.Accedi()
         Try
-            AmbienteProva.ScriviINI("General", "ServerRisultati", "127.0.0.1:" & CType(server.LocalEndpoint, IPEndPoint).Port)
+            AmbienteProva.ScriviINI("General", "ServerRisultati", "127.0.0.1:" & AmbienteProva.Porta)
             BTOptions.Risultati.RisultatiLiveAttivi = True
-            BTListaTipsters = New List(Of clTipsters)
             ' come doOpzioni: il client del login, poi il ricevitore che chiede subito ogni flusso
             AmbienteProva.SuUI(Sub()
                                    CreateClientRIS()
                                    Dim ricevitore As New cl_ricevitoreRIS()
                                End Sub)
-            Assert.True(AmbienteProva.Attendi(Function() getTipsterByEventID("33000001") IsNot Nothing))
-            Assert.Equal("Vince Inter", getTipsterByEventID("33000001").advice)
-            Assert.Equal(600, BTRIS_TipstersHeader.aggfreqsec)
-            Assert.Equal(2, getH2HByEventID("33000001").listah2h.Single().goalH)
+            Assert.True(AmbienteProva.Attendi(Function() getRisBTEvento("33000002") IsNot Nothing AndAlso getTipsterByEventID("33000002") IsNot Nothing AndAlso
+                                                         getStandingsByLeagueID("81") IsNot Nothing AndAlso listaTerminate.Count > 0), AmbienteProva.UscitaServer())
+            ' Juventus v Napoli è in corso: goal di casa al 12'
+            Assert.Equal("1 - 0", getRisBTEvento("33000002").GetRisultato())
+            Assert.Equal("Double chance : Juventus or draw", getTipsterByEventID("33000002").advice)
+            Assert.Equal("Inter", getStandingsByLeagueID("81").dati.First().TeamName)
+            Assert.Contains(listaTerminate, Function(t) t.nomeevento = "Roma v Lazio" AndAlso t.risultato = "2 - 1")
         Finally
             BTOptions.Risultati.RisultatiLiveAttivi = False
             AmbienteProva.ScriviINI("General", "ServerRisultati", "")
-            server.Stop()
+            ListaBTRis = New List(Of cls_BTRis)
         End Try
     End Sub
 
