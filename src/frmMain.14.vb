@@ -144,7 +144,7 @@ Partial Public Class frmMain
       ' A non-empty IDENTITYSSO overrides the per-jurisdiction host. Any jurisdiction other than
       ' IT, ES or COM skips the login ping, and that row shows a blank status.
       If IDENTITYSSO IsNot Nothing AndAlso IDENTITYSSO.Length > 0 Then
-        myRTT_identita = pingtest(IDENTITYSSO, risultato_identita)
+        myRTT_identita = pingtest(IDENTITYSSO.Split(":"c)(0), risultato_identita)
       Else
         If ExchangeJurisdiction = "IT" Then
           myRTT_identita = pingtest("identitysso.betfair.it", risultato_identita)

@@ -14,7 +14,7 @@ Partial Public Class frmMonitorMercati
             ' inserted; the matching EndUpdate comes after the rows have been padded and cleared
             ' below.
             lvmonitor.BeginUpdate()
-            For Each col As ColumnHeader In lvmonitor.Columns
+            For Each col As ColumnHeader In lvmonitor.Columns.Cast(Of ColumnHeader).ToList()
                 ' Columns 0 to 3 are the fixed ones and stay in place; only the optional columns
                 ' past them are dropped, so they can be re-added in the user's current order.
                 If col.Index > 3 Then

@@ -222,8 +222,13 @@ Partial Public Class frmSelettore
 
                         ' Escape ends the batching early. Markets not checked yet never reach
                         ' objListaMercatiFiltrati, so the list below leaves them out rather than
-                        ' showing them unfiltered.
-                        If GetAsyncKeyState(Keys.Escape) Then Exit For
+                        ' showing them unfiltered. A poll that fails (no user32 under Mono) reads as not pressed.
+                        Dim statoesc As Short = 0
+                        Try
+                            statoesc = GetAsyncKeyState(Keys.Escape)
+                        Catch
+                        End Try
+                        If statoesc Then Exit For
 
                     Next
 

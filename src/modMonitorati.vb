@@ -174,8 +174,13 @@ nexitem:
                     loading.Refresh()
                     ' Virtual key 27 is Escape, and a negative Short means its high bit is set,
                     ' i.e. the key is down. It is polled only once per item, so the current item
-                    ' always finishes first.
-                    If GetKeyState(27) < 0 Then
+                    ' always finishes first. A poll that fails (no user32 under Mono) reads as not pressed.
+                    Dim statoesc As Short = 0
+                    Try
+                        statoesc = GetKeyState(27)
+                    Catch
+                    End Try
+                    If statoesc < 0 Then
                         'interruppi il caricamento....
                         interrotto = True
                         Exit For
