@@ -1,5 +1,6 @@
 ' Lavoro 5: l'elenco eventi (frmEventi agganciato nella finestra principale): sport, eventi letti con
-' listEvents e filtro per nome, mercati dell'evento letti con listMarketCatalogue.
+' listEvents e filtro per nome, mercati dell'evento letti con listMarketCatalogue; il filtro delle
+' selezioni del selettore eventi (frmSelettore) lascia solo i mercati che lo rispettano.
 Imports SyriRen
 
 <Collection("Betfair")>
@@ -55,6 +56,30 @@ Public Class Lavoro05Eventi
         Finally
             sessToken = vecchio
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub FiltroSelezioniDelSelettore_SoloIMercatiCheLoRispettano()
+        amb.Accedi()
+        Dim f = AmbienteProva.FormPrincipale()
+        ' il selettore come dal pulsante della finestra principale, sul calcio
+        Dim sel As frmSelettore = AmbienteProva.SuUI(Function()
+                                                         Chiama(f, "TSBFiltroMercati_Click", Nothing, EventArgs.Empty)
+                                                         Return GLOB_frmselettore
+                                                     End Function)
+        Assert.True(AmbienteProva.Attendi(Function() Not CBool(Campo(sel, "m_blocca_aggLista")) AndAlso sel.ListSelettore.Items.Count > 1))
+        ' passata la raffica di richieste dell'apertura: oltre il limite al secondo il libro non si legge
+        Assert.True(AmbienteProva.Attendi(Function() RichiesteAlSecondo = 0))
+        ' un filtro come da frmFiltroSelezioni (OK e Cerca): una selezione qualsiasi con punta fra 1,9 e 2
+        Dim filtro As New clFiltroSelezioni With {.nome = "1", .SEL_sceltaSelezione = FiltroSel_TipoSelezione.QualsiasiSelezione,
+                                                  .bAVTOBACK = True, .minAVTOBACK = 1.9D, .maxAVTOBACK = 2D}
+        AmbienteProva.SuUI(Sub()
+                               CType(Campo(sel, "QuestoFiltroMercati"), clFiltroMercati).listaFiltriSelezioni.Add(filtro)
+                               Chiama(sel, "AggiornaListaSelettore")
+                           End Sub)
+        Assert.True(AmbienteProva.Attendi(Function() Not CBool(Campo(sel, "m_blocca_aggLista")) AndAlso
+                                              Not Application.OpenForms.OfType(Of frmLoading).Any(Function(l) l.Visible)), "selettore bloccato")
+        Assert.Equal({"1.200000002"}, AmbienteProva.SuUI(Function() sel.ListSelettore.Items.Cast(Of ListViewItem).Select(Function(i) CStr(i.Tag)).ToArray()))
     End Sub
 
 End Class

@@ -1,6 +1,7 @@
 ' Lavoro 13, monitor dei mercati (modMonitorati, frmMonitorMercati): un mercato aggiunto al monitor
 ' viene caricato dal sostituto di Betfair e compare una volta sola nell'elenco del monitor; il
-' limite di mercati monitorati ferma le aggiunte.
+' limite di mercati monitorati ferma le aggiunte; più mercati in una chiamata entrano tutti e la
+' finestra di caricamento si chiude; le colonne scelte in frmSelColonne compaiono nel monitor.
 Imports System.Threading
 Imports SyriRen
 
@@ -54,6 +55,55 @@ Public Class Lavoro13Monitor
         Assert.Equal(1, AmbienteProva.SuUI(Function() BTMercatiMonitorConta()))
         Assert.Null(AmbienteProva.SuUI(Function() getBTMercatobyID("1.200000003")))
         BTOptions.Generale.NMAXmktMonitor = 50
+    End Sub
+
+    <Fact>
+    Public Sub DueMercatiInUnaChiamata_EntrambiAggiuntiELoadingChiuso()
+        amb.Accedi()
+        Principale()
+        Dim conferma As Boolean = BTOptions.Generale.MostraConfermaAddMon
+        Try
+            AmbienteProva.SuUI(Sub()
+                                   BTListaMercati.RemoveAll(Function(m) m.monitor)
+                                   BTOptions.Generale.NMAXmktMonitor = 50
+                                   BTOptions.Generale.MostraConfermaAddMon = False
+                                   Dim lista = Voce("1.200000001", "33000001")
+                                   lista.AddRange(Voce("1.200000002", "33000001"))
+                                   AddMarketsToMonitor(Nothing, lista)
+                               End Sub)
+            Assert.True(AmbienteProva.Attendi(Function() BTMercatiMonitorConta() = 2 AndAlso
+                                                  Not Application.OpenForms.OfType(Of frmLoading).Any(Function(l) l.Visible)), "mercati non aggiunti o caricamento aperto")
+        Finally
+            BTOptions.Generale.MostraConfermaAddMon = conferma
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ColonnaSceltaInSelColonne_NelMonitor()
+        amb.Accedi()
+        Dim f = Principale()
+        Dim mon As frmMonitorMercati = AmbienteProva.SuUI(Function()
+                                                              f.CreaFrmMonitor(True)
+                                                              Return GLOB_frmmonitor
+                                                          End Function)
+        ' la scelta delle colonne è modale: la si apre come dal menu e la si comanda mentre è aperta
+        AmbienteProva.SuUI(Sub() mon.BeginInvoke(Sub() mon.ColonneVisualizzateToolStripMenuItem1.PerformClick()))
+        Assert.True(AmbienteProva.Attendi(Function() Application.OpenForms.OfType(Of frmSelColonne).Any(Function(d) d.Visible)))
+        ' come nella prova a mano: via "In gioco", aggiunta "Nota", OK
+        Dim scelte As String() = AmbienteProva.SuUI(Function()
+                                                        Dim d = Application.OpenForms.OfType(Of frmSelColonne).First(Function(x) x.Visible)
+                                                        d.lvColonneVisualizzate.Items.Cast(Of ListViewItem).First(Function(i) CStr(i.Tag) = "CHINGIOCO").Selected = True
+                                                        d.btnRemove.PerformClick()
+                                                        d.lvColonneDisponibili.Items.Cast(Of ListViewItem).First(Function(i) CStr(i.Tag) = "CHNota").Selected = True
+                                                        d.btnAdd.PerformClick()
+                                                        Dim r = d.lvColonneVisualizzate.Items.Cast(Of ListViewItem).Select(Function(i) CStr(i.Tag)).ToArray()
+                                                        d.BtnOk.PerformClick()
+                                                        Return r
+                                                    End Function)
+        Assert.Contains("CHNota", scelte)
+        Assert.DoesNotContain("CHINGIOCO", scelte)
+        Assert.True(AmbienteProva.Attendi(Function() Not Application.OpenForms.OfType(Of frmSelColonne).Any(Function(d) d.Visible)))
+        Assert.Equal(scelte, AmbienteProva.SuUI(Function() mon.lvmonitor.Columns.Cast(Of ColumnHeader).Skip(4).Select(Function(c) CStr(c.Tag)).ToArray()))
     End Sub
 
 End Class
