@@ -100,9 +100,9 @@ Partial Public Class clsBTMercato
 
         Try
             Dim trovato As Boolean
-            ' Only pending orders whose parent is id_ordine are candidates; the side and price
-            ' filters then narrow them.
-            For Each po In mkt_pendingOrders.FindAll(Function(o) o.idOrdinePadre = id_ordine).ToList
+            ' Pending orders whose parent is id_ordine, or all of them when id_ordine is empty,
+            ' are candidates; the side and price filters then narrow them.
+            For Each po In mkt_pendingOrders.FindAll(Function(o) id_ordine = "" OrElse o.idOrdinePadre = id_ordine).ToList
                 ' In VB And binds tighter than Or, so this reads (BACK and Punta) or (LAY and
                 ' Banca) or Entrambi; the price range includes both ends.
                 If (po.lato = Side.BACK And lato = STRTG_tipoLato.Punta Or po.lato = Side.LAY And lato = STRTG_tipoLato.Banca Or lato = STRTG_tipoLato.Entrambi) AndAlso (po.QuotaPending >= minquota And po.QuotaPending <= maxquota) Then
@@ -143,7 +143,7 @@ Partial Public Class clsBTMercato
 
         Try
             Dim trovato As Boolean = False
-            For Each slt In mkt_stopLosses.FindAll(Function(o) o.idOrdinePadre = id_ordine OrElse o.id = id_ordine).ToList
+            For Each slt In mkt_stopLosses.FindAll(Function(o) id_ordine = "" OrElse o.idOrdinePadre = id_ordine OrElse o.id = id_ordine).ToList
                 ' An idrunner of -1 matches every runner; the price range is tested on the
                 ' activation price, not the execution price.
                 If (slt.lato = Side.BACK And latoSTRTG = STRTG_tipoLato.Punta Or slt.lato = Side.LAY And latoSTRTG = STRTG_tipoLato.Banca Or latoSTRTG = STRTG_tipoLato.Entrambi) AndAlso (slt.iBTR = idrunner Or idrunner = -1) AndAlso (slt.prezzoattivazione >= minquota And slt.prezzoattivazione <= maxquota) Then

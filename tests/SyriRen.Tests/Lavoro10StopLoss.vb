@@ -1,6 +1,7 @@
 ' Lavoro 10: lo stop-loss. Su una puntata abbinata lo stop-loss creato dalla riga della scala è una
 ' bancata sopra la quota di ingresso (tick di attivazione e di piazzamento delle opzioni); sulla stessa
-' riga una seconda volta lo toglie.
+' riga una seconda volta lo toglie. La voce "Cancella tutti gli stop loss" della finestra del mercato
+' li toglie tutti.
 Imports SyriRen
 
 <Collection("Betfair")>
@@ -34,6 +35,26 @@ Public Class Lavoro10StopLoss
 
         AmbienteProva.SuUI(Sub() m.CreaSLDiScommesseSuRiga(riga, ModApiBetfair.Side.BACK, 2))
         Assert.Equal(prima, AmbienteProva.SuUI(Function() m.ContaStopLossTrading()))
+    End Sub
+
+    <Fact>
+    Public Sub MenuCancellaTuttiGliStopLoss()
+        Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
+        ' Pareggio punta 2 € a 3,5 (abbinata), con lo stop-loss a 3,65 / 3,7
+        AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 3.5D, ModApiBetfair.Side.BACK, 2D, 3, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True))
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 3).Any(Function(o) o.price = 3.5F AndAlso o.sizeMatched > 0)), AmbienteProva.UscitaServer())
+        BTOptions.Trading.SL_TICKS_ATTIVA = 3
+        BTOptions.Trading.SL_TICKS_PIAZZA = 4
+        AmbienteProva.SuUI(Sub() m.CreaSLDiScommesseSuRiga(CInt(getRigaQuota(3.5D, True)), ModApiBetfair.Side.BACK, 3))
+        Assert.NotEqual(0, AmbienteProva.SuUI(Function() m.ContaStopLossTrading()))
+
+        ' menu Cancella della finestra del mercato: "Cancella tutti gli stop loss", attiva dopo il
+        ' libro seguente
+        Dim voce As ToolStripMenuItem = AmbienteProva.SuUI(Function() Application.OpenForms.OfType(Of frmMercato).First(Function(f) f.FRMMKT_idMercato = "1.200000001").CancellaTuttiGliStopLossToolStripMenuItem)
+        AmbienteProva.AggiornaLibro(m)
+        Assert.True(AmbienteProva.Attendi(Function() voce.Enabled))
+        AmbienteProva.SuUI(Sub() voce.PerformClick())
+        Assert.Equal(0, AmbienteProva.SuUI(Function() m.ContaStopLossTrading()))
     End Sub
 
 End Class
