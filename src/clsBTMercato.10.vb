@@ -146,8 +146,9 @@ Partial Public Class clsBTMercato
                         End If
                         ' Nothing fires or trails until part of the parent is matched.
                         If bvo.stakeEseguitoPadre > 0 Then
-                            ' The reference is the opposite side's best price, so trailing
-                            ' compares two different sides on the first move.
+                            ' The reference is the opposite side's best price, the side that
+                            ' trailing follows: a LAY stop-loss moves down with the best back, a
+                            ' BACK one up with the best lay.
                             If bvo.QuotaAvailableRif = 0 Then
                                 'Si salva SOLO LA PRIMA VOLTA la Best Av contrario, per fare riferimento a qualche quota raggiungibile per l'utente
                                 If bvo.lato = ModApiBetfair.Side.LAY Then
@@ -196,7 +197,7 @@ Partial Public Class clsBTMercato
                             Else
 
                                 If bvo.insegui Then
-                                    If bvo.lato = ModApiBetfair.Side.LAY Then
+                                    If bvo.lato = ModApiBetfair.Side.BACK Then
                                         Dim movimentoRiga As Integer = getRigaQuota(bvo.QuotaAvailableRif, RigaLadderMax = 349) - getRigaQuota(BTRunner(bvo.iBTR).BestAvToLay, RigaLadderMax = 349)
                                         If movimentoRiga > 0 Then
                                             bvo.rigaattivazione -= movimentoRiga

@@ -1,7 +1,7 @@
 ' Lavoro 10: lo stop-loss. Su una puntata abbinata lo stop-loss creato dalla riga della scala è una
 ' bancata sopra la quota di ingresso (tick di attivazione e di piazzamento delle opzioni); sulla stessa
 ' riga una seconda volta lo toglie. La voce "Cancella tutti gli stop loss" della finestra del mercato
-' li toglie tutti.
+' li toglie tutti. Uno stop-loss inseguito segue la quota che va a favore e parte quando va contro.
 Imports SyriRen
 
 <Collection("Betfair")>
@@ -55,6 +55,37 @@ Public Class Lavoro10StopLoss
         Assert.True(AmbienteProva.Attendi(Function() voce.Enabled))
         AmbienteProva.SuUI(Sub() voce.PerformClick())
         Assert.Equal(0, AmbienteProva.SuUI(Function() m.ContaStopLossTrading()))
+    End Sub
+
+    <Fact>
+    Public Sub StopLossInseguitoSegueEParte()
+        Dim m As clsBTMercato = amb.Mercato("7", "33000004", "1.200000005")
+        ' Lampo Rosso punta 2 € a 3,2 (abbinata); una puntata non abbinata a 3,25 porta la migliore
+        ' banca da 3,3 a 3,25
+        AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 3.2D, ModApiBetfair.Side.BACK, 2D, 1, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True))
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 1).Any(Function(o) o.price = 3.2F AndAlso o.sizeMatched = 2)), AmbienteProva.UscitaServer())
+        AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 3.25D, ModApiBetfair.Side.BACK, 2D, 1, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True))
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() m.BTRunner(1).BestAvToLay = 3.25D), AmbienteProva.UscitaServer())
+
+        ' stop-loss inseguito: 3,2 + 3 e 4 tick, 3,35 e 3,4
+        BTOptions.Trading.SL_TICKS_ATTIVA = 3
+        BTOptions.Trading.SL_TICKS_PIAZZA = 4
+        BTOptions.Trading.SL_INSEGUI = True
+        AmbienteProva.SuUI(Sub() m.CreaSLDiScommesseSuRiga(CInt(getRigaQuota(3.2D, True)), ModApiBetfair.Side.BACK, 1))
+        BTOptions.Trading.SL_INSEGUI = False
+        Dim sl As clStopLoss = AmbienteProva.SuUI(Function() m.mkt_stopLosses.Last())
+        ' il primo libro le dà il riferimento (la migliore punta) e non la sposta
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() sl.QuotaAvailableRif > 0))
+        Assert.Equal(3.35D, sl.prezzoattivazione)
+
+        ' a favore: si punta il resto di 3,2 (58 €), la migliore punta scende a 3,15 e lo stop di un tick
+        AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 3.2D, ModApiBetfair.Side.BACK, 58D, 1, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True))
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() sl.prezzoattivazione = 3.3D AndAlso sl.prezzoesecuzione = 3.35D), sl.prezzoattivazione & " / " & sl.prezzoesecuzione)
+
+        ' contro: annullata la puntata a 3,25 la migliore banca torna a 3,3 e lo stop parte
+        AmbienteProva.SuUI(Sub() m.CancellaScommesseSuRiga(CInt(getRigaQuota(3.25D, True)), ModApiBetfair.Side.BACK, 1))
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 1).Any(Function(o) o.side = ModApiBetfair.Side.LAY AndAlso o.price = 3.35F AndAlso o.sizeMatched = 2)), AmbienteProva.UscitaServer())
+        Assert.DoesNotContain(sl, AmbienteProva.SuUI(Function() m.mkt_stopLosses.ToList()))
     End Sub
 
 End Class
