@@ -143,6 +143,10 @@ Partial Public Class frmMain
         TSCB_Ripetizioni.SelectedIndex = 0
 
         ToolStrip1.Visible = False
+        ' Mono sizes a tool strip text box on its text, so a stake of "1" would leave it 18 px wide: the
+        ' layout width is its minimum.
+        TSPUNTAText.TextBox.MinimumSize = TSPUNTAText.Size
+        TSBANCAText.TextBox.MinimumSize = TSBANCAText.Size
         CreaMappeRighePrezzo()
         ScriviLogFile("", String.Format(My.Resources.RisorseBT.LOG_NUOVASESSIONE, GLOB_APPNAME, My.Application.Info.Version.ToString() & " " & ExchangeJurisdiction), "")
 

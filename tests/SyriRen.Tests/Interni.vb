@@ -1,5 +1,5 @@
 ' Interni: accesso dei test ai membri non pubblici del programma (controlli Friend delle form,
-' campi e metodi privati) per riflessione, e piccoli aiuti comuni ai test dei lavori 13-25.
+' campi e metodi privati) per riflessione, e piccoli aiuti comuni ai test dei lavori.
 Imports System.IO
 Imports System.Reflection
 
@@ -69,6 +69,15 @@ Public Module Interni
         Dim f As String = AmbienteProva.Cartella & nome
         If File.Exists(f) Then File.Delete(f)
         Return f
+    End Function
+
+    ''' <summary>Vero se c sta tutto nell'area client del suo contenitore, e così ogni contenitore fino alla form.</summary>
+    Public Function DentroLaForm(c As Control) As Boolean
+        Do Until TypeOf c Is Form
+            If Not c.Parent.ClientRectangle.Contains(c.Bounds) Then Return False
+            c = c.Parent
+        Loop
+        Return True
     End Function
 
     ''' <summary>La finestra principale (istanza predefinita del programma), con la cartella dei test.</summary>

@@ -1,5 +1,6 @@
 ' Lavoro 6: la finestra del mercato (frmMercato) aperta come dall'elenco eventi, con le quote del
-' sostituto; le regole della scala delle quote (righe, tick, arrotondamento) e degli stake.
+' sostituto, con le barre e l'etichetta del tempo dentro la finestra, e le caselle degli stake della
+' barra principale; le regole della scala delle quote (righe, tick, arrotondamento) e degli stake.
 Imports SyriRen
 
 <Collection("Betfair")>
@@ -21,6 +22,26 @@ Public Class Lavoro06Mercato
         Assert.Equal(2.1D, m.getBestAvToBack(1, False))
         Assert.Equal(2.12D, m.getBestAvToLay(1, False))
         Assert.Contains("Inter", m.BTRunner(1).selectionNameWH)
+    End Sub
+
+    <Fact>
+    Public Sub BarreEStatoInGiocoDentroLaFinestra()
+        amb.Mercato("1", "33000001", "1.200000001")
+        Dim esito = AmbienteProva.SuUI(Function()
+                                           Dim f = Application.OpenForms.OfType(Of frmMercato).First(Function(x) x.FRMMKT_idMercato = "1.200000001")
+                                           Return {DentroLaForm(f.StatusStrip1), DentroLaForm(f.ToolStrip1), DentroLaForm(f.lblInGioco),
+                                               f.StatusUPDATEBOOKFREQUENCY.Visible AndAlso f.StatusStrip1.ClientRectangle.Contains(f.StatusUPDATEBOOKFREQUENCY.Bounds)}
+                                       End Function)
+        Assert.Equal({True, True, True, True}, esito)
+    End Sub
+
+    <Fact>
+    Public Sub CaselleStakeDellaBarraPrincipale()
+        Dim p = AmbienteProva.FormPrincipale()
+        ' la barra dà alle caselle la loro larghezza preferita: deve bastare a uno stake come 100,00
+        Dim l = AmbienteProva.SuUI(Function() (TextRenderer.MeasureText("100,00", p.TSPUNTAText.Font).Width,
+                                               p.TSPUNTAText.GetPreferredSize(Drawing.Size.Empty).Width, p.TSBANCAText.GetPreferredSize(Drawing.Size.Empty).Width))
+        Assert.True(l.Item2 >= l.Item1 AndAlso l.Item3 >= l.Item1, l.ToString())
     End Sub
 
 End Class

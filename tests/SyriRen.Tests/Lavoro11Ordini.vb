@@ -1,5 +1,6 @@
 ' Lavoro 11: la finestra degli ordini (frmOrdini). Una puntata in attesa compare tra le scommesse
-' aperte lette con listCurrentOrders; "cancella tutte" (CancellaTutte) la annulla.
+' aperte lette con listCurrentOrders; "cancella tutte" (CancellaTutte) la annulla. La lista
+' delle scommesse aperte sta nella finestra.
 Imports SyriRen
 
 <Collection("Betfair")>
@@ -35,6 +36,20 @@ Public Class Lavoro11Ordini
         Finally
             AmbienteProva.SuUI(Sub() f.Close())
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub ListaScommesseAperteDentroLaFinestra()
+        ' la colonna Cancella, l'ultima, si raggiunge scorrendo la lista, che sta nella finestra
+        Dim dentro = AmbienteProva.SuUI(Function()
+                                            Dim f As New frmOrdini
+                                            f.Show()
+                                            f.TabControl1.SelectedTab = f.TabPage1
+                                            Dim r = DentroLaForm(f.listAttuali)
+                                            f.Close()
+                                            Return r
+                                        End Function)
+        Assert.True(dentro)
     End Sub
 
 End Class

@@ -1,6 +1,6 @@
 ' Lavoro 17, money management (frmMM): un piano salvato viene riaperto all'avvio della finestra
 ' (chiave INI MoneyManagement/lastFile) e la tabella ne calcola stake, P/L e cassa per ogni passo;
-' poi le regole di calcolo degli stake dei vari tipi di piano.
+' poi le regole di calcolo degli stake dei vari tipi di piano. La lista lascia libere le barre.
 Imports SyriRen
 
 Public Class Lavoro17MoneyManagement
@@ -76,6 +76,18 @@ Public Class Lavoro17MoneyManagement
         Dim f = ApriPiano(PERCFISSA, 100D, 10D, 0D, Passo(False, 0D, 0))
         Dim esito = Campo(Campo(Campo(f, "m_MM"), "trades")(0), "esito")
         Assert.Equal(ERRORE, CInt(esito))
+    End Sub
+
+    <Fact>
+    Public Sub ListaNonCopreLeBarre()
+        Dim esito = AmbienteProva.SuUI(Function()
+                                           Dim f As New frmMM()
+                                           f.Show()
+                                           Dim r = (f.ListMM.Bounds.IntersectsWith(f.ToolStrip1.Bounds), f.ListMM.Bounds.IntersectsWith(f.StatusStrip1.Bounds), DentroLaForm(f.ListMM))
+                                           f.Dispose()
+                                           Return r
+                                       End Function)
+        Assert.Equal((False, False, True), esito)
     End Sub
 
 End Class

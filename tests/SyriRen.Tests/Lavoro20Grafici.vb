@@ -1,6 +1,7 @@
 ' Lavoro 20, grafici: la finestra frmChart aperta sul mercato (SetDatiMercato, come dal menu della
 ' finestra del mercato) disegna lo storico del mercato: a ogni campione del timer dello storico il
 ' mercato avvisa il grafico, che passa al grafico (stand-in di ScottPlot) le serie delle selezioni.
+' Il traderscopio della finestra del mercato ha l'altezza per le righe delle selezioni.
 Imports SyriRen
 
 <Collection("Betfair")>
@@ -31,6 +32,19 @@ Public Class Lavoro20Grafici
         ' la vista predefinita è l'ultima quota scambiata, in scala logaritmica
         Assert.Equal(esito.Item5.Select(Function(q) Math.Log10(q)).ToArray(), esito.Item2)
         Assert.Contains("Inter", esito.Item3)
+    End Sub
+
+    <Fact>
+    Public Sub TraderscopioMostraLeRigheDelleSelezioni()
+        Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
+        Dim esito = AmbienteProva.SuUI(Function()
+                                           Dim f = Application.OpenForms.OfType(Of frmMercato).First(Function(x) x.FRMMKT_idMercato = "1.200000001")
+                                           f.TabControl1.SelectedTab = f.TP_Traderscopio
+                                           ' sotto l'intestazione una riga per selezione (ctlTraderscopio.4.vb)
+                                           Dim ts = f.CtlTraderscopio1
+                                           Return (ts.PanelTraderscopio.Height, 25 + CInt(Campo(ts, "SPAZIOTITOLO")) + m.numero_runners_AWLP * CInt(Campo(ts, "m_altezzariga_ts")))
+                                       End Function)
+        Assert.True(esito.Item1 >= esito.Item2, esito.ToString())
     End Sub
 
 End Class

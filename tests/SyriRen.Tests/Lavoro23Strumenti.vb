@@ -1,8 +1,9 @@
 ' Lavoro 23, strumenti: cifratura e decifratura (AESE/AESD, con una chiave dei test), file di log,
 ' monitor delle chiamate API (conteggio delle richieste al sostituto di Betfair e grafico di
-' frmApiCalls), test di connessione (ping), finestra Informazioni.
+' frmApiCalls), test di connessione (ping e finestra con le sue cinque righe), finestra Informazioni.
 Imports System.IO
 Imports SyriRen
+Imports R = SyriRen.My.Resources.RisorseBT
 
 <Collection("Betfair")>
 Public Class Lavoro23Strumenti
@@ -78,6 +79,24 @@ Public Class Lavoro23Strumenti
         Dim argomenti As Object() = {"127.0.0.1", esito}
         AmbienteProva.SuUI(Function() Chiama(principale, "pingtest", argomenti))
         Assert.Equal("Success", argomenti(1))
+    End Sub
+
+    <Fact>
+    Public Sub TestConnessione_CinqueRigheVisibili()
+        ' le cinque righe come le scrive la finestra principale: etichetta su 35 colonne, esito su 10, RTT
+        Dim etichette = {R.TEST_PING_ACCESSO, R.TEST_PING_DATI, R.TEST_PING_DATI_STREAM, R.TEST_PING_RISULTATI, String.Format(R.TEST_SERVIZI_SYRIREN, GLOB_APPNAME)}
+        Dim testo = String.Join(vbCrLf, etichette.Select(Function(e) String.Format("{0,-35}{1,-10}", e, "Success") & "  (42 ms RTT)"))
+        Dim esito = AmbienteProva.SuUI(Function()
+                                           Dim f As New frmConnectionTest
+                                           f.txtTest.Text = testo
+                                           f.Show()
+                                           Dim r = (f.txtTest.Multiline, TextRenderer.MeasureText(testo, f.txtTest.Font), f.txtTest.ClientSize, DentroLaForm(f.txtTest))
+                                           f.Close()
+                                           Return r
+                                       End Function)
+        Assert.True(esito.Item1)
+        Assert.True(esito.Item2.Width <= esito.Item3.Width AndAlso esito.Item2.Height <= esito.Item3.Height, esito.ToString())
+        Assert.True(esito.Item4)
     End Sub
 
     <Fact>

@@ -1,7 +1,7 @@
 ' Lavoro 24, avvisi e-mail: l'azione "invia e-mail" di una strategia (Azione_InviaEmail
 ' dell'esecutore del mercato, con MailKit) consegna il messaggio a un piccolo server SMTP del test
 ' su 127.0.0.1, che annuncia AUTH come i server veri: arrivano credenziali, destinatario e oggetto
-' con le variabili del mercato sostituite.
+' con le variabili del mercato sostituite. L'editor dell'azione (frmEditAzione) ne mostra tutti i campi.
 Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
@@ -79,6 +79,27 @@ Public Class Lavoro24Email
             l.Stop()
             AmbienteProva.SuUI(Sub() ese.Strategia(False) = Nothing)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub EditorAzioneEmail_CampiVisibili()
+        amb.Accedi()
+        Principale()
+        ' l'editor parte dai tick di trading delle opzioni (almeno 1)
+        Dim tick = BTOptions.Trading.TRADING_TICKS
+        BTOptions.Trading.TRADING_TICKS = 2
+        Dim fuori = AmbienteProva.SuUI(Function()
+                                           Dim f As New frmEditAzione
+                                           f.Show()
+                                           f.CmbTipoAzione.SelectedValue = STRTG_tipoAzione.InviaEmail.ToString
+                                           Dim campi As Control() = {f.txtEmailSmtp, f.NUPEmail_Port, f.txtEmailUsername, f.txtEmailPassword, f.txtEmailFromName,
+                                               f.txtEmailFromAddress, f.chkEmailSSLTLS, f.txtEmailToAddress, f.txtEmailSubject, f.txtEmailMessage, f.chkEmailSintesi}
+                                           Dim r = campi.Where(Function(c) Not DentroLaForm(c)).Select(Function(c) c.Name).ToArray()
+                                           f.Close()
+                                           Return r
+                                       End Function)
+        BTOptions.Trading.TRADING_TICKS = tick
+        Assert.Empty(fuori)
     End Sub
 
 End Class
