@@ -1,8 +1,9 @@
 ' Lavoro 19, risultati live: il ricevitore del programma (cl_ricevitoreRIS) con [General]
 ' ServerRisultati puntato sul sostituto dei server di Betfair, che risponde anche come server
 ' risultati con i dati di dati.json: risultato live, tipster, classifica ed eventi terminati
-' arrivano nelle liste del programma. Poi le regole dei risultati esatti (ERisultatoImpossibile,
-' ERisultatoAttuale, ERisultatoProssimo) sul punteggio live.
+' arrivano nelle liste del programma, e l'elenco eventi mostra il calcio col punteggio. Poi le
+' regole dei risultati esatti (ERisultatoImpossibile, ERisultatoAttuale, ERisultatoProssimo) sul
+' punteggio live.
 Imports SyriRen
 Imports SyriRen.mod_RisultatiBT
 
@@ -34,6 +35,36 @@ Public Class Lavoro19Risultati
             Assert.Equal("Inter", getStandingsByLeagueID("81").dati.First().TeamName)
             Assert.Contains(listaTerminate, Function(t) t.nomeevento = "Roma v Lazio" AndAlso t.risultato = "2 - 1")
         Finally
+            BTOptions.Risultati.RisultatiLiveAttivi = False
+            AmbienteProva.ScriviINI("General", "ServerRisultati", "")
+            ListaBTRis = New List(Of cls_BTRis)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ElencoEventiDelCalcioColPunteggioLive()
+        amb.Accedi()
+        AmbienteProva.FormPrincipale()
+        Dim ev As frmEventi = GLOB_frmeventi
+        Try
+            AmbienteProva.ScriviINI("General", "ServerRisultati", "127.0.0.1:" & AmbienteProva.Porta)
+            BTOptions.Risultati.RisultatiLiveAttivi = True
+            ' come DoLogin con i risultati live attivi: il ricevitore passa all'elenco eventi
+            AmbienteProva.SuUI(Sub()
+                                   CreateClientRIS()
+                                   ev.SetRicevitore(New cl_ricevitoreRIS())
+                                   ListEventTypes()
+                                   ev.SR_ElencaSports(False)
+                                   ev.txtFiltro.Text = ""
+                                   ev.rbIngiocoEntrambi.Checked = True
+                               End Sub)
+            Assert.True(AmbienteProva.Attendi(Function() getRisBTEvento("33000002") IsNot Nothing AndAlso getRisBTEvento("33000001") IsNot Nothing), AmbienteProva.UscitaServer())
+            AmbienteProva.SuUIAttendi(Function() ev.SR_LeggiListaEventi())
+            Dim righe = AmbienteProva.SuUI(Function() ev.lvEventi.Items.Cast(Of ListViewItem).ToDictionary(Function(i) i.SubItems(1).Text, Function(i) i.SubItems(3).Text))
+            Assert.True(righe.ContainsKey("Inter v Milan"))
+            Assert.Equal("1 - 0", righe("Juventus v Napoli"))
+        Finally
+            AmbienteProva.SuUI(Sub() ev.SetRicevitore(Nothing))
             BTOptions.Risultati.RisultatiLiveAttivi = False
             AmbienteProva.ScriviINI("General", "ServerRisultati", "")
             ListaBTRis = New List(Of cls_BTRis)
