@@ -60,6 +60,8 @@ Public Module Risultati
         v("StatoPartita") = {"", "1°T, " & minuto & "'", "2°T, " & minuto & "'", "HT", "FT"}(fase)
         v("GoalAtt_H") = accaduti.Where(Function(a) CInt(a("tipo")) = 0 AndAlso CBool(a("home"))).Count()
         v("GoalAtt_A") = accaduti.Where(Function(a) CInt(a("tipo")) = 0 AndAlso Not CBool(a("home"))).Count()
+        v("GoalF1T_H") = accaduti.Where(Function(a) CInt(a("tipo")) = 0 AndAlso CBool(a("home")) AndAlso CInt(a("tempo")) <= 45).Count()
+        v("GoalF1T_A") = accaduti.Where(Function(a) CInt(a("tipo")) = 0 AndAlso Not CBool(a("home")) AndAlso CInt(a("tempo")) <= 45).Count()
         v("eventi") = New JArray(accaduti)
         Return v
     End Function
