@@ -3,7 +3,8 @@
 ' del gzip di "intestazione#####[lista]", costruito a ogni richiesta dalla sezione "risultati" di
 ' dati.json. Senza la chiave il programma chiede ogni flusso allo stesso indirizzo, quindi ogni voce
 ' della lista porta i campi di tutti e quattro: la voce k unisce l'evento k (tipster, classifica
-' della sua competizione e, da quando è iniziato, il risultato live) e l'evento terminato k.
+' della sua competizione e, da quando è iniziato, il risultato live) e l'evento terminato k:
+' "terminate" ha almeno tante voci quante "eventi", perché ogni voce porta l'id di un evento terminato.
 Imports System.IO
 Imports System.IO.Compression
 Imports System.Text
