@@ -3,7 +3,8 @@
 ' del gzip di "intestazione#####[lista]", costruito a ogni richiesta dalla sezione "risultati" di
 ' dati.json. Senza la chiave il programma chiede ogni flusso allo stesso indirizzo, quindi ogni voce
 ' della lista porta i campi di tutti e quattro: la voce k unisce l'evento k (tipster, classifica
-' della sua competizione e, da quando è iniziato, il risultato live) e l'evento terminato k.
+' della sua competizione e, da quando è iniziato, il risultato live) e l'evento terminato k:
+' "terminate" ha almeno tante voci quante "eventi", perché ogni voce porta l'id di un evento terminato.
 Imports System.IO
 Imports System.IO.Compression
 Imports System.Text
@@ -60,6 +61,8 @@ Public Module Risultati
         v("StatoPartita") = {"", "1°T, " & minuto & "'", "2°T, " & minuto & "'", "HT", "FT"}(fase)
         v("GoalAtt_H") = accaduti.Where(Function(a) CInt(a("tipo")) = 0 AndAlso CBool(a("home"))).Count()
         v("GoalAtt_A") = accaduti.Where(Function(a) CInt(a("tipo")) = 0 AndAlso Not CBool(a("home"))).Count()
+        v("GoalF1T_H") = accaduti.Where(Function(a) CInt(a("tipo")) = 0 AndAlso CBool(a("home")) AndAlso CInt(a("tempo")) <= 45).Count()
+        v("GoalF1T_A") = accaduti.Where(Function(a) CInt(a("tipo")) = 0 AndAlso Not CBool(a("home")) AndAlso CInt(a("tempo")) <= 45).Count()
         v("eventi") = New JArray(accaduti)
         Return v
     End Function
