@@ -20,6 +20,7 @@ Public Class frmConnectionTest
     Private Sub BtnOk_Click(sender As Object, e As EventArgs) Handles BtnOk.Click
         ' With no control box, OK is the only way out; hiding rather than closing keeps this
         ' instance for reuse.
+        DialogResult = DialogResult.OK
         Me.Hide()
     End Sub
 

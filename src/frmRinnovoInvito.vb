@@ -23,21 +23,25 @@ Public Class frmRinnovoInvito
     Private Sub BtnDopo_Click(sender As Object, e As EventArgs) Handles BtnDopo.Click
         risposta = 2
         ' Hides instead of closing so the caller can still read risposta.
+        DialogResult = DialogResult.Cancel
         Me.Hide()
     End Sub
 
     Private Sub BtnRinnova_Click(sender As Object, e As EventArgs) Handles BtnRinnova.Click
         risposta = 0
+        DialogResult = DialogResult.OK
         Me.Hide()
     End Sub
 
     Private Sub BtnInserisciCodice_Click(sender As Object, e As EventArgs) Handles BtnInserisciCodice.Click
         risposta = 1
+        DialogResult = DialogResult.OK
         Me.Hide()
     End Sub
 
     Private Sub BtnNoGrazie_Click(sender As Object, e As EventArgs) Handles BtnNoGrazie.Click
         risposta = 3
+        DialogResult = DialogResult.Cancel
         Me.Hide()
     End Sub
 
