@@ -420,15 +420,14 @@ Public Class TimeBar
         End Try
     End Sub
     ''' <summary>
-    ''' Removes one PictureBox per pass and restarts the enumeration. Removing a control invalidates
-    ''' the running For Each over Controls.
+    ''' Removes one PictureBox per pass and restarts the enumeration.
     ''' </summary>
     Public Sub ResetEventi()
         Try
             Dim bCancellato As Boolean
             Do
                 bCancellato = False
-                For Each obj As PictureBox In Me.Controls
+                For Each obj As PictureBox In Me.Controls.Cast(Of Control).ToList()
                     Me.Controls.Remove(obj)
                     bCancellato = True
                     Exit For

@@ -452,7 +452,7 @@ Partial Class bookladder
                 Next
                 ' Rows whose betId is no longer among the orders are dropped. When objORDERS is
                 ' Nothing, this step is skipped and the rows stay.
-                For Each ITEm As ListViewItem In lvMyBets.Items
+                For Each ITEm As ListViewItem In lvMyBets.Items.Cast(Of ListViewItem).ToList()
                     'cerca nella collezione di BET 
                     If objORDERS.Find(Function(o) o.betId = ITEm.Tag) Is Nothing Then
                         'cancella

@@ -30,7 +30,7 @@ Partial Public Class frmEditCondizione
             ' the Select, so every other type leaves the score options hidden.
             Dim aggiornaRISRegola As Boolean = False
             'Ripuliamo PanelParametri
-            For Each pn As Panel In PanelParametri.Controls
+            For Each pn As Panel In PanelParametri.Controls.Cast(Of Control).ToList()
                 ' The panels are only removed, not disposed, because they are form fields added
                 ' back on a later selection. The loop casts every child to Panel, so
                 ' PanelParametri must hold only Panel controls, or the cast throws into the catch

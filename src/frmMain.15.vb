@@ -113,7 +113,7 @@ Partial Public Class frmMain
 
             dataLimite = DateSerial(dataLimite.Year, dataLimite.Month, dataLimite.Day)
 
-            For Each lvi As ListViewItem In GLOB_frmterminate.lvTerminate.Items
+            For Each lvi As ListViewItem In GLOB_frmterminate.lvTerminate.Items.Cast(Of ListViewItem).ToList()
                 If CDate(lvi.SubItems(1).Text) < dataLimite Then
                     GLOB_frmterminate.lvTerminate.Items.Remove(lvi)
                 End If

@@ -26,7 +26,7 @@ Partial Class frmMercato
             ' Drops rows whose Tag matches no id in either the stop-loss list or the pending-order
             ' list. The two lists share this ListView, so a row survives if either one holds its
             ' id.
-            For Each frm As ListViewItem In Me.lvPending.Items
+            For Each frm As ListViewItem In Me.lvPending.Items.Cast(Of ListViewItem).ToList()
                 Dim keepthisrow As Boolean = m_btmercato.mkt_stopLosses.Find(Function(y As clStopLoss) y.id = frm.Tag) IsNot Nothing
                 If Not keepthisrow Then keepthisrow = m_btmercato.mkt_pendingOrders.Find(Function(y As pendingOrder) y.id = frm.Tag) IsNot Nothing
                 If Not keepthisrow Then Me.lvPending.Items.Remove(frm)
@@ -137,7 +137,7 @@ Partial Class frmMercato
                 ' Incremental path: a row is dropped only when its betId is in no runner's order
                 ' list. Rows that no longer pass the matched-state filter stay until a call with
                 ' updateall set to True.
-                For Each frm As ListViewItem In Me.lvOrdini.Items
+                For Each frm As ListViewItem In Me.lvOrdini.Items.Cast(Of ListViewItem).ToList()
                     Dim trovato As Boolean = False
                     For idr = 1 To m_numero_runners
                         Dim marketRunnerIdx As Integer = m_btmercato.BTRunner(idr).idB0SuMarketBook

@@ -132,9 +132,8 @@ Partial Public Class frmMonitorMercati
                                 ' triggers ResubscribeMarkets at the end.
                                 If Not listaIDFinestreMercato.Contains(mkt.idMercato) Then HaEliminatoMercatiAperti = True
 
-                                ' Exit For is required: removing an item while the For Each
-                                ' continues would break the enumeration.
-                                For Each mylvitem As ListViewItem In lvmonitor.Items
+                                ' Only the first row with this key is removed.
+                                For Each mylvitem As ListViewItem In lvmonitor.Items.Cast(Of ListViewItem).ToList()
                                     If mylvitem.SubItems(3).Tag = mychiave Then
                                         mylvitem.Remove()
                                         Exit For
@@ -206,7 +205,7 @@ Partial Public Class frmMonitorMercati
                                         If Not listaIDFinestreMercato.Contains(mkt.idMercato) Then HaEliminatoMercatiAperti = True
 
 
-                                        For Each mylvitem As ListViewItem In lvmonitor.Items
+                                        For Each mylvitem As ListViewItem In lvmonitor.Items.Cast(Of ListViewItem).ToList()
                                             If mylvitem.SubItems(3).Tag = mychiave Then
                                                 mylvitem.Remove()
                                                 Exit For
@@ -274,7 +273,7 @@ Partial Public Class frmMonitorMercati
                                         If Not listaIDFinestreMercato.Contains(mkt.idMercato) Then HaEliminatoMercatiAperti = True
 
 
-                                        For Each mylvitem As ListViewItem In lvmonitor.Items
+                                        For Each mylvitem As ListViewItem In lvmonitor.Items.Cast(Of ListViewItem).ToList()
                                             If mylvitem.SubItems(3).Tag = mychiave Then
                                                 mylvitem.Remove()
                                                 Exit For

@@ -305,7 +305,7 @@ Partial Public Class frmOrdini
                 Next
 
                 ' rimuove gli sconosciuti che non sono legati ad alcun sport!
-                For Each itemlv As ListViewItem In listAttuali.Items
+                For Each itemlv As ListViewItem In listAttuali.Items.Cast(Of ListViewItem).ToList()
                     ' Rows still without an image key belong to unchecked sports or to markets
                     ' missing from the catalogue.
                     If itemlv.ImageKey = "" Then

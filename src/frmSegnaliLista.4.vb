@@ -21,7 +21,7 @@ Partial Public Class frmSegnaliLista
             m_bloccaagglista_check = True
             lvFonti.BeginUpdate()
             'svuoto lista fonti
-            For Each litem As ListViewItem In lvFonti.Items
+            For Each litem As ListViewItem In lvFonti.Items.Cast(Of ListViewItem).ToList()
                 ' The fixed rows tagged "-1" (imported signals) and "-2" (created signals) are
                 ' kept. Every other row is rebuilt from the manager's source list.
                 If litem.Tag <> "-1" And litem.Tag <> "-2" Then litem.Remove()

@@ -127,7 +127,7 @@ Public Class frmSelColonne
     End Sub
 
     Private Sub btnAddTutte_Click(sender As Object, e As EventArgs) Handles btnAddTutte.Click
-        For Each lvitem In lvColonneDisponibili.Items
+        For Each lvitem In lvColonneDisponibili.Items.Cast(Of ListViewItem).ToList()
             lvColonneVisualizzate.Items.Add(lvitem.Clone)
             lvColonneDisponibili.Items.Remove(lvitem)
         Next
@@ -141,7 +141,7 @@ Public Class frmSelColonne
     End Sub
 
     Private Sub BtnRemTutte_Click(sender As Object, e As EventArgs) Handles BtnRemTutte.Click
-        For Each lvitem In lvColonneVisualizzate.Items
+        For Each lvitem In lvColonneVisualizzate.Items.Cast(Of ListViewItem).ToList()
             lvColonneDisponibili.Items.Add(lvitem.Clone)
             lvColonneVisualizzate.Items.Remove(lvitem)
         Next

@@ -2,6 +2,7 @@
 ' bancata sopra la quota di ingresso (tick di attivazione e di piazzamento delle opzioni); sulla stessa
 ' riga una seconda volta lo toglie. La voce "Cancella tutti gli stop loss" della finestra del mercato
 ' li toglie tutti. Uno stop-loss inseguito segue la quota che va a favore e parte quando va contro.
+' Annullate dal menu tutte le chiusure trade, l'elenco "In attesa" non ne tiene righe.
 Imports SyriRen
 
 <Collection("Betfair")>
@@ -86,6 +87,31 @@ Public Class Lavoro10StopLoss
         AmbienteProva.SuUI(Sub() m.CancellaScommesseSuRiga(CInt(getRigaQuota(3.25D, True)), ModApiBetfair.Side.BACK, 1))
         Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 1).Any(Function(o) o.side = ModApiBetfair.Side.LAY AndAlso o.price = 3.35F AndAlso o.sizeMatched = 2)), AmbienteProva.UscitaServer())
         Assert.DoesNotContain(sl, AmbienteProva.SuUI(Function() m.mkt_stopLosses.ToList()))
+    End Sub
+
+    <Fact>
+    Public Sub MenuCancellaTutteCT_ElencoInAttesaSenzaRighe()
+        Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
+        ' Inter: due puntate da 2 € a 2,5 (non abbinate), ciascuna con la sua chiusura trade
+        For i = 1 To 2
+            AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 2.5D, ModApiBetfair.Side.BACK, 2D, 1, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True))
+        Next
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 1).Where(Function(o) o.price = 2.5F AndAlso o.sizeRemaining > 0).Count() = 2), AmbienteProva.UscitaServer())
+        Dim riga As Integer = CInt(getRigaQuota(2.5D, True))
+        AmbienteProva.SuUI(Sub() m.CreaPendingDiScommesseSuRiga(riga, ModApiBetfair.Side.BACK, 1))
+        Dim ids As String() = AmbienteProva.SuUI(Function() m.mkt_pendingOrders.Select(Function(p) p.id).ToArray())
+        Assert.True(ids.Length >= 2)
+        Dim frm As frmMercato = AmbienteProva.SuUI(Function() Application.OpenForms.OfType(Of frmMercato).First(Function(f) f.FRMMKT_idMercato = "1.200000001"))
+        Dim righe As Func(Of Integer) = Function() frm.lvPending.Items.Cast(Of ListViewItem).Count(Function(r) ids.Contains(CStr(r.Tag)))
+        Assert.Equal(ids.Length, AmbienteProva.SuUI(righe))
+
+        ' menu Cancella della finestra del mercato: "Cancella tutte CT"
+        AmbienteProva.AggiornaLibro(m)
+        Assert.True(AmbienteProva.Attendi(Function() frm.CancellaTutteCTToolStripMenuItem.Enabled))
+        AmbienteProva.SuUI(Sub() frm.CancellaTutteCTToolStripMenuItem.PerformClick())
+        Assert.Equal(0, AmbienteProva.SuUI(Function() m.mkt_pendingOrders.Count))
+        Assert.Equal(0, AmbienteProva.SuUI(righe))
+        AmbienteProva.SuUI(Sub() m.CancellaScommesseSuRiga(riga, ModApiBetfair.Side.BACK, 1))
     End Sub
 
 End Class

@@ -1,7 +1,8 @@
 ' Lavoro 13, monitor dei mercati (modMonitorati, frmMonitorMercati): un mercato aggiunto al monitor
 ' viene caricato dal sostituto di Betfair e compare una volta sola nell'elenco del monitor; il
 ' limite di mercati monitorati ferma le aggiunte; più mercati in una chiamata entrano tutti e la
-' finestra di caricamento si chiude; le colonne scelte in frmSelColonne compaiono nel monitor.
+' finestra di caricamento si chiude; le colonne scelte in frmSelColonne compaiono nel monitor;
+' "Add tutte" vi porta fra le visualizzate tutte le colonne disponibili.
 Imports System.Threading
 Imports SyriRen
 
@@ -104,6 +105,32 @@ Public Class Lavoro13Monitor
         Assert.DoesNotContain("CHINGIOCO", scelte)
         Assert.True(AmbienteProva.Attendi(Function() Not Application.OpenForms.OfType(Of frmSelColonne).Any(Function(d) d.Visible)))
         Assert.Equal(scelte, AmbienteProva.SuUI(Function() mon.lvmonitor.Columns.Cast(Of ColumnHeader).Skip(4).Select(Function(c) CStr(c.Tag)).ToArray()))
+    End Sub
+
+    <Fact>
+    Public Sub AddTutteInSelColonne_TutteLeColonneDisponibili()
+        amb.Accedi()
+        Dim f = Principale()
+        Dim mon As frmMonitorMercati = AmbienteProva.SuUI(Function()
+                                                              f.CreaFrmMonitor(True)
+                                                              Return GLOB_frmmonitor
+                                                          End Function)
+        AmbienteProva.SuUI(Sub() mon.BeginInvoke(Sub() mon.ColonneVisualizzateToolStripMenuItem1.PerformClick()))
+        Assert.True(AmbienteProva.Attendi(Function() Application.OpenForms.OfType(Of frmSelColonne).Any(Function(d) d.Visible)))
+        ' disponibili e visualizzate prima e dopo "Add tutte"; si esce con Annulla, le colonne restano
+        Dim conte As Integer() = AmbienteProva.SuUI(Function()
+                                                        Dim d = Application.OpenForms.OfType(Of frmSelColonne).First(Function(x) x.Visible)
+                                                        Dim prima As Integer = d.lvColonneDisponibili.Items.Count
+                                                        Dim tutte As Integer = prima + d.lvColonneVisualizzate.Items.Count
+                                                        d.btnAddTutte.PerformClick()
+                                                        Dim r = {prima, tutte, d.lvColonneDisponibili.Items.Count, d.lvColonneVisualizzate.Items.Count}
+                                                        d.BtnAnnulla.PerformClick()
+                                                        Return r
+                                                    End Function)
+        Assert.True(conte(0) > 1, "meno di due colonne disponibili")
+        Assert.Equal(0, conte(2))
+        Assert.Equal(conte(1), conte(3))
+        Assert.True(AmbienteProva.Attendi(Function() Not Application.OpenForms.OfType(Of frmSelColonne).Any(Function(d) d.Visible)))
     End Sub
 
 End Class
