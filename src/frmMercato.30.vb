@@ -288,6 +288,10 @@ Partial Public Class frmMercato
             ' puts the splitter at 600. With Panel2 fixed, later resizes grow or shrink only the
             ' upper panel.
             SplitTrading.SplitterDistance = CInt((SplitTrading.Height / 4) * 3)
+            ' The ladders keep the 570 px height of the ladder tab at its layout size, and so their price
+            ' rows, scrolling when the tab is lower. Set once the handles exist: under Mono a ladder laid
+            ' out before fits its lower panel only on a later change of its height.
+            TableLayoutPanel_Ladders.AutoScrollMinSize = New Size(TableLayoutPanel_Ladders.AutoScrollMinSize.Width, 570)
             ' The ladder panel is scrolled back to its left edge so the first ladder is visible
             ' after the layout changes.
             TableLayoutPanel_Ladders.HorizontalScroll.Value = 0

@@ -115,6 +115,8 @@ Partial Public Class frmMercato
             Next
 
             Me.TableLayoutPanel_Ladders.ResumeLayout()
+            ' Mono leaves the docked ladders out of the scroll area: it takes the width of their columns.
+            TableLayoutPanel_Ladders.AutoScrollMinSize = New Size(CInt(TableLayoutPanel_Ladders.ColumnStyles.Cast(Of ColumnStyle).Where(Function(c) c.SizeType = SizeType.Absolute).Sum(Function(c) c.Width)), TableLayoutPanel_Ladders.AutoScrollMinSize.Height)
 
             ' Detached ladder windows are refitted after the panel, and only those tied to this
             ' market form.
