@@ -100,12 +100,12 @@ Partial Public Class clsBTMercato
 
         Try
             Dim trovato As Boolean
-            ' Pending orders whose parent is id_ordine, or all of them when id_ordine is empty,
-            ' are candidates; the side and price filters then narrow them.
-            For Each po In mkt_pendingOrders.FindAll(Function(o) id_ordine = "" OrElse o.idOrdinePadre = id_ordine).ToList
+            ' Pending orders whose parent or own id is id_ordine, or all of them when id_ordine is
+            ' empty, are candidates; the side, runner (-1 for all) and price filters narrow them.
+            For Each po In mkt_pendingOrders.FindAll(Function(o) id_ordine = "" OrElse o.idOrdinePadre = id_ordine OrElse o.id = id_ordine).ToList
                 ' In VB And binds tighter than Or, so this reads (BACK and Punta) or (LAY and
                 ' Banca) or Entrambi; the price range includes both ends.
-                If (po.lato = Side.BACK And lato = STRTG_tipoLato.Punta Or po.lato = Side.LAY And lato = STRTG_tipoLato.Banca Or lato = STRTG_tipoLato.Entrambi) AndAlso (po.QuotaPending >= minquota And po.QuotaPending <= maxquota) Then
+                If (po.lato = Side.BACK And lato = STRTG_tipoLato.Punta Or po.lato = Side.LAY And lato = STRTG_tipoLato.Banca Or lato = STRTG_tipoLato.Entrambi) AndAlso (po.iBTR = iBTR Or iBTR = -1) AndAlso (po.QuotaPending >= minquota And po.QuotaPending <= maxquota) Then
                     If nolog = False Then
                         Dim logText As String = My.Resources.RisorseBT.Cancellazione_chiusura_trade & " " & IIf(po.lato = Side.BACK, My.Resources.RisorseBT.STRTG_tipoLato_PUNTA & " @ ", My.Resources.RisorseBT.STRTG_tipoLato_BANCA & " @ ") & po.QuotaPending.ToString & " | Rif: " & po.idOrdinePadre
                         AddLogMercato("", logText, modOpzioni.temaSelezionato.testoLVverde, True, "", "")

@@ -88,4 +88,56 @@ Public Class Lavoro10StopLoss
         Assert.DoesNotContain(sl, AmbienteProva.SuUI(Function() m.mkt_stopLosses.ToList()))
     End Sub
 
+    <Fact>
+    Public Sub ChiusuraTradeCancellataDallaSuaRiga()
+        Dim m As clsBTMercato = amb.Mercato("7", "33000004", "1.200000005")
+        ' Piccolo Principe punta 2 € a 9,2 (non abbinata, tra 9,0 e 9,4) con la chiusura trade due
+        ' tick sotto: banca a 8,8
+        AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 9.2D, ModApiBetfair.Side.BACK, 2D, 4, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True))
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 4).Any(Function(o) o.price = 9.2F AndAlso o.sizeRemaining = 2)), AmbienteProva.UscitaServer())
+        BTOptions.Trading.TRADING_TICKS = 2
+        AmbienteProva.SuUI(Sub() m.CreaPendingDiScommesseSuRiga(getRigaQuota(9.2D, True), ModApiBetfair.Side.BACK, 4))
+        Dim po As pendingOrder = AmbienteProva.SuUI(Function() m.mkt_pendingOrders.Single(Function(p) p.iBTR = 4 AndAlso p.QuotaPending = 8.8D))
+        Assert.Equal(8.8D, po.QuotaPending)
+
+        ' cella "Cancella" della sua riga nella lista "In attesa" della finestra del mercato
+        Dim f As frmMercato = AmbienteProva.SuUI(Function() Application.OpenForms.OfType(Of frmMercato).First(Function(x) x.FRMMKT_idMercato = "1.200000005"))
+        AmbienteProva.SuUI(Sub()
+                               f.TabControl1.SelectedTab = f.TP_InAttesa
+                               f.CompilaLVPending()
+                               Dim cella As Drawing.Rectangle = f.lvPending.Items.Cast(Of ListViewItem).First(Function(i) CStr(i.Tag) = po.id).SubItems(10).Bounds
+                               Chiama(f, "lvPending_MouseUp", f.lvPending, New MouseEventArgs(MouseButtons.Left, 1, cella.X + 2, cella.Y + 2, 0))
+                           End Sub)
+        Assert.DoesNotContain(po, AmbienteProva.SuUI(Function() m.mkt_pendingOrders.ToList()))
+
+        ' la puntata si abbina (bancata 2 € a 9,2): nessuna chiusura a 8,8 parte
+        AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 9.2D, ModApiBetfair.Side.LAY, 2D, 4, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True))
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 4).Any(Function(o) o.side = ModApiBetfair.Side.BACK AndAlso o.price = 9.2F AndAlso o.sizeMatched = 2)), AmbienteProva.UscitaServer())
+        For i As Integer = 1 To 3
+            Threading.Thread.Sleep(300)
+            AmbienteProva.AggiornaLibro(m)
+        Next
+        Assert.DoesNotContain(AmbienteProva.Ordini(m, 4), Function(o) o.price = 8.8F)
+    End Sub
+
+    <Fact>
+    Public Sub ChiusureTradeCancellatePerSelezione()
+        Dim m As clsBTMercato = amb.Mercato("7", "33000004", "1.200000005")
+        ' Stella Alpina e Piccolo Principe puntano 2 € a 12 (non abbinate), con le chiusure trade
+        BTOptions.Trading.TRADING_TICKS = 2
+        For Each r As Integer In {3, 4}
+            AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 12D, ModApiBetfair.Side.BACK, 2D, r, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True))
+            Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, r).Any(Function(o) o.price = 12 AndAlso o.sizeRemaining = 2)), AmbienteProva.UscitaServer())
+            AmbienteProva.SuUI(Sub() m.CreaPendingDiScommesseSuRiga(getRigaQuota(12D, True), ModApiBetfair.Side.BACK, r))
+        Next
+        Dim po3 As pendingOrder = AmbienteProva.SuUI(Function() m.mkt_pendingOrders.Single(Function(p) p.iBTR = 3 AndAlso p.QuotaPending = 11))
+        Dim po4 As pendingOrder = AmbienteProva.SuUI(Function() m.mkt_pendingOrders.Single(Function(p) p.iBTR = 4 AndAlso p.QuotaPending = 11))
+
+        ' azione di strategia "cancella chiusure trade" sulla sola Stella Alpina
+        AmbienteProva.SuUI(Sub() m.DeletePendingOrder("", True, STRTG_tipoLato.Entrambi, 3, 1.01D, 1000D))
+        Dim restano As List(Of pendingOrder) = AmbienteProva.SuUI(Function() m.mkt_pendingOrders.ToList())
+        Assert.DoesNotContain(po3, restano)
+        Assert.Contains(po4, restano)
+    End Sub
+
 End Class
