@@ -143,7 +143,8 @@ Partial Public Class clsBTMercato
 
         Try
             Dim trovato As Boolean = False
-            For Each slt In mkt_stopLosses.FindAll(Function(o) id_ordine = "" OrElse o.idOrdinePadre = id_ordine OrElse o.id = id_ordine).ToList
+            ' An empty id takes every stop-loss but not the conditional bets, which share the list.
+            For Each slt In mkt_stopLosses.FindAll(Function(o) If(id_ordine = "", o.ScommessaCondizionata = False, o.idOrdinePadre = id_ordine OrElse o.id = id_ordine)).ToList
                 ' An idrunner of -1 matches every runner; the price range is tested on the
                 ' activation price, not the execution price.
                 If (slt.lato = Side.BACK And latoSTRTG = STRTG_tipoLato.Punta Or slt.lato = Side.LAY And latoSTRTG = STRTG_tipoLato.Banca Or latoSTRTG = STRTG_tipoLato.Entrambi) AndAlso (slt.iBTR = idrunner Or idrunner = -1) AndAlso (slt.prezzoattivazione >= minquota And slt.prezzoattivazione <= maxquota) Then

@@ -140,4 +140,27 @@ Public Class Lavoro10StopLoss
         Assert.Contains(po4, restano)
     End Sub
 
+    <Fact>
+    Public Sub CancellaTuttiGliStopLossTieneLaCondizionata()
+        Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
+        ' Pareggio punta 2 € a 3,5 (abbinata) con lo stop-loss; Inter banca condizionata a 1,5
+        ' (la migliore banca è 2,12: non parte)
+        AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 3.5D, ModApiBetfair.Side.BACK, 2D, 3, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True))
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 3).Any(Function(o) o.price = 3.5F AndAlso o.sizeMatched > 0)), AmbienteProva.UscitaServer())
+        BTOptions.Trading.SL_TICKS_ATTIVA = 3
+        BTOptions.Trading.SL_TICKS_PIAZZA = 4
+        AmbienteProva.SuUI(Sub() m.CreaSLDiScommesseSuRiga(CInt(getRigaQuota(3.5D, True)), ModApiBetfair.Side.BACK, 3))
+        AmbienteProva.SuUI(Function() m.GestisciPiazzaScCondizionata(Nothing, "0", 1.5D, False, 2D, 1, True, 1.5D))
+        Dim sc As clStopLoss = AmbienteProva.SuUI(Function() m.mkt_stopLosses.Last())
+        Assert.True(sc.ScommessaCondizionata)
+
+        Dim voce As ToolStripMenuItem = AmbienteProva.SuUI(Function() Application.OpenForms.OfType(Of frmMercato).First(Function(f) f.FRMMKT_idMercato = "1.200000001").CancellaTuttiGliStopLossToolStripMenuItem)
+        AmbienteProva.AggiornaLibro(m)
+        Assert.True(AmbienteProva.Attendi(Function() voce.Enabled))
+        AmbienteProva.SuUI(Sub() voce.PerformClick())
+        Assert.Equal(0, AmbienteProva.SuUI(Function() m.ContaStopLossTrading()))
+        Assert.Contains(sc, AmbienteProva.SuUI(Function() m.mkt_stopLosses.ToList()))
+        AmbienteProva.SuUI(Sub() m.DeleteScommessaCond(sc.id))
+    End Sub
+
 End Class
