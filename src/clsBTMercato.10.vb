@@ -61,7 +61,10 @@ Partial Public Class clsBTMercato
                         eseguitoQUALCOSA = True
                     Else
                         If bvo.insegui Then
-                            If bvo.lato = ModApiBetfair.Side.LAY Then
+                            ' The reference is the opposite side's best price, the side that
+                            ' trailing follows: a BACK bet with the best lay, a LAY bet with the
+                            ' best back.
+                            If bvo.lato = ModApiBetfair.Side.BACK Then
                                 Dim tmpBestAvSFiltro As Decimal = BTRunner(bvo.iBTR).BestAvToLay
                                 If tmpBestAvSFiltro > 0 Then
                                     ' A positive shift means the best lay sits on a lower row than
@@ -89,7 +92,7 @@ Partial Public Class clsBTMercato
                             Else
                                 Dim tmpBestAvSFiltro As Decimal = BTRunner(bvo.iBTR).BestAvToBack
                                 If tmpBestAvSFiltro > 0 Then
-                                    ' Mirror of the LAY case: the rows only rise, and only when
+                                    ' Mirror of the BACK case: the rows only rise, and only when
                                     ' the best back is on a higher row than the reference.
                                     Dim movimentoRiga As Integer = getRigaQuota(tmpBestAvSFiltro, RigaLadderMax = 349) - getRigaQuota(bvo.QuotaAvailableRif, RigaLadderMax = 349)
                                     If movimentoRiga > 0 Then

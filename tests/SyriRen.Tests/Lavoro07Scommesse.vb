@@ -47,4 +47,26 @@ Public Class Lavoro07Scommesse
         Assert.DoesNotContain(sc, AmbienteProva.SuUI(Function() m.mkt_stopLosses.ToList()))
     End Sub
 
+    <Fact>
+    Public Sub CondizionataInseguitaSegueLaMiglioreDelDialogo()
+        Dim m As clsBTMercato = amb.Mercato("7", "33000004", "1.200000005")
+        ' Vento del Nord banca 2 € a 4,0 quando la migliore quota per bancare scende a 4,0 (ora 4,6),
+        ' inseguendo la migliore quota PUNTA (4,5), come dice il suo dialogo
+        AmbienteProva.SuUI(Function() m.GestisciPiazzaScCondizionata(Nothing, "0", 4D, False, 2D, 2, True, 4D, True))
+        Dim sc As clStopLoss = AmbienteProva.SuUI(Function() m.mkt_stopLosses.Last())
+        Assert.Equal(4.5D, sc.QuotaAvailableRif)
+        ' senza movimenti resta a 4,0
+        For i As Integer = 1 To 3
+            Threading.Thread.Sleep(300)
+            AmbienteProva.AggiornaLibro(m)
+        Next
+        Assert.Equal(4D, sc.prezzoattivazione)
+        Assert.Equal(4D, sc.prezzoesecuzione)
+
+        ' si punta tutto il 4,5 (40 €): la migliore punta scende a 4,4 e la condizionata di un tick
+        AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 4.5D, ModApiBetfair.Side.BACK, 40D, 2, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True))
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() sc.prezzoattivazione = 3.95D AndAlso sc.prezzoesecuzione = 3.95D), sc.prezzoattivazione & " / " & sc.prezzoesecuzione)
+        AmbienteProva.SuUI(Sub() m.DeleteScommessaCond(sc.id))
+    End Sub
+
 End Class
