@@ -100,12 +100,12 @@ Partial Public Class clsBTMercato
 
         Try
             Dim trovato As Boolean
-            ' Pending orders whose parent is id_ordine, or all of them when id_ordine is empty,
-            ' are candidates; the side and price filters then narrow them.
-            For Each po In mkt_pendingOrders.FindAll(Function(o) id_ordine = "" OrElse o.idOrdinePadre = id_ordine).ToList
+            ' Pending orders whose parent or own id is id_ordine, or all of them when id_ordine is
+            ' empty, are candidates; the side, runner (-1 for all) and price filters narrow them.
+            For Each po In mkt_pendingOrders.FindAll(Function(o) id_ordine = "" OrElse o.idOrdinePadre = id_ordine OrElse o.id = id_ordine).ToList
                 ' In VB And binds tighter than Or, so this reads (BACK and Punta) or (LAY and
                 ' Banca) or Entrambi; the price range includes both ends.
-                If (po.lato = Side.BACK And lato = STRTG_tipoLato.Punta Or po.lato = Side.LAY And lato = STRTG_tipoLato.Banca Or lato = STRTG_tipoLato.Entrambi) AndAlso (po.QuotaPending >= minquota And po.QuotaPending <= maxquota) Then
+                If (po.lato = Side.BACK And lato = STRTG_tipoLato.Punta Or po.lato = Side.LAY And lato = STRTG_tipoLato.Banca Or lato = STRTG_tipoLato.Entrambi) AndAlso (po.iBTR = iBTR Or iBTR = -1) AndAlso (po.QuotaPending >= minquota And po.QuotaPending <= maxquota) Then
                     If nolog = False Then
                         Dim logText As String = My.Resources.RisorseBT.Cancellazione_chiusura_trade & " " & IIf(po.lato = Side.BACK, My.Resources.RisorseBT.STRTG_tipoLato_PUNTA & " @ ", My.Resources.RisorseBT.STRTG_tipoLato_BANCA & " @ ") & po.QuotaPending.ToString & " | Rif: " & po.idOrdinePadre
                         AddLogMercato("", logText, modOpzioni.temaSelezionato.testoLVverde, True, "", "")
@@ -143,7 +143,8 @@ Partial Public Class clsBTMercato
 
         Try
             Dim trovato As Boolean = False
-            For Each slt In mkt_stopLosses.FindAll(Function(o) id_ordine = "" OrElse o.idOrdinePadre = id_ordine OrElse o.id = id_ordine).ToList
+            ' An empty id takes every stop-loss but not the conditional bets, which share the list.
+            For Each slt In mkt_stopLosses.FindAll(Function(o) If(id_ordine = "", o.ScommessaCondizionata = False, o.idOrdinePadre = id_ordine OrElse o.id = id_ordine)).ToList
                 ' An idrunner of -1 matches every runner; the price range is tested on the
                 ' activation price, not the execution price.
                 If (slt.lato = Side.BACK And latoSTRTG = STRTG_tipoLato.Punta Or slt.lato = Side.LAY And latoSTRTG = STRTG_tipoLato.Banca Or latoSTRTG = STRTG_tipoLato.Entrambi) AndAlso (slt.iBTR = idrunner Or idrunner = -1) AndAlso (slt.prezzoattivazione >= minquota And slt.prezzoattivazione <= maxquota) Then
