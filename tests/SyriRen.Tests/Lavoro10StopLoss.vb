@@ -3,6 +3,8 @@
 ' riga una seconda volta lo toglie. La voce "Cancella tutti gli stop loss" della finestra del mercato
 ' li toglie tutti. Uno stop-loss inseguito segue la quota che va a favore e parte quando va contro.
 ' Annullate dal menu tutte le chiusure trade, l'elenco "In attesa" non ne tiene righe.
+' Una chiusura trade si annulla dalla sua riga e non parte più; annullate per runner restano quelle
+' degli altri; "Cancella tutti gli stop loss" lascia le scommesse condizionate.
 Imports SyriRen
 
 <Collection("Betfair")>
