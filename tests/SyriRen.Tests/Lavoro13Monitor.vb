@@ -79,17 +79,22 @@ Public Class Lavoro13Monitor
         End Try
     End Sub
 
-    <Fact>
-    Public Sub ColonnaSceltaInSelColonne_NelMonitor()
+    ''' <summary>Apre il monitor e, come dal suo menu, la scelta delle colonne; la scelta è modale e la si comanda mentre è aperta.</summary>
+    Private Function ApriSelColonne() As frmMonitorMercati
         amb.Accedi()
         Dim f = Principale()
         Dim mon As frmMonitorMercati = AmbienteProva.SuUI(Function()
                                                               f.CreaFrmMonitor(True)
                                                               Return GLOB_frmmonitor
                                                           End Function)
-        ' la scelta delle colonne è modale: la si apre come dal menu e la si comanda mentre è aperta
         AmbienteProva.SuUI(Sub() mon.BeginInvoke(Sub() mon.ColonneVisualizzateToolStripMenuItem1.PerformClick()))
         Assert.True(AmbienteProva.Attendi(Function() Application.OpenForms.OfType(Of frmSelColonne).Any(Function(d) d.Visible)))
+        Return mon
+    End Function
+
+    <Fact>
+    Public Sub ColonnaSceltaInSelColonne_NelMonitor()
+        Dim mon As frmMonitorMercati = ApriSelColonne()
         ' come nella prova a mano: via "In gioco", aggiunta "Nota", OK
         Dim scelte As String() = AmbienteProva.SuUI(Function()
                                                         Dim d = Application.OpenForms.OfType(Of frmSelColonne).First(Function(x) x.Visible)
@@ -109,14 +114,7 @@ Public Class Lavoro13Monitor
 
     <Fact>
     Public Sub AddTutteInSelColonne_TutteLeColonneDisponibili()
-        amb.Accedi()
-        Dim f = Principale()
-        Dim mon As frmMonitorMercati = AmbienteProva.SuUI(Function()
-                                                              f.CreaFrmMonitor(True)
-                                                              Return GLOB_frmmonitor
-                                                          End Function)
-        AmbienteProva.SuUI(Sub() mon.BeginInvoke(Sub() mon.ColonneVisualizzateToolStripMenuItem1.PerformClick()))
-        Assert.True(AmbienteProva.Attendi(Function() Application.OpenForms.OfType(Of frmSelColonne).Any(Function(d) d.Visible)))
+        ApriSelColonne()
         ' disponibili e visualizzate prima e dopo "Add tutte"; si esce con Annulla, le colonne restano
         Dim conte As Integer() = AmbienteProva.SuUI(Function()
                                                         Dim d = Application.OpenForms.OfType(Of frmSelColonne).First(Function(x) x.Visible)
