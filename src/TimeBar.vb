@@ -420,14 +420,15 @@ Public Class TimeBar
         End Try
     End Sub
     ''' <summary>
-    ''' Removes one PictureBox per pass and restarts the enumeration.
+    ''' Removes one PictureBox per pass and restarts the enumeration. Removing a control invalidates
+    ''' the running For Each over Controls.
     ''' </summary>
     Public Sub ResetEventi()
         Try
             Dim bCancellato As Boolean
             Do
                 bCancellato = False
-                For Each obj As PictureBox In Me.Controls.Cast(Of Control).ToList()
+                For Each obj As PictureBox In Me.Controls
                     Me.Controls.Remove(obj)
                     bCancellato = True
                     Exit For

@@ -138,7 +138,7 @@ Partial Public Class frmDutching
 
                                 Dim r As DataGridViewRow = Nothing
 
-                                For Each nr As DataGridViewRow In Me.DataGridView1.Rows.Cast(Of DataGridViewRow).ToList()
+                                For Each nr As DataGridViewRow In Me.DataGridView1.Rows
 
                                     If nr.Tag = is1 Then
                                         r = nr

@@ -374,7 +374,7 @@ Partial Public Class frmMercato
                     If Not trovato AndAlso tipoposizione <> STRTG_tipoSelezione.SaddleClothNumber AndAlso tipoposizione <> STRTG_tipoSelezione.StallNumber Then
                         For R As Integer = 1 To m_numero_runners
                             If m_btmercato.btMarketbook.runners(m_btmercato.BTRunner(R).idB0SuMarketBook).status = RunnerStatus.ACTIVE AndAlso Not righeOrdinate.Contains(R) Then
-                                For Each riga As DataGridViewRow In griglia.Rows.Cast(Of DataGridViewRow).ToList()
+                                For Each riga As DataGridViewRow In griglia.Rows
                                     If riga.Tag = R Then
                                         rigaDaSpostare = riga
                                         griglia.Rows.Remove(riga)

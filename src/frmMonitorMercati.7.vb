@@ -132,8 +132,9 @@ Partial Public Class frmMonitorMercati
                                 ' triggers ResubscribeMarkets at the end.
                                 If Not listaIDFinestreMercato.Contains(mkt.idMercato) Then HaEliminatoMercatiAperti = True
 
-                                ' Only the first row with this key is removed.
-                                For Each mylvitem As ListViewItem In lvmonitor.Items.Cast(Of ListViewItem).ToList()
+                                ' Exit For is required: removing an item while the For Each
+                                ' continues would break the enumeration.
+                                For Each mylvitem As ListViewItem In lvmonitor.Items
                                     If mylvitem.SubItems(3).Tag = mychiave Then
                                         mylvitem.Remove()
                                         Exit For
@@ -205,7 +206,7 @@ Partial Public Class frmMonitorMercati
                                         If Not listaIDFinestreMercato.Contains(mkt.idMercato) Then HaEliminatoMercatiAperti = True
 
 
-                                        For Each mylvitem As ListViewItem In lvmonitor.Items.Cast(Of ListViewItem).ToList()
+                                        For Each mylvitem As ListViewItem In lvmonitor.Items
                                             If mylvitem.SubItems(3).Tag = mychiave Then
                                                 mylvitem.Remove()
                                                 Exit For
@@ -273,7 +274,7 @@ Partial Public Class frmMonitorMercati
                                         If Not listaIDFinestreMercato.Contains(mkt.idMercato) Then HaEliminatoMercatiAperti = True
 
 
-                                        For Each mylvitem As ListViewItem In lvmonitor.Items.Cast(Of ListViewItem).ToList()
+                                        For Each mylvitem As ListViewItem In lvmonitor.Items
                                             If mylvitem.SubItems(3).Tag = mychiave Then
                                                 mylvitem.Remove()
                                                 Exit For
