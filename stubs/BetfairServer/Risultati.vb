@@ -59,10 +59,12 @@ Public Module Risultati
         v("MinutoBarra") = minuto
         v("MinutoVero") = minuto
         v("StatoPartita") = {"", "1°T, " & minuto & "'", "2°T, " & minuto & "'", "HT", "FT"}(fase)
-        v("GoalAtt_H") = accaduti.Where(Function(a) CInt(a("tipo")) = 0 AndAlso CBool(a("home"))).Count()
-        v("GoalAtt_A") = accaduti.Where(Function(a) CInt(a("tipo")) = 0 AndAlso Not CBool(a("home"))).Count()
-        v("GoalF1T_H") = accaduti.Where(Function(a) CInt(a("tipo")) = 0 AndAlso CBool(a("home")) AndAlso CInt(a("tempo")) <= 45).Count()
-        v("GoalF1T_A") = accaduti.Where(Function(a) CInt(a("tipo")) = 0 AndAlso Not CBool(a("home")) AndAlso CInt(a("tempo")) <= 45).Count()
+        ' goal di casa o ospiti fino al minuto dato
+        Dim goal = Function(home As Boolean, finoA As Integer) accaduti.Where(Function(a) CInt(a("tipo")) = 0 AndAlso CBool(a("home")) = home AndAlso CInt(a("tempo")) <= finoA).Count()
+        v("GoalAtt_H") = goal(True, minuto)
+        v("GoalAtt_A") = goal(False, minuto)
+        v("GoalF1T_H") = goal(True, 45)
+        v("GoalF1T_A") = goal(False, 45)
         v("eventi") = New JArray(accaduti)
         Return v
     End Function
