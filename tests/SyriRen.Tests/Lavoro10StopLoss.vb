@@ -1,10 +1,11 @@
 ' Lavoro 10: lo stop-loss. Su una puntata abbinata lo stop-loss creato dalla riga della scala è una
 ' bancata sopra la quota di ingresso (tick di attivazione e di piazzamento delle opzioni); sulla stessa
 ' riga una seconda volta lo toglie. La voce "Cancella tutti gli stop loss" della finestra del mercato
-' li toglie tutti. Uno stop-loss inseguito segue la quota che va a favore e parte quando va contro.
+' li toglie tutti e lascia le scommesse condizionate. Uno stop-loss inseguito segue la quota che va a
+' favore e parte quando va contro.
 ' Annullate dal menu tutte le chiusure trade, l'elenco "In attesa" non ne tiene righe.
 ' Una chiusura trade si annulla dalla sua riga e non parte più; annullate per runner restano quelle
-' degli altri; "Cancella tutti gli stop loss" lascia le scommesse condizionate.
+' degli altri.
 Imports SyriRen
 
 <Collection("Betfair")>
@@ -50,14 +51,20 @@ Public Class Lavoro10StopLoss
         BTOptions.Trading.SL_TICKS_PIAZZA = 4
         AmbienteProva.SuUI(Sub() m.CreaSLDiScommesseSuRiga(CInt(getRigaQuota(3.5D, True)), ModApiBetfair.Side.BACK, 3))
         Assert.NotEqual(0, AmbienteProva.SuUI(Function() m.ContaStopLossTrading()))
+        ' Inter banca condizionata a 1,5 (la migliore banca è 2,12: non parte)
+        AmbienteProva.SuUI(Function() m.GestisciPiazzaScCondizionata(Nothing, "0", 1.5D, False, 2D, 1, True, 1.5D))
+        Dim sc As clStopLoss = AmbienteProva.SuUI(Function() m.mkt_stopLosses.Last())
+        Assert.True(sc.ScommessaCondizionata)
 
         ' menu Cancella della finestra del mercato: "Cancella tutti gli stop loss", attiva dopo il
-        ' libro seguente
+        ' libro seguente; la condizionata resta
         Dim voce As ToolStripMenuItem = AmbienteProva.SuUI(Function() Application.OpenForms.OfType(Of frmMercato).First(Function(f) f.FRMMKT_idMercato = "1.200000001").CancellaTuttiGliStopLossToolStripMenuItem)
         AmbienteProva.AggiornaLibro(m)
         Assert.True(AmbienteProva.Attendi(Function() voce.Enabled))
         AmbienteProva.SuUI(Sub() voce.PerformClick())
         Assert.Equal(0, AmbienteProva.SuUI(Function() m.ContaStopLossTrading()))
+        Assert.Contains(sc, AmbienteProva.SuUI(Function() m.mkt_stopLosses.ToList()))
+        AmbienteProva.SuUI(Sub() m.DeleteScommessaCond(sc.id))
     End Sub
 
     <Fact>
@@ -166,29 +173,6 @@ Public Class Lavoro10StopLoss
         Dim restano As List(Of pendingOrder) = AmbienteProva.SuUI(Function() m.mkt_pendingOrders.ToList())
         Assert.DoesNotContain(po3, restano)
         Assert.Contains(po4, restano)
-    End Sub
-
-    <Fact>
-    Public Sub CancellaTuttiGliStopLossTieneLaCondizionata()
-        Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
-        ' Pareggio punta 2 € a 3,5 (abbinata) con lo stop-loss; Inter banca condizionata a 1,5
-        ' (la migliore banca è 2,12: non parte)
-        AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 3.5D, ModApiBetfair.Side.BACK, 2D, 3, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True))
-        Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 3).Any(Function(o) o.price = 3.5F AndAlso o.sizeMatched > 0)), AmbienteProva.UscitaServer())
-        BTOptions.Trading.SL_TICKS_ATTIVA = 3
-        BTOptions.Trading.SL_TICKS_PIAZZA = 4
-        AmbienteProva.SuUI(Sub() m.CreaSLDiScommesseSuRiga(CInt(getRigaQuota(3.5D, True)), ModApiBetfair.Side.BACK, 3))
-        AmbienteProva.SuUI(Function() m.GestisciPiazzaScCondizionata(Nothing, "0", 1.5D, False, 2D, 1, True, 1.5D))
-        Dim sc As clStopLoss = AmbienteProva.SuUI(Function() m.mkt_stopLosses.Last())
-        Assert.True(sc.ScommessaCondizionata)
-
-        Dim voce As ToolStripMenuItem = AmbienteProva.SuUI(Function() Application.OpenForms.OfType(Of frmMercato).First(Function(f) f.FRMMKT_idMercato = "1.200000001").CancellaTuttiGliStopLossToolStripMenuItem)
-        AmbienteProva.AggiornaLibro(m)
-        Assert.True(AmbienteProva.Attendi(Function() voce.Enabled))
-        AmbienteProva.SuUI(Sub() voce.PerformClick())
-        Assert.Equal(0, AmbienteProva.SuUI(Function() m.ContaStopLossTrading()))
-        Assert.Contains(sc, AmbienteProva.SuUI(Function() m.mkt_stopLosses.ToList()))
-        AmbienteProva.SuUI(Sub() m.DeleteScommessaCond(sc.id))
     End Sub
 
 End Class
