@@ -108,7 +108,7 @@ Public Class Lavoro13Monitor
                                                     End Function)
         Assert.Contains("CHNota", scelte)
         Assert.DoesNotContain("CHINGIOCO", scelte)
-        Assert.True(AmbienteProva.Attendi(Function() Not Application.OpenForms.OfType(Of frmSelColonne).Any(Function(d) d.Visible)))
+        AmbienteProva.Attendi(Function() mon.lvmonitor.Columns.Cast(Of ColumnHeader).Skip(4).Select(Function(c) CStr(c.Tag)).SequenceEqual(scelte))
         Assert.Equal(scelte, AmbienteProva.SuUI(Function() mon.lvmonitor.Columns.Cast(Of ColumnHeader).Skip(4).Select(Function(c) CStr(c.Tag)).ToArray()))
     End Sub
 
