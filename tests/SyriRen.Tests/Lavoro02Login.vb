@@ -43,4 +43,20 @@ Public Class Lavoro02Login
         Assert.NotEqual(CInt(modApiBetfairVendor.StatoUtenteBTObjectEnum.active), stato)
     End Sub
 
+    <Fact>
+    Public Sub DialogoLogin_PasswordNascosta()
+        ' come da Accedi > "Login Betfair": il dialogo si apre con "Show PW" spento e la password mascherata
+        Dim f = Principale()
+        AmbienteProva.SuUI(Sub() f.BeginInvoke(Sub() f.TSMI_Login.PerformClick()))
+        Assert.True(AmbienteProva.Attendi(Function() Application.OpenForms.OfType(Of frmLogin).Any(Function(d) d.Visible)))
+        Dim carattere As Char = AmbienteProva.SuUI(Function()
+                                                       Dim d = Application.OpenForms.OfType(Of frmLogin).First(Function(x) x.Visible)
+                                                       Dim c As Char = d.txtPassword.PasswordChar
+                                                       d.BtnAnnulla.PerformClick()
+                                                       Return c
+                                                   End Function)
+        Assert.Equal("*"c, carattere)
+        Assert.True(AmbienteProva.Attendi(Function() Not Application.OpenForms.OfType(Of frmLogin).Any(Function(d) d.Visible)))
+    End Sub
+
 End Class
