@@ -33,8 +33,8 @@ Partial Public Class frmGestStrategie
         Me.StratPredef4_TSMI.Image = My.Resources.RisorseBT._16_strat4
         Me.StratPredef5_TSMI.Image = My.Resources.RisorseBT._16_strat5
 
-        ' Enable TVS_EX_DOUBLEBUFFER on the treeview.
-        SendMessage(tree.Handle, TVM_SETEXTENDEDSTYLE, CType(4, IntPtr), CType(4, IntPtr))
+        ' Enable TVS_EX_DOUBLEBUFFER on the treeview once its handle is made, inside its panel.
+        AddHandler tree.HandleCreated, Sub() SendMessage(tree.Handle, TVM_SETEXTENDEDSTYLE, CType(4, IntPtr), CType(4, IntPtr))
         Me.lvfile.SmallImageList = Me.ImageList1
         ElencoFilesStrategie = New List(Of clStrategiaFile)
         NuovaRegolaToolStripMenuItem.Image = Me.TSB_NuovaRegola.Image
