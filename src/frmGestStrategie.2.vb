@@ -123,11 +123,12 @@ Partial Public Class frmGestStrategie
             lvfile.BeginUpdate()
             lvfile.Tag = nomefolder
             lvfile.Items.Clear()
-            ' The file-name column is re-added on each refresh because it is removed further down
-            ' when chkNomiFiles is unchecked.
+            ' The file-name column is re-added on each refresh and removed when chkNomiFiles is
+            ' unchecked, while the list is still empty.
             If Not lvfile.Columns.Contains(CHNomeFile) Then
                 Me.lvfile.Columns.Add(CHNomeFile)
             End If
+            If chkNomiFiles.Checked = False Then lvfile.Columns.Remove(CHNomeFile)
 
             'CARTELLE
             'salgo se non sono in root
@@ -198,8 +199,6 @@ Partial Public Class frmGestStrategie
                 li.Tag = fileNuovo.idnuovofile
                 isModificato = True
             Next
-
-            If chkNomiFiles.Checked = False Then lvfile.Columns.Remove(CHNomeFile)
 
             TSB_SalvaTutte.Enabled = isModificato
             SalvaTutteToolStripMenuItem.Enabled = isModificato
