@@ -1,6 +1,9 @@
 ' Lavoro 12: le strategie. Le condizioni si valutano sul mercato aperto con l'esecutore del mercato
 ' (verificaSingolaCondizione, come il tester delle condizioni): formula con le variabili del
-' mercato, numero di selezioni, negazione. Una strategia salvata su file si rilegge uguale.
+' mercato, numero di selezioni, negazione. Una strategia salvata su file si rilegge uguale. Nel
+' gestore delle strategie aperto dalla finestra principale la finestra dell'albero nasce nel suo
+' pannello e, dopo "Nuova strategia", vi sta dove l'utente clicca il nodo delle azioni; la lista
+' delle strategie sta nel suo pannello e vi mostra la strategia appena creata.
 Imports SyriRen
 Imports SyriRen.modStrategie
 
@@ -53,6 +56,42 @@ Public Class Lavoro12Strategie
         Dim co As clCondizione = letta.regole(0).nodoCondizioniRegola.condizioni.Single()
         Assert.Equal(STRTG_tipoCondizione.Formula, co.tipo)
         Assert.Equal("1 < 2", CType(co.ParametriCond, clPC_Formula).formula)
+    End Sub
+
+    <Fact>
+    Public Sub AlberoNelSuoPannello()
+        Dim f As frmMain = Principale()
+        Dim g As frmGestStrategie = AmbienteProva.SuUI(Function()
+                                                           f.chiamaFinestraAutomazione("")
+                                                           Return Application.OpenForms.OfType(Of frmGestStrategie).First()
+                                                       End Function)
+        Try
+            Dim tree As TreeView = CType(Campo(g, "tree"), TreeView)
+            ' il pannello dell'albero è chiuso all'apertura: l'albero non ha ancora una finestra fuori da esso
+            Assert.False(AmbienteProva.SuUI(Function() tree.IsHandleCreated AndAlso Not tree.Parent.IsHandleCreated))
+            ' più strategie di quante righe stanno nella lista, una per volta come dal menu
+            For i = 1 To 20
+                AmbienteProva.SuUI(Sub() CType(Campo(g, "NuovaStrategiaToolStripMenuItem"), ToolStripMenuItem).PerformClick())
+            Next
+            AmbienteProva.SuUI(Sub()
+                                   Dim pannello As Drawing.Rectangle = tree.Parent.RectangleToScreen(tree.Parent.ClientRectangle)
+                                   Assert.True(pannello.Contains(tree.RectangleToScreen(tree.ClientRectangle)))
+                                   Dim nodo As TreeNode = tree.Nodes(0)
+                                   Do Until CStr(nodo.Tag) = "AZ"
+                                       nodo = nodo.NextVisibleNode
+                                   Loop
+                                   Dim r As Drawing.Rectangle = tree.RectangleToScreen(nodo.Bounds)
+                                   Dim punto As New Drawing.Point(r.X + 2, r.Y + r.Height \ 2)
+                                   Assert.True(pannello.Contains(punto))
+                                   Assert.Same(nodo, tree.HitTest(tree.PointToClient(punto)).Node)
+                                   ' la lista sta nel suo pannello e mostra l'ultima riga, quella appena creata
+                                   Dim lista As ListView = CType(Campo(g, "lvfile"), ListView)
+                                   Assert.True(DentroLaForm(lista))
+                                   Assert.True(lista.ClientRectangle.Contains(lista.Items(lista.Items.Count - 1).Bounds))
+                               End Sub)
+        Finally
+            AmbienteProva.SuUI(Sub() g.Dispose())
+        End Try
     End Sub
 
 End Class
