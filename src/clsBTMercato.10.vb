@@ -62,13 +62,14 @@ Partial Public Class clsBTMercato
                     Else
                         If bvo.insegui Then
                             ' The reference is the opposite side's best price, the side that
-                            ' trailing follows: a BACK bet with the best lay, a LAY bet with the
-                            ' best back.
-                            If bvo.lato = ModApiBetfair.Side.BACK Then
-                                Dim tmpBestAvSFiltro As Decimal = BTRunner(bvo.iBTR).BestAvToLay
+                            ' trailing follows: a LAY bet's price rises with the best back, a BACK
+                            ' bet's falls with the best lay, and neither moves back, so the bet
+                            ' fires when the price returns to it.
+                            If bvo.lato = ModApiBetfair.Side.LAY Then
+                                Dim tmpBestAvSFiltro As Decimal = BTRunner(bvo.iBTR).BestAvToBack
                                 If tmpBestAvSFiltro > 0 Then
-                                    ' A positive shift means the best lay sits on a lower row than
-                                    ' the reference. For example, reference row 120 and best lay
+                                    ' A positive shift means the best back sits on a lower row than
+                                    ' the reference. For example, reference row 120 and best back
                                     ' row 117 give 3, so both rows drop by 3. A move the other way
                                     ' leaves them unchanged. RigaLadderMax = 349 is passed as a
                                     ' Boolean, the same in every row and price conversion here.
@@ -85,15 +86,15 @@ Partial Public Class clsBTMercato
                                         bvo.prezzoesecuzione = getQuotaRiga(bvo.rigaesecuzione, RigaLadderMax = 349)
                                         ' The reference moves to the current best price, so the
                                         ' next pass measures only new movement.
-                                        bvo.QuotaAvailableRif = BTRunner(bvo.iBTR).BestAvToLay
+                                        bvo.QuotaAvailableRif = BTRunner(bvo.iBTR).BestAvToBack
                                         eseguitoQUALCOSA = True
                                     End If
                                 End If
                             Else
-                                Dim tmpBestAvSFiltro As Decimal = BTRunner(bvo.iBTR).BestAvToBack
+                                Dim tmpBestAvSFiltro As Decimal = BTRunner(bvo.iBTR).BestAvToLay
                                 If tmpBestAvSFiltro > 0 Then
-                                    ' Mirror of the BACK case: the rows only rise, and only when
-                                    ' the best back is on a higher row than the reference.
+                                    ' Mirror of the LAY case: the rows only rise, and only when
+                                    ' the best lay is on a higher row than the reference.
                                     Dim movimentoRiga As Integer = getRigaQuota(tmpBestAvSFiltro, RigaLadderMax = 349) - getRigaQuota(bvo.QuotaAvailableRif, RigaLadderMax = 349)
                                     If movimentoRiga > 0 Then
                                         bvo.rigaattivazione += movimentoRiga
@@ -106,7 +107,7 @@ Partial Public Class clsBTMercato
 
                                         bvo.prezzoattivazione = getQuotaRiga(bvo.rigaattivazione, RigaLadderMax = 349)
                                         bvo.prezzoesecuzione = getQuotaRiga(bvo.rigaesecuzione, RigaLadderMax = 349)
-                                        bvo.QuotaAvailableRif = BTRunner(bvo.iBTR).BestAvToBack
+                                        bvo.QuotaAvailableRif = BTRunner(bvo.iBTR).BestAvToLay
                                         eseguitoQUALCOSA = True
                                     End If
                                 End If

@@ -1,7 +1,8 @@
 ' Lavoro 7: le scommesse. Una puntata singola dalla funzione d'ordine del mercato
 ' (MKT_gestisciPiazzaScommessa, come senza finestra di conferma) resta non abbinata sul sostituto e
 ' si annulla dalla sua riga della scala; una bancata a quota disponibile si abbina subito. Una
-' scommessa condizionata già raggiunta dal libro parte una volta sola e lascia la lista del mercato.
+' scommessa condizionata già raggiunta dal libro parte una volta sola e lascia la lista del mercato;
+' una condizionata inseguita segue la quota che si allontana e parte quando torna.
 Imports SyriRen
 
 <Collection("Betfair")>
@@ -50,23 +51,46 @@ Public Class Lavoro07Scommesse
     <Fact>
     Public Sub CondizionataInseguitaSegueLaMiglioreDelDialogo()
         Dim m As clsBTMercato = amb.Mercato("7", "33000004", "1.200000005")
-        ' Vento del Nord banca 2 € a 4,0 quando la migliore quota per bancare scende a 4,0 (ora 4,6),
+        ' Vento del Nord banca 2 € a 4,4 quando la migliore quota per bancare scende a 4,4 (ora 4,6),
         ' inseguendo la migliore quota PUNTA (4,5), come dice il suo dialogo
-        AmbienteProva.SuUI(Function() m.GestisciPiazzaScCondizionata(Nothing, "0", 4D, False, 2D, 2, True, 4D, True))
+        AmbienteProva.SuUI(Function() m.GestisciPiazzaScCondizionata(Nothing, "0", 4.4D, False, 2D, 2, True, 4.4D, True))
         Dim sc As clStopLoss = AmbienteProva.SuUI(Function() m.mkt_stopLosses.Last())
         Assert.Equal(4.5D, sc.QuotaAvailableRif)
-        ' senza movimenti resta a 4,0
-        For i As Integer = 1 To 3
-            Threading.Thread.Sleep(300)
-            AmbienteProva.AggiornaLibro(m)
-        Next
-        Assert.Equal(4D, sc.prezzoattivazione)
-        Assert.Equal(4D, sc.prezzoesecuzione)
+        Dim resta As Action(Of Decimal) = Sub(q)
+                                              For i As Integer = 1 To 3
+                                                  Threading.Thread.Sleep(300)
+                                                  AmbienteProva.AggiornaLibro(m)
+                                              Next
+                                              Assert.Equal(q, sc.prezzoattivazione)
+                                              Assert.Equal(q, sc.prezzoesecuzione)
+                                          End Sub
+        ' senza movimenti resta a 4,4
+        resta(4.4D)
 
-        ' si punta tutto il 4,5 (40 €): la migliore punta scende a 4,4 e la condizionata di un tick
+        ' si punta tutto il 4,5 (40 €): la migliore punta scende a 4,4, verso l'attivazione, e la condizionata resta
         AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 4.5D, ModApiBetfair.Side.BACK, 40D, 2, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True))
-        Assert.True(AmbienteProva.AttendiLibro(m, Function() sc.prezzoattivazione = 3.95D AndAlso sc.prezzoesecuzione = 3.95D), sc.prezzoattivazione & " / " & sc.prezzoesecuzione)
-        AmbienteProva.SuUI(Sub() m.DeleteScommessaCond(sc.id))
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() m.BTRunner(2).BestAvToBack = 4.4D), AmbienteProva.UscitaServer())
+        resta(4.4D)
+
+        ' si banca tutto il 4,6 (35 €) e poi 2 € a 4,6 restano offerti: la migliore punta sale a 4,6, una
+        ' riga sopra il riferimento, e la condizionata di una riga, a 4,5
+        AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 4.6D, ModApiBetfair.Side.LAY, 35D, 2, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True))
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() m.BTRunner(2).BestAvToLay = 4.7D), AmbienteProva.UscitaServer())
+        AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 4.6D, ModApiBetfair.Side.LAY, 2D, 2, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True))
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() sc.prezzoattivazione = 4.5D AndAlso sc.prezzoesecuzione = 4.5D), sc.prezzoattivazione & " / " & sc.prezzoesecuzione)
+        Assert.Equal(getRigaQuota(4.4D, True) - 1, sc.rigaattivazione)
+
+        ' annullata la bancata a 4,6 la migliore punta torna a 4,4 e la condizionata resta a 4,5
+        AmbienteProva.SuUI(Sub() m.CancellaScommesseSuRiga(CInt(getRigaQuota(4.6D, True)), ModApiBetfair.Side.LAY, 2))
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() m.BTRunner(2).BestAvToBack = 4.4D), AmbienteProva.UscitaServer())
+        resta(4.5D)
+        ' una puntata di 2 € a 4,5 porta la migliore banca a 4,5: la condizionata banca una volta 2 € a
+        ' 4,5 e lascia la lista del mercato
+        AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 4.5D, ModApiBetfair.Side.BACK, 2D, 2, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True))
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 2).Any(Function(o) o.side = ModApiBetfair.Side.LAY AndAlso o.price = 4.5F)), AmbienteProva.UscitaServer())
+        resta(4.5D)
+        Assert.Equal(1, AmbienteProva.SuUI(Function() AmbienteProva.Ordini(m, 2).FindAll(Function(o) o.side = ModApiBetfair.Side.LAY AndAlso o.price = 4.5F AndAlso o.size = 2).Count))
+        Assert.DoesNotContain(sc, AmbienteProva.SuUI(Function() m.mkt_stopLosses.ToList()))
     End Sub
 
 End Class
