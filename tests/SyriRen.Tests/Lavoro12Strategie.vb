@@ -66,12 +66,12 @@ Public Class Lavoro12Strategie
                                                            Return Application.OpenForms.OfType(Of frmGestStrategie).First()
                                                        End Function)
         Try
-            Dim tree As TreeView = CType(Campo(g, "tree"), TreeView)
+            Dim tree As TreeView = g.tree
             ' il pannello dell'albero è chiuso all'apertura: l'albero non ha ancora una finestra fuori da esso
             Assert.False(AmbienteProva.SuUI(Function() tree.IsHandleCreated AndAlso Not tree.Parent.IsHandleCreated))
             ' più strategie di quante righe stanno nella lista, una per volta come dal menu
             For i = 1 To 20
-                AmbienteProva.SuUI(Sub() CType(Campo(g, "NuovaStrategiaToolStripMenuItem"), ToolStripMenuItem).PerformClick())
+                AmbienteProva.SuUI(Sub() g.NuovaStrategiaToolStripMenuItem.PerformClick())
             Next
             AmbienteProva.SuUI(Sub()
                                    Dim pannello As Drawing.Rectangle = tree.Parent.RectangleToScreen(tree.Parent.ClientRectangle)
@@ -85,7 +85,7 @@ Public Class Lavoro12Strategie
                                    Assert.True(pannello.Contains(punto))
                                    Assert.Same(nodo, tree.HitTest(tree.PointToClient(punto)).Node)
                                    ' la lista sta nel suo pannello e mostra l'ultima riga, quella appena creata
-                                   Dim lista As ListView = CType(Campo(g, "lvfile"), ListView)
+                                   Dim lista As ListView = g.lvfile
                                    Assert.True(DentroLaForm(lista))
                                    Assert.True(lista.ClientRectangle.Contains(lista.Items(lista.Items.Count - 1).Bounds))
                                End Sub)
