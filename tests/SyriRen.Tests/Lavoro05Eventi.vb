@@ -25,6 +25,8 @@ Public Class Lavoro05Eventi
                                ev.SR_ElencaSports(False)
                                ev.txtFiltro.Text = ""
                                ev.rbIngiocoEntrambi.Checked = True
+                               ' senza giorno scelto (da tre mesi fa a un anno avanti): gli eventi a qualsiasi ora
+                               ev.DateTimePicker1.Checked = False
                            End Sub)
         AmbienteProva.SuUIAttendi(Function() ev.SR_LeggiListaEventi())
         Dim eventi As List(Of String) = AmbienteProva.SuUI(Function() Nomi(ev.lvEventi, 1))
@@ -67,6 +69,9 @@ Public Class Lavoro05Eventi
                                                          Chiama(f, "TSBFiltroMercati_Click", Nothing, EventArgs.Empty)
                                                          Return GLOB_frmselettore
                                                      End Function)
+        ' caricato l'elenco dell'apertura (il giorno locale), "nessun intervallo orario": i mercati a qualsiasi ora
+        Assert.True(AmbienteProva.Attendi(Function() Not CBool(Campo(sel, "m_blocca_aggLista")) AndAlso sel.ListSelettore.Items.Count > 0))
+        AmbienteProva.SuUI(Sub() sel.RBTime6.Checked = True)
         Assert.True(AmbienteProva.Attendi(Function() Not CBool(Campo(sel, "m_blocca_aggLista")) AndAlso sel.ListSelettore.Items.Count > 1))
         ' passata la raffica di richieste dell'apertura: oltre il limite al secondo il libro non si legge
         Assert.True(AmbienteProva.Attendi(Function() RichiesteAlSecondo = 0))

@@ -57,6 +57,7 @@ Public Class Lavoro19Risultati
                                    ev.SR_ElencaSports(False)
                                    ev.txtFiltro.Text = ""
                                    ev.rbIngiocoEntrambi.Checked = True
+                                   ev.DateTimePicker1.Checked = False
                                End Sub)
             Assert.True(AmbienteProva.Attendi(Function() getRisBTEvento("33000002") IsNot Nothing AndAlso getRisBTEvento("33000001") IsNot Nothing), AmbienteProva.UscitaServer())
             AmbienteProva.SuUIAttendi(Function() ev.SR_LeggiListaEventi())
