@@ -104,7 +104,9 @@ Partial Public Class frmMercato
                         r3.Width = 10
 
                         If GLOB_ISTEMASCURO Then
-                            e.Graphics.DrawImage(InvertImageColors(My.Resources.RisorseBT._10_hide), r3)
+                            Using hideImg = My.Resources.RisorseBT._10_hide, hideInv = InvertImageColors(hideImg)
+                                e.Graphics.DrawImage(hideInv, r3)
+                            End Using
                         Else
                             e.Graphics.DrawImage(My.Resources.RisorseBT._10_hide, r3)
                         End If
@@ -143,9 +145,13 @@ Partial Public Class frmMercato
                             If indrunnerBTRunner = 3 Then
                                 x_Testo += altezzasingolastat
                                 If GLOB_ISTEMASCURO Then
-                                    e.Graphics.DrawImage(New Bitmap(My.Resources.RisorseBT._24_x_white, New Size(20, 20)), e.CellBounds.X + 20, e.CellBounds.Y + CInt((e.CellBounds.Height - 20) / 2), 20, 20)
+                                    Using srcX = My.Resources.RisorseBT._24_x_white, bmpX As New Bitmap(srcX, New Size(20, 20))
+                                        e.Graphics.DrawImage(bmpX, e.CellBounds.X + 20, e.CellBounds.Y + CInt((e.CellBounds.Height - 20) / 2), 20, 20)
+                                    End Using
                                 Else
-                                    e.Graphics.DrawImage(New Bitmap(My.Resources.RisorseBT._24_x, New Size(20, 20)), e.CellBounds.X + 20, e.CellBounds.Y + CInt((e.CellBounds.Height - 20) / 2), 20, 20)
+                                    Using srcX = My.Resources.RisorseBT._24_x, bmpX As New Bitmap(srcX, New Size(20, 20))
+                                        e.Graphics.DrawImage(bmpX, e.CellBounds.X + 20, e.CellBounds.Y + CInt((e.CellBounds.Height - 20) / 2), 20, 20)
+                                    End Using
                                 End If
 
                             End If
@@ -548,7 +554,10 @@ Partial Public Class frmMercato
 
                                         ' The colour is read through a Pen built from the
                                         ' selection brush and used to seed the gradient.
-                                        Dim couleur As Color = New Pen(m_btmercato.BTRunner(indrunnerBTRunner).SCN_Sfondo).Color
+                                        Dim couleur As Color
+                                        Using penColore As New Pen(m_btmercato.BTRunner(indrunnerBTRunner).SCN_Sfondo)
+                                            couleur = penColore.Color
+                                        End Using
                                         Dim dx As New Drawing2D.LinearGradientBrush(rigaprob, couleur, ControlPaint.Light(couleur, 0.8), Drawing2D.LinearGradientMode.ForwardDiagonal)
                                         e.Graphics.FillRectangle(dx, rigaprob)
                                         dx.Dispose()
@@ -1129,7 +1138,9 @@ Partial Public Class frmMercato
 
                                     Dim RIgawom As New Rectangle(e.CellBounds.X + 2, e.CellBounds.Y + 2, e.CellBounds.Width - 5, e.CellBounds.Height - 5)
 
-                                    e.Graphics.FillRectangle(New SolidBrush(getWOMColor(m_btmercato.BTRunner(indrunnerBTRunner).WOM)), RIgawom)
+                                    Using womBrush As New SolidBrush(getWOMColor(m_btmercato.BTRunner(indrunnerBTRunner).WOM))
+                                        e.Graphics.FillRectangle(womBrush, RIgawom)
+                                    End Using
 
                                     e.Graphics.DrawString(FormatNumber(m_btmercato.BTRunner(indrunnerBTRunner).WOM, 0) & "%", font8bold, Brushes.Black, RIgawom, GLOB_sf_centrato)
                                 End If
@@ -1445,7 +1456,7 @@ Partial Public Class frmMercato
                                             Dim scomtempo As ScommessaTemporizzata = ScommesseTemporizzate.Find(Function(x) x.quotariga = rigaquotaladder AndAlso x.indicerunner_iBTR1 = indrunnerBTRunner)
 
                                             If scomtempo IsNot Nothing Then
-                                                e.Graphics.DrawString((scomtempo.temposec - CInt((Now - scomtempo.tempopiazz).TotalSeconds)).ToString, font7small, BRUSHTESTOSCOMM, rigaBox, GLOB_sf_altodx)
+                                                e.Graphics.DrawString(Math.Max(0, scomtempo.temposec - CInt((Now - scomtempo.tempopiazz).TotalSeconds)).ToString, font7small, BRUSHTESTOSCOMM, rigaBox, GLOB_sf_altodx)
                                                 lblink = True
                                             End If
 
