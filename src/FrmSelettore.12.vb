@@ -19,6 +19,8 @@ Partial Public Class frmSelettore
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
             Dim firma As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            m_premutocheck_competizioni = False
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -48,6 +50,7 @@ Partial Public Class frmSelettore
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
             Dim firma As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -199,6 +202,14 @@ Partial Public Class frmSelettore
 
                 'SE GALLOPSPORT RACETYPES
                 If (currentfiltro.tiposport = "7") AndAlso (Not currentfiltro.listaRaceTypes Is Nothing) AndAlso (currentfiltro.listaRaceTypes.Count > 0) Then
+                    chkRTChase.Checked = False
+                    chkRTHurdle.Checked = False
+                    chkRTFlat.Checked = False
+                    chkRTHarness.Checked = False
+                    chkRTBumper.Checked = False
+                    chkRTNHFlat.Checked = False
+                    ChkRTSteeple.Checked = False
+                    ChkRTNovalue.Checked = False
                     If (currentfiltro.listaRaceTypes.Contains("Chase")) Then
                         chkRTChase.Checked = True
                     End If
@@ -249,6 +260,8 @@ Partial Public Class frmSelettore
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
             Dim firma As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
             m_selezione_filtro_predef = False 'messo forse tardi ma meglio prima.
+            m_blocca_aggLista = False
+            MessageBox.Show(ex.Message)
 
         End Try
 
