@@ -107,6 +107,10 @@ Partial Module ModApiBetfair
             Dim response As HttpResponseMessage = Await HTTPClientBF.PostAsync("", jsonstringContent).ConfigureAwait(False)
             ' This throws on a non-success status, so HTTP errors are counted in RichiesteErrore
             ' and return "" like network failures.
+            If Not response.IsSuccessStatusCode Then
+                jsonstringContent.Dispose()
+                response.Dispose()
+            End If
             response.EnsureSuccessStatusCode()
             Dim responseJson = Await response.Content.ReadAsStringAsync().ConfigureAwait(False)
             jsonstringContent.Dispose()
@@ -145,7 +149,7 @@ Partial Module ModApiBetfair
             ' This matches the Accept-Encoding header below, so the bytes read later are already
             ' decompressed.
             httpClientHandler.AutomaticDecompression = DecompressionMethods.GZip Or DecompressionMethods.Deflate
-            Dim client As HttpClient = New HttpClient(httpClientHandler)
+            Using client As HttpClient = New HttpClient(httpClientHandler)
 
             With client
                 .DefaultRequestHeaders.Accept.Clear()
@@ -158,12 +162,14 @@ Partial Module ModApiBetfair
                 .Timeout = TimeSpan.FromSeconds(5)
             End With
 
-            Dim response As HttpResponseMessage = Await client.GetAsync(New Uri(url))
+            Using response As HttpResponseMessage = Await client.GetAsync(New Uri(url))
             Dim responseBytes = Await response.Content.ReadAsByteArrayAsync()
             ' The body is decoded as UTF-8 whatever charset the response declares. The status code
             ' is not checked, so a body that is not a menu makes deserialization throw, and the
             ' method returns Nothing.
             Return JsonConvert.DeserializeObject(Of BetfairNodesRoot)(Encoding.UTF8.GetString(responseBytes, 0, responseBytes.Length))
+            End Using
+            End Using
         Catch ex As Exception
             Dim x As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod
             Dim s As String = String.Format("{0}.{1}({2})", x.ReflectedType.FullName, x.Name, String.Join(",", (From param In x.GetParameters Select String.Format("{0} {1}", param.ParameterType, param.Name)).ToArray))
