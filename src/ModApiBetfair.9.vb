@@ -248,11 +248,11 @@ Partial Public Module ModApiBetfair
 
         Try
 
-            Dim client As New HttpClient
-            ' After 12 seconds the request throws and the function returns False.
-            client.Timeout = TimeSpan.FromSeconds(12)
-            BFLiveVideoString = Await client.GetStringAsync(myweblink)
-            client.Dispose()
+            Using client As New HttpClient
+                ' After 12 seconds the request throws and the function returns False.
+                client.Timeout = TimeSpan.FromSeconds(12)
+                BFLiveVideoString = Await client.GetStringAsync(myweblink)
+            End Using
 
             Return True
 
