@@ -145,20 +145,20 @@ Partial Public Class ProbBar
                 If m_btmk.btMarketbook.inplay Then
                     e.Graphics.Clear(modOpzioni.temaSelezionato.genericBG)
                     If GLOB_ISTEMASCURO Then
-                        e.Graphics.FillRectangle(Drawing.Brushes.DarkSeaGreen, 10, 10, wid - 20, e.ClipRectangle.Height - 20)
+                        e.Graphics.FillRectangle(Drawing.Brushes.DarkSeaGreen, 10, 10, wid - 20, MyBase.ClientRectangle.Height - 20)
                     Else
-                        e.Graphics.FillRectangle(Drawing.Brushes.LightGreen, 10, 10, wid - 20, e.ClipRectangle.Height - 20)
+                        e.Graphics.FillRectangle(Drawing.Brushes.LightGreen, 10, 10, wid - 20, MyBase.ClientRectangle.Height - 20)
                     End If
-                    e.Graphics.DrawRectangle(Pens.Green, 10, 10, wid - 20, e.ClipRectangle.Height - 20)
+                    e.Graphics.DrawRectangle(Pens.Green, 10, 10, wid - 20, MyBase.ClientRectangle.Height - 20)
                 Else
 
                     If GLOB_ISTEMASCURO Then
-                        e.Graphics.FillRectangle(Drawing.Brushes.DarkGray, 10, 10, wid - 20, e.ClipRectangle.Height - 20)
+                        e.Graphics.FillRectangle(Drawing.Brushes.DarkGray, 10, 10, wid - 20, MyBase.ClientRectangle.Height - 20)
                     Else
-                        e.Graphics.FillRectangle(Drawing.Brushes.WhiteSmoke, 10, 10, wid - 20, e.ClipRectangle.Height - 20)
+                        e.Graphics.FillRectangle(Drawing.Brushes.WhiteSmoke, 10, 10, wid - 20, MyBase.ClientRectangle.Height - 20)
                     End If
 
-                    e.Graphics.DrawRectangle(Pens.LightGray, 10, 10, wid - 20, e.ClipRectangle.Height - 20)
+                    e.Graphics.DrawRectangle(Pens.LightGray, 10, 10, wid - 20, MyBase.ClientRectangle.Height - 20)
                 End If
             Else
                 e.Graphics.Clear(modOpzioni.temaSelezionato.genericBG)
@@ -187,6 +187,7 @@ Partial Public Class ProbBar
                 Dim sd2 As New Rectangle(New Point(0, 0), New Size(wid, Height))
                 e.Graphics.FillRectangle(modOpzioni.BRUSHMERCATOSOSPESO, sd2)
                 e.Graphics.DrawString(m_btmk.GetTestoSospensione(), m_font9bold, Drawing.Brushes.Black, sd2, GLOB_sf_centrato)
+                myBrush.Dispose()
                 Exit Sub
 
             ElseIf m_btmk.btMarketbook.status = MarketStatus.CLOSED Then
@@ -201,6 +202,7 @@ Partial Public Class ProbBar
                 Else
                     e.Graphics.DrawString(m_btmk.getTitoloMercato(False) & " | " & My.Resources.RisorseBT.MERCATO_CHIUSO, m_font9bold, Drawing.Brushes.Black, sd2, GLOB_sf_centrato)
                 End If
+                myBrush.Dispose()
                 Exit Sub
 
             End If
@@ -216,13 +218,16 @@ Partial Public Class ProbBar
 
                     ' A best lay of 1.01 counts as price 1, so that runner gets the full
                     ' unnormalised weight of 1. A lay of 0 means no lay offer, and the price of
-                    ' 1000000 gives that runner almost no weight. Otherwise the mid price is used;
+                    ' 1000000 gives that runner almost no weight. A back of 0 means no back offer,
+                    ' and the lay price is used. Otherwise the mid price is used;
                     ' back 2.0 and lay 2.2 give 2.1.
                     If Convert.ToDouble(rnnr.BestAvToLay) = 1.01 Then
                         tpreq(i) = 1
                     Else
                         If rnnr.BestAvToLay = 0 Then
                             tpreq(i) = 1000000
+                        ElseIf rnnr.BestAvToBack = 0 Then
+                            tpreq(i) = Convert.ToDouble(rnnr.BestAvToLay)
                         Else
                             tpreq(i) = Convert.ToDouble((rnnr.BestAvToBack + rnnr.BestAvToLay) / 2)
                         End If
@@ -316,7 +321,11 @@ Partial Public Class ProbBar
                         If qualepercmax <= 45 And m_numerorunners <= 45 Then
 
                             CC = modOpzioni.BTOptions.Colori.ColoriSel(qualepercmax)
-                            If Not m_btmk.BTRunner(qualepercmax).SCN_Sfondo Is Nothing Then CC = New Drawing.Pen(m_btmk.BTRunner(qualepercmax).SCN_Sfondo).Color
+                            If Not m_btmk.BTRunner(qualepercmax).SCN_Sfondo Is Nothing Then
+                                Using penSfondo As New Drawing.Pen(m_btmk.BTRunner(qualepercmax).SCN_Sfondo)
+                                    CC = penSfondo.Color
+                                End Using
+                            End If
 
                         Else
                             CC = Drawing.Color.LightGray
@@ -325,6 +334,7 @@ Partial Public Class ProbBar
                         myBrush = New LinearGradientBrush(EllE, CC, ControlPaint.Light(CC, 0.7), LinearGradientMode.ForwardDiagonal)
 
                         e.Graphics.FillEllipse(myBrush, EllE)
+                        myBrush.Dispose()
 
                         If Not m_btmk.BTRunner(qualepercmax).SCN_Bordo Is Nothing Then
                             e.Graphics.DrawEllipse(m_btmk.BTRunner(qualepercmax).SCN_Bordo, EllE)
@@ -333,20 +343,22 @@ Partial Public Class ProbBar
                         End If
 
 
+                        Dim brushTesto As New SolidBrush(modMain.IdealTextColor(CC))
                         If Not btmkt.btMarketcatalogue.runners(btmkt.BTRunner(qualepercmax).idB0SuMarketCat).metadata Is Nothing Then
 
                             If btmkt.btMarketcatalogue.runners(btmkt.BTRunner(qualepercmax).idB0SuMarketCat).metadata.CLOTH_NUMBER <> "" Then
-                                e.Graphics.DrawString(CStr(btmkt.btMarketcatalogue.runners(qualepercmax - 1).metadata.CLOTH_NUMBER), miofont, New SolidBrush(modMain.IdealTextColor(CC)), EllE, GLOB_sf_centrato)
+                                e.Graphics.DrawString(CStr(btmkt.btMarketcatalogue.runners(btmkt.BTRunner(qualepercmax).idB0SuMarketCat).metadata.CLOTH_NUMBER), miofont, brushTesto, EllE, GLOB_sf_centrato)
 
                             Else
 
-                                e.Graphics.DrawString(CStr(qualepercmax.ToString), miofont, New SolidBrush(modMain.IdealTextColor(CC)), EllE, GLOB_sf_centrato)
+                                e.Graphics.DrawString(CStr(qualepercmax.ToString), miofont, brushTesto, EllE, GLOB_sf_centrato)
 
                             End If
                         Else
-                            e.Graphics.DrawString(CStr(qualepercmax.ToString), miofont, New SolidBrush(modMain.IdealTextColor(CC)), EllE, GLOB_sf_centrato)
+                            e.Graphics.DrawString(CStr(qualepercmax.ToString), miofont, brushTesto, EllE, GLOB_sf_centrato)
 
                         End If
+                        brushTesto.Dispose()
 
                         ' Markers come highest first, so they move leftward. A name is drawn only
                         ' for the first marker, or when more than 60 px remain between this
@@ -414,7 +426,7 @@ Partial Public Class ProbBar
             MyBase.OnPaint(e)
 
         Catch ex As Exception
-
+            ReDim percentnormalizzate(m_numerorunners)
         End Try
 
     End Sub
