@@ -88,9 +88,9 @@ Public Class TimeBar
             ' Suspended (7) and decided on penalties (9) show only a centred status text and no
             ' bars.
             If tempopartita = 7 Then
-                e.Graphics.DrawString(My.Resources.RisorseBT.RIS_Match_Status_P, m_fontMSG, temaSelezionato.brush_genericFG, Me.Bounds, GLOB_sf_centrato)
+                e.Graphics.DrawString(My.Resources.RisorseBT.RIS_Match_Status_P, m_fontMSG, temaSelezionato.brush_genericFG, Me.ClientRectangle, GLOB_sf_centrato)
             ElseIf tempopartita = 9 Then
-                e.Graphics.DrawString(My.Resources.RisorseBT.RIS_Match_Status_Terminata_Dopo_CDR, m_fontMSG, temaSelezionato.brush_genericFG, Me.Bounds, GLOB_sf_centrato)
+                e.Graphics.DrawString(My.Resources.RisorseBT.RIS_Match_Status_Terminata_Dopo_CDR, m_fontMSG, temaSelezionato.brush_genericFG, Me.ClientRectangle, GLOB_sf_centrato)
             Else
                 ' Per-minute icon counters, one array per period and side, indexed by tempo +
                 ' tempoextra. They count every event type, not only goals. First-half minutes must
@@ -256,6 +256,7 @@ Public Class TimeBar
                     e.Graphics.FillRectangle(Brushes.LightGray, BORDOX, yrif1t, px1t_45, ALTEZZABARRA)
                     e.Graphics.FillRectangle(Brushes.LightGray, x2t, yrif1t, px1t_45, ALTEZZABARRA)
                 End If
+                glb_1t.Dispose()
 
                 ' The dotted outline spans the half including stoppage, and the solid grey one
                 ' spans the regulation 45 minutes.
