@@ -84,6 +84,7 @@ Partial Public Class bookladder
                                     Dim dashedPen As New Pen(Brushes.White)
                                     dashedPen.DashStyle = DashStyle.Dash
                                     e.Graphics.DrawRectangle(dashedPen, xdx, 2, LARGHEZZACELLA, ALTEZZACELLA)
+                                    dashedPen.Dispose()
                                     rectstringa.X = xdx + 1
                                     rectstringa.Y = 3
                                     rectstringa.Width = LARGHEZZACELLA - 1
@@ -113,6 +114,7 @@ Partial Public Class bookladder
                                     Dim dashedPen As New Pen(Brushes.White)
                                     dashedPen.DashStyle = DashStyle.Dash
                                     e.Graphics.DrawRectangle(dashedPen, xdx, 2, LARGHEZZACELLA, ALTEZZACELLA)
+                                    dashedPen.Dispose()
                                     rectstringa.X = xdx + 1
                                     rectstringa.Y = 3
                                     rectstringa.Width = LARGHEZZACELLA - 1
@@ -328,6 +330,7 @@ Partial Public Class bookladder
             End If
 
         Catch ex As Exception
+            MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
             Dim methodInfo = System.Reflection.MethodBase.GetCurrentMethod()
             String.Format("{0}.{1}({2})", methodInfo.ReflectedType.FullName, methodInfo.Name, String.Join(",", methodInfo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
         End Try
@@ -360,6 +363,7 @@ Partial Public Class bookladder
             End If
 
         Catch ex As Exception
+            MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
             Dim methodInfo = System.Reflection.MethodBase.GetCurrentMethod()
             String.Format("{0}.{1}({2})", methodInfo.ReflectedType.FullName, methodInfo.Name, String.Join(",", methodInfo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
         End Try
@@ -396,6 +400,7 @@ Partial Public Class bookladder
                 End If
             End If
         Catch ex As Exception
+            MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
             Dim methodInfo = System.Reflection.MethodBase.GetCurrentMethod()
             String.Format("{0}.{1}({2})", methodInfo.ReflectedType.FullName, methodInfo.Name, String.Join(",", methodInfo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
         End Try
@@ -429,6 +434,7 @@ Partial Public Class bookladder
                 End If
             End If
         Catch ex As Exception
+            MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
             Dim methodInfo = System.Reflection.MethodBase.GetCurrentMethod()
             String.Format("{0}.{1}({2})", methodInfo.ReflectedType.FullName, methodInfo.Name, String.Join(",", methodInfo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
         End Try
