@@ -1,6 +1,8 @@
 Partial Public Class bookladder
     Inherits System.Windows.Forms.UserControl
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
 
     Private Sub BtnCashOut_MouseDown(sender As Object, e As MouseEventArgs) Handles BtnCashOut.MouseDown
 
@@ -48,7 +50,10 @@ Partial Public Class bookladder
             ' The minimum height reuses m_TEMPOEVID, which is 400 px.
             fd.MinimumSize = New System.Drawing.Size(getLarghezzaTot() + 18, m_TEMPOEVID)
             Dim c As Bitmap = New Bitmap(My.Resources.RisorseBT._16_ladder)
-            fd.Icon = Icon.FromHandle(c.GetHicon)
+            Dim hIcon As IntPtr = c.GetHicon
+            c.Dispose()
+            fd.Icon = Icon.FromHandle(hIcon)
+            AddHandler fd.FormClosed, Sub() If Type.GetType("Mono.Runtime") Is Nothing Then DestroyIcon(hIcon)
             fd.Show()
             fd.TopMost = True
             Me.Cursor = Cursors.Default
@@ -223,6 +228,7 @@ Partial Public Class bookladder
 
 
             e.Graphics.FillRectangle(lgb, rc)
+            lgb.Dispose()
             e.Graphics.DrawRectangle(Pens.DarkGray, rc)
 
             ' This marker shows the rows in view, scaled like the band. 20 rows with a=350 and
@@ -249,6 +255,7 @@ Partial Public Class bookladder
                                         Drawing2D.LinearGradientMode.Horizontal)
 
             e.Graphics.FillRectangle(lgb, rcsx2)
+            lgb.Dispose()
 
             Dim penna1 As Pen
             If BL_BTmercato.ListaIBTRScommesseInCorso.Contains(iBTR_selezionato) Then
@@ -374,6 +381,7 @@ Partial Public Class bookladder
 
             ' Pink is used only in simulation mode with details shown. Otherwise the pen is
             ' DodgerBlue.
+            m_pennatimers?.Dispose()
             m_pennatimers = New Pen(If(ModoSIMULAZIONE And Not NoSimulationDetails, Brushes.Pink, Brushes.DodgerBlue))
             m_pennatimers.Width = 3
 
