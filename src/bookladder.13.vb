@@ -4,6 +4,7 @@ Partial Class bookladder
     '*********************************************************
     '*Blink variables                                        *
     '********************************************************
+    Private BLINKA_generazione As Integer
 
     ''' <summary>
     ''' When the market's bets change, the rows are updated in place and the title combo and
@@ -68,19 +69,28 @@ Partial Class bookladder
                         Me.BLINKA_Importo = importo
                         ' The label takes the blink colour, and the text colour is then chosen for
                         ' contrast.
-                        Me.lbllast.BackColor = New Pen(brushblink).Color
+                        Using pennablink As New Pen(brushblink)
+                            Me.lbllast.BackColor = pennablink.Color
+                        End Using
                         Me.lbllast.ForeColor = IdealTextColor(Me.lbllast.BackColor)
 
                         ' The blink state set above lasts 800 ms, after which it is cleared and
-                        ' the grid is repainted.
+                        ' the grid is repainted, unless a newer trade has set it again.
+                        Me.BLINKA_generazione += 1
+                        Dim generazione As Integer = Me.BLINKA_generazione
                         Call Threading.Tasks.Task.Run(
                         Sub()
                             Threading.Thread.Sleep(800)
-                            Me.BLINKA_riga = -1
-                            ' Assigning Nothing to a Decimal sets it to 0.
-                            Me.BLINKA_Importo = Nothing
-                            Me.BLINKA_hoblinkato = False
-                            PicGrid.Invalidate()
+                            Me.BeginInvoke(New MethodInvoker(
+                            Sub()
+                                If generazione = Me.BLINKA_generazione Then
+                                    Me.BLINKA_riga = -1
+                                    ' Assigning Nothing to a Decimal sets it to 0.
+                                    Me.BLINKA_Importo = Nothing
+                                    Me.BLINKA_hoblinkato = False
+                                    PicGrid.Invalidate()
+                                End If
+                            End Sub))
                         End Sub)
                     End If
 
