@@ -242,12 +242,17 @@ Partial Public Class bookladder
             If ColorDialog1.ShowDialog = DialogResult.OK Then
                 m_ColoreEvidenziatore = ColorDialog1.Color
                 Dim bmp = New Bitmap(16, 16)
-                Dim g As Graphics = Graphics.FromImage(bmp)
-                g.FillRectangle(New SolidBrush(m_ColoreEvidenziatore), 0, 0, 16, 16)
-                ' The border ends at 15 because DrawRectangle covers x through x + width
-                ' inclusive. A width of 16 would fall outside the 16-pixel bitmap.
-                g.DrawRectangle(Pens.DarkGray, 0, 0, 15, 15)
+                Using g As Graphics = Graphics.FromImage(bmp)
+                    Using br As New SolidBrush(m_ColoreEvidenziatore)
+                        g.FillRectangle(br, 0, 0, 16, 16)
+                    End Using
+                    ' The border ends at 15 because DrawRectangle covers x through x + width
+                    ' inclusive. A width of 16 would fall outside the 16-pixel bitmap.
+                    g.DrawRectangle(Pens.DarkGray, 0, 0, 15, 15)
+                End Using
+                Dim oldImg As System.Drawing.Image = ColoreEvidenziatoreToolStripMenuItem.Image
                 ColoreEvidenziatoreToolStripMenuItem.Image = bmp
+                oldImg?.Dispose()
             End If
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
