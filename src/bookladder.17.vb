@@ -49,15 +49,15 @@ Partial Public Class bookladder
                 Dim ic As Image
                 ' The key is compared in lower case against immediate slots 1 to 5, so those
                 ' entries must hold lower-case full paths to get a numbered icon.
-                If d.Key.ToLower = GLOB_strategieImmediate(1) Then
+                If keyname.ToLower = GLOB_strategieImmediate(1) Then
                     ic = My.Resources.RisorseBT._16_strat1
-                ElseIf d.Key.ToLower = GLOB_strategieImmediate(2) Then
+                ElseIf keyname.ToLower = GLOB_strategieImmediate(2) Then
                     ic = My.Resources.RisorseBT._16_strat2
-                ElseIf d.Key.ToLower = GLOB_strategieImmediate(3) Then
+                ElseIf keyname.ToLower = GLOB_strategieImmediate(3) Then
                     ic = My.Resources.RisorseBT._16_strat3
-                ElseIf d.Key.ToLower = GLOB_strategieImmediate(4) Then
+                ElseIf keyname.ToLower = GLOB_strategieImmediate(4) Then
                     ic = My.Resources.RisorseBT._16_strat4
-                ElseIf d.Key.ToLower = GLOB_strategieImmediate(5) Then
+                ElseIf keyname.ToLower = GLOB_strategieImmediate(5) Then
                     ic = My.Resources.RisorseBT._16_strat5
                 Else
                     ic = My.Resources.RisorseBT._16_automaz
@@ -66,7 +66,7 @@ Partial Public Class bookladder
                 'Se è una strategia che richiede una selezione, ritofca l'icona
                 If selezionataRichiedePulsante Then
                     ' The badge is painted onto the image that is then assigned to the item.
-                    Dim grp As Graphics = Graphics.FromImage(ic)
+                    Using grp As Graphics = Graphics.FromImage(ic)
                     Dim fz As New Rectangle
                     ' The badge covers pixels 6 to 15 on both axes. 6 + 10 = 16 reaches the right
                     ' and bottom edges of a 16x16 icon.
@@ -76,7 +76,10 @@ Partial Public Class bookladder
                     fz.Height = 10
                     grp.FillRectangle(Brushes.LightCoral, fz)
                     grp.DrawRectangle(Pens.DarkRed, fz)
-                    grp.DrawString("S", m_font8Bold, Brushes.White, fz, New StringFormat() With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center})
+                    Using sf As New StringFormat() With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center}
+                        grp.DrawString("S", m_font8Bold, Brushes.White, fz, sf)
+                    End Using
+                    End Using
                 End If
 
                 mnuItem.Image = ic
