@@ -50,8 +50,7 @@ Partial Public Class bookladder
 
             ElseIf sender.selectedtab Is TP_Grafico Then
 
-                If Await LoadImageGrafico() Then Exit Sub
-                Await LoadImageGrafico()
+                If Not Await LoadImageGrafico() Then Await LoadImageGrafico()
             End If
 
             ' Only a docked panel resizes; the height stored for this tab index sets the splitter
@@ -64,6 +63,7 @@ Partial Public Class bookladder
             Dim message As String = $"{MethodBase.GetCurrentMethod.ReflectedType.FullName}." & _
             $"{MethodBase.GetCurrentMethod.Name}(" & _
             $"{String.Join(",", MethodBase.GetCurrentMethod.GetParameters().Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray())})"
+            LogError(message & ": " & ex.Message)
         End Try
     End Sub
 
@@ -100,8 +100,7 @@ Partial Public Class bookladder
             bookladder_Resize(Me, EventArgs.Empty)
 
             If BL_PannelloInfAttivo Then
-                If Await LoadImageGrafico() Then Exit Sub
-                Await LoadImageGrafico()
+                If Not Await LoadImageGrafico() Then Await LoadImageGrafico()
             End If
 
             CentraLadder()
