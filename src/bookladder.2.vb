@@ -6,6 +6,8 @@ Partial Public Class bookladder
 
 #End Region
 #Region "Variabili e Costanti"
+    Private ReadOnly m_penna_bordo_sp2_nera As New System.Drawing.Pen(System.Drawing.Color.Black, 2)
+    Private ReadOnly m_penna_bordo_sp2_grigia As New System.Drawing.Pen(System.Drawing.Color.LightGray, 2)
 
 
 
@@ -116,6 +118,7 @@ Partial Public Class bookladder
         Catch ex As Exception
             Dim mb As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
             Dim msg As String = String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(msg & ": " & ex.ToString())
         End Try
 
 
@@ -141,7 +144,7 @@ Partial Public Class bookladder
             ' Border pens are black while the market is open and light grey while it is suspended
             ' or closed.
             m_penna_bordo_sp1 = Pens.Black
-            m_penna_bordo_sp2 = New System.Drawing.Pen(System.Drawing.Color.Black, 2)
+            m_penna_bordo_sp2 = m_penna_bordo_sp2_nera
 
             BtnCentraLadder.Enabled = True
             BtnDelScomm.Enabled = True
@@ -203,7 +206,7 @@ Partial Public Class bookladder
             BtnUPTo1000.Enabled = False
 
             Me.m_penna_bordo_sp1 = System.Drawing.Pens.LightGray
-            Me.m_penna_bordo_sp2 = New System.Drawing.Pen(System.Drawing.Color.LightGray, 2)
+            Me.m_penna_bordo_sp2 = m_penna_bordo_sp2_grigia
             Me.BtnAvToBack.Visible = False
             Me.BtnAvToLay.Visible = False
             Me.BtnBancaATBp1.Visible = False
@@ -262,7 +265,7 @@ Partial Public Class bookladder
             Me.TimerGraficoBF.Stop()
 
             Me.m_penna_bordo_sp1 = System.Drawing.Pens.LightGray
-            Me.m_penna_bordo_sp2 = New System.Drawing.Pen(System.Drawing.Color.LightGray, 2)
+            Me.m_penna_bordo_sp2 = m_penna_bordo_sp2_grigia
             Me.BtnCashOut.Visible = False
             Me.BtnCashoutAv.Visible = False
             Me.BtnAvToBack.Visible = False
