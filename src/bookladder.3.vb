@@ -202,6 +202,7 @@ Partial Public Class bookladder
             Dim errMsg As String =
                 String.Format("{0}.{1}({2})", st.ReflectedType.FullName,
                 st.Name, String.Join(",", st.GetParameters().Select(Function(a) String.Format("{0} {1}", a.ParameterType, a.Name)).ToArray))
+            LogError(errMsg & ": " & ex.ToString())
         End Try
 
     End Sub
@@ -481,6 +482,7 @@ NONDISPLAYCashoutTAG:
             Dim errMsg As String =
             String.Format("{0}.{1}({2})", st.ReflectedType.FullName,
             st.Name, String.Join(",", st.GetParameters().Select(Function(a) String.Format("{0} {1}", a.ParameterType, a.Name)).ToArray))
+            LogError(errMsg & ": " & ex.ToString())
         End Try
     End Sub
     Private Sub AggPulsantiScRapidaLadder()
