@@ -39,6 +39,8 @@ Partial Public Class bookladder
         Dim br As New SolidBrush(m_ColoreEvidenziatore)
         g.FillRectangle(br, 0, 0, 16, 16)
         g.DrawRectangle(Pens.DarkGray, 0, 0, 15, 15)
+        br.Dispose()
+        g.Dispose()
         ColoreEvidenziatoreToolStripMenuItem.Image = bmp
 
         ' The built-in ScottPlot right-click menu is detached from both plots.
@@ -296,6 +298,7 @@ Partial Public Class bookladder
             If m_pennaDarkOrangesp2 IsNot Nothing Then m_pennaDarkOrangesp2.Dispose()
             If m_pennaYellowsp3 IsNot Nothing Then m_pennaYellowsp3.Dispose()
             If m_pennatimers IsNot Nothing Then m_pennatimers.Dispose()
+            If pennaRipetizioni IsNot Nothing Then pennaRipetizioni.Dispose()
 
             If m_penna_colorimiglquoteinplay IsNot Nothing Then m_penna_colorimiglquoteinplay.Dispose()
 
