@@ -170,6 +170,8 @@ Partial Public Class bookladder
 
                 If BL_BTmercato.BTRunner(iBTR_selezionato).LastPricePrec > 0 Then
                     nriga = Math.Max(CLng(getRigaQuota(BL_BTmercato.BTRunner(iBTR_selezionato).LastPricePrec, m_RigaLadderMax = 349) - m_numero_righe / 2), 0)
+                    SetPrimaRigaVisibile(nriga)
+                    Exit Sub
                 Else
                     ' With no prices and no last price, these values make the window the last
                     ' m_numero_righe rows of the ladder.
@@ -201,6 +203,7 @@ Partial Public Class bookladder
         Catch ex As Exception
             Dim currentmethod As System.Reflection.MethodBase = System.Reflection.MethodInfo.GetCurrentMethod()
             Dim errmessage As String = String.Format("{0}.{1}({2})", currentmethod.ReflectedType.FullName, currentmethod.Name, String.Join(",", currentmethod.GetParameters().[Select](Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(errmessage & ": " & ex.ToString())
 
         End Try
 
