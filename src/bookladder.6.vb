@@ -25,6 +25,7 @@ Partial Public Class bookladder
             ' Layout is suspended while dozens of bounds change, so the control does one layout
             ' pass instead of one per assignment.
             Me.SuspendLayout()
+            Try
 
             PicGrid.Left = 1
 
@@ -317,7 +318,7 @@ Partial Public Class bookladder
                     ' the NET button when that is enabled. rightmost tracks the right edge of the
                     ' last shown button.
                     Dim mostra As Boolean = (the_O.Left + the_O.Width < PanelStake.Width - IIf(BTOptions.Trading.NETButton, rbNET.Width, 0) - BtnStakeClose.Width)
-                    If mostra = True And (the_O.Left + the_O.Width > rightmost) Then
+                    If mostra = True And (the_O IsNot rbNET) And (the_O.Left + the_O.Width > rightmost) Then
                         rightmost = the_O.Left + the_O.Width
                     End If
                     the_O.Visible = mostra
@@ -346,7 +347,9 @@ Partial Public Class bookladder
                 lblpostrading.Font = m_font8
             End If
 
-            Me.ResumeLayout()
+            Finally
+                Me.ResumeLayout()
+            End Try
             ' The visible row count is the grid height divided by the cell height, truncated. For
             ' example, 300 / 18 = 16.67 gives 16. A cell height of zero makes the division
             ' infinite, and CInt then throws.
@@ -363,7 +366,7 @@ Partial Public Class bookladder
             End If
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())) & ": " & ex.ToString())
         End Try
     End Sub
 
