@@ -14,21 +14,33 @@ Partial Public Class bookladder
             ' only decide whether stake texts and button colours are refreshed.
             With BTOptions
 
+                m_brushpredictorsfondo?.Dispose()
                 m_brushpredictorsfondo = New SolidBrush(.Colori.COLOREPREDICTORSFONDO)
+                m_brushpredictortesto?.Dispose()
                 m_brushpredictortesto = New SolidBrush(.Colori.COLOREPREDICTORTESTO)
+                m_pennalineawinner?.Dispose()
                 m_pennalineawinner = New Pen(.Colori.COLORESELEZFAVORITA, 2)
+                m_pennaLineeCrescente?.Dispose()
                 m_pennaLineeCrescente = New Pen(.Colori.COLOREGRAFICOQUOTACRESCENTE, 2) 'circa 1 pixel
+                m_pennaLineeDecrescente?.Dispose()
                 m_pennaLineeDecrescente = New Pen(.Colori.COLOREGRAFICOQUOTADECRESCENTE, 2) 'circa 1 pixel
+                m_pennaLineeCostante?.Dispose()
                 m_pennaLineeCostante = New Pen(.Colori.COLOREGRAFICOQUOTACOSTANTE, 1) 'circa 1 pixel
 
+                m_pennaCandeleCostante_sp5?.Dispose()
                 m_pennaCandeleCostante_sp5 = New Pen(.Colori.COLOREGRAFICOQUOTACOSTANTE, 5) 'circa 5 pixel
+                m_pennaCandeleCrescente_sp5?.Dispose()
                 m_pennaCandeleCrescente_sp5 = New Pen(.Colori.COLOREGRAFICOQUOTACRESCENTE, 5) 'circa 5 pixel
+                m_pennaCandeleDecrescente_sp5?.Dispose()
                 m_pennaCandeleDecrescente_sp5 = New Pen(.Colori.COLOREGRAFICOQUOTADECRESCENTE, 5) 'circa 5 pixel
 
 
+                m_penna_colorimiglquoteinplay?.Dispose()
                 m_penna_colorimiglquoteinplay = New Pen(.Colori.COLOREMIGLIORIQUOTEINPLAY, 2)
 
+                m_penback?.Dispose()
                 m_penback = New Pen(.Colori.COLORECELLAMIGLIOREBANCA)
+                m_penlay?.Dispose()
                 m_penlay = New Pen(.Colori.COLORECELLAMIGLIOREPUNTA)
 
 
@@ -169,6 +181,7 @@ Partial Public Class bookladder
                                                   metodo.ReflectedType.FullName,
                                                   metodo.Name,
                                                   String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(message & ": " & ex.ToString())
         End Try
     End Sub
 
@@ -342,6 +355,7 @@ Partial Public Class bookladder
                                                   metodo.ReflectedType.FullName,
                                                   metodo.Name,
                                                   String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(message & ": " & ex.ToString())
         End Try
     End Sub
 
