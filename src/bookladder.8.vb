@@ -38,8 +38,8 @@ Partial Public Class bookladder
 
             BL_status = BL_BTmercato.btMarketbook.runners(BL_BTmercato.BTRunner(indexBTRunner).idB0SuMarketBook).status
 
-            If Me.BL_BTmercato.BTRunner(iBTR_selezionato).EVIDENZIA_Attivo Then
-                colore = BL_BTmercato.BTRunner(iBTR_selezionato).EVIDENZIA_Brush
+            If Me.BL_BTmercato.BTRunner(indexBTRunner).EVIDENZIA_Attivo Then
+                colore = BL_BTmercato.BTRunner(indexBTRunner).EVIDENZIA_Brush
             Else
                 ' Status 0 gets the normal background, and any other status gets the disabled
                 ' background.
@@ -263,7 +263,7 @@ Partial Public Class bookladder
 
             ' The last traded price appears only in rows of the open list, never in the closed
             ' edit portion.
-            If e.State <> DrawItemState.ComboBoxEdit And Me.cmbTitolo.DroppedDown Then
+            If (e.State And DrawItemState.ComboBoxEdit) <> DrawItemState.ComboBoxEdit And Me.cmbTitolo.DroppedDown Then
 
                 If BTOptions.Ladder.MostraUQSInTitolo Then
                     ' The price is shown only when LastPricePrec is positive. The text itself
