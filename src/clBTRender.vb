@@ -83,7 +83,9 @@ Public Class clBTRender
                 If TypeOf e.Item Is ToolStripSeparator Then
                     ' The whole clip area is first covered with the item's own back colour, so the
                     ' standard separator line does not show under the themed one.
-                    e.Graphics.FillRectangle(New System.Drawing.SolidBrush(e.Item.BackColor), e.Graphics.ClipBounds)
+                    Using b As New System.Drawing.SolidBrush(e.Item.BackColor)
+                        e.Graphics.FillRectangle(b, e.Graphics.ClipBounds)
+                    End Using
 
                     If e.Vertical Then
                         ' Vertical line at the horizontal centre, from y = 3 to Height - 6. For
@@ -247,10 +249,12 @@ Public Class clBTRender
         Try
             ' The overflow button is themed in both modes, and the default overflow glyph is
             ' replaced by the 12 pixel arrow image.
-            e.Graphics.FillRectangle(temaSelezionato.brush_menuItemBG, e.Item.Bounds)
+            e.Graphics.FillRectangle(temaSelezionato.brush_menuItemBG, New Rectangle(Point.Empty, e.Item.Bounds.Size))
             ' The 12 pixel arrow sits at x = 0 and is centred vertically. For example, a height of
             ' 24 gives y = 6.
-            e.Graphics.DrawImage(My.Resources.RisorseBT._12_down, 0, BTCint((e.Item.Bounds.Height - 12) / 2))
+            Using img As Image = My.Resources.RisorseBT._12_down
+                e.Graphics.DrawImage(img, 0, BTCint((e.Item.Bounds.Height - 12) / 2))
+            End Using
         Catch ex As Exception
             Dim mb As MethodBase = MethodBase.GetCurrentMethod()
             Call String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
