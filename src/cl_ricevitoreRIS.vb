@@ -312,7 +312,7 @@ Public Class cl_ricevitoreRIS
                                 risex.MinutoBarra = 45
                                 risex.tempopartita = 3
                                 risex.StatoPartita = My.Resources.RisorseBT.RIS_Match_Status_Fine1T
-                                risex.MinutoVero = nr.timeElapsed + nr.elapsedAddedTime
+                                risex.MinutoVero = nr.elapsedRegularTime + nr.elapsedAddedTime
 
                             Case "FirstHalfOvertime"   '04	PRIMO TEMPO SUPPLETTIVO	Si	No	No	Non Confermata
                                 risex.MinutoVero = nr.elapsedRegularTime + nr.elapsedAddedTime
