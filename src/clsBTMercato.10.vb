@@ -241,7 +241,10 @@ Partial Public Class clsBTMercato
                 End If
             Next
             ' One event per pass, however many bets changed.
-            If eseguitoQUALCOSA Then RaiseEvent EventoVariatiPendingSLMercato(Me)
+            If eseguitoQUALCOSA Then
+                eseguitoQUALCOSA = False
+                RaiseEvent EventoVariatiPendingSLMercato(Me)
+            End If
 
             ' The maps are filled only for markets open in a market window or the ladder board.
             If listaIDFinestreMercato.Contains(idMercato) Or listaIDLadderTabellone.Contains(idMercato) Then
@@ -308,7 +311,9 @@ Partial Public Class clsBTMercato
 
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod
-            String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray))
+            LogError(String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray)) & ": " & ex.ToString)
+            m_mappeSLVuote = False
+            If eseguitoQUALCOSA Then RaiseEvent EventoVariatiPendingSLMercato(Me)
         End Try
     End Sub
     ''' <summary>
@@ -339,7 +344,8 @@ Partial Public Class clsBTMercato
             m_mappeTimersVuote = (m_timersOrdini.Count = 0)
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod
-            String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray))
+            LogError(String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray)) & ": " & ex.ToString)
+            m_mappeTimersVuote = False
         End Try
     End Sub
 
