@@ -88,7 +88,7 @@ Partial Public Class clsBTMercato
 
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            ScriviLogFile("Trading", String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())) & " " & ex.Message, idMercato)
             Return Nothing
 
         End Try
@@ -135,22 +135,26 @@ Partial Public Class clsBTMercato
                 ' Topmost windows are lowered so the modal dialog is not hidden behind them, then
                 ' restored with the caller.
                 UnTopMostAll()
-                Dim f As New frmCashOUTTot
-                f.SetDati(Me, tipoquotalive)
-                ' Bets are placed only when the dialog closes with OK.
-                If f.ShowDialog() = DialogResult.OK Then
-                    f.LanciaScommesse()
-                End If
-                f.Close()
-                ' Forms shown with ShowDialog are not disposed on close, so they are disposed
-                ' explicitly.
-                f.Dispose()
-                ReTopMostAll(frmchiamante)
+                Dim f As frmCashOUTTot = Nothing
+                Try
+                    f = New frmCashOUTTot
+                    f.SetDati(Me, tipoquotalive)
+                    ' Bets are placed only when the dialog closes with OK.
+                    If f.ShowDialog() = DialogResult.OK Then
+                        f.LanciaScommesse()
+                    End If
+                    f.Close()
+                Finally
+                    ' Forms shown with ShowDialog are not disposed on close, so they are disposed
+                    ' explicitly.
+                    If f IsNot Nothing Then f.Dispose()
+                    ReTopMostAll(frmchiamante)
+                End Try
             End If
 
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            ScriviLogFile("Trading", String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())) & " " & ex.Message, idMercato)
         End Try
 
     End Sub
