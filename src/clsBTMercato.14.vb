@@ -301,8 +301,8 @@ Partial Public Class clsBTMercato
                     End If
 
                     ' Any stop row off the ladder discards the whole stop-loss, but the order is
-                    ' still placed without it. erroresuStop is shared with the stop built below
-                    ' for the immediate counter-order, so a failure here also discards that one.
+                    ' still placed without it. erroresuStop is reset before the stop built below
+                    ' for the immediate counter-order is checked.
                     If erroresuStop Then
                         parametriStopLoss = Nothing
 
@@ -331,6 +331,7 @@ Partial Public Class clsBTMercato
 
             If parametriSare IsNot Nothing Then
                 If addStopLoss Then
+                    erroresuStop = False
                     ' This stop covers the immediate counter-order. It therefore takes the side
                     ' opposite to that order, which is the entry side, and starts from the counter
                     ' price.
@@ -456,7 +457,7 @@ Partial Public Class clsBTMercato
 
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            ScriviLogFile("Error", String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())) & " | " & ex.Message, idMercato)
         End Try
 
     End Function
@@ -516,7 +517,7 @@ Partial Public Class clsBTMercato
 
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            ScriviLogFile("Error", String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())) & " | " & ex.Message, idMercato)
             LanciaDutching = ""
         End Try
 
