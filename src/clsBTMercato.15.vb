@@ -24,9 +24,9 @@ Partial Public Class clsBTMercato
                         ' with a matched part stays as EXECUTION_COMPLETE so its matched size
                         ' remains visible.
                         If ord.sizeMatched = 0 Then
-                            ' A qtaDaCancellare of 0 means cancel everything still open; any other
-                            ' value is a partial cancel.
-                            If parametri.qtaDaCancellare = 0 Then
+                            ' A qtaDaCancellare of 0, or one reaching the remaining size, means
+                            ' cancel everything still open; a smaller value is a partial cancel.
+                            If parametri.qtaDaCancellare = 0 OrElse parametri.qtaDaCancellare >= ord.sizeRemaining Then
                                 BTRunner(i).OrdiniSIMULAZIONE.Remove(ord)
                                 tempListIDCancellati.Add(ord.betId)
                             Else
@@ -36,9 +36,9 @@ Partial Public Class clsBTMercato
                                 ord.sizeRemaining -= parametri.qtaDaCancellare
                             End If
                         Else
-                            If parametri.qtaDaCancellare = 0 Then
+                            If parametri.qtaDaCancellare = 0 OrElse parametri.qtaDaCancellare >= ord.sizeRemaining Then
                                 ord.status = OrderStatus.EXECUTION_COMPLETE
-                                ord.sizeCancelled = ord.sizeRemaining
+                                ord.sizeCancelled += ord.sizeRemaining
                                 ord.sizeRemaining = 0
                                 tempListIDCancellati.Add(ord.betId)
                             Else
