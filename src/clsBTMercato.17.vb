@@ -152,7 +152,9 @@ Partial Public Class clsBTMercato
             If idSport = "7" Then
 
                 If Not BTRunner(iBTR).SCN_Sfondo Is Nothing Then
-                    frmNuovoST.lblSelezione1.BackColor = New Pen(BTRunner(iBTR).SCN_Sfondo).Color
+                    Using penSfondo As New Pen(BTRunner(iBTR).SCN_Sfondo)
+                        frmNuovoST.lblSelezione1.BackColor = penSfondo.Color
+                    End Using
                 Else
                     ' ColoriSel is only indexed up to 45. Higher runner indexes keep the default
                     ' background.
