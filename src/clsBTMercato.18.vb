@@ -118,7 +118,7 @@ Partial Public Class clsBTMercato
                     Else
                         ' A lay is exited at a higher price, offset by TRADING_TICKS, and capped
                         ' at 1000.
-                        If getQuotaConOffset(quota, BTOptions.Trading.TRADING_TICKS, RigaLadderMax) <= 1000 Then FRM.UDQuota2.selectedItem = getQuotaConOffset(quota, BTOptions.Trading.TRADING_TICKS, RigaLadderMax).ToString("#.##", BTNUMBERFORMAT) Else FRM.UDQuota2.selectedItem = "1000"
+                        If getQuotaConOffset(quota, BTOptions.Trading.TRADING_TICKS, RigaLadderMax) > 0 AndAlso getQuotaConOffset(quota, BTOptions.Trading.TRADING_TICKS, RigaLadderMax) <= 1000 Then FRM.UDQuota2.selectedItem = getQuotaConOffset(quota, BTOptions.Trading.TRADING_TICKS, RigaLadderMax).ToString("#.##", BTNUMBERFORMAT) Else FRM.UDQuota2.selectedItem = "1000"
                         FRM.UDStake1.Value = stake
                         If BTOptions.Trading.TRADING_SMART Then
                             If getQuotaConOffset(quota, BTOptions.Trading.TRADING_TICKS, RigaLadderMax) > 0 Then FRM.UDStake2.Value = Math.Round((((stake * quota)) / getQuotaConOffset(quota, BTOptions.Trading.TRADING_TICKS, RigaLadderMax)), 2) Else FRM.UDStake2.Value = stake
@@ -138,6 +138,7 @@ Partial Public Class clsBTMercato
                 ' them after the dialog closes.
                 Call UnTopMostAll()
 
+                Try
                 FRM.ShowDialog(FRMchiamante)
                 If FRM.DialogResult = DialogResult.OK Then
                     'piazza l'ordine
@@ -231,10 +232,12 @@ Partial Public Class clsBTMercato
 
                     End If
                 End If
+                Finally
                 FRM.Close()
                 FRM.Dispose()
 
                 Call ReTopMostAll(FRMchiamante)
+                End Try
             Else
                 'scommessa immediata
                 Dim tagliato As Boolean = False
@@ -310,6 +313,7 @@ Partial Public Class clsBTMercato
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
             Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000L, -1, -1, False)
         End Try
     End Sub
 
