@@ -72,7 +72,7 @@ Partial Public Class clsBTMercato
                                 ' amount.
                                 Dim volume As Decimal = Me.BTRunner(I).listaVolumiOHLC.Last
                                 volume += Me.BTRunner(I).ThisTradedAmount
-                                Me.BTRunner(I).listaVolumiOHLC.Remove(Me.BTRunner(I).listaVolumiOHLC.Last)
+                                Me.BTRunner(I).listaVolumiOHLC.RemoveAt(Me.BTRunner(I).listaVolumiOHLC.Count - 1)
                                 Me.BTRunner(I).listaVolumiOHLC.Add(volume)
 
                                 sicambiato = True
@@ -103,7 +103,7 @@ Partial Public Class clsBTMercato
                                 .TimeSpan = TimeSpan.FromSeconds(m_timeframegraficisec)
                             }
                             Me.BTRunner(I).listaOHLC.Add(nuovomini)
-                            Me.BTRunner(I).listaVolumiOHLC.Add(Me.BTRunner(I).ThisTradedAmount)
+                            Me.BTRunner(I).listaVolumiOHLC.Add(If(dtl < Now, 0, Me.BTRunner(I).ThisTradedAmount))
                         Loop
                         sicambiato = True
 
@@ -406,10 +406,10 @@ Partial Public Class clsBTMercato
                 RaiseEvent RaceStatusChanged(Me)
             End If
 
-            ' The start time is set once, on the first OFF status. This runs before the store
-            ' below, so it takes the time of the previous status update, in local time.
+            ' The start time is set once, on the first OFF status. It takes the time of this
+            ' status update, in local time.
             If Me.MKT_RaceStatus = RaceStatus.OFF And Me.MKT_dataingioco = Date.MinValue Then
-                Me.MKT_dataingioco = Me.MKT_RaceStatusLastUPdate.ToLocalTime()
+                Me.MKT_dataingioco = lastupdate.ToLocalTime()
             End If
 
             Me.MKT_RaceStatusLastUPdate = lastupdate
