@@ -16,6 +16,7 @@ Partial Public Class clsBTMercato
         Dim sidescommessa As ModApiBetfair.Side
         Dim stakescommessa As Decimal
         Dim persistenzascommessa As ModApiBetfair.PersistenceType
+        Dim f As frmScommessaSingola = Nothing
         Try
             Dim selectionid As Double
             Dim selectionhandicap As Decimal
@@ -56,7 +57,9 @@ Partial Public Class clsBTMercato
                 End If
             Next
 
-            Dim f As New frmScommessaSingola
+            If pos = 0 Then Exit Sub
+
+            f = New frmScommessaSingola
             ' caricamento is True only while the controls are filled from the bet, and it is reset
             ' before the dialog is shown.
             f.caricamento = True
@@ -286,6 +289,9 @@ Partial Public Class clsBTMercato
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
             Dim firmaMetodo As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(firmaMetodo & " " & ex.ToString())
+        Finally
+            If f IsNot Nothing Then f.Dispose()
         End Try
     End Sub
 
