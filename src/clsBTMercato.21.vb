@@ -177,11 +177,11 @@ Partial Public Class clsBTMercato
                                 DateDiffResult = Now - MKT_dataingioco
                             End If
 
-                            ' Hours is the hour component (0 to 23), not the total hours, so in
-                            ' play any whole days are dropped from the text.
-                            If DateDiffResult.Hours > 0 Then
-                                TIMELABEL_testo = My.Resources.RisorseBT.IN_GIOCO & " | " & My.Resources.RisorseBT.Iniziata_da & " " & String.Format("{0:D2}:{1:D2}:{2:D2}", DateDiffResult.Hours, DateDiffResult.Minutes, DateDiffResult.Seconds)
-                                TIMELABEL_testotempo = String.Format("{0:D2}:{1:D2}:{2:D2}", DateDiffResult.Hours, DateDiffResult.Minutes, DateDiffResult.Seconds)
+                            ' In play the total hours are shown, so whole days are counted in the
+                            ' hour figure.
+                            If DateDiffResult.TotalHours >= 1 Then
+                                TIMELABEL_testo = My.Resources.RisorseBT.IN_GIOCO & " | " & My.Resources.RisorseBT.Iniziata_da & " " & String.Format("{0:D2}:{1:D2}:{2:D2}", CInt(Math.Truncate(DateDiffResult.TotalHours)), DateDiffResult.Minutes, DateDiffResult.Seconds)
+                                TIMELABEL_testotempo = String.Format("{0:D2}:{1:D2}:{2:D2}", CInt(Math.Truncate(DateDiffResult.TotalHours)), DateDiffResult.Minutes, DateDiffResult.Seconds)
                             Else
                                 TIMELABEL_testo = My.Resources.RisorseBT.IN_GIOCO & " | " & My.Resources.RisorseBT.Iniziata_da & " " & String.Format("{0:D2}:{1:D2}", DateDiffResult.Minutes, DateDiffResult.Seconds)
                                 TIMELABEL_testotempo = String.Format("{0:D2}:{1:D2}", DateDiffResult.Minutes, DateDiffResult.Seconds)
