@@ -40,7 +40,7 @@ Partial Public Class clsBTMercato
             Next
             ' The amount in the label is the sum of sizeRemaining over the matched orders. With no
             ' match the call still goes out, with an empty list and 0.00.
-            CancellaScommesseConID(BTOptions.Trading.BetTag, listaordini, My.Resources.RisorseBT.STRTG_tipoLato_BANCA & " " & bancatotale.ToString("C2", BTNUMBERFORMAT) & " @ " & getQuotaRiga(riga, RigaLadderMax = 349).ToString("#.##", BTNUMBERFORMAT), False)
+            CancellaScommesseConID(BTOptions.Trading.BetTag, listaordini, If(lato = Side.BACK, My.Resources.RisorseBT.STRTG_tipoLato_PUNTA, My.Resources.RisorseBT.STRTG_tipoLato_BANCA) & " " & bancatotale.ToString("C2", BTNUMBERFORMAT) & " @ " & getQuotaRiga(riga, RigaLadderMax = 349).ToString("#.##", BTNUMBERFORMAT), False)
         Catch ex As Exception
             Dim metodo As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod()
             Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
