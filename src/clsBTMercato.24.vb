@@ -16,9 +16,9 @@ Partial Public Class clsBTMercato
 		Try
 			Dim desccolore As String
 			If desc.Contains(",") Then
-				' Takes the text after the first ", ". For example, "Royal Blue, white sleeves"
+				' Takes the text after the first ",", without leading spaces. For example, "Royal Blue, white sleeves"
 				' gives "white sleeves", so the outline is WhiteSmoke while the fill is RoyalBlue.
-				desccolore = desc.Substring(desc.IndexOf(", ") + 2).ToLower
+				desccolore = desc.Substring(desc.IndexOf(",") + 1).TrimStart.ToLower
 			Else
 				' Takes the text after the first space. With no space, IndexOf returns -1, so the
 				' whole lowered string is kept.
@@ -70,7 +70,7 @@ Partial Public Class clsBTMercato
 				Return Brushes.RoyalBlue
 			ElseIf desc.ToLower.StartsWith("navy") Then
 				Return Brushes.Navy
-			ElseIf desc.ToLower.StartsWith("aqua") Then
+			ElseIf desc.ToLower.StartsWith("aqua") AndAlso Not desc.ToLower.StartsWith("aquamarine") Then
 				Return Brushes.Aqua
 			ElseIf desc.ToLower.StartsWith("sky blue") Then
 				Return Brushes.SkyBlue
@@ -100,7 +100,7 @@ Partial Public Class clsBTMercato
 				Return Brushes.Teal
 			ElseIf desc.ToLower.StartsWith("tan") Then
 				Return Brushes.Tan
-			ElseIf desc.ToLower.StartsWith("yellow") Then
+			ElseIf desc.ToLower.StartsWith("yellow") AndAlso Not desc.ToLower.StartsWith("yellow and green") Then
 				Return Brushes.Yellow
 			ElseIf desc.ToLower.StartsWith("grey") Then
 				Return New SolidBrush(Color.FromArgb(167, 168, 169))
@@ -219,6 +219,7 @@ Partial Public Class clsBTMercato
 												Next
 											Next
 										End With
+										pettorine(i_R).Dispose()
 										pettorine(i_R) = bm
 									End If
 								Else
