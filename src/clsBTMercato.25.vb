@@ -21,6 +21,8 @@ Imports SyriRen.ClsChartStandard
 
 Partial Public Class clsBTMercato
 
+    Private Declare Function DestroyIconHandicap Lib "user32" Alias "DestroyIcon" (ByVal hIcon As IntPtr) As Boolean
+
     ''' <summary>
     ''' Opens a non-modal window listing each match result for the chosen runner and how an Asian
     ''' handicap bet on it settles. idbtr indexes BTRunner. If the index is out of range or data is
@@ -52,7 +54,15 @@ Partial Public Class clsBTMercato
             newhandicap.Height = 250
             newhandicap.ListView1.Columns.Add(String.Format(My.Resources.RisorseBT.Handicap_Risultato_Squadra, nomesquadra), 300, HorizontalAlignment.Left)
             newhandicap.ListView1.Columns.Add(My.Resources.RisorseBT.Handicap_Esito_Scommessa, LETTURAPLFINALEMAXTSEC, HorizontalAlignment.Left)
-            newhandicap.Icon = Icon.FromHandle(New Bitmap(My.Resources.RisorseBT._16_handicap).GetHicon())
+            Using bmpIcona As New Bitmap(My.Resources.RisorseBT._16_handicap)
+                Dim hIcona As IntPtr = bmpIcona.GetHicon()
+                Using iconaTemp As Icon = Icon.FromHandle(hIcona)
+                    Dim iconaForm As Icon = CType(iconaTemp.Clone(), Icon)
+                    newhandicap.Icon = iconaForm
+                    AddHandler newhandicap.FormClosed, Sub(s As Object, e As FormClosedEventArgs) iconaForm.Dispose()
+                End Using
+                If Type.GetType("Mono.Runtime") Is Nothing Then DestroyIconHandicap(hIcona)
+            End Using
             ' Decimal equality matches only these exact quarter steps. Any other value, such as
             ' -10.25, 11 or 13, matches no Case. The window then still opens with headers but no
             ' rows.
