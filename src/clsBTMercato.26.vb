@@ -1,4 +1,5 @@
 Imports System.Data.Common
+Imports System.Runtime.InteropServices
 Imports System.Security.Cryptography
 Imports System.Web
 Imports System.Windows.Forms.VisualStyles.VisualStyleElement.Menu
@@ -7,6 +8,10 @@ Imports SyriRen.clsEsecutoreStrat
 Imports SyriRen.modMain
 
 Partial Public Class clsBTMercato
+
+    <DllImport("user32.dll", EntryPoint:="DestroyIcon")>
+    Private Shared Function DistruggiIconaNativa(ByVal hIcon As IntPtr) As Boolean
+    End Function
 
 
 
@@ -32,8 +37,12 @@ Partial Public Class clsBTMercato
                 .ListView1.HeaderStyle = ColumnHeaderStyle.None
                 If pettorine IsNot Nothing Then
                     If pettorine(idBTR) IsNot Nothing Then
+                        Dim bmpPett As New Bitmap(pettorine(idBTR))
+                        Dim hIconPett As IntPtr = bmpPett.GetHicon()
+                        bmpPett.Dispose()
                         .ShowIcon = True : .Icon =
-                         Icon.FromHandle(New Bitmap(pettorine(idBTR)).GetHicon())
+                         Icon.FromHandle(hIconPett)
+                        AddHandler frm.Disposed, Sub(s, e) If Type.GetType("Mono.Runtime") Is Nothing Then DistruggiIconaNativa(hIconPett)
                     End If
                 End If
 
