@@ -301,12 +301,12 @@ Partial Public Class clsBTMercato
             Return True
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})",
+            LogError(String.Format("{0}.{1}({2}): {3}",
                 metodo.ReflectedType.FullName,
                 metodo.Name,
                 String.Join(",", (From x In metodo.GetParameters()
                     Select $"{x.ParameterType} {x.Name}").ToArray
-                                  ))
+                                  ), ex.ToString))
             ' Any exception during creation returns False.
             Return False
         End Try
@@ -366,15 +366,16 @@ Partial Public Class clsBTMercato
 
             ' The dialog is shown modally, owned by the main form.
             frminfo.ShowDialog(modMain.GLOB_MAINFORM)
+            frminfo.Dispose()
 
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})",
+            LogError(String.Format("{0}.{1}({2}): {3}",
                 metodo.ReflectedType.FullName,
                 metodo.Name,
                 String.Join(",", (From x In metodo.GetParameters()
                     Select $"{x.ParameterType} {x.Name}").ToArray
-                                  ))
+                                  ), ex.ToString))
         End Try
 
     End Sub
