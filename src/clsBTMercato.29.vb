@@ -76,7 +76,7 @@ Partial Public Class clsBTMercato
             For Each par As ParametriPiazzaOrdine In paramCollection
                 ' Size and price turn a decimal comma into a dot, so a comma-decimal culture still
                 ' gives valid numbers.
-                schedeOrdini &= "{""selectionId"": """ & par.selectionID.ToString() & """,""handicap"": """ & par.handicap.ToString("#.##") & """,""side"": """ & par.betside.ToString & """,""orderType"": """ & par.tipoOrdine.ToString & """,""customerOrderRef"": """ & par.customerOrderRef & """,""limitOrder"": {""size"": """ & par.Size.ToString("#.##").Replace(",", ".") & """,""price"": """ & par.quota.ToString().Replace(",", ".") & """,""persistenceType"": """ & par.persistenza.ToString & """"
+                schedeOrdini &= "{""selectionId"": """ & par.selectionID.ToString() & """,""handicap"": """ & par.handicap.ToString(Globalization.CultureInfo.InvariantCulture) & """,""side"": """ & par.betside.ToString & """,""orderType"": """ & par.tipoOrdine.ToString & """,""customerOrderRef"": """ & par.customerOrderRef & """,""limitOrder"": {""size"": """ & par.Size.ToString("#.##").Replace(",", ".") & """,""price"": """ & par.quota.ToString().Replace(",", ".") & """,""persistenceType"": """ & par.persistenza.ToString & """"
                 If par.fokistantaneo Then
                     ' With minFillSize equal to the size, the exchange must match the whole stake
                     ' at once or cancel the order.
@@ -119,7 +119,7 @@ Partial Public Class clsBTMercato
                         ' Under PROCESSED_WITH_ERRORS, only the instructions that succeeded are
                         ' recorded and returned. Failed ones are dropped without a message.
                         If ordinerepo.status = InstructionReportStatus.SUCCESS Then
-                            Dim par = paramCollection.Find(Function(x) x.selectionID.ToString() = ordinerepo.instruction.selectionId.ToString())
+                            Dim par = paramCollection.Find(Function(x) x.selectionID.ToString() = ordinerepo.instruction.selectionId.ToString() AndAlso Convert.ToDouble(x.handicap) = Convert.ToDouble(ordinerepo.instruction.handicap) AndAlso x.betside.ToString() = ordinerepo.instruction.side.ToString() AndAlso Not idAggiunti.Contains(x.id))
                             If par IsNot Nothing Then
                                 Dim iBTR As Integer = getiBTRDaIdeHandicap(par.selectionID, par.handicap)
                                 ' A successful report must carry placedDate. Without it, .Value
@@ -195,12 +195,12 @@ Partial Public Class clsBTMercato
                     rifquota = par.quota <= idB0
                 Else
                     ' A LAY at or above the best lay price crosses. With no lay prices the best
-                    ' stays 0, so any LAY crosses.
+                    ' stays 0, so a LAY never crosses.
                     If btMarketbook.runners(BTRunner(ibtr).idB0SuMarketBook).ex.availableToLay.Count > 0 Then
                         idB0 = btMarketbook.runners(BTRunner(ibtr).idB0SuMarketBook).ex.availableToLay(0).price
                     End If
                     ' verifica che non abbia superato la miglior quota
-                    rifquota = par.quota >= idB0
+                    rifquota = idB0 > 0 AndAlso par.quota >= idB0
                 End If
             End If
 
