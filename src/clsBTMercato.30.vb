@@ -34,20 +34,20 @@ Partial Public Class clsBTMercato
                 ' "#.##" keeps at most two decimals, so 10.456 becomes "10.46" and 0 becomes an
                 ' empty string.
                 sRequest = "{""jsonrpc"": ""2.0"",""method"": ""SportsAPING/v1.0/placeOrders"",""params"": {""marketId"": """ & idMercato &
-                    """ , ""instructions"":[{""selectionId"": """ & parametri.selectionID.ToString & """,""handicap"": """ & parametri.handicap.ToString("#.##").Replace(",", ".") &
+                    """ , ""instructions"":[{""selectionId"": """ & parametri.selectionID.ToString & """,""handicap"": """ & parametri.handicap.ToString("#0.##").Replace(",", ".") &
                     """,""side"": """ & parametri.betside.ToString & """,""orderType"": ""LIMIT_ON_CLOSE"",""limitOnCloseOrder"":{""price"":""" & parametri.quota.ToString.Replace(",", ".") &
                     """,""liability"":""" & parametri.liability.ToString("#.##").Replace(",", ".") & """},""customerOrderRef"":""" &
                     parametri.customerOrderRef & """}]" & paramVersion & paramStrategy & "},""id"": 1 }"
 
             ElseIf parametri.tipoOrdine = OrderType.MARKET_ON_CLOSE Then
                 sRequest = "{""jsonrpc"": ""2.0"",""method"": ""SportsAPING/v1.0/placeOrders"",""params"": {""marketId"": """ & idMercato &
-                    """ , ""instructions"":[{""selectionId"": """ & parametri.selectionID.ToString & """,""handicap"": """ & parametri.handicap.ToString("#.##").Replace(",", ".") &
+                    """ , ""instructions"":[{""selectionId"": """ & parametri.selectionID.ToString & """,""handicap"": """ & parametri.handicap.ToString("#0.##").Replace(",", ".") &
                     """,""side"": """ & parametri.betside.ToString & """,""orderType"": ""MARKET_ON_CLOSE"",""marketOnCloseOrder"":{""liability"":""" & parametri.liability.ToString("#.##").Replace(",", ".") &
                     """ },""customerOrderRef"":""" & parametri.customerOrderRef & """}]" & paramVersion & paramStrategy & "},""id"": 1 }"
 
             ElseIf parametri.tipoOrdine = OrderType.LIMIT Then
                 sRequest = "{""jsonrpc"": ""2.0"",""method"": ""SportsAPING/v1.0/placeOrders"",""params"": {""marketId"": """ & idMercato &
-                                    """ , ""instructions"":[{""selectionId"": """ & parametri.selectionID.ToString & """,""handicap"": """ & parametri.handicap.ToString("#.##").Replace(",", ".") &
+                                    """ , ""instructions"":[{""selectionId"": """ & parametri.selectionID.ToString & """,""handicap"": """ & parametri.handicap.ToString("#0.##").Replace(",", ".") &
                                     """,""side"": """ & parametri.betside.ToString & """,""orderType"": ""LIMIT"",""customerOrderRef"":""" & parametri.customerOrderRef &
                                     """,""limitOrder"": {""size"": """ & parametri.Size.ToString("#.##").Replace(",", ".") & """,""price"": """ & parametri.quota.ToString.Replace(",", ".") &
                                     """,""persistenceType"": """ & parametri.persistenza.ToString & """" & _
@@ -75,6 +75,8 @@ Partial Public Class clsBTMercato
                     ' is not blank.
                     If parametri.tagAutomazione <> Nothing AndAlso parametri.tagAutomazione.Trim.Length > 0 Then AddOrdineTaggato(placeOrders.result.instructionReports(0).betId, parametri.tagAutomazione.Trim, parametri.quota)
                     Return placeOrders.result.instructionReports(0).betId
+                Else
+                    Return "#" & placeOrders.result.status.ToString
                 End If
 
 
