@@ -92,6 +92,9 @@ Partial Public Class clsBTMercato
                                                              String.Join(",", .GetParameters().
                                                              Select(Function(o) String.Format("{0} {1}",
                                                                                               o.ParameterType, o.Name)).ToArray()))
+                If BTOptions.Log.LogAttivo = True Then
+                    modMain.ScriviLogFile("Error", timeOutMessage & " " & ex.Message, (idMercato))
+                End If
 
             End With
 
@@ -120,6 +123,9 @@ Partial Public Class clsBTMercato
                                                              String.Join(",", .GetParameters().
                                                              Select(Function(o) String.Format("{0} {1}",
                                                                                               o.ParameterType, o.Name)).ToArray()))
+                If BTOptions.Log.LogAttivo = True Then
+                    modMain.ScriviLogFile("Error", timeOutMessage & " " & ex.Message, (idMercato))
+                End If
 
             End With
 
@@ -230,6 +236,9 @@ Partial Public Class clsBTMercato
                                                              String.Join(",", .GetParameters().
                                                              Select(Function(o) String.Format("{0} {1}",
                                                                                               o.ParameterType, o.Name)).ToArray()))
+                If BTOptions.Log.LogAttivo = True Then
+                    modMain.ScriviLogFile("Error", timeOutMessage & " " & ex.Message, (idMercato))
+                End If
 
             End With
 
