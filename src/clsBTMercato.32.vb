@@ -52,6 +52,9 @@ Partial Public Class clsBTMercato
                 ' copy loop above maps through idB0SuMarketBook.
                 For Each rk In btMarketbook.runners
                     contaruners = contaruners + 1
+                    Dim exSimul = btMarketbook.runners(Me.BTRunner(contaruners).idB0SuMarketBook).ex
+                    Dim bestSimulBack = If(exSimul.availableToBack.Count > 0, exSimul.availableToBack(0).price, 0)
+                    Dim bestSimulLay = If(exSimul.availableToLay.Count > 0, exSimul.availableToLay(0).price, 0)
                     '--------------------------------------------------------------------------------------------------------
                     '                                   MATCH DEGLI ORDINI SIMULAZIONE
                     '                           Cerco i book order da abbinare e li abbino.
@@ -60,16 +63,15 @@ Partial Public Class clsBTMercato
                     For Each bko In Me.BTRunner(contaruners).OrdiniSIMULAZIONE.FindAll(Function(x) (x.status = OrderStatus.EXECUTABLE) OrElse (x.status = OrderStatus.EXECUTION_COMPLETE And x.sizeRemaining > 0))
 
                         If bko.side = Side.BACK Then
-                            ' BestAvToBack and BestAvToLay are only refreshed further down, in the
-                            ' OPEN branch. Simulated orders are therefore matched against the
-                            ' prices of the previous book, not this one.
-                            If bko.price <= BTRunner(contaruners).BestAvToBack Then
+                            ' The best prices are read from this book, so simulated orders are
+                            ' matched against the prices offered now.
+                            If bko.price <= bestSimulBack Then
                                 bko.status = OrderStatus.EXECUTION_COMPLETE
                                 bko.sizeMatched = bko.size
                                 ' The whole size is matched at once, at the best back price rather
                                 ' than the order's own price. For example, a back at 2.0 with the
                                 ' best back at 2.2 is matched at 2.2.
-                                bko.avgPriceMatched = BTRunner(contaruners).BestAvToBack
+                                bko.avgPriceMatched = bestSimulBack
                                 bko.sizeRemaining = 0
                                 bko.lastMatchedDate = Now
                             Else
@@ -107,12 +109,12 @@ Partial Public Class clsBTMercato
 
                             End If
                         ElseIf bko.side = Side.LAY Then
-                            ' A BestAvToLay of 0 means there was no lay price, so that case must
+                            ' A best lay price of 0 means there was no lay price, so that case must
                             ' not count as a match.
-                            If bko.price >= BTRunner(contaruners).BestAvToLay And BTRunner(contaruners).BestAvToLay > 0 Then
+                            If bko.price >= bestSimulLay And bestSimulLay > 0 Then
                                 bko.status = OrderStatus.EXECUTION_COMPLETE
                                 bko.sizeMatched = bko.size
-                                bko.avgPriceMatched = BTRunner(contaruners).BestAvToLay
+                                bko.avgPriceMatched = bestSimulLay
                                 bko.sizeRemaining = 0
                                 bko.lastMatchedDate = Now
                             Else
@@ -163,18 +165,20 @@ Partial Public Class clsBTMercato
                                 ' placed before a back of 3 at 2.2 gives 3 matched at 2.0 for
                                 ' both; the back is complete and the lay keeps 2.
                                 If bkBACK.price >= bkLAY.price Then
-                                    bkLAY.sizeMatched = Math.Min(bkLAY.sizeRemaining, bkBACK.sizeRemaining)
-                                    bkBACK.sizeMatched = Math.Min(bkLAY.sizeRemaining, bkBACK.sizeRemaining)
-                                    bkBACK.sizeRemaining -= bkBACK.sizeMatched
-                                    bkLAY.sizeRemaining -= bkLAY.sizeMatched
+                                    Dim qtaAbb = Math.Min(bkLAY.sizeRemaining, bkBACK.sizeRemaining)
+                                    Dim prezzoAbb = bkLAY.price
                                     'ASSEGNO IL PREZZO MEDIO IN BASE ALLA placeddate:
                                     If bkBACK.placeddate > bkLAY.placeddate Then
-                                        bkBACK.avgPriceMatched = bkLAY.price
-                                        bkLAY.avgPriceMatched = bkLAY.price
+                                        prezzoAbb = bkLAY.price
                                     Else
-                                        bkBACK.avgPriceMatched = bkBACK.price
-                                        bkLAY.avgPriceMatched = bkBACK.price
+                                        prezzoAbb = bkBACK.price
                                     End If
+                                    bkBACK.avgPriceMatched = (bkBACK.avgPriceMatched * bkBACK.sizeMatched + prezzoAbb * qtaAbb) / (bkBACK.sizeMatched + qtaAbb)
+                                    bkLAY.avgPriceMatched = (bkLAY.avgPriceMatched * bkLAY.sizeMatched + prezzoAbb * qtaAbb) / (bkLAY.sizeMatched + qtaAbb)
+                                    bkLAY.sizeMatched += qtaAbb
+                                    bkBACK.sizeMatched += qtaAbb
+                                    bkBACK.sizeRemaining -= qtaAbb
+                                    bkLAY.sizeRemaining -= qtaAbb
 
                                     If bkBACK.sizeRemaining <= 0 Then
                                         bkBACK.status = OrderStatus.EXECUTION_COMPLETE
@@ -510,11 +514,11 @@ Partial Public Class clsBTMercato
                     Dim gl_evento As clGaglEventoCalcio = listaGaglEventiCalcio.Find(Function(y) (y.eventId = idEvento))
                     'SE NON è UN EVENTO CALCIO O NON TROVO IL GLEVENTO CALCIO GLI OBBIETTIVI .NETTI NON SONO CALCOLATI
                     If gl_evento IsNot Nothing Then
-                        ' This is an Async Sub, so the caller does not wait for it. If this Await
-                        ' does not finish at once, the caller gets control back here, and the rest
-                        ' of the method (the OPEN-market processing included) runs later. A new
-                        ' book can therefore start processing before this one has finished.
-                        Await gl_evento.caricaIMGgagliardetti()
+                        ' This is an Async Sub, so the caller does not wait for it. The badge load
+                        ' is started without waiting for it, so the rest of the method (the
+                        ' OPEN-market processing included) finishes before the caller gets
+                        ' control back.
+                        Dim caricamentoIMG = gl_evento.caricaIMGgagliardetti()
                     End If
 
                     '**************************************************************************************************************************************************************
@@ -791,8 +795,7 @@ Partial Public Class clsBTMercato
                             Dim indexRiga As Long
 
                             If btMarketbook.runners(idB0Runner).ex.availableToBack.Count > 0 Then
-                                ' The first entry is taken as the best price. It is also the price
-                                ' simulated orders are matched against on the next book.
+                                ' The first entry is taken as the best price.
                                 .BestAvToBack = btMarketbook.runners(idB0Runner).ex.availableToBack(0).price
                             Else
                                 Me.PercPuntaNonCalcolabile = True
