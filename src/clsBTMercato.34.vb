@@ -12,6 +12,7 @@ Partial Public Class clsBTMercato
         Do Until RichiesteInElaborazione <= LETTURAPLFINALEDELTATSEC : Await Task.Delay(100) : Loop
 
         Dim testoOrdini As String = ""
+        Dim inCorsoImpostati As Boolean = False
             Try
 
                 Dim EsecStrategia As clsEsecutoreStrat = Nothing
@@ -99,6 +100,7 @@ Partial Public Class clsBTMercato
                     ' ImportoScommesseInCorso and ListaIBTRScommesseInCorso describe only the
                     ' batch in flight. Both are cleared again once the response arrives.
                     Me.ImportoScommesseInCorso = 0
+                    inCorsoImpostati = True
                     Dim PENDING_ORD As Boolean
                     For Each nuovoordine In listaparametriscommesse
                         Dim iBTR As Integer = Me.getiBTRDaIdeHandicap(nuovoordine.selectionID, nuovoordine.handicap)
@@ -186,6 +188,7 @@ Partial Public Class clsBTMercato
                         Me.ListaIBTRScommesseInCorso.Remove(iBTR)
                     Next
                     Me.ImportoScommesseInCorso = 0
+                    inCorsoImpostati = False
                     ' An empty response fails every order with a generic message. A leading "#"
                     ' marks error text, which follows the "#". Anything else is read as a JSON
                     ' list of placed orders.
@@ -356,7 +359,17 @@ Partial Public Class clsBTMercato
 
             Catch ex As Exception
                 Dim metodo As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod()
-                String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+                Dim firma As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+                If inCorsoImpostati Then
+                    For Each ordF In listaparametriscommesse
+                        Me.ListaIBTRScommesseInCorso.Remove(Me.getiBTRDaIdeHandicap(ordF.selectionID, ordF.handicap))
+                    Next
+                    Me.ImportoScommesseInCorso = 0
+                End If
+                For Each ordF In listaparametriscommesse
+                    If Not Me.m_OrdiniFalliti.Contains(ordF.id) AndAlso Not m_OrdiniBuonFine.Any(Function(p) p.idBT = ordF.id) Then Me.m_OrdiniFalliti.Add(ordF.id)
+                Next
+                ScriviLogFile("Error", firma & " | " & ex.Message, Me.idMercato)
             End Try
 
         End Sub
