@@ -12,7 +12,7 @@ Partial Public Class clsBTMercato
             Dim eId As String = Await API_PiazzaScommessaAsync(parametriscPiazza)
             ' An empty result means failure with no reason given, so it gets only a market log
             ' entry, with no popup or log file. A Nothing result throws here and ends in the
-            ' Catch, so the order is not added to the failed list.
+            ' Catch, which also adds the order to the failed list.
             If eId.Length > 0 Then
                 ' A leading "#" marks an error; Substring(1) drops it and keeps the message.
                 If eId.StartsWith("#") Then
@@ -50,6 +50,13 @@ Partial Public Class clsBTMercato
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
             Dim firmaMetodo As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            Dim messaggioEccezione As String = My.Resources.RisorseBT.PIAZZA_SCOMMESSA & " SP | MarketId: " & idMercato.ToString() & " | " & firmaMetodo & vbCrLf & My.Resources.RisorseBT.Errore.ToUpper() & ": " & ex.Message
+            ScriviLogFile("Error", messaggioEccezione, idMercato)
+            MessaggioErroreTemporizzato(messaggioEccezione, 300, 220, 10000, -1, -1, False)
+            If parametriscPiazza IsNot Nothing Then
+                AddLogMercato(parametriscPiazza.id, My.Resources.RisorseBT.PIAZZA_SCOMMESSA & " SP: " & My.Resources.RisorseBT.Errore & ": " & ex.Message, temaSelezionato.testoLVrosso, False, BTOptions.Trading.BetTag, "")
+                m_OrdiniFalliti.Add(parametriscPiazza.id)
+            End If
         End Try
 
     End Sub
