@@ -6,6 +6,7 @@ Partial Public Class clsBTMercato
     ''' </summary>
     Public Async Sub API_PiazzaScommessaCaller(idMercatoEsecStrategia As String, idEsecutore1a5 As Integer, nomeregola As String, tagLogMercato As String, lato As ModApiBetfair.Side, quota As Decimal, stake As Decimal, iBTR As Integer, fillorkill As Boolean, persistenza As ModApiBetfair.PersistenceType, istrading As Boolean, Optional ByVal fokseconds As Integer = 0, Optional ByVal deltaticks As Integer = 0, Optional ByVal issmart As Boolean = False, Optional ByVal addStopLoss As Boolean = False, Optional ByVal SLAttivaATicks As Integer = 0, Optional ByVal SLPiazzaATicks As Integer = 0, Optional ByVal SLInseguiSovrascrivi As Boolean = False, Optional ByVal SLInseguiValore As Boolean = False, Optional ByVal SLSmartSovrascrivi As Boolean = False, Optional ByVal SLSmartValore As Boolean = False, Optional ByVal ScDaRipetere As Boolean = False, Optional ByVal nroripetizioni As Integer = 0, Optional idPadreDelPending As String = "", Optional idTriggerDiRipetizione As String = "", Optional customerOrderRef As String = "", Optional customerStrategyRef As String = "", Optional eultimopezzochiusuratrading As Boolean = False, Optional fok_istantaneo As Boolean = False, Optional tagAutomazione As String = "")
         Dim contatentativi As Integer
+        Dim idOrdineInCorso As String = ""
         Dim esecutore As clsEsecutoreStrat
         Try
             If btMarketbook IsNot Nothing Then
@@ -77,6 +78,7 @@ Partial Public Class clsBTMercato
                         ' Marks the runner and stake as in flight until the response arrives; both
                         ' are cleared right after the call.
                         ListaIBTRScommesseInCorso.Add(iBTR)
+                        idOrdineInCorso = parametri.id
                         AddLogMercato(parametri.id, IIf(tagLogMercato.Length > 0, tagLogMercato & " | ", "").ToString() & GetTestoParametriOrdine(parametri), modOpzioni.temaSelezionato.testoLVverde, False, IIf(idMercatoEsecStrategia <> "", nomeregola, modOpzioni.BTOptions.Trading.BetTag).ToString(), "")
                         ImportoScommesseInCorso = parametri.Size
                         ' The id is recorded as awaiting confirmation before the call, so it is
@@ -89,6 +91,7 @@ Partial Public Class clsBTMercato
                         Else
                             ' With RegulatorNotAvailableTrick on, a regulator error gets at most
                             ' one more attempt, and only while contatentativi is 1.
+                            contatentativi = 0
                             Do
                                 contatentativi += 1
                                 risposta = Await API_PiazzaScommessaAsync(parametri)
@@ -106,6 +109,7 @@ Partial Public Class clsBTMercato
 
                         ListaIBTRScommesseInCorso.Remove(iBTR)
                         ImportoScommesseInCorso = 0D
+                        idOrdineInCorso = ""
 
                         ' Responses follow these rules: empty means failure with no text, a
                         ' leading "#" precedes an error message, and anything else is the exchange
@@ -265,7 +269,12 @@ Partial Public Class clsBTMercato
             End If
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            modMain.ScriviLogFile("Error", String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())) & ": " & ex.Message, idMercato)
+            If idOrdineInCorso <> "" Then
+                ListaIBTRScommesseInCorso.Remove(iBTR)
+                ImportoScommesseInCorso = 0D
+                m_OrdiniFalliti.Add(idOrdineInCorso)
+            End If
         End Try
     End Sub
 End Class
