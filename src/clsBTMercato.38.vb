@@ -242,12 +242,16 @@ Partial Public Class clsBTMercato
             oFrmScommessaSP.ShowDialog()
 
             ' Exit Function returns False when the dialog is not confirmed.
-            If oFrmScommessaSP.DialogResult <> DialogResult.OK Then Exit Function
+            If oFrmScommessaSP.DialogResult <> DialogResult.OK Then
+                oFrmScommessaSP.Dispose()
+                Exit Function
+            End If
 
             Dim jsonToSend As String
             ' Odds are rounded to two decimals and written with a dot. For example, 3,456 becomes
             ' 3.46.
             jsonToSend = "{""betId"": """ & betid & """, ""newPrice"": " & Math.Round(ValoreDecDaTXT(oFrmScommessaSP.UDQuota1.SelectedItem.ToString()), 2).ToString("#0.##").Replace(",", ".") & "}"
+            oFrmScommessaSP.Dispose()
 
             ' IIf evaluates both branches, so btMarketbook.version is read even when the market
             ' version option is off.
