@@ -29,7 +29,7 @@ Partial Public Class clsBTMercato
             ' ToString follows the culture, so every number has this separator swapped for a
             ' dot before it goes into the expression. With a comma separator, 2,5 becomes 2.5.
             Dim ladsep As String = BTNUMBERFORMAT.CurrencyDecimalSeparator
-            espressione = espressione.Replace(prefisso & "NAME", "'" & BTRunner(iBTR).selectionNameWH & "'")
+            espressione = espressione.Replace(prefisso & "NAME", "'" & BTRunner(iBTR).selectionNameWH.Replace("'", "''") & "'")
 
             espressione = espressione.Replace(prefisso & "V", btMarketbook.runners(idB0).totalMatched.ToString.Replace(ladsep, "."))
 
@@ -171,7 +171,7 @@ Partial Public Class clsBTMercato
                         ' values go in between single quotes.
                         espressione = espressione.Replace(prefisso & "[" & nomevar & "]", "#" & sv.valoredatetime.ToString("G") & "#")
                     ElseIf sv.tipo = STRTG_TipoStoredValue.tipo_string Then
-                        espressione = espressione.Replace(prefisso & "[" & nomevar & "]", "'" & sv.valorestr & "'")
+                        espressione = espressione.Replace(prefisso & "[" & nomevar & "]", "'" & sv.valorestr.Replace("'", "''") & "'")
                     End If
                 Else
                     ' A stored value not found in Runner_Stored_Values is read as 0.
