@@ -340,7 +340,7 @@ Partial Public Class clsBTMercato
             ElseIf valoreSV.tipo = STRTG_TipoStoredValue.tipo_datetime Then
               espressione = espressione.Replace("M.[" & tipovariabileSV & "]", "#" & valoreSV.valoredatetime.ToString("G") & "#")
             ElseIf valoreSV.tipo = STRTG_TipoStoredValue.tipo_string Then
-              espressione = "'" & espressione.Replace("M.[" & tipovariabileSV & "]", valoreSV.valorestr) & "'"
+              espressione = espressione.Replace("M.[" & tipovariabileSV & "]", "'" & valoreSV.valorestr.Replace("'", "''") & "'")
             End If
 
 
@@ -377,7 +377,7 @@ Partial Public Class clsBTMercato
               ElseIf valoreSTQ.tipo = STRTG_TipoStoredValue.tipo_datetime Then
                 espressione = espressione.Replace("S.[" & tipovariabileSV & "]", "#" & valoreSTQ.valoredatetime.ToString("G") & "#")
               ElseIf valoreSTQ.tipo = STRTG_TipoStoredValue.tipo_string Then
-                espressione = "'" & espressione.Replace("S.[" & tipovariabileSV & "]", valoreSTQ.valorestr) & "'"
+                espressione = espressione.Replace("S.[" & tipovariabileSV & "]", "'" & valoreSTQ.valorestr.Replace("'", "''") & "'")
               End If
             Else
               espressione = espressione.Replace("S.[" & tipovariabileSV & "]", "0")
@@ -410,7 +410,7 @@ Partial Public Class clsBTMercato
             ElseIf valoreSV.tipo = STRTG_TipoStoredValue.tipo_datetime Then
               espressione = espressione.Replace("A.[" & tipovariabileSV & "]", "#" & valoreSV.valoredatetime.ToString("G") & "#")
             ElseIf valoreSV.tipo = STRTG_TipoStoredValue.tipo_string Then
-              espressione = "'" & espressione.Replace("A.[" & tipovariabileSV & "]", valoreSV.valorestr) & "'"
+              espressione = espressione.Replace("A.[" & tipovariabileSV & "]", "'" & valoreSV.valorestr.Replace("'", "''") & "'")
             End If
           Else
             espressione = espressione.Replace("A.[" & tipovariabileSV & "]", "0")
