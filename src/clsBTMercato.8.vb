@@ -220,8 +220,8 @@ Partial Public Class clsBTMercato
     ''' <summary>
     ''' Cashes out one runner. With confirmation off and forzaconferma False the order goes through
     ''' DoCashoutSelezSilent with no dialog. Otherwise the evaluated cash-out is shown in
-    ''' frmScommessaSingola and placed only on OK. Exceptions are swallowed, so a failure shows no
-    ''' message.
+    ''' frmScommessaSingola and placed only on OK. Exceptions are caught and their message is shown
+    ''' to the user.
     ''' </summary>
     Public Sub DoCashoutSelezione(ByRef FRMchiamante As Form, tipoquota As modStrategie.STRTG_tipoQuoteCashoutGlob, iBTR As Integer, Optional rigacliccata As Long = -1, Optional cashoutdistribuito As Boolean = True, Optional forzaconferma As Boolean = False)
 
@@ -309,6 +309,7 @@ Partial Public Class clsBTMercato
                     ' UnTopMostAll and ReTopMostAll bracket the modal dialog; keep them paired if
                     ' the dialog code moves.
                     modMain.UnTopMostAll()
+                    Try
                     frm.caricamento = False
                     frm.ShowDialog(FRMchiamante)
 
@@ -342,9 +343,11 @@ Partial Public Class clsBTMercato
 
                     ' A form shown with ShowDialog is not disposed when it closes, so Dispose is
                     ' called explicitly.
+                    Finally
                     frm.Close()
                     frm.Dispose()
                     modMain.ReTopMostAll(FRMchiamante)
+                    End Try
                 Else
                     If BET_cashout.errore = modMain.BTErrorCode.StakeTroppoBasso Then
                         modMain.MessaggioErroreTemporizzato(My.Resources.RisorseBT.StakeBasso, 300, 220, 10000, -1, -1, False)
@@ -363,7 +366,7 @@ Partial Public Class clsBTMercato
             End If
 
         Catch ex As Exception
-
+            modMain.MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
         End Try
     End Sub
     Private Function TraduzioneErroreAPI(MessaggioErrorein As String) As String
