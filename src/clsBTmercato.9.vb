@@ -70,7 +70,7 @@ Partial Public Class clsBTMercato
                     End If
                     'quotoffset consideriamo che il ladder su cui siamo può spostarsi max di 3 passi
 
-                    importoscommesso = importoscommesso + o.sizeRemaining
+                    importoscommesso = o.sizeRemaining
 
                     '21lug75  -> impostato persistenza in tutti i casi
                     If o.persistenceType = ModApiBetfair.PersistenceType.PERSIST Then
@@ -91,7 +91,7 @@ Partial Public Class clsBTMercato
             Next
         Catch ex As Exception
             Dim methodInfo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            String.Format("{0}.{1}({2})", methodInfo.ReflectedType.FullName, methodInfo.Name, String.Join(",", methodInfo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            AddLogMercato(modMain.staccaID, String.Format("{0}.{1}({2})", methodInfo.ReflectedType.FullName, methodInfo.Name, String.Join(",", methodInfo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())) & " " & ex.Message, modOpzioni.temaSelezionato.testoLVrosso, False, modOpzioni.BTOptions.Trading.BetTag, "")
         End Try
     End Sub
 
@@ -158,7 +158,7 @@ Partial Public Class clsBTMercato
 
         Catch ex As Exception
             Dim methodInfo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            String.Format("{0}.{1}({2})", methodInfo.ReflectedType.FullName, methodInfo.Name, String.Join(",", methodInfo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            AddLogMercato(modMain.staccaID, String.Format("{0}.{1}({2})", methodInfo.ReflectedType.FullName, methodInfo.Name, String.Join(",", methodInfo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())) & " " & ex.Message, modOpzioni.temaSelezionato.testoLVrosso, False, modOpzioni.BTOptions.Trading.BetTag, "")
         End Try
     End Sub
 
@@ -226,7 +226,7 @@ Partial Public Class clsBTMercato
 
         Catch ex As Exception
             Dim methodInfo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            String.Format("{0}.{1}({2})", methodInfo.ReflectedType.FullName, methodInfo.Name, String.Join(",", methodInfo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            ScriviLogFile("Error", String.Format("{0}.{1}({2})", methodInfo.ReflectedType.FullName, methodInfo.Name, String.Join(",", methodInfo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())) & " " & ex.Message, idMercato)
         End Try
     End Sub
 
