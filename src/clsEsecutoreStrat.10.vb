@@ -234,7 +234,7 @@ Partial Public Class clsEsecutoreStrat
                                 stakeBF = getStakeXResponsabilita(quota, stake) 'Profitto X Responsabilita -> Stake
                             ElseIf parpiazza.stakebanca.profitto1tick Then
                                 'Stake è' il profitto con 1 tick favorevole - Definisci lo stake sulla quota da 1 tick favorevole
-                                stakeBF = getStakeFrom1TickProfit(mk.RigaLadderMax, stake, Side.BACK, quota, 1, False) 'Profitto 1 Tick
+                                stakeBF = getStakeFrom1TickProfit(mk.RigaLadderMax, stake, Side.LAY, quota, 1, False) 'Profitto 1 Tick
                             ElseIf parpiazza.stakebanca.payoutstake Then
                                 'Payout
                                 stakeBF = getStakeFromPayout(stake, quota)
