@@ -261,7 +261,7 @@ Partial Public Class clsEsecutoreStrat
                         If parazione.profittoresponsabilita Then
                             stakeEFF = getStakeXResponsabilita(quota, stake)
                         ElseIf parazione.profitto1tick Then
-                            stakeEFF = getStakeFrom1TickProfit(m_mercato.RigaLadderMax, stake, lato, quota, 1, parazione.tradingSmart)
+                            stakeEFF = getStakeFrom1TickProfit(mercato.RigaLadderMax, stake, lato, quota, 1, parazione.tradingSmart)
                         ElseIf parazione.payoutstake Then
                             stakeEFF = getStakeFromPayout(stake, quota)
                         ElseIf parazione.percsaldo Then
