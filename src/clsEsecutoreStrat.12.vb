@@ -178,7 +178,7 @@ Partial Public Class clsEsecutoreStrat
                                 End If
                                 Dim cash As clCashout = mymarket.DoCashoutSelezSilent(m_mercato.idMercato, Me, m_strategiaMercato.nome, nomeregola, idsel, mypar.tipocashout, mypar.cancellascommesse, mystake, Not mypar.TipoCO_Sel, nomeregola, m_strategiaMercato.id, mypersistence, mypar.idPiazza, mypar.percentualeCO)
                                 If cash IsNot Nothing Then
-                                    sintesi = My.Resources.RisorseBT.CashOutSelezione & " " & mymarket.BTRunner(idsel).selectionNameWH & " "
+                                    sintesi &= My.Resources.RisorseBT.CashOutSelezione & " " & mymarket.BTRunner(idsel).selectionNameWH & " "
                                     If cash.quota > 0 Then
 
                                         sintesi &= cash.stake.ToString & " @ " & cash.quota.ToString("#.##", BTNUMBERFORMAT)
@@ -195,7 +195,7 @@ Partial Public Class clsEsecutoreStrat
                                             sintesi &= My.Resources.RisorseBT.ERR_NoQuotePerPuntare
                                         End If
                                     End If
-
+                                    sintesi &= vbCrLf
                                 End If
                             Next
                             Return True
@@ -267,8 +267,8 @@ Partial Public Class clsEsecutoreStrat
                                 End If
                                 For Each idsel As Integer In myselezione_par
                                     Dim msg As String = ""
-                                    ' The all-markets path passes the normalized percentage, while
-                                    ' the single-market path below passes 1.
+                                    ' The all-markets path passes the normalized percentage, as
+                                    ' does the single-market path below.
                                     If doVoidSelezione_STRAT(idsel, mercato, m_strategiaMercato.nome, nomeregola, mypar.cancellascommesse, mypersistence, msg, mypar.idPiazza, mypar.percentualeCO) = True Then
                                         sintesi &= msg
                                     Else
@@ -318,7 +318,7 @@ Partial Public Class clsEsecutoreStrat
                     Dim b_res As Boolean = True
                     For Each idsel As Integer In myselezione_par
                         Dim msg As String = ""
-                        If doVoidSelezione_STRAT(idsel, mymarket, m_strategiaMercato.nome, nomeregola, mypar.cancellascommesse, mypersistence, msg, mypar.idPiazza, 1) = True Then
+                        If doVoidSelezione_STRAT(idsel, mymarket, m_strategiaMercato.nome, nomeregola, mypar.cancellascommesse, mypersistence, msg, mypar.idPiazza, mypar.percentualeCO) = True Then
                             sintesi &= msg
                         Else
                             b_res = False
