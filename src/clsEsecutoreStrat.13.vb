@@ -65,6 +65,7 @@ Partial Public Class clsEsecutoreStrat
                     Return False
                 End If
                 Dim nVerificaRunner As Boolean = False
+                Dim nTrovatoVM As Boolean = False
                 If par.sceltaSelezione = modStrategie.STRTG_tipoSelezione.Qualsiasi_VM Then
                     m_strategiaMercato.ResetDicIDSel(par.NomeVMIdSel)
                 End If
@@ -75,18 +76,25 @@ Partial Public Class clsEsecutoreStrat
                         sv = mercatoBT.BTRunner(i).Runner_Stored_Values.Find(Function(x) (x.nome = par.nome))
                         ' Runners without this stored value are skipped and do not fail the check.
                         If sv IsNot Nothing Then
+                            nTrovatoVM = True
                             Dim sint As String = ""
                             If Cond_ValoreMemorizzatoSV(mercatoBT, sv, par, sint) Then
                                 sintesi &= sint
                                 nVerificaRunner = True
+                                If par.sceltaSelezione = modStrategie.STRTG_tipoSelezione.Qualsiasi_VM AndAlso par.NomeVMIdSel.Trim.Length > 0 Then
+                                    m_strategiaMercato.AddIDSelToDic(par.NomeVMIdSel, i)
+                                End If
                             End If
                         End If
                     End If
                 Next
-                ' This branch is taken both when no runner holds the value and when no runner
-                ' satisfies it. Both cases log the same message and stop the rule.
+                If par.sceltaSelezione = modStrategie.STRTG_tipoSelezione.Qualsiasi_VM Then RaiseEvent VariatoIDSEL_STRAT(Me)
+                ' When no runner holds the value the message is logged and the rule stops. When
+                ' the value exists but no runner satisfies it, the check simply fails.
                 If nVerificaRunner Then
                     Return True
+                ElseIf nTrovatoVM Then
+                    Return False
                 Else
                     addLogStrategia(My.Resources.RisorseBT.MSGERR_ValoreMemorizzato_NomeNonT, nomeregola)
                     stopparegola = True
