@@ -142,7 +142,7 @@ Partial Public Class clsEsecutoreStrat
             For i = 1 To m.numero_runners
                 If pc.sceltaSelezione = modStrategie.STRTG_tipoSelezione.Qualsiasi_VM Or sels.Contains(i) Then
                     valscambiato = m.BTRunner(i).CASHOUTDISPONIBILE.valoreCashOut
-                    sintesi = My.Resources.RisorseBT.CashOutSelezione
+                    If Not ritorno Then sintesi = My.Resources.RisorseBT.CashOutSelezione
 
                     valscambiato = Cond_CashoutDisponibileModValore(pc, valscambiato, m, datoaggiuntivo, valprevisto)
                     Select Case pc.operatore
@@ -271,7 +271,7 @@ Partial Public Class clsEsecutoreStrat
                     ' RiferimentoInt 0 compares the last traded amount, any other value the actual
                     ' traded amount.
                     If pc.RiferimentoInt = 0 Then
-                        sintesi = My.Resources.RisorseBT.TipoValore_UVS
+                        If Not ritorno Then sintesi = My.Resources.RisorseBT.TipoValore_UVS
                         If sidesdastudiare Then
                             valscambiato = m.BTRunner(i).LastTradedAmount
                         Else
@@ -279,7 +279,7 @@ Partial Public Class clsEsecutoreStrat
                         End If
 
                     Else
-                        sintesi = My.Resources.RisorseBT.TipoValore_VSA
+                        If Not ritorno Then sintesi = My.Resources.RisorseBT.TipoValore_VSA
                         If sidesdastudiare Then
                             valscambiato = m.BTRunner(i).ActualTradedAmount
                         Else
@@ -340,7 +340,7 @@ Partial Public Class clsEsecutoreStrat
             Dim datainizio As Date
             If pc.oggi = True Then
                 datainizio = DateSerial(Now.Year, Now.Month, Now.Day)
-                datainizio = datainizio.ToLocalTime
+                datainizio = DateTime.SpecifyKind(datainizio, DateTimeKind.Local)
             ElseIf pc.minuti Then
                 datainizio = Now.ToLocalTime.AddMinutes(-pc.NroUltimeOre)
             Else
