@@ -230,7 +230,7 @@ Partial Public Class clsEsecutoreStrat
                     quotanewrow = quotanewrow - avm.deltaticks
                     ' The shifted row must lie between 0 and the top ladder row, otherwise the
                     ' price becomes 0 and the rule stops.
-                    If quotanewrow >= 0 And quotanewrow <= m_mercato.RigaLadderMax Then
+                    If quotanewrow >= 0 And quotanewrow <= mercatoaz.RigaLadderMax Then
                         qDutch = modLadder.getQuotaRiga(quotanewrow, lad)
                     Else
                         qDutch = 0
