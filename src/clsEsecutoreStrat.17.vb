@@ -117,7 +117,7 @@ Partial Public Class clsEsecutoreStrat
 
                                 ' If the shifted row falls outside 0 to RigaLadderMax, the bound
                                 ' becomes 0 instead of being clamped to the ladder edge.
-                                If r >= 0 And r <= m_mercato.RigaLadderMax Then
+                                If r >= 0 And r <= mercatoCalcQuote.RigaLadderMax Then
                                     quota_min = modLadder.getQuotaRiga(r, mercatoCalcQuote.RigaLadderMax = 349)
                                 Else
                                     quota_min = 0
@@ -223,10 +223,10 @@ Partial Public Class clsEsecutoreStrat
 
                                 r -= par.deltaticks_2
 
-                                ' The row bound is read from m_mercato, while the conversion uses
-                                ' mercatoCalcQuote's ladder. A row outside the range sets
+                                ' The row bound and the conversion both use mercatoCalcQuote's
+                                ' ladder. A row outside the range sets
                                 ' quota_max to 0.
-                                If r >= 0 And r <= m_mercato.RigaLadderMax Then
+                                If r >= 0 And r <= mercatoCalcQuote.RigaLadderMax Then
                                     quota_max = modLadder.getQuotaRiga(r, mercatoCalcQuote.RigaLadderMax = 349)
                                 Else
                                     quota_max = 0
