@@ -297,7 +297,7 @@ Partial Public Class clsEsecutoreStrat
                                                                            (o.nome = m_SV.nomeValore))
                         Else
                             'MemAPPLICAZIONE e su Mercato è la stessa cosa.
-                            m_sv_cont = m_mercato.MarketStoredValues.Find(Function(o As modStrategie.clBT_StoredValue) _
+                            m_sv_cont = m_mkt.MarketStoredValues.Find(Function(o As modStrategie.clBT_StoredValue) _
                                                                         (o.nome = m_SV.nomeValore))
                         End If
                         Dim m_nuovoValore As Integer
@@ -737,10 +737,10 @@ Partial Public Class clsEsecutoreStrat
                                 Dim m_somma As Decimal = 0
                                 'prima la trasformo in array
                                 If ModoSIMULAZIONE Then
-                                    m_Ordini = m_mercato.BTRunner(i).OrdiniSIMULAZIONE.FindAll(Function(o As BookOrder) _
+                                    m_Ordini = m_mkt.BTRunner(i).OrdiniSIMULAZIONE.FindAll(Function(o As BookOrder) _
                                                                                                            (o.side = ModApiBetfair.Side.BACK))
                                 Else
-                                    m_Ordini = m_mercato.btMarketbook.runners(m_mercato.BTRunner(i).idB0SuMarketBook).orders.FindAll(Function(o As BookOrder) _
+                                    m_Ordini = m_mkt.btMarketbook.runners(m_mkt.BTRunner(i).idB0SuMarketBook).orders.FindAll(Function(o As BookOrder) _
                                                                                                                         (o.side = ModApiBetfair.Side.BACK))
 
                                 End If
@@ -759,10 +759,10 @@ Partial Public Class clsEsecutoreStrat
                                 Dim m_somma As Decimal = 0
                                 'prima la trasformo in array
                                 If ModoSIMULAZIONE Then
-                                    m_Ordini = m_mercato.BTRunner(i).OrdiniSIMULAZIONE.FindAll(Function(o As BookOrder) _
+                                    m_Ordini = m_mkt.BTRunner(i).OrdiniSIMULAZIONE.FindAll(Function(o As BookOrder) _
                                                                                                            (o.side = ModApiBetfair.Side.LAY))
                                 Else
-                                    m_Ordini = m_mercato.btMarketbook.runners(m_mercato.BTRunner(i).idB0SuMarketBook).orders.FindAll(Function(o As BookOrder) _
+                                    m_Ordini = m_mkt.btMarketbook.runners(m_mkt.BTRunner(i).idB0SuMarketBook).orders.FindAll(Function(o As BookOrder) _
                                                                                                                         (o.side = ModApiBetfair.Side.LAY))
 
                                 End If
