@@ -179,7 +179,7 @@ Partial Public Class clsEsecutoreStrat
                         Next
                     Next
                     'continua solo in mercato 
-                    If BTMercatiMonitorConta() + nuoviMercatiDaMonitorare >= BTOptions.Generale.NMAXmktMonitor Then
+                    If BTMercatiMonitorConta() + nuoviMercatiDaMonitorare > BTOptions.Generale.NMAXmktMonitor Then
                         If BTOptions.Generale.AutomazioneMessaggiErrore Then MessaggioErroreTemporizzato(String.Format(My.Resources.RisorseBT.Monitor_Numero_Warning_Strategia, nuoviMercatiDaMonitorare.ToString, BTOptions.Generale.NMAXmktMonitor.ToString) & vbCrLf & My.Resources.RisorseBT.Applic_Strategia_Annullata, 300, 5000, 10000, -1, -1, False)
                         Exit Property
                     End If
@@ -235,7 +235,8 @@ Partial Public Class clsEsecutoreStrat
                 End If
 
             Catch ex As Exception
-                String.Format("{0}.{1}({2})", System.Reflection.MethodInfo.GetCurrentMethod.ReflectedType.FullName, System.Reflection.MethodInfo.GetCurrentMethod.Name, String.Join(",", System.Reflection.MethodInfo.GetCurrentMethod.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray))
+                ScriviLogFile("Automation", "Slot " & indiceEsecutore1to5.ToString & " | " & String.Format("{0}.{1}({2})", System.Reflection.MethodInfo.GetCurrentMethod.ReflectedType.FullName, System.Reflection.MethodInfo.GetCurrentMethod.Name, String.Join(",", System.Reflection.MethodInfo.GetCurrentMethod.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray)) & " | " & ex.Message, m_mercato.idMercato)
+                MessaggioErroreTemporizzato("Slot " & indiceEsecutore1to5.ToString & " | " & ex.Message & vbCrLf & My.Resources.RisorseBT.Applic_Strategia_Annullata, 400, 200, 5000, -1, -1, False)
             End Try
         End Set
     End Property
