@@ -354,6 +354,9 @@ Partial Public Class clsEsecutoreStrat
                         End If
                     Else
                         If statoSelezione = par.statoselezione Then
+                            If par.ParametriSel.NomeVMIDsel.Trim.Length > 0 Then
+                                m_strategiaMercato.AddIDSelToDic(par.ParametriSel.NomeVMIDsel, ID)
+                            End If
                             trovatacondizione = True
                         End If
                     End If
