@@ -247,6 +247,9 @@ Partial Public Class clsEsecutoreStrat
                         End If
                     End If
                 Next
+                If ParCond.sceltaSelezione = STRTG_tipoSelezione.Qualsiasi_VM Then
+                    RaiseEvent VariatoIDSEL_STRAT(Me)
+                End If
                 Return Esito
             End If
         Catch ex As Exception
