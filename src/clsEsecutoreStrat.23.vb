@@ -290,7 +290,7 @@ Partial Public Class clsEsecutoreStrat
                         RigaLadderSel = btmercato.getBestRowAvToBack(numsel, True)
                         ' Starting above the last ladder row means any order's row is lower. The
                         ' lowest row among the lay orders is kept.
-                        RigaPIU = m_mercato.RigaLadderMax + 1
+                        RigaPIU = btmercato.RigaLadderMax + 1
 
                         Dim lo As List(Of BookOrder)
                         If ModoSIMULAZIONE Then
@@ -537,7 +537,7 @@ Partial Public Class clsEsecutoreStrat
 
             ElseIf m_mercato.idSport = "2" Then
                 ' Only the first selection is checked, together with the market's runner count.
-                Return ErisultatoTennisImpossibile(resTB, m_mercato.btMarketcatalogue.description.marketType, IDselezione(0), m_mercato.numero_runners)
+                Return ErisultatoTennisImpossibile(resTB, btmercato.btMarketcatalogue.description.marketType, IDselezione(0), btmercato.numero_runners)
             End If
 
 
