@@ -293,6 +293,10 @@ Partial Public Class clsEsecutoreStrat
             Dim tempo As TimeSpan
             ' A suspended market counts as zero time since reopening. Greater-than checks then
             ' fail, while less-than checks pass for any positive deltat.
+            If obj.btMarketbook Is Nothing Then
+                sintesi = My.Resources.RisorseBT.CONDIZIONE_TempoNonSospesoMKT & ": " & My.Resources.RisorseBT.Book_non_disponibile
+                Return False
+            End If
             If obj.btMarketbook.status = MarketStatus.SUSPENDED Then
                 tempo = TimeSpan.FromSeconds(0)
             Else
