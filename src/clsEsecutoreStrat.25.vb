@@ -489,6 +489,8 @@ Partial Public Class clsEsecutoreStrat
                                                         ' is set.
                                                         Conta = Convert.ToSingle(Conta) + ord.sizeMatched
 
+                                                    ElseIf tipocalcolo = 2 Then
+                                                        Conta = Convert.ToSingle(Conta) + ord.sizeRemaining
                                                     Else
                                                         Conta = Conta + 1
                                                     End If
@@ -504,6 +506,8 @@ Partial Public Class clsEsecutoreStrat
                                                     If contanonabb Then
                                                         If tipocalcolo = 2 Then
                                                             Conta = Convert.ToSingle(Conta) + ord.sizeRemaining
+                                                        ElseIf tipocalcolo = 1 Then
+                                                            Conta = Convert.ToSingle(Conta) + ord.sizeMatched
                                                         Else
                                                             Conta = Conta + 1
                                                         End If
