@@ -155,9 +155,8 @@ Partial Public Class clsEsecutoreStrat
 
                 Case modStrategie.STRTG_tipoSelezione.SelezioneApplStratPredef
                     Dim seldaivo1 As Integer = mercatoricerca.getiBTRDaIdeHandicap(m_strategiaMercato.ESEC_StartSelectionId, Convert.ToDouble(m_strategiaMercato.ESEC_StartSelectionHandicap))
-                    ' The index is added even when it is not positive, but True is returned only
-                    ' for a positive index.
-                    listaidsel.Add(seldaivo1)
+                    ' The index is added and True is returned only for a positive index.
+                    If seldaivo1 > 0 Then listaidsel.Add(seldaivo1)
                     Return seldaivo1 > 0
 
 
