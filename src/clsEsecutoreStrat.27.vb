@@ -357,6 +357,7 @@ Partial Public Class clsEsecutoreStrat
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
             Dim firma As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(firma & ": " & ex.ToString())
             ' Any exception during the lookup is reported as "not found".
             Return False
         End Try
