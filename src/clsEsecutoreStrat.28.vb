@@ -99,7 +99,7 @@ Partial Public Class clsEsecutoreStrat
                             ' Subtracting deltaticks moves toward lower row indexes. A result
                             ' outside 0..RigaLadderMax gives 0 instead of a clamped value.
                             idxriga = idxriga - par.deltaticks_1
-                            If idxriga >= 0 And idxriga <= m_mercato.RigaLadderMax Then
+                            If idxriga >= 0 And idxriga <= mercatoCalcQuote.RigaLadderMax Then
                                 quota_min = getQuotaRiga(idxriga, mercatoCalcQuote.RigaLadderMax = 349I)
                             Else
                                 quota_min = 0
@@ -181,7 +181,7 @@ Partial Public Class clsEsecutoreStrat
                             idxriga = idxriga - par.deltaticks_2
                             ' The same row-bound and zero-on-overflow rule as for quota_min
                             ' applies here.
-                            If idxriga >= 0 And idxriga <= m_mercato.RigaLadderMax Then
+                            If idxriga >= 0 And idxriga <= mercatoCalcQuote.RigaLadderMax Then
                                 quota_max = getQuotaRiga(idxriga, mercatoCalcQuote.RigaLadderMax = 349I)
                             Else
                                 quota_max = 0
