@@ -82,11 +82,11 @@ Partial Public Class clsEsecutoreStrat
                 ' the Telegram id and %2 the encoded message.
                 Dim url As String = AESD(IIf(MODOXTRADER, "RzdrIM/CSfbqihtGYc9Z5G==V+sW3rRZq63RkB5JDxfEukEvyU+vIzHwQZsBuuHJkFQlfhqQiIhgenRjZuzJ5LQTr2UcPSwu7jL9flCil3vC9weXA0jUiOyPxLYy5JS7zaIhcBPBKvKBgKcYIxxK05uStqKAncQqTtny7Kv9lk+fFl==", "85QuRkRBeut1C1PbrIZw2j==5kQL2WmgZKUZRWcUlWDlhW8vncBbNtlFnlOv1J9fTSydZI7dH1EZkUIiRiFIonXOB/QmmhuuMKFnoXHXMNVV6FfMdVBETeHKLXFkl3iySEsQarUW6FQsUiVNTA9wh3zQ6Rm1sGI4mKdxhNEdJMldwX=="), API_KEY).Replace("%1", BTOptions.Generale.idTelegram).Replace("%2", MSG)
 
-                Dim curr_client As New HttpClient With {.Timeout = TimeSpan.FromSeconds(12)}
-                ' Blocks the calling thread until the reply or the 12 second timeout; a timeout or
-                ' HTTP error raises and stops the rule. The reply body is not inspected.
-                Dim res As String = curr_client.GetStringAsync(url).Result
-                curr_client.Dispose()
+                Using curr_client As New HttpClient With {.Timeout = TimeSpan.FromSeconds(12)}
+                    ' Blocks the calling thread until the reply or the 12 second timeout; a timeout or
+                    ' HTTP error raises and stops the rule. The reply body is not inspected.
+                    Dim res As String = curr_client.GetStringAsync(url).Result
+                End Using
 
                 sintesiazione = My.Resources.RisorseBT.Messaggio_Telegram_Inviato
                 Return True
@@ -118,7 +118,7 @@ Partial Public Class clsEsecutoreStrat
             End If
 
             Dim PAR As modStrategie.clPA_Email = az.ParametriAz
-            Dim mailMsg As MimeMessage = New MimeMessage()
+            Using mailMsg As MimeMessage = New MimeMessage()
 
             '   imposta mittente e destinatario
             mailMsg.From.Add(New MailboxAddress(PAR.fromName, PAR.fromAddress))
@@ -134,7 +134,7 @@ Partial Public Class clsEsecutoreStrat
             mailMsg.Body = New TextPart(MimeKit.Text.TextFormat.Plain) With {.Text = msg}
 
             '   connect to the SMTP server and send message
-            Dim smtp As SmtpClient = New SmtpClient()
+            Using smtp As SmtpClient = New SmtpClient()
             ' SslOnConnect expects TLS from the first byte; None sends without any encryption or
             ' STARTTLS.
             If PAR.useSSLTLS Then
@@ -147,8 +147,8 @@ Partial Public Class clsEsecutoreStrat
             smtp.Send(mailMsg)
             smtp.Disconnect(True)
 
-            smtp.Dispose()
-            mailMsg.Dispose()
+            End Using
+            End Using
             '   --------------------
             sintesiazione = String.Format(My.Resources.RisorseBT.Email_Inviata_A, PAR.toAddress)
             Return True
@@ -374,6 +374,7 @@ Partial Public Class clsEsecutoreStrat
 
             Next
 
+            Return True
         End If
 
     End Function
