@@ -98,7 +98,7 @@ Partial Public Class clsEsecutoreStrat
                                 oldriga -= par.deltaticks_1
                                 ' A row outside the ladder sets the bound to 0 rather than
                                 ' clamping it to the last valid row.
-                                If oldriga >= 0 And oldriga <= m_mercato.RigaLadderMax Then
+                                If oldriga >= 0 And oldriga <= mercatoCalcQuote.RigaLadderMax Then
                                     quota_min = getQuotaRiga(oldriga, mercatoCalcQuote.RigaLadderMax = 349)
                                 Else
                                     quota_min = 0
@@ -185,9 +185,9 @@ Partial Public Class clsEsecutoreStrat
                                 Dim oldriga As Long
                                 oldriga = getRigaQuota(quota_max, mercatoCalcQuote.RigaLadderMax = 349)
                                 oldriga -= par.deltaticks_2
-                                ' The bounds check uses m_mercato's ladder size, while the
-                                ' conversion uses mercatoCalcQuote's ladder.
-                                If oldriga >= 0 And oldriga <= m_mercato.RigaLadderMax Then
+                                ' The bounds check and the conversion both use
+                                ' mercatoCalcQuote's ladder.
+                                If oldriga >= 0 And oldriga <= mercatoCalcQuote.RigaLadderMax Then
                                     quota_max = getQuotaRiga(oldriga, mercatoCalcQuote.RigaLadderMax = 349)
                                 Else
                                     quota_max = 0
