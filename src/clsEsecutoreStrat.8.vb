@@ -126,7 +126,7 @@ Partial Public Class clsEsecutoreStrat
                                 Else
 
                                     'loop su selezioni cancellazione SCOMMESSE
-                                    Dim msgOK As Boolean
+                                    Dim msgOK As Boolean = False
                                     For Each selId In listaSELidMkt
 
                                         AzioneCancellaScommessaGetQuote(par, mymkt, selId, Qcanc, QcancMAX)
@@ -160,7 +160,6 @@ Partial Public Class clsEsecutoreStrat
                                             If Not msgOK Then sintesi = sintesi & RisorseBT.STRTG_AZ_Canc_Tipo_SL_Trade & " "
                                         End If
 
-                                        mainesito = True
                                         msgOK = True
                                     Next
 
@@ -178,7 +177,7 @@ Partial Public Class clsEsecutoreStrat
                                         sintesi = sintesi & mymkt.BTRunner(selId).selectionNameWH & ", "
                                     Next
 
-                                    sintesi = sintesi.TrimEnd(",")
+                                    sintesi = sintesi.TrimEnd(" "c, ","c)
                                 End If
                             End If
                         End If
@@ -295,7 +294,7 @@ Partial Public Class clsEsecutoreStrat
                 'cancella Scommesse NON ABB
                 If par.tipoNonAbb Or Not (par.tipoNonAbb Or par.tipoScCond Or par.tipoPending Or par.tipoStopLoss) Then
                     mercato.GestisciCancellaScommesse(selId, par.lato, Qcanc, QcancMAX, CType(par.SottoTipoNonAbb, STRTG_SottoTipoScNonAbb), idPiazza_param)
-                    sintesi = sintesi & RisorseBT.STRTG_AZ_Canc_Tipo_NonAbb & " "
+                    If Not prevSelId Then sintesi = sintesi & RisorseBT.STRTG_AZ_Canc_Tipo_NonAbb & " "
                 End If
 
                 'cancella Ordini CHIUSURA PENDING
@@ -333,7 +332,7 @@ Partial Public Class clsEsecutoreStrat
                 sintesi = sintesi & mercato.BTRunner(selId).selectionNameWH & ", "
             Next
 
-            sintesi = sintesi.TrimEnd(",")
+            sintesi = sintesi.TrimEnd(" "c, ","c)
             Return True
         Catch ex As Exception
             ' Any exception stops the rule, and its message becomes the summary.
@@ -432,6 +431,7 @@ Partial Public Class clsEsecutoreStrat
 
                 End If
             Next
+            Return True
 
         Catch ex As Exception
             sintesi = ex.Message
