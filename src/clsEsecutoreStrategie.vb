@@ -68,7 +68,7 @@ Partial Public Class clsEsecutoreStrat
                     ' Second-half goals are the current total minus the first-half total. For
                     ' example, a current 3-1 with 1-0 at half time gives 4 - 1 = 3. Before
                     ' tempopartita 2 no second-half goals can exist, so the count is 0.
-                    If resbf.GoalF1T_A > -1 And resbf.GoalF1T_H > -1 Then
+                    If resbf.GoalF1T_A > -1 And resbf.GoalF1T_H > -1 And resbf.GoalAtt_H > -1 And resbf.GoalAtt_A > -1 Then
                         goltotpart = resbf.GoalAtt_H + resbf.GoalAtt_A - resbf.GoalF1T_H - resbf.GoalF1T_A
                     Else
                         sintesi = My.Resources.RisorseBT.CONDIZIONE_NumeroGoalsPartita & ": " & My.Resources.RisorseBT.Dato_Non_Disponibile
