@@ -207,13 +207,16 @@ Partial Public Class clsEsecutoreStrat
                                                     esitoAzione = Azione_ApriFinestraMercato(azione, segnaleAnnullato, eMessage)
                                                 Case modStrategie.STRTG_tipoAzione.ArrestaStrategia
                                                     Dim arrestareStrategia As Boolean
+                                                    Dim strategiaCiclo As clStrategia = m_strategiaMercato
                                                     esitoAzione = Azione_ArrestaStrategia(azione, segnaleAnnullato, arrestareStrategia, eMessage)
                                                     If arrestareStrategia = True Then
                                                         StatoStrategia = False
-                                                        ' Exit Sub leaves at once, so later actions and
-                                                        ' rules, the grid update, the batched bet placement,
-                                                        ' the pending resets and the favourites refresh are
-                                                        ' all skipped for this cycle.
+                                                        ' Bets already queued in this cycle are still sent, with
+                                                        ' the strategy read before the stop could remove it.
+                                                        ' Exit Sub then leaves at once, so later actions and
+                                                        ' rules, the grid update, the pending resets and the
+                                                        ' favourites refresh are all skipped for this cycle.
+                                                        If listaPiazzaScCiclo.Count > 0 Then m_mercato.API_PiazzaScommessaMultiCaller(m_mercato.idMercato, indiceEsecutore1to5, strategiaCiclo.id, "", strategiaCiclo.nome, "", New List(Of ParametriPiazzaOrdine)(listaPiazzaScCiclo))
                                                         Exit Sub
                                                     End If
                                                 Case modStrategie.STRTG_tipoAzione.MemorizzaValore
@@ -300,9 +303,11 @@ Partial Public Class clsEsecutoreStrat
                                                     esitoAzione = Azione_ApriFinestraMercato(azione, segnaleAnnullato, eMessage)
                                                 Case modStrategie.STRTG_tipoAzione.ArrestaStrategia
                                                     Dim arrestareStrategia As Boolean
+                                                    Dim strategiaCiclo As clStrategia = m_strategiaMercato
                                                     esitoAzione = Azione_ArrestaStrategia(azione, segnaleAnnullato, arrestareStrategia, eMessage)
                                                     If arrestareStrategia = True Then
                                                         StatoStrategia = False
+                                                        If listaPiazzaScCiclo.Count > 0 Then m_mercato.API_PiazzaScommessaMultiCaller(m_mercato.idMercato, indiceEsecutore1to5, strategiaCiclo.id, "", strategiaCiclo.nome, "", New List(Of ParametriPiazzaOrdine)(listaPiazzaScCiclo))
                                                         Exit Sub
                                                     End If
                                                 Case modStrategie.STRTG_tipoAzione.MemorizzaValore
@@ -454,7 +459,7 @@ Partial Public Class clsEsecutoreStrat
 
         Catch ex As Exception
             Dim currentMethod = MethodBase.GetCurrentMethod
-            Call String.Format("{0}.{1}({2})", currentMethod.ReflectedType.FullName, currentMethod.Name, String.Join(",", currentMethod.GetParameters.Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray))
+            addLogStrategia(String.Format("{0}.{1}({2})", currentMethod.ReflectedType.FullName, currentMethod.Name, String.Join(",", currentMethod.GetParameters.Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray)) & ": " & ex.Message, "")
         End Try
 
     End Sub
