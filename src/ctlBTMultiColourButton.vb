@@ -88,12 +88,17 @@ Public Class ctlBTMultiColourButton
             ' Width-1 and Height-1 keep the right and bottom border lines inside the client area.
             Dim r As Rectangle = New Rectangle(0, 0, Me.Width - 1, Me.Height - 1)
 
-            pe.Graphics.DrawRectangle(New Pen(Me.FlatAppearance.BorderColor), r)
+            Using borderPen As New Pen(Me.FlatAppearance.BorderColor)
+                pe.Graphics.DrawRectangle(borderPen, r)
+            End Using
             If m_valore2attivo Then
                 Dim s1 As String = m_valore1.ToString("C2", BTNUMBERFORMAT)
                 Dim s2 As String = m_valore2.ToString("C2", BTNUMBERFORMAT)
 
-                Dim measure1 As Size = TextRenderer.MeasureText(s1 & separatore & s2, New Font(Me.Font, FontStyle.Bold))
+                Dim measure1 As Size
+                Using boldFont As New Font(Me.Font, FontStyle.Bold)
+                    measure1 = TextRenderer.MeasureText(s1 & separatore & s2, boldFont)
+                End Using
                 ' The width is measured with the bold font plus 10 px of padding. Changing Width
                 ' here resizes the control during its own paint.
                 Me.Width = measure1.Width + 10
@@ -106,7 +111,10 @@ Public Class ctlBTMultiColourButton
 
                 stringFormat1.SetMeasurableCharacterRanges(cr)
 
-                Dim rg1() As Region = pe.Graphics.MeasureCharacterRanges(s1 & separatore & s2, New Font(Me.Font, FontStyle.Bold), New RectangleF(0, 0, Me.Width, Me.Height), stringFormat1)
+                Dim rg1() As Region
+                Using boldFont As New Font(Me.Font, FontStyle.Bold)
+                    rg1 = pe.Graphics.MeasureCharacterRanges(s1 & separatore & s2, boldFont, New RectangleF(0, 0, Me.Width, Me.Height), stringFormat1)
+                End Using
 
                 Dim rectF1 As RectangleF = rg1(0).GetBounds(pe.Graphics)
                 ' The extra 6 px stops each separately drawn segment from being clipped at its
@@ -117,7 +125,9 @@ Public Class ctlBTMultiColourButton
                 Dim rectF2 As RectangleF = rg1(1).GetBounds(pe.Graphics)
                 rectF2.Width += 6
 
-                pe.Graphics.DrawString(separatore, Me.Font, New SolidBrush(Me.ForeColor), rectF2, stringFormat1)
+                Using sepBrush As New SolidBrush(Me.ForeColor)
+                    pe.Graphics.DrawString(separatore, Me.Font, sepBrush, rectF2, stringFormat1)
+                End Using
 
                 Dim rectF3 As RectangleF = rg1(2).GetBounds(pe.Graphics)
                 rectF3.Width += 6
@@ -129,9 +139,11 @@ Public Class ctlBTMultiColourButton
                 ' Without a number format, nothing is drawn and the width stays as it was.
                 If BTNUMBERFORMAT IsNot Nothing Then
                     s1 = m_valore1.ToString("C2", BTNUMBERFORMAT)
-                    Dim measure1 As Size = TextRenderer.MeasureText(s1, New Font(Me.Font, FontStyle.Bold))
-                    Me.Width = measure1.Width + 15
-                    pe.Graphics.DrawString(s1, New Font(Me.Font, FontStyle.Bold), getBrushFromDecimal(m_valore1, False), Me.ClientRectangle, stringFormat1)
+                    Using boldFont As New Font(Me.Font, FontStyle.Bold)
+                        Dim measure1 As Size = TextRenderer.MeasureText(s1, boldFont)
+                        Me.Width = measure1.Width + 15
+                        pe.Graphics.DrawString(s1, boldFont, getBrushFromDecimal(m_valore1, False), Me.ClientRectangle, stringFormat1)
+                    End Using
                 End If
 
             End If
