@@ -264,6 +264,7 @@ Partial Public Class ctlMarketGrid
         Catch ex As Exception
             Dim metodo As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod()
             String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(p) String.Format("{0} {1}", p.ParameterType, p.Name)).ToArray()))
+            LogError(ex, metodo)
         End Try
     End Sub
 
@@ -302,7 +303,7 @@ Partial Public Class ctlMarketGrid
         m_font9Bold = New Font("Segoe UI", 9, FontStyle.Bold, GraphicsUnit.Point)
         m_font9 = New Font("Segoe UI", 9, FontStyle.Regular, GraphicsUnit.Point)
         m_pennaBlueSp2 = New Pen(Brushes.Blue) With {.Width = 2}
-        m_pennaevid = New Pen(Brushes.Blue) With {.Width = 2}
+        m_pennaevid = m_pennaBlueSp2
         m_pennaWhiteSp2 = New Pen(Brushes.White) With {.Width = 2}
         m_font7bold = New Font("Segoe UI", 7, FontStyle.Bold, GraphicsUnit.Point)
     End Sub
