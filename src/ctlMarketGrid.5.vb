@@ -278,7 +278,7 @@ Partial Public Class ctlMarketGrid
                                 ' seconds. For example, temposec 30 placed 12 seconds ago shows
                                 ' 18.
                                 Dim stc As ScommessaTemporizzata = ScommesseTemporizzate.Find(Function(s) s.idmercato = m_mercato_book.btMarketbook.marketId And s.indicerunner_iBTR1 = idB0 And s.idscommessa = CStr(.Value))
-                                If stc IsNot Nothing Then e.Graphics.DrawString((stc.temposec - CInt((Now - stc.tempopiazz).TotalSeconds)).ToString, m_font9, BRUSHTESTOSCOMM, re, GLOB_sf_bassodx)
+                                If stc IsNot Nothing Then e.Graphics.DrawString(Math.Max(0, stc.temposec - CInt((Now - stc.tempopiazz).TotalSeconds)).ToString, m_font9, BRUSHTESTOSCOMM, re, GLOB_sf_bassodx)
 
                                 If m_grid_mousec = e.ColumnIndex And m_grid_mouser = e.RowIndex Then
                                     Dim r2 As Rectangle = r : r2.Inflate(-1, -1)
@@ -323,7 +323,7 @@ Partial Public Class ctlMarketGrid
                             r.X += 30
                             r.Width -= 30
 
-                        ElseIf .idSport = "7" AndAlso .btMarketcatalogue.runners(e.RowIndex).metadata IsNot Nothing AndAlso .btMarketcatalogue.runners(e.RowIndex).metadata.CLOTH_NUMBER <> "" AndAlso .BTRunner(idB0).SCN_Sfondo IsNot Nothing AndAlso .BTRunner(idB0).SCN_Bordo IsNot Nothing Then
+                        ElseIf .idSport = "7" AndAlso .btMarketcatalogue.runners(.BTRunner(idB0).idB0SuMarketCat).metadata IsNot Nothing AndAlso .btMarketcatalogue.runners(.BTRunner(idB0).idB0SuMarketCat).metadata.CLOTH_NUMBER <> "" AndAlso .BTRunner(idB0).SCN_Sfondo IsNot Nothing AndAlso .BTRunner(idB0).SCN_Bordo IsNot Nothing Then
                             Dim r1 As Rectangle = e.CellBounds
                             r1.X = 5
                             r1.Y += CInt((e.CellBounds.Height - 20) / 2)
@@ -331,8 +331,9 @@ Partial Public Class ctlMarketGrid
                             r1.Width = 20
                             e.Graphics.FillRectangle(.BTRunner(idB0).SCN_Sfondo, r1)
                             e.Graphics.DrawRectangle(.BTRunner(idB0).SCN_Bordo, r1)
-                            e.Graphics.DrawString(.btMarketcatalogue.runners(e.RowIndex).metadata.CLOTH_NUMBER, m_font9Bold, IdealTextBrush(.BTRunner(idB0).SCN_Sfondo), r1, GLOB_sf_centrato)
+                            e.Graphics.DrawString(.btMarketcatalogue.runners(.BTRunner(idB0).idB0SuMarketCat).metadata.CLOTH_NUMBER, m_font9Bold, IdealTextBrush(.BTRunner(idB0).SCN_Sfondo), r1, GLOB_sf_centrato)
                             r.X += 30
+                            r.Width -= 30
                         Else
                             Dim r1 As Rectangle = e.CellBounds
                             r1.X = 8
@@ -348,7 +349,9 @@ Partial Public Class ctlMarketGrid
                         End If
 
 
-                        e.Graphics.DrawString(Me.grid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value, m_font9Bold, New SolidBrush(e.CellStyle.ForeColor), r, GLOB_sf_centrosx)
+                        Using brTesto As New SolidBrush(e.CellStyle.ForeColor)
+                            e.Graphics.DrawString(Me.grid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value, m_font9Bold, brTesto, r, GLOB_sf_centrosx)
+                        End Using
 
                         If runstatus = 0 Then
                             Dim rq As Rectangle = r
@@ -368,7 +371,9 @@ Partial Public Class ctlMarketGrid
                                 e.Graphics.FillRectangle(Brushes.Yellow, rq)
                                 e.Graphics.DrawString(Quant, m_font9, Brushes.Black, rq, GLOB_sf_centrodx)
                             Else
-                                e.Graphics.DrawString(Quant, m_font9, New SolidBrush(e.CellStyle.ForeColor), rq, GLOB_sf_centrodx)
+                                Using brQuant As New SolidBrush(e.CellStyle.ForeColor)
+                                    e.Graphics.DrawString(Quant, m_font9, brQuant, rq, GLOB_sf_centrodx)
+                                End Using
                             End If
 
                         End If
