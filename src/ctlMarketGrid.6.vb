@@ -21,7 +21,7 @@ Partial Public Class ctlMarketGrid
             Dim ibtr As Integer = grid.Rows(e.RowIndex).Tag
             If e.ColumnIndex = COLONNA_CASHOUT Then
                 'CASHOUT______________________________________________________
-                If m_mercato_book.BTRunner(e.RowIndex + 1).CASHOUTDISPONIBILE IsNot Nothing AndAlso m_mercato_book.BTRunner(e.RowIndex + 1).CASHOUTDISPONIBILE.valoreCashOut <> 0 Then
+                If m_mercato_book.BTRunner(ibtr).CASHOUTDISPONIBILE IsNot Nothing AndAlso m_mercato_book.BTRunner(ibtr).CASHOUTDISPONIBILE.valoreCashOut <> 0 Then
                     m_mercato_book.DoCashoutSelezione(Me.ParentForm, modOpzioni.BTOptions.CashOut.TipoQuotaCashout, ibtr, -1, True, False)
                 End If
             ElseIf e.ColumnIndex = 1 Then
@@ -216,6 +216,7 @@ Partial Public Class ctlMarketGrid
         Catch ex As Exception
             Dim mb As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
             Call String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex)
         End Try
 
     End Sub
@@ -267,15 +268,15 @@ Partial Public Class ctlMarketGrid
                 ' The key is lowercased and checked against entries 1 to 5 of
                 ' GLOB_strategieImmediate to pick the numbered icon. Anything else gets the
                 ' generic icon.
-                If kvp.Key.ToLower = modStrategie.GLOB_strategieImmediate(1) Then
+                If keyfile.ToLower = modStrategie.GLOB_strategieImmediate(1) Then
                     im = My.Resources.RisorseBT._16_strat1
-                ElseIf kvp.Key.ToLower = modStrategie.GLOB_strategieImmediate(2) Then
+                ElseIf keyfile.ToLower = modStrategie.GLOB_strategieImmediate(2) Then
                     im = My.Resources.RisorseBT._16_strat2
-                ElseIf kvp.Key.ToLower = modStrategie.GLOB_strategieImmediate(3) Then
+                ElseIf keyfile.ToLower = modStrategie.GLOB_strategieImmediate(3) Then
                     im = My.Resources.RisorseBT._16_strat3
-                ElseIf kvp.Key.ToLower = modStrategie.GLOB_strategieImmediate(4) Then
+                ElseIf keyfile.ToLower = modStrategie.GLOB_strategieImmediate(4) Then
                     im = My.Resources.RisorseBT._16_strat4
-                ElseIf kvp.Key.ToLower = modStrategie.GLOB_strategieImmediate(5) Then
+                ElseIf keyfile.ToLower = modStrategie.GLOB_strategieImmediate(5) Then
                     im = My.Resources.RisorseBT._16_strat5
                 Else
                     im = My.Resources.RisorseBT._16_automaz
@@ -313,6 +314,7 @@ Partial Public Class ctlMarketGrid
         Catch ex As Exception
             Dim mb As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
             Call String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex)
         End Try
 
     End Sub
@@ -401,6 +403,7 @@ Partial Public Class ctlMarketGrid
         Catch ex As Exception
             Dim mb As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
             Call String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex)
         End Try
     End Sub
 
