@@ -70,7 +70,7 @@ Partial Public Class ctlMarketGrid
                     Task.Run(Sub()
                                  Try
                                      Threading.Thread.Sleep(500)
-                                     m_BlinkaGriglia(iBTr) = False
+                                     If m_BlinkaGrigliaBrush(iBTr) Is brushblink Then m_BlinkaGriglia(iBTr) = False
                                  Catch ex As Exception
                                  End Try
                              End Sub)
