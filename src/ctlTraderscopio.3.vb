@@ -51,13 +51,14 @@ Partial Public Class ctlTraderscopio
         Try
 
 
-            Dim MyFRM As New frmTSMarkers
+            Using MyFRM As New frmTSMarkers
             MyFRM.rbTipoMKTQuesto.Text = Me.m_MarketType
             MyFRM.rbTipoMKTQuesto.Tag = Me.m_MarketType
             ' The chart is repainted only when the markers form is confirmed with OK.
             If MyFRM.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 PicTraderscopio.Invalidate()
             End If
+            End Using
 
         Catch ex As Exception
             ErrorMsg(ex, System.Reflection.MethodBase.GetCurrentMethod)
@@ -117,11 +118,14 @@ Partial Public Class ctlTraderscopio
     Public Sub AggiornaParametriCFG()
         Try
 
+            If m_pennaTSIstVol IsNot Nothing Then m_pennaTSIstVol.Dispose()
             m_pennaTSIstVol = New Pen(BRUSHISTOGRAMMAVOLUMI, 4)
             'pennellino delle migliori quote alla punta
+            If m_pennaTSMIgliorePunta IsNot Nothing Then m_pennaTSMIgliorePunta.Dispose()
             m_pennaTSMIgliorePunta = New Pen(BTOptions.Colori.COLORECELLAMIGLIOREPUNTA)
             m_pennaTSMIgliorePunta.Width = 3
 
+            If m_pennaTSMIglioreBanca IsNot Nothing Then m_pennaTSMIglioreBanca.Dispose()
             m_pennaTSMIglioreBanca = New Pen(BTOptions.Colori.COLORECELLAMIGLIOREBANCA)
             m_pennaTSMIglioreBanca.Width = 3
 
@@ -318,16 +322,6 @@ Partial Public Class ctlTraderscopio
 
             Dim condivo As Integer
 
-            ' A value that is not a number makes CInt throw, and the Catch skips the rest of the
-            ' setup.
-            condivo = CInt(leggiChiaveINI(MKTCONFIGSECTION, "TraderscopeSortCrit", "0"))
-            ' A saved index outside the list falls back to the first sort criterion.
-            If (condivo < CmbOrdinaTS.Items.Count) And (condivo >= 0) Then
-                CmbOrdinaTS.SelectedIndex = condivo
-            Else
-                CmbOrdinaTS.SelectedIndex = 0
-            End If
-
             condivo = CInt(leggiChiaveINI(MKTCONFIGSECTION, "TraderscopeSortMode", "0"))
             If (condivo < CmbCrescDecrescTS.Items.Count) And (condivo >= 0) Then
                 CmbCrescDecrescTS.SelectedIndex = leggiChiaveINI(MKTCONFIGSECTION, "TraderscopeSortMode", "0")
@@ -339,11 +333,11 @@ Partial Public Class ctlTraderscopio
             ' offered only when the first runner carries that metadata.
             If m_btmercato.idSport = "7" Then
                 If (m_MarketType = "OTHER_PLACE") Or (m_MarketType = "WIN") Or (m_MarketType = "EACH_WAY") Then
-                    If m_btmercato.btMarketcatalogue.runners(0).metadata.CLOTH_NUMBER IsNot Nothing Then
+                    If m_btmercato.btMarketcatalogue.runners(0).metadata.CLOTH_NUMBER IsNot Nothing AndAlso Not CmbOrdinaTS.Items.Contains(My.Resources.RisorseBT.Saddle_Cloth_Number) Then
                         CmbOrdinaTS.Items.Add(My.Resources.RisorseBT.Saddle_Cloth_Number)
 
                     End If
-                    If m_btmercato.btMarketcatalogue.runners(0).metadata.STALL_DRAW IsNot Nothing Then
+                    If m_btmercato.btMarketcatalogue.runners(0).metadata.STALL_DRAW IsNot Nothing AndAlso Not CmbOrdinaTS.Items.Contains(My.Resources.RisorseBT.Stall_Number) Then
                         CmbOrdinaTS.Items.Add(My.Resources.RisorseBT.Stall_Number)
                     End If
                 End If
@@ -355,6 +349,16 @@ Partial Public Class ctlTraderscopio
                 TSL_RaceStatus.Visible = False
                 TS_Sep_RaceStatus.Visible = False
 
+            End If
+
+            ' A value that is not a number makes CInt throw, and the Catch skips the rest of the
+            ' setup.
+            condivo = CInt(leggiChiaveINI(MKTCONFIGSECTION, "TraderscopeSortCrit", "0"))
+            ' A saved index outside the list falls back to the first sort criterion.
+            If (condivo < CmbOrdinaTS.Items.Count) And (condivo >= 0) Then
+                CmbOrdinaTS.SelectedIndex = condivo
+            Else
+                CmbOrdinaTS.SelectedIndex = 0
             End If
 
             ' The countdown stays hidden until the first timer tick that is neither a start nor a
