@@ -86,13 +86,13 @@ Partial Public Class ctlTraderscopio
                 Dim id As Integer = m_btmercato.BTRunner(ir).idB0SuMarketBook
 
                 'se il runner è attivo
-                If m_btmercato.btMarketbook.runners(id).status = RunnerStatus.ACTIVE Or m_btmercato.btMarketbook.runners(id).status = RunnerStatus.LOSER Or m_btmercato.btMarketbook.runners(id).status = RunnerStatus.WINNER Then
+                If m_btmercato.btMarketbook.runners(id).status = RunnerStatus.ACTIVE Or m_btmercato.btMarketbook.runners(id).status = RunnerStatus.LOSER Or m_btmercato.btMarketbook.runners(id).status = RunnerStatus.WINNER Or m_btmercato.btMarketbook.runners(id).status = RunnerStatus.PLACED Then
 
                     'evidenzio la riga su cui è posto il mouse
-                    If m_rigamouse_traderscopio = i Then
+                    If m_rigamouse_traderscopio = numerienumericos_traderscopio + 1 Then
                         Dim rectriga_attiva As Rectangle = New Rectangle
                         rectriga_attiva.X = 5
-                        rectriga_attiva.Y = 25 + SPAZIOTITOLO + (i - 1) * m_altezzariga_ts
+                        rectriga_attiva.Y = 25 + SPAZIOTITOLO + numerienumericos_traderscopio * m_altezzariga_ts
                         rectriga_attiva.Width = 215
                         rectriga_attiva.Height = m_altezzariga_ts
                         If GLOB_ISTEMASCURO Then
@@ -140,13 +140,17 @@ Partial Public Class ctlTraderscopio
                             ' LightGray is assigned even though a gradient is painted, so that the
                             ' text colour below is chosen against a grey background.
                             sfondo_quote_brush = Brushes.LightGray
-                            Dim Gradiant_Brush As New LinearGradientBrush(rectselezione, Color.LightGray, Color.WhiteSmoke, LinearGradientMode.Vertical)
-                            e.Graphics.FillRectangle(Gradiant_Brush, rectselezione)
+                            Using Gradiant_Brush As New LinearGradientBrush(rectselezione, Color.LightGray, Color.WhiteSmoke, LinearGradientMode.Vertical)
+                                e.Graphics.FillRectangle(Gradiant_Brush, rectselezione)
+                            End Using
                         Else
                             ' Diagonal gradient from the brush's colour to a 70% lightened version
                             ' of it.
-                            Dim Gradiant_Brush As New LinearGradientBrush(rectselezione, New Pen(sfondo_quote_brush).Color, ControlPaint.Light(New Pen(sfondo_quote_brush).Color, 0.7), LinearGradientMode.ForwardDiagonal)
-                            e.Graphics.FillRectangle(Gradiant_Brush, rectselezione)
+                            Using penna_colore As New Pen(sfondo_quote_brush)
+                                Using Gradiant_Brush As New LinearGradientBrush(rectselezione, penna_colore.Color, ControlPaint.Light(penna_colore.Color, 0.7), LinearGradientMode.ForwardDiagonal)
+                                    e.Graphics.FillRectangle(Gradiant_Brush, rectselezione)
+                                End Using
+                            End Using
                         End If
 
                         If m_btmercato.BTRunner(ir).SCN_Bordo Is Nothing Then
@@ -384,7 +388,7 @@ Partial Public Class ctlTraderscopio
                     'quote
                     rectselezione.X = 225
                     rectselezione.Width = lcol3
-                    If m_rigamouse_traderscopio = i And m_zonatrading Then
+                    If m_rigamouse_traderscopio = numerienumericos_traderscopio And m_zonatrading Then
                         e.Graphics.DrawLine(m_penna_quote_traderscopio_sel, _
                                             New Point(rectselezione.X, rectselezione.Y + CInt(rectselezione.Height / 2)), _
                                             New Point(rectselezione.X + rectselezione.Width, rectselezione.Y + CInt(rectselezione.Height / 2)))
@@ -525,7 +529,9 @@ Partial Public Class ctlTraderscopio
                             Dim y1_mrk As Integer = 25 + SPAZIOTITOLO
                             Dim y2_mrk As Integer = 5 + m_altezzariga_ts * m_numero_runners_AWLP + 20 + SPAZIOTITOLO
 
-                            e.Graphics.DrawLine(New Pen(New SolidBrush(mrk.colore), 2), x_mrk, y1_mrk, x_mrk, y2_mrk)
+                            Using brush_mrk As New SolidBrush(mrk.colore), penna_mrk As New Pen(brush_mrk, 2)
+                                e.Graphics.DrawLine(penna_mrk, x_mrk, y1_mrk, x_mrk, y2_mrk)
+                            End Using
                         Next
 
                     End If
@@ -588,7 +594,7 @@ Partial Public Class ctlTraderscopio
                         rectrisultato.X = 225 + lcol3 + 5 + SPAZIOVOLUME + SPAZIOSEGNALI
                         rectrisultato.Width = SPAZIOSTRAT
                         rectrisultato.Inflate(0, -5)
-                        e.Graphics.FillRectangle(BRUSHTESTOSELPIAZZATO, rectrisultato)
+                        e.Graphics.FillRectangle(BRUSHSELPIAZZATO, rectrisultato)
                         e.Graphics.DrawRectangle(Pens.LightGray, rectrisultato)
                         e.Graphics.DrawString(My.Resources.RisorseBT.PIAZZATO, m_font8bold, BRUSHTESTOSELPIAZZATO, rectrisultato, GLOB_sf_centrato)
                     ElseIf m_btmercato.btMarketbook.runners(id).status = RunnerStatus.LOSER Then
