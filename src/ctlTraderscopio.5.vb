@@ -368,6 +368,7 @@ Partial Public Class ctlTraderscopio
                                 End If
 
                                 Dim lato As ModApiBetfair.Side
+                                Dim latoValido As Boolean = True
                                 ' During a plain hover no button is pressed, so mode 1 previews a
                                 ' LAY. It previews a BACK only while the left button is held.
                                 If Me.TSCB_TipoScTraderscopio.SelectedIndex = 1 Then
@@ -384,17 +385,24 @@ Partial Public Class ctlTraderscopio
                                     ElseIf quota <= bestb Then
                                         lato = ModApiBetfair.Side.LAY
                                     Else
-                                        Exit Sub
+                                        latoValido = False
                                     End If
                                 End If
-                                Dim puntaorabanca As Decimal
-                                If lato = ModApiBetfair.Side.BACK Then
-                                    puntaorabanca = ValoreDecDaTXT(GLOB_MAINFORM.TSPUNTAText.Text)
+                                If latoValido Then
+                                    Dim puntaorabanca As Decimal
+                                    If lato = ModApiBetfair.Side.BACK Then
+                                        puntaorabanca = ValoreDecDaTXT(GLOB_MAINFORM.TSPUNTAText.Text)
+                                    Else
+                                        puntaorabanca = ValoreDecDaTXT(GLOB_MAINFORM.TSBANCAText.Text)
+                                    End If
+                                    m_btmercato.CalcolaPrevisioneScommessa(ibtrm, quota, puntaorabanca, lato)
+                                    m_btmercato.StatoPrevisioneVincita = True
                                 Else
-                                    puntaorabanca = ValoreDecDaTXT(GLOB_MAINFORM.TSBANCAText.Text)
+                                    TSL_Traderscopio.Text = ""
+                                    TSL_Traderscopio_tabellone.Text = ""
+
+                                    m_btmercato.StatoPrevisioneVincita = False
                                 End If
-                                m_btmercato.CalcolaPrevisioneScommessa(ibtrm, quota, puntaorabanca, lato)
-                                m_btmercato.StatoPrevisioneVincita = True
                             Else
                                 TSL_Traderscopio.Text = ""
                                 TSL_Traderscopio_tabellone.Text = ""
