@@ -290,7 +290,7 @@ Partial Public Class ctlTraderscopio
 
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            ErrorMsg(ex, metodo)
         End Try
 
     End Sub
