@@ -103,15 +103,15 @@ Partial Public Class ctlTraderscopio
                 ' MenuStrategie_Clicked reads.
                 itemk.Tag = keystr
                 Dim ilim As Image
-                If coppiak.Key.ToLower = GLOB_strategieImmediate(1) Then
+                If keystr.ToLower = GLOB_strategieImmediate(1) Then
                     ilim = My.Resources.RisorseBT._16_strat1
-                ElseIf coppiak.Key.ToLower = GLOB_strategieImmediate(2) Then
+                ElseIf keystr.ToLower = GLOB_strategieImmediate(2) Then
                     ilim = My.Resources.RisorseBT._16_strat2
-                ElseIf coppiak.Key.ToLower = GLOB_strategieImmediate(3) Then
+                ElseIf keystr.ToLower = GLOB_strategieImmediate(3) Then
                     ilim = My.Resources.RisorseBT._16_strat3
-                ElseIf coppiak.Key.ToLower = GLOB_strategieImmediate(4) Then
+                ElseIf keystr.ToLower = GLOB_strategieImmediate(4) Then
                     ilim = My.Resources.RisorseBT._16_strat4
-                ElseIf coppiak.Key.ToLower = GLOB_strategieImmediate(5) Then
+                ElseIf keystr.ToLower = GLOB_strategieImmediate(5) Then
                     ilim = My.Resources.RisorseBT._16_strat5
                 Else
                     ilim = My.Resources.RisorseBT._16_automaz
@@ -128,6 +128,7 @@ Partial Public Class ctlTraderscopio
                     G.FillRectangle(Brushes.LightCoral, rec)
                     G.DrawRectangle(Pens.DarkRed, rec)
                     G.DrawString("S", m_font8bold, Brushes.White, rec, New StringFormat With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center})
+                    G.Dispose()
                 End If
 
 
