@@ -26,6 +26,7 @@ Public Class ctlUpDownStake
                 End If
                 Return Valutatxt
             End If
+            Return NumericUpDown1.Value
 
         End Get
         Set(ByVal value As Decimal)
@@ -83,7 +84,8 @@ Public Class ctlUpDownStake
                 ShowBT_MSGBOX(ParentForm, String.Format(My.Resources.RisorseBT.Avviso_Separatore_Decimale, e.KeyChar, BTNUMBERFORMAT.NumberDecimalSeparator), My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 400, 200, True, "")
                 e.Handled = True
             ElseIf CStr(e.KeyChar) = vbCr Then
-                NumericUpDown1.Value = ValoreDecDaTXT(TextBox1.Text)
+                NumericUpDown1.Value = Math.Max(Math.Min(ValoreDecDaTXT(TextBox1.Text), NumericUpDown1.Maximum), NumericUpDown1.Minimum)
+                TextBox1.Text = NumericUpDown1.Value.ToString("#0.##", BTNUMBERFORMAT)
             ElseIf (IsNumeric(e.KeyChar) Or CStr(e.KeyChar) = BTNUMBERFORMAT.NumberDecimalSeparator Or CStr(e.KeyChar) = CStr(ChrW(Keys.Back)) Or CStr(e.KeyChar) = "-"c) Then
                 ' Only one decimal separator is allowed in the text.
                 If CStr(e.KeyChar) = BTNUMBERFORMAT.NumberDecimalSeparator And TextBox1.Text.Contains(e.KeyChar) Then
@@ -105,7 +107,8 @@ Public Class ctlUpDownStake
             uds = ValoreDecDaTXT(TextBox1.Text)
             ' Entries above Maximum are capped, for example 12000 becomes 10000 with the default
             ' range.
-            NumericUpDown1.Value = Math.Min(uds, NumericUpDown1.Maximum)
+            NumericUpDown1.Value = Math.Max(Math.Min(uds, NumericUpDown1.Maximum), NumericUpDown1.Minimum)
+            TextBox1.Text = NumericUpDown1.Value.ToString("#0.##", BTNUMBERFORMAT)
         Catch ex As Exception
             Dim mb As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
             Call String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
