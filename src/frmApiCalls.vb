@@ -32,9 +32,9 @@ Public Class frmApiCalls
             modBetFairESA.ESAapicallsQueue.CopyTo(thevaluesESA, 0)
             scplotsEsa.Update(datesESA, thevaluesESA)
 
-            ' AxisAuto runs after Render, so the refitted limits only show on the next render.
-            FormsPlot1.Render(False, False)
+            ' AxisAuto runs before Render, so the refitted limits show on this render.
             FormsPlot1.Plot.AxisAuto()
+            FormsPlot1.Render(False, False)
 
         Catch ex As Exception
         End Try
@@ -47,7 +47,7 @@ Public Class frmApiCalls
     Sub createchart()
         Try
 
-            ' Builds the chart only once; later calls do nothing.
+            ' Builds the chart only once it succeeds; later calls do nothing.
             If scplotsApi Is Nothing Then
 
                 FormsPlot1.Plot.Clear()
@@ -92,6 +92,9 @@ Public Class frmApiCalls
             End If
 
         Catch ex As Exception
+            scplotsApi = Nothing
+            scplotsEsa = Nothing
+            mylegend = Nothing
             Dim method As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
             Dim methodSignature As String = String.Format("{0}.{1}({2})", method.ReflectedType.FullName, method.Name, String.Join(",", method.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
         End Try
