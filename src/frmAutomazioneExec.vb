@@ -38,6 +38,8 @@ Public Class frmAutomazioneExec
 
     Private WithEvents myBTMKT As clsBTMercato
     Private listanomifiles As List(Of String)
+    Private m_fontNodoNormale As Font
+    Private m_fontNodoGrassetto As Font
 
     Public Sub New()
         ' Chiamata richiesta da Progettazione Windows Form.
@@ -59,7 +61,7 @@ Public Class frmAutomazioneExec
         ' The menu is built once here. It is also rebuilt every time the drop-down opens, so new
         ' strategy files appear without a restart.
         RicreaMenuStrategie()
-        Task.Run(
+        Dim impostaImmagini As Action =
             Sub()
                 TSB_Strat_Apri.Image = My.Resources.RisorseBT._16_open
                 If GLOB_ISTEMASCURO Then
@@ -71,7 +73,8 @@ Public Class frmAutomazioneExec
                     TSB_RaggruppaNodi.Image = My.Resources.RisorseBT._16_collapse
                     TSB_Espandi.Image = My.Resources.RisorseBT._16_expand
                 End If
-            End Sub)
+            End Sub
+        impostaImmagini()
         ' Grid lines are drawn only in the light theme.
         If GLOB_ISTEMASCURO Then
             lvLogStrategia.GridLines = False
@@ -213,6 +216,7 @@ Public Class frmAutomazioneExec
                 End If
             End If
         Catch ex As Exception
+            ShowBT_MSGBOX(Me, STRTG_Errore_File & vbCrLf & ex.Message, Errore, BTMSGBoxIcon.errore, "", "", Nothing, 0, 0, True, "")
             Dim currentMethod = MethodBase.GetCurrentMethod()
             Dim paramList = String.Join(",", currentMethod.GetParameters().Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray())
             Dim firmaMetodo = $"{currentMethod.ReflectedType.FullName}.{currentMethod.Name}({paramList})"
@@ -531,7 +535,7 @@ Public Class frmAutomazioneExec
             ' glance.
             If ModoSIMULAZIONE Then
                 e.Graphics.FillRectangle(Brushes.DarkOrange, rect)
-                e.Graphics.DrawRectangle(New Pen(Brushes.Red), rect)
+                e.Graphics.DrawRectangle(Pens.Red, rect)
             Else
                 e.Graphics.FillRectangle(temaSelezionato.brush_listviewSfondoIntestazione, rect)
                 e.Graphics.DrawRectangle(Pens.LightGray, rect)
@@ -589,6 +593,7 @@ Public Class frmAutomazioneExec
         Try
             ' VB converts the stored "1" or "0" to True or False.
             TSB_OnTop.Checked = leggiChiaveINI("TopMostForms", "AutomExec", "0")
+            Me.TopMost = TSB_OnTop.Checked
             ' Widths of zero or less are ignored, and the column keeps its designer width.
             Dim I = BTCint(leggiChiaveINI(CFGSECT, "CHDateWidth", CHData.Width.ToString))
             If I > 0 Then CHData.Width = I
@@ -860,13 +865,15 @@ Public Class frmAutomazioneExec
                     For Each Aquestolivello As TreeNode In azione.Parent.Parent.Nodes
                         If Aquestolivello.ImageKey = nonn Then
                             Aquestolivello.ForeColor = temaSelezionato.treeviewFG
-                            Aquestolivello.NodeFont = New Font(MKTtreeStrategia.Font, Drawing.FontStyle.Regular)
+                            If m_fontNodoNormale Is Nothing Then m_fontNodoNormale = New Font(MKTtreeStrategia.Font, Drawing.FontStyle.Regular)
+                            Aquestolivello.NodeFont = m_fontNodoNormale
                             Exit For
                         End If
                     Next
                     'sbianca quella vecchia
                     azione.Parent.ForeColor = temaSelezionato.testoLVverde
-                    azione.Parent.NodeFont = New Font(MKTtreeStrategia.Font, Drawing.FontStyle.Bold)
+                    If m_fontNodoGrassetto Is Nothing Then m_fontNodoGrassetto = New Font(MKTtreeStrategia.Font, Drawing.FontStyle.Bold)
+                    azione.Parent.NodeFont = m_fontNodoGrassetto
                 End If
                 MKTtreeStrategia.EndUpdate()
             End If
@@ -1094,27 +1101,27 @@ Public Class frmAutomazioneExec
                 ' A value of 0 or less in indexSelezioniManualiL means no stored selection, and
                 ' the placeholder is selected.
                 If .indexSelezioniManualiL(1) > 0 Then
-                    TSCMB1.SelectedIndex = myBTMKT.getiBTRDaIdeHandicap(.indexSelezioniManualiL(1), .indexSelezioniManualiH(1)) - 1
+                    TSCMB1.SelectedIndex = myBTMKT.getiBTRDaIdeHandicap(.indexSelezioniManualiL(1), .indexSelezioniManualiH(1))
                 Else
                     TSCMB1.SelectedIndex = 0
                 End If
                 If .indexSelezioniManualiL(2) > 0 Then
-                    TSCMB2.SelectedIndex = myBTMKT.getiBTRDaIdeHandicap(.indexSelezioniManualiL(2), .indexSelezioniManualiH(2)) - 1
+                    TSCMB2.SelectedIndex = myBTMKT.getiBTRDaIdeHandicap(.indexSelezioniManualiL(2), .indexSelezioniManualiH(2))
                 Else
                     TSCMB2.SelectedIndex = 0
                 End If
                 If .indexSelezioniManualiL(3) > 0 Then
-                    TSCMB3.SelectedIndex = myBTMKT.getiBTRDaIdeHandicap(.indexSelezioniManualiL(3), .indexSelezioniManualiH(3)) - 1
+                    TSCMB3.SelectedIndex = myBTMKT.getiBTRDaIdeHandicap(.indexSelezioniManualiL(3), .indexSelezioniManualiH(3))
                 Else
                     TSCMB3.SelectedIndex = 0
                 End If
                 If .indexSelezioniManualiL(4) > 0 Then
-                    TSCMB4.SelectedIndex = myBTMKT.getiBTRDaIdeHandicap(.indexSelezioniManualiL(4), .indexSelezioniManualiH(4)) - 1
+                    TSCMB4.SelectedIndex = myBTMKT.getiBTRDaIdeHandicap(.indexSelezioniManualiL(4), .indexSelezioniManualiH(4))
                 Else
                     TSCMB4.SelectedIndex = 0
                 End If
                 If .indexSelezioniManualiL(5) > 0 Then
-                    TSCMB5.SelectedIndex = myBTMKT.getiBTRDaIdeHandicap(.indexSelezioniManualiL(5), .indexSelezioniManualiH(5)) - 1
+                    TSCMB5.SelectedIndex = myBTMKT.getiBTRDaIdeHandicap(.indexSelezioniManualiL(5), .indexSelezioniManualiH(5))
                 Else
                     TSCMB5.SelectedIndex = 0
                 End If
@@ -1224,6 +1231,7 @@ Public Class frmAutomazioneExec
                 nodovaloriprec.ForeColor = temaSelezionato.genericFG
                 HideCheckBox(MKTtreeStrategia, nodovaloriprec)
             End If
+            nodovaloriprec.Text = SELEZIONI & " | " & myBTMKT.EsecutoriStrategia(m_slot1to5 - 1)(False).ESEC_dicSelIDS.Count.ToString
             For Each coppiachiave In myBTMKT.EsecutoriStrategia(m_slot1to5 - 1)(False).ESEC_dicSelIDS
                 ' Each entry shows the key and its ids as "key = id1,id2".
                 Dim nodoelemento = nodovaloriprec.Nodes.Add(coppiachiave.Key & " = " & String.Join(",", coppiachiave.Value))
