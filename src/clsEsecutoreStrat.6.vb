@@ -267,7 +267,7 @@ Partial Public Class clsEsecutoreStrat
                         ' clamped.
                         Dim riga = getRigaQuota(quotaAttiva, mercatoCalcQuote.RigaLadderMax = 349)
                         riga = riga - par.deltaticks_A
-                        If riga >= 0 And riga <= m_mercato.RigaLadderMax Then
+                        If riga >= 0 And riga <= mercatoCalcQuote.RigaLadderMax Then
                             quotaAttiva = getQuotaRiga(riga, mercatoCalcQuote.RigaLadderMax = 349)
                         Else
                             quotaAttiva = 0
@@ -352,7 +352,7 @@ Partial Public Class clsEsecutoreStrat
                     If par.deltaTipo_P = modStrategie.STRTG_tipoDeltaQuota.ticks Then
                         Dim riga = getRigaQuota(quotapiazza, mercatoCalcQuote.RigaLadderMax = 349)
                         riga = riga - par.deltaticks_P
-                        If riga >= 0 And riga <= m_mercato.RigaLadderMax Then
+                        If riga >= 0 And riga <= mercatoCalcQuote.RigaLadderMax Then
                             quotapiazza = getQuotaRiga(riga, mercatoCalcQuote.RigaLadderMax = 349)
                         Else
                             quotapiazza = 0

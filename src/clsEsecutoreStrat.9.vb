@@ -105,7 +105,7 @@ Partial Public Class clsEsecutoreStrat
                         ' deltaticks 3 gives row 117. A row outside the ladder yields 0 rather
                         ' than being clamped.
                         newSel -= par.deltaticks
-                        If newSel >= 0 And newSel <= m_mercato.RigaLadderMax Then
+                        If newSel >= 0 And newSel <= mercatoBT.RigaLadderMax Then
                             GetQuotaFromParam = getQuotaRiga(newSel, usaMaxRigaPrecAbb)
                         Else
                             GetQuotaFromParam = 0

@@ -848,6 +848,7 @@ Public Partial Class frmGenericList
         If Me.modoHorseProperties = False Then
             ' A missing key defaults to "0", so the button starts unchecked.
             Me.TSB_OnTop.Checked = CBool(leggiChiaveINI("TopMostForms", "MarketDetail", "0"))
+            Me.TopMost = Me.TSB_OnTop.Checked
             'finito per default=FALSE
         End If
     End Sub

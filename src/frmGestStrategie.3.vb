@@ -353,6 +353,7 @@ Partial Public Class frmGestStrategie
         Try
             ' The "1"/"0" stored on close converts to True/False.
             TSB_TopMost.Checked = leggiChiaveINI("TopMostForms", "StratManager", "0")
+            Me.TopMost = TSB_TopMost.Checked
 
             ' The folder is created before listing so GetFiles does not fail on first run.
             If Not System.IO.Directory.Exists(GLOBAL_cartellafilescomuni & GLOB_STRATEGIES_FOLDER_NAME) Then

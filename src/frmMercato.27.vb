@@ -66,15 +66,15 @@ Partial Public Class frmMercato
                 Dim img As Image
                 ' The icon depends on which of the immediate-strategy slots 1 to 5 matches the
                 ' key. Any other key gets the generic automation icon.
-                If kvp.Key.ToLower = GLOB_strategieImmediate(1) Then
+                If keyName.ToLower = GLOB_strategieImmediate(1) Then
                     img = My.Resources.RisorseBT._16_strat1
-                ElseIf kvp.Key.ToLower = GLOB_strategieImmediate(2) Then
+                ElseIf keyName.ToLower = GLOB_strategieImmediate(2) Then
                     img = My.Resources.RisorseBT._16_strat2
-                ElseIf kvp.Key.ToLower = GLOB_strategieImmediate(3) Then
+                ElseIf keyName.ToLower = GLOB_strategieImmediate(3) Then
                     img = My.Resources.RisorseBT._16_strat3
-                ElseIf kvp.Key.ToLower = GLOB_strategieImmediate(4) Then
+                ElseIf keyName.ToLower = GLOB_strategieImmediate(4) Then
                     img = My.Resources.RisorseBT._16_strat4
-                ElseIf kvp.Key.ToLower = GLOB_strategieImmediate(5) Then
+                ElseIf keyName.ToLower = GLOB_strategieImmediate(5) Then
                     img = My.Resources.RisorseBT._16_strat5
                 Else
                     img = My.Resources.RisorseBT._16_automaz
@@ -89,6 +89,7 @@ Partial Public Class frmMercato
                     g.DrawRectangle(Pens.DarkRed, rx)
                     g.DrawString("S", font8bold, Brushes.White, rx, New StringFormat() _
                                  With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center})
+                    g.Dispose()
                 End If
 
                 cm.Image = img

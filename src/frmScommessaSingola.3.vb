@@ -267,7 +267,7 @@ Partial Public Class frmScommessaSingola
                     lblSelezione.ImageAlign = ContentAlignment.MiddleRight
                     lblSelezione.TextAlign = ContentAlignment.MiddleCenter
                 ElseIf Not mybtmkt.BTRunner(m_iBTR).SCN_Sfondo Is Nothing Then
-                    setlblicon(New Pen(CType(mybtmkt.BTRunner(m_iBTR).SCN_Sfondo, SolidBrush)).Color)
+                    setlblicon(CType(mybtmkt.BTRunner(m_iBTR).SCN_Sfondo, SolidBrush).Color)
 
                 ElseIf m_iBTR <= 45 Then
                     ' The preset colour table is only read for runner indices up to 45; higher

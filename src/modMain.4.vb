@@ -420,7 +420,10 @@ Partial Public Module modMain
             ' the weighted luminance is below 105, that is when the luminance is above 150. Pure
             ' yellow gives 76.2 + 149.7 + 0 = 226, so 255 - 226 = 29 and the text is black.
             Dim nThreshold As Integer = ERR_BT_INVALIDSESSIONONKEEPALIVE
-            Dim bgColor As Color = New Pen(bg).Color
+            Dim bgColor As Color
+            Using penColore As New Pen(bg)
+                bgColor = penColore.Color
+            End Using
             Dim bgDelta As Integer = Convert.ToInt32((bgColor.R * 0.299) + (bgColor.G * 0.587) + (bgColor.B * 0.114))
             Return If((255 - bgDelta) < nThreshold, Brushes.Black, Brushes.White)
 
