@@ -2,7 +2,8 @@
 ' (MKT_gestisciPiazzaScommessa, come senza finestra di conferma) resta non abbinata sul sostituto e
 ' si annulla dalla sua riga della scala; una bancata a quota disponibile si abbina subito. Una
 ' scommessa condizionata già raggiunta dal libro parte una volta sola e lascia la lista del mercato;
-' una condizionata inseguita segue la quota che si allontana e parte quando torna.
+' una condizionata inseguita segue la quota che si allontana e parte quando torna. Col trading subito
+' la bancata e la sua contropuntata, in una sola chiamata, si confermano ciascuna col suo bet id.
 Imports SyriRen
 
 <Collection("Betfair")>
@@ -30,6 +31,26 @@ Public Class Lavoro07Scommesse
         ' Pareggio banca 2 € a 3,55, la migliore quota disponibile per bancare: si abbina subito
         AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 3.55D, ModApiBetfair.Side.LAY, 2D, 3, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True))
         Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 3).Any(Function(o) o.side = ModApiBetfair.Side.LAY AndAlso o.sizeMatched = 2)), AmbienteProva.UscitaServer())
+    End Sub
+
+    <Fact>
+    Public Sub TradingSubitoConfermaCiascunOrdine()
+        Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
+        Dim t As clOPT_Trading = BTOptions.Trading
+        Dim prima = (t.TRADING_ATTIVO, t.TRADING_SUBITO, t.TRADING_TICKS)
+        Try
+            t.TRADING_ATTIVO = True : t.TRADING_SUBITO = True : t.TRADING_TICKS = 3
+            ' Milan banca 2 € a 3,85 e nella stessa chiamata punta 2 € a 4,0 (3 tick sopra): non abbinate
+            Dim n As Integer = AmbienteProva.SuUI(Function() m.ListaLog.Count)
+            AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 3.85D, ModApiBetfair.Side.LAY, 2D, 2, False, ModApiBetfair.PersistenceType.LAPSE, forzasilente:=True))
+            Dim righe = AmbienteProva.SuUI(Function() m.ListaLog.Skip(n).Where(Function(r) r.idOperazione <> "").ToList())
+            Assert.Equal(2, righe.Count)
+            ' ogni riga del registro del mercato si conferma col bet id del suo ordine sul sostituto
+            Assert.True(AmbienteProva.AttendiLibro(m, Function() righe.Select(Function(r) r.BetIdBF).Distinct().Count() = 2 AndAlso
+                            righe.All(Function(r) AmbienteProva.Ordini(m, 2).Any(Function(o) o.betId = r.BetIdBF))), "bet id delle righe: " & String.Join(" / ", righe.Select(Function(r) r.BetIdBF)))
+        Finally
+            t.TRADING_ATTIVO = prima.Item1 : t.TRADING_SUBITO = prima.Item2 : t.TRADING_TICKS = prima.Item3
+        End Try
     End Sub
 
     <Fact>

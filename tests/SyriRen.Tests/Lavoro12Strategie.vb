@@ -1,9 +1,11 @@
 ' Lavoro 12: le strategie. Le condizioni si valutano sul mercato aperto con l'esecutore del mercato
 ' (verificaSingolaCondizione, come il tester delle condizioni): formula con le variabili del
-' mercato, numero di selezioni, negazione. Una strategia salvata su file si rilegge uguale. Nel
-' gestore delle strategie aperto dalla finestra principale la finestra dell'albero nasce nel suo
-' pannello e, dopo "Nuova strategia", vi sta dove l'utente clicca il nodo delle azioni; la lista
-' delle strategie sta nel suo pannello e vi mostra la strategia appena creata.
+' mercato e con un valore memorizzato di testo, numero di selezioni, negazione. Una regola che
+' punta e poi arresta la strategia invia la puntata nello stesso ciclo. Una strategia salvata su
+' file si rilegge uguale. Nel gestore delle strategie aperto dalla finestra principale la finestra
+' dell'albero nasce nel suo pannello e, dopo "Nuova strategia", vi sta dove l'utente clicca il
+' nodo delle azioni; la lista delle strategie sta nel suo pannello e vi mostra la strategia appena
+' creata.
 Imports SyriRen
 Imports SyriRen.modStrategie
 
@@ -34,12 +36,43 @@ Public Class Lavoro12Strategie
         formula.nega = False
         CType(formula.ParametriCond, clPC_Formula).formula = "M.N > 3"
         Assert.False(Verifica(ese, formula))
+        ' un valore memorizzato del mercato di tipo testo si confronta con un testo
+        AmbienteProva.SuUI(Sub() m.MarketStoredValues.Add(New clBT_StoredValue With {.nome = "Squadra", .tipo = STRTG_TipoStoredValue.tipo_string, .valorestr = "Inter"}))
+        CType(formula.ParametriCond, clPC_Formula).formula = "M.[Squadra] = 'Inter'"
+        Assert.True(Verifica(ese, formula), sintesi)
+        AmbienteProva.SuUI(Sub() m.deleteStoredValue("Squadra", 0))
 
         Dim nsel As New clCondizione With {.tipo = STRTG_tipoCondizione.NumeroSelezioniMercato,
             .ParametriCond = New clPC_RiferimentoValore With {.operatore = STRTG_tipoOperatoreConfronto.Uguale, .RiferimentoInt = 3}}
         Assert.True(Verifica(ese, nsel))
         CType(nsel.ParametriCond, clPC_RiferimentoValore).operatore = STRTG_tipoOperatoreConfronto.Minore
         Assert.False(Verifica(ese, nsel))
+    End Sub
+
+    <Fact>
+    Public Sub PuntataEArrestoNelloStessoCiclo()
+        Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
+        Dim ese As clsEsecutoreStrat = m.EsecutoriStrategia(0)
+        ' la regola punta 2 € su Inter a 5,5 (sopra la migliore quota: resta in attesa), poi arresta la strategia
+        Dim r As New clRegola With {.nome = "Punta e ferma"}
+        r.nodoCondizioniRegola.condizioni.Add(New clCondizione With {.tipo = STRTG_tipoCondizione.Formula, .ParametriCond = New clPC_Formula With {.formula = "1 < 2"}})
+        r.azioni.Add(New clAzione With {.priorita = 1, .tipo = STRTG_tipoAzione.PiazzaScommessa, .ParametriAz = New clPA_PiazzaScommessa With {
+            .sceltaSelezione = STRTG_tipoSelezione.PosBetfair, .valorepos = 1, .tipoquota = STRTG_tipoQuotaScommessa.QuotaFissa, .quota = 5.5D, .stake = 2D, .lato = STRTG_tipoLato.Punta}})
+        r.azioni.Add(New clAzione With {.priorita = 2, .tipo = STRTG_tipoAzione.ArrestaStrategia, .ParametriAz = New clPA_ArrestaStrategia})
+        Dim s As New clStrategia With {.nome = "Punta e ferma"}
+        s.regole.Add(r)
+        Try
+            AmbienteProva.SuUI(Sub()
+                                   ese.Strategia(False) = s
+                                   ese.StatoStrategia = True
+                               End Sub)
+            ' un aggiornamento del libro come dal timer del mercato esegue un ciclo della strategia
+            AmbienteProva.SuUIAttendi(Function() m.AggiornaMarkeBook())
+            Assert.False(AmbienteProva.SuUI(Function() ese.StatoStrategia))
+            Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 1).Any(Function(o) o.price = 5.5F AndAlso o.side = ModApiBetfair.Side.BACK)), AmbienteProva.UscitaServer())
+        Finally
+            AmbienteProva.SuUI(Sub() ese.Strategia(False) = Nothing)
+        End Try
     End Sub
 
     <Fact>

@@ -1,6 +1,7 @@
 ' Lavoro 22, modalità simulazione: con la simulazione accesa (ModoSIMULAZIONE e il reset dei
 ' mercati, come SimulationModeSwitch) una puntata dalla funzione d'ordine del mercato resta nel
-' programma come ordine simulato della selezione e non arriva al sostituto di Betfair.
+' programma come ordine simulato della selezione e non arriva al sostituto di Betfair; una bancata
+' simulata abbinata da due puntate simulate mostra l'abbinato sommato delle due.
 Imports SyriRen
 
 <Collection("Betfair")>
@@ -36,6 +37,30 @@ Public Class Lavoro22Simulazione
         ' il libro letto dal sostituto non ha la puntata
         AmbienteProva.AggiornaLibro(m)
         Assert.DoesNotContain(AmbienteProva.Ordini(m, 1), Function(b) Math.Abs(b.price - 4.1) < 0.001 AndAlso Math.Abs(b.size - 2.34) < 0.001)
+    End Sub
+
+    <Fact>
+    Public Sub BancataSimulataAbbinataDaDuePuntate()
+        Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
+        Try
+            ' Inter (punta 2,1 / banca 2,12): banca 5 € a 2,0 e punta 2 € e 3 € a 2,2, fuori dal
+            ' libro restano in attesa e si abbinano tra loro
+            AmbienteProva.SuUI(Sub()
+                                   ModoSIMULAZIONE = True
+                                   m.ResetModoSimulazione()
+                                   m.MKT_gestisciPiazzaScommessa("", Nothing, 2D, ModApiBetfair.Side.LAY, 5D, 1, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True)
+                                   m.MKT_gestisciPiazzaScommessa("", Nothing, 2.2D, ModApiBetfair.Side.BACK, 2D, 1, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True)
+                                   m.MKT_gestisciPiazzaScommessa("", Nothing, 2.2D, ModApiBetfair.Side.BACK, 3D, 1, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True)
+                               End Sub)
+            Assert.True(AmbienteProva.Attendi(Function() m.BTRunner(1).OrdiniSIMULAZIONE.Count = 3 AndAlso m.BTRunner(1).OrdiniSIMULAZIONE.TrueForAll(Function(o) o.sizeRemaining = 0)))
+            Dim bancata As BookOrder = m.BTRunner(1).OrdiniSIMULAZIONE.Find(Function(o) o.side = ModApiBetfair.Side.LAY)
+            Assert.Equal(5, bancata.sizeMatched, 3)
+        Finally
+            AmbienteProva.SuUI(Sub()
+                                   ModoSIMULAZIONE = False
+                                   m.ResetModoSimulazione()
+                               End Sub)
+        End Try
     End Sub
 
 End Class
