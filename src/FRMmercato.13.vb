@@ -554,10 +554,7 @@ Partial Public Class frmMercato
 
                                         ' The colour is read through a Pen built from the
                                         ' selection brush and used to seed the gradient.
-                                        Dim couleur As Color
-                                        Using penColore As New Pen(m_btmercato.BTRunner(indrunnerBTRunner).SCN_Sfondo)
-                                            couleur = penColore.Color
-                                        End Using
+                                        Dim couleur As Color = ColoreDaBrush(m_btmercato.BTRunner(indrunnerBTRunner).SCN_Sfondo)
                                         Dim dx As New Drawing2D.LinearGradientBrush(rigaprob, couleur, ControlPaint.Light(couleur, 0.8), Drawing2D.LinearGradientMode.ForwardDiagonal)
                                         e.Graphics.FillRectangle(dx, rigaprob)
                                         dx.Dispose()

@@ -321,11 +321,7 @@ Partial Public Class ProbBar
                         If qualepercmax <= 45 And m_numerorunners <= 45 Then
 
                             CC = modOpzioni.BTOptions.Colori.ColoriSel(qualepercmax)
-                            If Not m_btmk.BTRunner(qualepercmax).SCN_Sfondo Is Nothing Then
-                                Using penSfondo As New Drawing.Pen(m_btmk.BTRunner(qualepercmax).SCN_Sfondo)
-                                    CC = penSfondo.Color
-                                End Using
-                            End If
+                            If Not m_btmk.BTRunner(qualepercmax).SCN_Sfondo Is Nothing Then CC = ColoreDaBrush(m_btmk.BTRunner(qualepercmax).SCN_Sfondo)
 
                         Else
                             CC = Drawing.Color.LightGray

@@ -1,8 +1,6 @@
 Partial Public Class bookladder
     Inherits System.Windows.Forms.UserControl
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
 
     Private Sub BtnCashOut_MouseDown(sender As Object, e As MouseEventArgs) Handles BtnCashOut.MouseDown
 
@@ -53,7 +51,7 @@ Partial Public Class bookladder
             Dim hIcon As IntPtr = c.GetHicon
             c.Dispose()
             fd.Icon = Icon.FromHandle(hIcon)
-            AddHandler fd.FormClosed, Sub() If Type.GetType("Mono.Runtime") Is Nothing Then DestroyIcon(hIcon)
+            AddHandler fd.FormClosed, Sub() DistruggiIcona(hIcon)
             fd.Show()
             fd.TopMost = True
             Me.Cursor = Cursors.Default

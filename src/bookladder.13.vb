@@ -69,9 +69,7 @@ Partial Class bookladder
                         Me.BLINKA_Importo = importo
                         ' The label takes the blink colour, and the text colour is then chosen for
                         ' contrast.
-                        Using pennablink As New Pen(brushblink)
-                            Me.lbllast.BackColor = pennablink.Color
-                        End Using
+                        Me.lbllast.BackColor = ColoreDaBrush(brushblink)
                         Me.lbllast.ForeColor = IdealTextColor(Me.lbllast.BackColor)
 
                         ' The blink state set above lasts 800 ms, after which it is cleared and

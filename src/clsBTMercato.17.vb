@@ -152,9 +152,7 @@ Partial Public Class clsBTMercato
             If idSport = "7" Then
 
                 If Not BTRunner(iBTR).SCN_Sfondo Is Nothing Then
-                    Using penSfondo As New Pen(BTRunner(iBTR).SCN_Sfondo)
-                        frmNuovoST.lblSelezione1.BackColor = penSfondo.Color
-                    End Using
+                    frmNuovoST.lblSelezione1.BackColor = ColoreDaBrush(BTRunner(iBTR).SCN_Sfondo)
                 Else
                     ' ColoriSel is only indexed up to 45. Higher runner indexes keep the default
                     ' background.

@@ -21,8 +21,6 @@ Imports SyriRen.ClsChartStandard
 
 Partial Public Class clsBTMercato
 
-    Private Declare Function DestroyIconHandicap Lib "user32" Alias "DestroyIcon" (ByVal hIcon As IntPtr) As Boolean
-
     ''' <summary>
     ''' Opens a non-modal window listing each match result for the chosen runner and how an Asian
     ''' handicap bet on it settles. idbtr indexes BTRunner. If the index is out of range or data is
@@ -61,7 +59,7 @@ Partial Public Class clsBTMercato
                     newhandicap.Icon = iconaForm
                     AddHandler newhandicap.FormClosed, Sub(s As Object, e As FormClosedEventArgs) iconaForm.Dispose()
                 End Using
-                If Type.GetType("Mono.Runtime") Is Nothing Then DestroyIconHandicap(hIcona)
+                DistruggiIcona(hIcona)
             End Using
             ' Decimal equality matches only these exact quarter steps. Any other value, such as
             ' -10.25, 11 or 13, matches no Case. The window then still opens with headers but no

@@ -1,5 +1,4 @@
 Imports System.Data.Common
-Imports System.Runtime.InteropServices
 Imports System.Security.Cryptography
 Imports System.Web
 Imports System.Windows.Forms.VisualStyles.VisualStyleElement.Menu
@@ -8,10 +7,6 @@ Imports SyriRen.clsEsecutoreStrat
 Imports SyriRen.modMain
 
 Partial Public Class clsBTMercato
-
-    <DllImport("user32.dll", EntryPoint:="DestroyIcon")>
-    Private Shared Function DistruggiIconaNativa(ByVal hIcon As IntPtr) As Boolean
-    End Function
 
 
 
@@ -42,7 +37,7 @@ Partial Public Class clsBTMercato
                         bmpPett.Dispose()
                         .ShowIcon = True : .Icon =
                          Icon.FromHandle(hIconPett)
-                        AddHandler frm.Disposed, Sub(s, e) If Type.GetType("Mono.Runtime") Is Nothing Then DistruggiIconaNativa(hIconPett)
+                        AddHandler frm.Disposed, Sub(s, e) DistruggiIcona(hIconPett)
                     End If
                 End If
 

@@ -146,10 +146,9 @@ Partial Public Class ctlTraderscopio
                         Else
                             ' Diagonal gradient from the brush's colour to a 70% lightened version
                             ' of it.
-                            Using penna_colore As New Pen(sfondo_quote_brush)
-                                Using Gradiant_Brush As New LinearGradientBrush(rectselezione, penna_colore.Color, ControlPaint.Light(penna_colore.Color, 0.7), LinearGradientMode.ForwardDiagonal)
-                                    e.Graphics.FillRectangle(Gradiant_Brush, rectselezione)
-                                End Using
+                            Dim colore As Color = ColoreDaBrush(sfondo_quote_brush)
+                            Using Gradiant_Brush As New LinearGradientBrush(rectselezione, colore, ControlPaint.Light(colore, 0.7), LinearGradientMode.ForwardDiagonal)
+                                e.Graphics.FillRectangle(Gradiant_Brush, rectselezione)
                             End Using
                         End If
 

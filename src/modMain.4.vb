@@ -420,10 +420,7 @@ Partial Public Module modMain
             ' the weighted luminance is below 105, that is when the luminance is above 150. Pure
             ' yellow gives 76.2 + 149.7 + 0 = 226, so 255 - 226 = 29 and the text is black.
             Dim nThreshold As Integer = ERR_BT_INVALIDSESSIONONKEEPALIVE
-            Dim bgColor As Color
-            Using penColore As New Pen(bg)
-                bgColor = penColore.Color
-            End Using
+            Dim bgColor As Color = ColoreDaBrush(bg)
             Dim bgDelta As Integer = Convert.ToInt32((bgColor.R * 0.299) + (bgColor.G * 0.587) + (bgColor.B * 0.114))
             Return If((255 - bgDelta) < nThreshold, Brushes.Black, Brushes.White)
 
@@ -432,6 +429,25 @@ Partial Public Module modMain
             Return Brushes.Black
         End Try
     End Function
+
+    ''' <summary>
+    ''' The colour of a brush, read through a Pen built from it; the Pen is released at once.
+    ''' </summary>
+    Public Function ColoreDaBrush(ByVal b As Brush) As Color
+        Using penna As New Pen(b)
+            Return penna.Color
+        End Using
+    End Function
+
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
+    ''' <summary>
+    ''' Releases a native icon handle made by Bitmap.GetHicon. Mono's user32 has no DestroyIcon,
+    ''' so under Mono nothing is called.
+    ''' </summary>
+    Public Sub DistruggiIcona(ByVal hIcon As IntPtr)
+        If Type.GetType("Mono.Runtime") Is Nothing Then DestroyIcon(hIcon)
+    End Sub
 
     Public Function IdealTextColor(ByVal bg As Color) As Color
         Try
