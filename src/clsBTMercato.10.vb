@@ -311,7 +311,7 @@ Partial Public Class clsBTMercato
 
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod
-            LogError(String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray)) & ": " & ex.ToString)
+            LogError(ex, metodo)
             m_mappeSLVuote = False
             If eseguitoQUALCOSA Then RaiseEvent EventoVariatiPendingSLMercato(Me)
         End Try
@@ -344,7 +344,7 @@ Partial Public Class clsBTMercato
             m_mappeTimersVuote = (m_timersOrdini.Count = 0)
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod
-            LogError(String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray)) & ": " & ex.ToString)
+            LogError(ex, metodo)
             m_mappeTimersVuote = False
         End Try
     End Sub

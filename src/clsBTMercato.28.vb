@@ -301,12 +301,7 @@ Partial Public Class clsBTMercato
             Return True
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            LogError(String.Format("{0}.{1}({2}): {3}",
-                metodo.ReflectedType.FullName,
-                metodo.Name,
-                String.Join(",", (From x In metodo.GetParameters()
-                    Select $"{x.ParameterType} {x.Name}").ToArray
-                                  ), ex.ToString))
+            LogError(ex, metodo)
             ' Any exception during creation returns False.
             Return False
         End Try
@@ -370,12 +365,7 @@ Partial Public Class clsBTMercato
 
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            LogError(String.Format("{0}.{1}({2}): {3}",
-                metodo.ReflectedType.FullName,
-                metodo.Name,
-                String.Join(",", (From x In metodo.GetParameters()
-                    Select $"{x.ParameterType} {x.Name}").ToArray
-                                  ), ex.ToString))
+            LogError(ex, metodo)
         End Try
 
     End Sub

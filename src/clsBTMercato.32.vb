@@ -166,13 +166,8 @@ Partial Public Class clsBTMercato
                                 ' both; the back is complete and the lay keeps 2.
                                 If bkBACK.price >= bkLAY.price Then
                                     Dim qtaAbb = Math.Min(bkLAY.sizeRemaining, bkBACK.sizeRemaining)
-                                    Dim prezzoAbb = bkLAY.price
                                     'ASSEGNO IL PREZZO MEDIO IN BASE ALLA placeddate:
-                                    If bkBACK.placeddate > bkLAY.placeddate Then
-                                        prezzoAbb = bkLAY.price
-                                    Else
-                                        prezzoAbb = bkBACK.price
-                                    End If
+                                    Dim prezzoAbb = If(bkBACK.placeddate > bkLAY.placeddate, bkLAY.price, bkBACK.price)
                                     bkBACK.avgPriceMatched = (bkBACK.avgPriceMatched * bkBACK.sizeMatched + prezzoAbb * qtaAbb) / (bkBACK.sizeMatched + qtaAbb)
                                     bkLAY.avgPriceMatched = (bkLAY.avgPriceMatched * bkLAY.sizeMatched + prezzoAbb * qtaAbb) / (bkLAY.sizeMatched + qtaAbb)
                                     bkLAY.sizeMatched += qtaAbb

@@ -171,7 +171,7 @@ Partial Public Class clsEsecutoreStrat
             Return True
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
-            LogError(String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())) & ": " & ex.ToString())
+            LogError(ex, metodo)
             ' Any exception here returns False, so the rule counts as not ready. This covers a
             ' parameter object of the wrong class, an index outside indexSelezioniManualiL, or
             ' m_strategiaMercato not being set.

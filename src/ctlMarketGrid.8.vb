@@ -49,7 +49,7 @@ Partial Public Class ctlMarketGrid
             End With
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            LogError(String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())) & ": " & ex.ToString())
+            LogError(ex, metodo)
         End Try
 
     End Sub
@@ -61,7 +61,7 @@ Partial Public Class ctlMarketGrid
             Me.ParentForm.BringToFront()
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            LogError(String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())) & ": " & ex.ToString())
+            LogError(ex, metodo)
         End Try
     End Sub
 

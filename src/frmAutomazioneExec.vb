@@ -61,20 +61,16 @@ Public Class frmAutomazioneExec
         ' The menu is built once here. It is also rebuilt every time the drop-down opens, so new
         ' strategy files appear without a restart.
         RicreaMenuStrategie()
-        Dim impostaImmagini As Action =
-            Sub()
-                TSB_Strat_Apri.Image = My.Resources.RisorseBT._16_open
-                If GLOB_ISTEMASCURO Then
-                    TSB_OnTop.Image = InvertImageColors(My.Resources.RisorseBT._16_topmost)
-                    TSB_RaggruppaNodi.Image = InvertImageColors(My.Resources.RisorseBT._16_collapse)
-                    TSB_Espandi.Image = InvertImageColors(My.Resources.RisorseBT._16_expand)
-                Else
-                    TSB_OnTop.Image = My.Resources.RisorseBT._16_topmost
-                    TSB_RaggruppaNodi.Image = My.Resources.RisorseBT._16_collapse
-                    TSB_Espandi.Image = My.Resources.RisorseBT._16_expand
-                End If
-            End Sub
-        impostaImmagini()
+        TSB_Strat_Apri.Image = My.Resources.RisorseBT._16_open
+        If GLOB_ISTEMASCURO Then
+            TSB_OnTop.Image = InvertImageColors(My.Resources.RisorseBT._16_topmost)
+            TSB_RaggruppaNodi.Image = InvertImageColors(My.Resources.RisorseBT._16_collapse)
+            TSB_Espandi.Image = InvertImageColors(My.Resources.RisorseBT._16_expand)
+        Else
+            TSB_OnTop.Image = My.Resources.RisorseBT._16_topmost
+            TSB_RaggruppaNodi.Image = My.Resources.RisorseBT._16_collapse
+            TSB_Espandi.Image = My.Resources.RisorseBT._16_expand
+        End If
         ' Grid lines are drawn only in the light theme.
         If GLOB_ISTEMASCURO Then
             lvLogStrategia.GridLines = False
