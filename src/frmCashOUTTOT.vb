@@ -174,7 +174,7 @@ Public Class frmCashOUTTot
 							Dim netto As Decimal = mybtmkt.BTRunner(i).PLSeVince
 							' Commission reduces only winnings: a negative P/L is left as it is.
 							If netto > 0 Then netto *= btmkt.MoltiplicatoreCommissioni
-							Dim nettocash As Decimal = mybtmkt.BTRunner(i).PLSeVince
+							Dim nettocash As Decimal = mybtmkt.BTRunner(i).PLSeVinceMin
 							If nettocash > 0 Then nettocash *= btmkt.MoltiplicatoreCommissioni
 							DataGridView1.Rows.Add(True, btmkt.BTRunner(i).selectionNameWH,
 												mybtmkt.BTRunner(i).PLSeVince.ToString("C2", BTNUMBERFORMAT) & " / " & mybtmkt.BTRunner(i).PLSeVinceMin.ToString("C2", BTNUMBERFORMAT),
@@ -259,11 +259,13 @@ Public Class frmCashOUTTot
 			Dim consentiOPAPrezzoAppetibile As Boolean = False
 			Dim consentiQuotaLive As Boolean = False
 			For Each ROW As DataGridViewRow In DataGridView1.Rows
-				' Stake, side, price and cash-out are cleared on every row first, so deselected
-				' rows end up blank.
+				' Stake, side and cash-out are cleared on every row first, and the price too unless
+				' the row is selected with a manual price, so deselected rows end up blank.
 				aggCella(DataGridView1, ROW.Index, COLONNASTAKE, "", temaSelezionato.listviewTesto, temaSelezionato.listvwSfondo, Nothing)
 				aggCella(DataGridView1, ROW.Index, COLONNALATO, "", temaSelezionato.listviewTesto, temaSelezionato.listvwSfondo, Nothing)
-				aggCella(DataGridView1, ROW.Index, COLONNAQUOTA, "", temaSelezionato.listviewTesto, temaSelezionato.listvwSfondo, Nothing)
+				If Not CBool(ROW.Cells(COLONNACHECKBOXSEL).Value) Or CBool(ROW.Cells(COLONNACHECKBOXLIVE).Value) Then
+					aggCella(DataGridView1, ROW.Index, COLONNAQUOTA, "", temaSelezionato.listviewTesto, temaSelezionato.listvwSfondo, Nothing)
+				End If
 				aggCella(DataGridView1, ROW.Index, COLONNALORDOCO, "", temaSelezionato.listviewTesto, temaSelezionato.listvwSfondo, Nothing)
 			Next
 			For Each ROW As DataGridViewRow In DataGridView1.Rows
@@ -612,7 +614,7 @@ Public Class frmCashOUTTot
 						DataGridView1.Rows(e.RowIndex).Cells(COLONNACHECKBOXSEL).Value = Not DataGridView1.Rows(e.RowIndex).Cells(COLONNACHECKBOXSEL).Value
 						' For two runners, rows 0 and 1 are kept opposite; 1 - RowIndex picks the
 						' other row.
-						If m_numerorunners = 2 Then
+						If m_numerorunners = 2 And DataGridView1.Rows.Count = 2 Then
 							Dim stato As Boolean = CBool(Not DataGridView1.Rows(e.RowIndex).Cells(COLONNACHECKBOXSEL).Value)
 							DataGridView1.Rows(1 - e.RowIndex).Cells(COLONNACHECKBOXSEL).Value = stato
 						End If
