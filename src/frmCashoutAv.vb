@@ -16,6 +16,8 @@ Public Class frmCashoutAv
     ''' almost nothing.
     ''' </summary>
     Private kscroll As Decimal 'serve per valorizzare il rapporto di scroll del Trackbar1
+    Private m_fontGrassetto As Drawing.Font
+    Private m_fontNormale As Drawing.Font
 
     Public Sub New()
 
@@ -291,11 +293,13 @@ Public Class frmCashoutAv
                 rtfGiocata.SelectionBackColor = rtfGiocata.BackColor
             End If
 
-            If bold Then
-                rtfGiocata.SelectionFont = New Drawing.Font(rtfGiocata.Font, Drawing.FontStyle.Bold)
-            Else
-                rtfGiocata.SelectionFont = New Drawing.Font(rtfGiocata.Font, Drawing.FontStyle.Regular)
+            ' The box keeps the font it is given (Mono draws with it later), so the two fonts are
+            ' made once and released when the form is disposed.
+            If m_fontGrassetto Is Nothing Then
+                m_fontGrassetto = New Drawing.Font(rtfGiocata.Font, Drawing.FontStyle.Bold)
+                m_fontNormale = New Drawing.Font(rtfGiocata.Font, Drawing.FontStyle.Regular)
             End If
+            rtfGiocata.SelectionFont = If(bold, m_fontGrassetto, m_fontNormale)
             rtfGiocata.AppendText(testo)
 
 
@@ -309,6 +313,13 @@ Public Class frmCashoutAv
 
         m_mercato = Nothing
 
+    End Sub
+
+    Private Sub frmCashoutAv_Disposed(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Disposed
+        If Not m_fontGrassetto Is Nothing Then
+            m_fontGrassetto.Dispose()
+            m_fontNormale.Dispose()
+        End If
     End Sub
 
     Private Sub ListView1_DrawColumnHeader(ByVal sender As Object, ByVal e As DrawListViewColumnHeaderEventArgs) Handles ListView1.DrawColumnHeader
@@ -373,6 +384,11 @@ Public Class frmCashoutAv
             ' The hedge is recomputed with the current prices, so the stake placed can differ from
             ' the last preview.
             getParameters(kscroll, quota, stakecalcolato, sv, sp, BACKLAY)
+
+            If stakecalcolato <= 0 OrElse If(BACKLAY, m_mercato.getBestAvToBack(m_runnerindex, False), m_mercato.getBestAvToLay(m_runnerindex, False)) = 0 Then
+                ricalcolaCO()
+                Exit Sub
+            End If
 
             ' Existing bets on this runner on both sides are cancelled before the hedge is placed.
             m_mercato.GestisciCancellaScommesse(m_runnerindex, STRTG_tipoLato.Entrambi, 1.01D, 1000D, 0, "")
