@@ -94,16 +94,21 @@ Public Class frmChart
 
             Case 1
                 Me.Ogni1TickToolStripMenuItem.Checked = True
+                Me.PassoAggTicks = 1
             Case 2
                 Me.Ogni2TicksToolStripMenuItem.Checked = True
+                Me.PassoAggTicks = 2
             Case 3
                 Me.Ogni3TicksToolStripMenuItem.Checked = True
             Case 4
                 Me.Ogni4TicksToolStripMenuItem.Checked = True
+                Me.PassoAggTicks = 4
             Case 5
                 Me.Ogni5TicksToolStripMenuItem.Checked = True
+                Me.PassoAggTicks = 5
             Case 10
                 Me.Ogni10TicksToolStripMenuItem.Checked = True
+                Me.PassoAggTicks = 10
             Case Else
                 Me.Ogni3TicksToolStripMenuItem.Checked = True
         End Select
@@ -181,7 +186,7 @@ Public Class frmChart
                 For i As Integer = 1 To m_numerorunners
                     Me.scatteredplots(i - 1).IsVisible = False
                     Me.scatteredplots2(i - 1).IsVisible = Me.SpreadPuntaBancaDellaSelezioneToolStripMenuItem.Checked
-                    Me.polygons(i - 1).IsVisible = Me.SpreadPuntaBancaDellaSelezioneToolStripMenuItem.Checked
+                    If Not Me.polygons(i - 1) Is Nothing Then Me.polygons(i - 1).IsVisible = Me.SpreadPuntaBancaDellaSelezioneToolStripMenuItem.Checked
                 Next
             End If
 
