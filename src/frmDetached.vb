@@ -244,8 +244,9 @@ Public Class frmDetached
             MyBase.OnPaintBackground(e)
             ' The size is reduced by 1 so the 1 px border falls inside the client area.
             Dim borderRectangle As System.Drawing.Rectangle = New Rectangle(0, 0, Me.ClientSize.Width - 1, Me.ClientSize.Height - 1)
-            Dim p As New System.Drawing.Pen(Brushes.LightGray, 1)
-            e.Graphics.DrawRectangle(p, borderRectangle)
+            Using p As New System.Drawing.Pen(Brushes.LightGray, 1)
+                e.Graphics.DrawRectangle(p, borderRectangle)
+            End Using
         Catch ex As Exception
             LogError($"{System.Reflection.MethodInfo.GetCurrentMethod().GetFullName}: {ex.ToString}")
         End Try
