@@ -290,7 +290,7 @@ Partial Public Class frmDutching
             Me.fasecaricamento = False
         Catch ex As Exception
             log(ex, System.Reflection.MethodBase.GetCurrentMethod)
-
+            Me.fasecaricamento = False
         End Try
     End Sub
 
