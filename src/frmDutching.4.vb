@@ -294,7 +294,7 @@ Partial Public Class frmDutching
                             quotalavorare = 0
                         End If
                     Case 2
-                        If quota_punta < 1000 Then
+                        If quota_punta < 1000 And quota_punta > 0 Then
                             quotalavorare = getQuotaRiga(getRigaQuota(quota_punta, m_btmkt.RigaLadderMax = 349) - 1, m_btmkt.RigaLadderMax = 349)
                         Else
                             quotalavorare = 0
