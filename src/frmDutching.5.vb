@@ -186,7 +186,7 @@ Partial Public Class frmDutching
                                                 quota(runnercounter) = 0
                                             End If
                                         Case 2 'Passivo2
-                                            If bestlay < 1000 Then
+                                            If bestlay < 1000 And bestlay > 0 Then
                                                 quota(runnercounter) = getQuotaRiga(getRigaQuota(bestlay, m_btmkt.RigaLadderMax = 349) - 1, m_btmkt.RigaLadderMax = 349)
                                             Else
                                                 quota(runnercounter) = 0
@@ -250,8 +250,13 @@ Partial Public Class frmDutching
                         ' The total stake S makes each return S / numerosel, so profit =
                         ' S·(1/numerosel − 1). Example: book 0.75 and minimum profit 10 give S =
                         ' 10 / (1.3333 − 1) = 30. A book of exactly 1 divides by zero and ends in
-                        ' the Catch. A book above 1 gives a negative total.
-                        stakedutching = minimoprofitto / (((1 / numerosel)) - 1)
+                        ' the Catch. For back a book above 1 gives a negative total. A lay
+                        ' returns S·(1 − 1/numerosel) instead.
+                        If rbBanca.Checked Then
+                            stakedutching = minimoprofitto / (1 - (1 / numerosel))
+                        Else
+                            stakedutching = minimoprofitto / (((1 / numerosel)) - 1)
+                        End If
                     Else
                         stakedutching = 0
                     End If
@@ -619,7 +624,7 @@ Partial Public Class frmDutching
                     lblavvertenza.Text = String.Format(My.Resources.RisorseBT.Dutching_Warning_Punta, (m_btmkt.btMarketbook.numberOfWinners * 100).ToString & "%")
                     lblavvertenza.ForeColor = temaSelezionato.testoLVrosso
                     PLmaggioreNumVinc = True
-                ElseIf m_mododutching = True AndAlso m_btmkt.btMarketbook.numberOfWinners > 0 AndAlso rbBanca.Checked AndAlso m_numerorunners = numerorunnersattivi AndAlso numerosel < m_btmkt.btMarketbook.numberOfWinners Then
+                ElseIf m_mododutching = True AndAlso m_btmkt.btMarketbook.numberOfWinners > 0 AndAlso rbBanca.Checked AndAlso m_btmkt.btMarketbook.numberOfActiveRunners = numerorunnersattivi AndAlso numerosel < m_btmkt.btMarketbook.numberOfWinners Then
                     lblavvertenza.Text = String.Format(My.Resources.RisorseBT.Dutching_Warning_Banca, (m_btmkt.btMarketbook.numberOfWinners * 100).ToString & "%")
                     lblavvertenza.ForeColor = temaSelezionato.testoLVrosso
                     PLmaggioreNumVinc = True
