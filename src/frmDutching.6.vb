@@ -529,6 +529,8 @@ Partial Public Class frmDutching
          DataGridViewEditingControlShowingEventArgs) Handles DataGridView1.EditingControlShowing
 
         ' Column 9 is the stake column; its editor accepts only numeric keys.
+        Dim tbEdit As TextBox = TryCast(e.Control, TextBox)
+        If tbEdit IsNot Nothing Then RemoveHandler tbEdit.KeyPress, AddressOf TextBox_keyPress1
         If Me.DataGridView1.CurrentCell.ColumnIndex = 9 Then 'stake
             AddHandler CType(e.Control, TextBox).KeyPress, AddressOf TextBox_keyPress1
 
