@@ -14,11 +14,11 @@ Partial Public Class frmDutching
     ''' </summary>
     Public Sub PreselezionaRisEsatto(tiposelezioni As String, stake As Decimal)
 
-        ' Any exception ends the method silently. Rows already ticked stay ticked, and neither
-        ' refresh call below runs.
+        ' Any exception is logged. Rows already ticked stay ticked, and the table is then brought
+        ' in step with them.
         Try
             ' This runs before any row is touched, so if assigning the stake throws, no selection
-            ' changes and the table is not recalculated.
+            ' changes.
             UDStake1.Value = stake
             ' Runner indexes here are 1-based. The market catalogue list is 0-based, hence a - 1
             ' below.
@@ -352,7 +352,9 @@ Partial Public Class frmDutching
             ' are settled, rather than once per row.
             AggiornaTabella(False, False)
         Catch ex As Exception
-
+            log(ex, System.Reflection.MethodBase.GetCurrentMethod)
+            ValutaSelDaProcessEReadOnlyColumns()
+            AggiornaTabella(False, False)
         End Try
 
     End Sub
