@@ -32,7 +32,7 @@ Partial Public Class frmDutching
             Dim i As Integer = CType(DataGridView1.Rows(e.RowIndex).Tag, Integer)
 
             e.Graphics.FillRectangle(temaSelezionato.brush_listvwlighterBG, e.CellBounds)
-            e.Graphics.DrawRectangle(Pens.DarkGray, e.CellBounds)
+            e.Graphics.DrawRectangle(Pens.DarkGray, cellBounds)
 
 
             Dim quadratoTbounds As Rectangle = cellBounds
@@ -46,7 +46,7 @@ Partial Public Class frmDutching
             ' and filled with no outline. Other rows get the full square with a grey outline.
             If DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.ToString().Contains("[" & My.Resources.RisorseBT.Risultato_impossibile_Abbr) Then
                 quadratoTbounds.Inflate(-2, -2)
-                e.Graphics.FillRectangle(brushesSelezioni(i), quadratoTbounds)
+                If i <= 45 Then e.Graphics.FillRectangle(brushesSelezioni(i), quadratoTbounds)
             Else
                 If i <= 45 Then e.Graphics.FillRectangle(brushesSelezioni(i), quadratoTbounds)
                 e.Graphics.DrawRectangle(Pens.DarkGray, quadratoTbounds)
