@@ -41,6 +41,8 @@ Partial Public Class frmDutching
 
             For i As Integer = 1 To numerosel
 
+                selezionetrovata = False
+
 
                 For is1 As Integer = 1 To Me.m_btmkt.numero_runners
 
@@ -147,7 +149,7 @@ Partial Public Class frmDutching
                                     End If
                                 Next
 
-                                Me.DataGridView1.Rows.Insert(selnonordinabili.Count - 1, r)
+                                Me.DataGridView1.Rows.Insert(selnonordinabili.Count, r)
 
                                 selnonordinabili.Add(is1)
 
@@ -158,7 +160,8 @@ Partial Public Class frmDutching
 
                     Next
 
-                    ' This path returns before rimappaRunners.
+                    ' This path remaps the runners and then returns.
+                    rimappaRunners()
                     Return
                 End If
 
