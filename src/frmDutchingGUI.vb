@@ -33,19 +33,19 @@ Partial Public Class frmDutching
                         Else
                             ' The catalogue index can differ from the market book index i, so the
                             ' runner name is read by catalogue index, and its 1-based position is
-                            ' passed as index + 1.
-                            RisultatiImpossibili(myDCMarCATRunID) = ERisultatoImpossibile(m_btmkt.idEvento, m_btmkt.btMarketcatalogue.runners(myDCMarCATRunID).runnerName, m_btmkt.btMarketcatalogue.description.marketType, myDCMarCATRunID + 1)
+                            ' passed as index + 1. The flag is kept at i, where the result
+                            ' filter menus read it.
+                            RisultatiImpossibili(i) = ERisultatoImpossibile(m_btmkt.idEvento, m_btmkt.btMarketcatalogue.runners(myDCMarCATRunID).runnerName, m_btmkt.btMarketcatalogue.description.marketType, myDCMarCATRunID + 1)
                         End If
                         '---------- disp
-                        aggCella(DataGridView1, RigaGridDiRunner_BTR(i), 1, AccorciaNomeRunner(m_btmkt.BTRunner(i).selectionNameWH) & IIf(RisultatiImpossibili(myDCMarCATRunID), " [" & My.Resources.RisorseBT.Risultato_impossibile_Abbr & "]", ""))
+                        aggCella(DataGridView1, RigaGridDiRunner_BTR(i), 1, AccorciaNomeRunner(m_btmkt.BTRunner(i).selectionNameWH) & IIf(RisultatiImpossibili(i), " [" & My.Resources.RisorseBT.Risultato_impossibile_Abbr & "]", ""))
                         '-----------
                     Next
                 End If
             End If
             '-------------------
         Catch exc As Exception
-            Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
-            Dim descrizioneMetodo As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            log(exc, MethodBase.GetCurrentMethod())
         End Try
     End Sub
 
