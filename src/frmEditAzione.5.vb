@@ -224,6 +224,8 @@ Partial Public Class frmEditAzione
         Catch ex As Exception
             Dim metodo As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod()
             Dim descrizioneMetodo As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, metodo)
+            MessageBox.Show(Me, descrizioneMetodo & vbCrLf & ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
