@@ -54,7 +54,9 @@ Partial Public Class frmEditAzione
 
 
             ' Draw the text of the ListBox control for each item.
-            e.Graphics.DrawString(cmb.Items.Item(e.Index).Description, New Font(e.Font, FontStyle.Bold), Brushes.Black, e.Bounds.X + 2, e.Bounds.Y)
+            Using boldFont As New Font(e.Font, FontStyle.Bold)
+                e.Graphics.DrawString(cmb.Items.Item(e.Index).Description, boldFont, Brushes.Black, e.Bounds.X + 2, e.Bounds.Y)
+            End Using
 
             ' Bit 1 of e.State is DrawItemState.Selected. The blue frame appears only while the
             ' list is open; a closed combo and unselected rows get a thin gray border.
@@ -67,8 +69,9 @@ Partial Public Class frmEditAzione
                 rC.Y = rC.Y + 1
                 rC.Width = rC.Width - 1
                 rC.Height = rC.Height - 1
-                Dim myPen As New Pen(Brushes.Blue, 2)
-                e.Graphics.DrawRectangle(myPen, rC)
+                Using myPen As New Pen(Brushes.Blue, 2)
+                    e.Graphics.DrawRectangle(myPen, rC)
+                End Using
             Else
                 e.Graphics.DrawRectangle(Pens.DarkGray, e.Bounds)
 
@@ -333,7 +336,7 @@ Partial Public Class frmEditAzione
                     descr = descr & " @ [" & ctlQuota.cmbQuotaVP.SelectedItem.ToString & "]"
                 End If
             ElseIf ctlQuota.cmbTipoQuota.SelectedIndex = 12 Or ctlQuota.cmbTipoQuota.SelectedIndex = 13 Then
-                descr = descr & " @ [" & Quota_Scommessa.txtNomeSV.Text & "]"
+                descr = descr & " @ [" & ctlQuota.txtFormulaQuota.Text & "]"
             ElseIf ctlQuota.cmbTipoQuota.SelectedIndex = 14 Then
                 descr = descr & " @ [" & ctlQuota.txtNomeSV.Text & "]"
             Else
