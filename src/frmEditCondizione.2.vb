@@ -268,11 +268,10 @@ Partial Public Class frmEditCondizione
             .SelectedIndex = 0
         End With
 
-        ' This combo is bound to the same list instance as CmbTipoMercato, so the two share one
-        ' CurrencyManager through the form's BindingContext and moving the selection in one moves
-        ' it in the other.
+        ' This combo is bound to a copy of the list used by CmbTipoMercato, so the two get separate
+        ' CurrencyManagers through the form's BindingContext and each keeps its own selection.
         With CmbSceltaMercato
-            .DataSource = la
+            .DataSource = New List(Of ElementoComboConTag)(la)
             .DisplayMember = "Description"
             .ValueMember = "idSelezione"
             .SelectedIndex = 0
