@@ -245,6 +245,7 @@ Partial Public Class frmEditCondizione
         Catch ex As Exception
             Dim mb As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod()
             Dim firmaMetodo As String = String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            ShowBT_MSGBOX(Me, firmaMetodo & vbCrLf & ex.Message, My.Resources.RisorseBT.Errore, BTMSGBoxIcon.Warning, "", "", Nothing, 0, 0, True, "")
         End Try
     End Sub
 
