@@ -403,6 +403,7 @@ Partial Public Class frmEditCondizione
             ' visibility and contents were reached before it, and the exception is not rethrown.
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
             Dim firmaMetodo As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(p) String.Format("{0} {1}", p.ParameterType, p.Name)).ToArray()))
+            LogError(ex, metodo)
         End Try
     End Sub
 
