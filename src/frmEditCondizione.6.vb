@@ -17,10 +17,8 @@ Partial Public Class frmEditCondizione
             ' SelectedIndex is -1 with no selection and 0 for the first entry. Both cases yield an
             ' empty summary, and no control is read.
             If CmbTipoCondizione.SelectedIndex > 0 Then
-                ' The negation prefix is written into Testo before the Select. It survives only in
-                ' branches that append to Testo. ContaScommesse, MercatoInGioco, RelazioneGoals
-                ' and StrategiaApplicata assign Testo outright, so their text never carries the
-                ' prefix.
+                ' The negation prefix is written into Testo before the Select. Every branch
+                ' appends to Testo, so the prefix is kept at the start of the text.
                 If chkNega.Checked Then
                     Testo = "[" & My.Resources.RisorseBT.NON & "] "
                 End If
@@ -65,12 +63,12 @@ Partial Public Class frmEditCondizione
                         ' Three mutually exclusive labels are checked in order. rbContaNumero is
                         ' the fallback whenever neither of the other two is checked.
                         If rbContaValore.Checked Then
-                            Testo = rbContaValore.Text
+                            Testo &= rbContaValore.Text
                         Else
                             If rbContaValoreNonAbb.Checked Then
-                                Testo = rbContaValoreNonAbb.Text
+                                Testo &= rbContaValoreNonAbb.Text
                             Else
-                                Testo = rbContaNumero.Text
+                                Testo &= rbContaNumero.Text
                             End If
 
                         End If
@@ -105,7 +103,7 @@ Partial Public Class frmEditCondizione
                         Testo = Testo & " | " & CmbLatoMieSc.Text & " " & CmbOperatore14.Text & " " & NUP_PosMieSc.Value.ToString
                     Case modStrategie.STRTG_tipoCondizione.SpreadPuntaBancaSelezione.ToString
                         Testo = Testo & CmbTipoCondizione.SelectedItem.description
-                        Testo = Testo & CmbOperatore2.Text & " " & NUP_TicksSpread.Value.ToString & " ticks"
+                        Testo = Testo & " " & CmbOperatore2.Text & " " & NUP_TicksSpread.Value.ToString & " ticks"
                         Testo = Testo & " | " & GetDescrizioneSelezione()
                     Case modStrategie.STRTG_tipoCondizione.TempoUltimoAbbin.ToString
                         Testo = Testo & CmbTipoCondizione.SelectedItem.description & " " & CmbOperatore19.Text & " " & NUP_TDaScomm.Value.ToString & " " & CmbUnita2.Text
@@ -126,13 +124,13 @@ Partial Public Class frmEditCondizione
                         ' When none of the three options is checked, Testo keeps whatever it held
                         ' before, which is the prefix or an empty string.
                         If rbMercatoInGiocoSI.Checked Then
-                            Testo = rbMercatoInGiocoSI.Text
+                            Testo &= rbMercatoInGiocoSI.Text
                         Else
                             If rbMercatoInGiocoNO.Checked Then
-                                Testo = rbMercatoInGiocoNO.Text
+                                Testo &= rbMercatoInGiocoNO.Text
                             Else
                                 If rbMercatoInGiocoNONSARA.Checked Then
-                                    Testo = rbMercatoInGiocoNONSARA.Text
+                                    Testo &= rbMercatoInGiocoNONSARA.Text
                                 End If
                             End If
                         End If
@@ -186,8 +184,8 @@ Partial Public Class frmEditCondizione
 
                     Case modStrategie.STRTG_tipoCondizione.RelazioneGoals.ToString
                         ' The first-half label carries a leading and trailing space, so when it is
-                        ' checked the text begins with a space.
-                        Testo = IIf(rbRelGoals1T.Checked, " " & My.Resources.RisorseBT.Fine_Primo_Tempo & " ", "") & Label27.Text & " " & CmbOperatore11.Text & " " & Label28.Text & " " & CmbPiuOMeno.Text & " " & NUP_RelazGoals.Value.ToString & " " & Label29.Text
+                        ' checked this part begins with a space.
+                        Testo &= IIf(rbRelGoals1T.Checked, " " & My.Resources.RisorseBT.Fine_Primo_Tempo & " ", "") & Label27.Text & " " & CmbOperatore11.Text & " " & Label28.Text & " " & CmbPiuOMeno.Text & " " & NUP_RelazGoals.Value.ToString & " " & Label29.Text
                     Case modStrategie.STRTG_tipoCondizione.ProfittoPerdita.ToString
                         Testo = Testo & CmbTipoCondizione.SelectedItem.description & " " & CmbOperatore12.SelectedItem & " " & CtlbtRefValuePL_Pot.GetDescrizione()
                         ' Minimum or maximum is shown only for the market-wide variant. rbPLMax is
@@ -238,7 +236,7 @@ Partial Public Class frmEditCondizione
                     Case modStrategie.STRTG_tipoCondizione.StrategiaApplicata.ToString
                         ' IIf evaluates both arguments. When the strategy is not running, the text
                         ' still ends with " | ".
-                        Testo = My.Resources.RisorseBT.CONDIZIONE_StrategiaApplicata & " | " & txtNomeStrat.Text & " | " & IIf(chk_StratInEsec.Checked, My.Resources.RisorseBT.StatoStrat_InEsecuzione, "")
+                        Testo &= My.Resources.RisorseBT.CONDIZIONE_StrategiaApplicata & " | " & txtNomeStrat.Text & " | " & IIf(chk_StratInEsec.Checked, My.Resources.RisorseBT.StatoStrat_InEsecuzione, "")
                     Case modStrategie.STRTG_tipoCondizione.ConfrontaQuoteSelezioni.ToString
                         Testo = Testo & CmbTipoCondizione.SelectedItem.description & " | " & GetDescrizioneSelezione() & " | " & GetDescrizioneSelezione2()
                     Case modStrategie.STRTG_tipoCondizione.ConfrontoQuoteStorico.ToString
@@ -321,7 +319,7 @@ Partial Public Class frmEditCondizione
                         End If
                     Case modStrategie.STRTG_tipoCondizione.TennisPunteggioRel.ToString
                         Testo = Testo & CmbTipoCondizione.SelectedItem.description.Replace(abbr, "") & " | "
-                        Testo &= cmbUnitaTennisRisRel.Text & " A " & CmbOperatore20.Text & cmbUnitaTennisRisRel.Text & " B " & CmbPiuOMeno4.Text & " " & NUP_Tennis_PTRel.Value.ToString
+                        Testo &= cmbUnitaTennisRisRel.Text & " A " & CmbOperatore20.Text & " " & cmbUnitaTennisRisRel.Text & " B " & CmbPiuOMeno4.Text & " " & NUP_Tennis_PTRel.Value.ToString
 
                     Case modStrategie.STRTG_tipoCondizione.ValoreMemorizzato.ToString
                         Testo = Testo & CmbTipoCondizione.SelectedItem.description & " "
@@ -377,8 +375,8 @@ Partial Public Class frmEditCondizione
                         Testo &= " " & CmbOperatore28.Text & " " & NUD_PosSelOrd.Value.ToString
                 End Select
 
-                ' The market description is appended to every condition type, including those that
-                ' replaced Testo. It is concatenated with no separator added here.
+                ' The market description is appended to every condition type. It is concatenated
+                ' with no separator added here.
                 Testo &= getDescrizioneMercato()
 
                 Return Testo
