@@ -133,7 +133,9 @@ Partial Public Class frmEditCondizione
                     e.Graphics.DrawImage(My.Resources.RisorseBT._16_tennis, e.Bounds.X + 4, e.Bounds.Y + CInt((e.Bounds.Height - 12) / 2), 12, 12)
 
                 Case STRTG_tipoCondizione.ErisultatoImpossibile.ToString()
-                    e.Graphics.FillRectangle(New SolidBrush(System.Drawing.Color.FromArgb(255, 180, 180)), e.Bounds)
+                    Using brImpossibile As New SolidBrush(System.Drawing.Color.FromArgb(255, 180, 180))
+                        e.Graphics.FillRectangle(brImpossibile, e.Bounds)
+                    End Using
                     e.Graphics.DrawImage(My.Resources.RisorseBT._16_tennis, e.Bounds.X + 4, e.Bounds.Y + CInt((e.Bounds.Height - 12) / 2), 12, 12)
                     ' The soccer icon is drawn 5 px right and 5 px lower than the tennis icon, so
                     ' the two overlap.
@@ -167,13 +169,16 @@ Partial Public Class frmEditCondizione
                 r2.Y += 1
                 r2.Width -= 1
                 r2.Height -= 1
-                e.Graphics.DrawRectangle(New Pen(SystemBrushes.MenuHighlight, 2), r2)
+                Using penSel As New Pen(SystemBrushes.MenuHighlight, 2)
+                    e.Graphics.DrawRectangle(penSel, r2)
+                End Using
             Else
                 e.Graphics.DrawRectangle(Pens.DarkGray, e.Bounds)
             End If
 
             ' Text starts at X + 20 to clear the icon drawn at X + 4 with width 12.
-            e.Graphics.DrawString(CType(sender, ComboBox).Items(e.Index).Description, New Font(e.Font, FontStyle.Bold), Brushes.Black, e.Bounds.X + 20, e.Bounds.Y)
+            Using fntBold As New Font(e.Font, FontStyle.Bold)
+            e.Graphics.DrawString(CType(sender, ComboBox).Items(e.Index).Description, fntBold, Brushes.Black, e.Bounds.X + 20, e.Bounds.Y)
 
             ' "S" marks runner conditions, "M" market conditions, and "MS" both. Types not listed
             ' get no tag.
@@ -190,7 +195,7 @@ Partial Public Class frmEditCondizione
              STRTG_tipoCondizione.ErisultatoImpossibile.ToString,
              STRTG_tipoCondizione.StatoSelezione.ToString(),
              STRTG_tipoCondizione.PosSelOrd.ToString
-                    e.Graphics.DrawString("S", New Font(e.Font, FontStyle.Bold), Brushes.Gray, e.Bounds, GLOB_sf_centrodx)
+                    e.Graphics.DrawString("S", fntBold, Brushes.Gray, e.Bounds, GLOB_sf_centrodx)
                 Case STRTG_tipoCondizione.TempoNonSospesoMKT.ToString(),
                 STRTG_tipoCondizione.PercentualeBookMKT.ToString(),
                 STRTG_tipoCondizione.StatoMercato.ToString(),
@@ -199,7 +204,7 @@ Partial Public Class frmEditCondizione
                               STRTG_tipoCondizione.NumeroSelezioniMercato.ToString(),
                               STRTG_tipoCondizione.Formula.ToString,
                               STRTG_tipoCondizione.StrategiaApplicata.ToString
-                    e.Graphics.DrawString("M", New Font(e.Font, FontStyle.Bold), Brushes.Gray, e.Bounds, GLOB_sf_centrodx)
+                    e.Graphics.DrawString("M", fntBold, Brushes.Gray, e.Bounds, GLOB_sf_centrodx)
                 Case STRTG_tipoCondizione.LiquiditaDisponibile.ToString,
                      STRTG_tipoCondizione.VolumeScambiato.ToString,
                      STRTG_tipoCondizione.CashoutDisponibile.ToString,
@@ -208,8 +213,9 @@ Partial Public Class frmEditCondizione
                      STRTG_tipoCondizione.ScommessaInPiazzamento.ToString,
                      STRTG_tipoCondizione.TempoUltimoAbbin.ToString,
                      STRTG_tipoCondizione.ValoreMemorizzato.ToString
-                    e.Graphics.DrawString("MS", New Font(e.Font, FontStyle.Bold), Brushes.Gray, e.Bounds, GLOB_sf_centrodx)
+                    e.Graphics.DrawString("MS", fntBold, Brushes.Gray, e.Bounds, GLOB_sf_centrodx)
             End Select
+            End Using
 
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
