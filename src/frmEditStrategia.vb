@@ -214,6 +214,11 @@ Public Class frmEditStrategia
     ''' Controlla e permette di accettare la password per la protezione strategia. In seguito cifra 3 dati: (i) del vendor ID originale -> kOri ; (ii) del vendor ID target kTarget; (iii) della password scelta kpw
     ''' </summary>
     Private Sub btnApplicaPW_Click(sender As Object, e As EventArgs) Handles btnApplicaPW.Click
+        Dim oldOriOw As String = m_strategia.kOriOw
+        Dim oldCurOw As String = m_strategia.kCurOw
+        Dim oldPw As String = m_strategia.kpw
+        Dim oldTargetUserID As String = m_strategia.kTargetUserID
+        Dim oldK As String = m_strategia.k
         Try
             If txtPw.Text.Length < 8 Then ShowBT_MSGBOX(Me, Errore_PW_8ch, Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "") : Exit Sub
             If txtPw.Text <> txtPw2.Text Then ShowBT_MSGBOX(Me, Errore_PW_Diverse, Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "") : Exit Sub
@@ -247,6 +252,12 @@ Public Class frmEditStrategia
                  m.ReflectedType.FullName, _
                  m.Name, _
                  String.Join(",", m.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            m_strategia.kOriOw = oldOriOw
+            m_strategia.kCurOw = oldCurOw
+            m_strategia.kpw = oldPw
+            m_strategia.kTargetUserID = oldTargetUserID
+            m_strategia.k = oldK
+            ShowBT_MSGBOX(Me, ex.Message, Errore, BTMSGBoxIcon.errore, "", "", Nothing, 0, 0, True, "")
         End Try
     End Sub
 
@@ -282,6 +293,7 @@ Public Class frmEditStrategia
                  m.ReflectedType.FullName, _
                  m.Name, _
                  String.Join(",", m.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            ShowBT_MSGBOX(Me, ex.Message, Errore, BTMSGBoxIcon.errore, "", "", Nothing, 0, 0, True, "")
         End Try
     End Sub
 
