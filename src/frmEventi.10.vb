@@ -4,11 +4,14 @@ Imports SyriRen.modMain
 Partial Public Class frmEventi
     Inherits System.Windows.Forms.Form
 
+    Private m_hiconMercato As IntPtr = IntPtr.Zero
+    Private m_cursoreMercato As Cursor = Nothing
+
     Public Sub SR_AggiornaRadarRes(ByRef mcat As MarketCatalogue, ByRef mbook As MarketBook)
 
         Try
 
-            Dim ris As mod_RisultatiBT.cls_BTRis = getRisBTEvento(mcat.event.id)
+            Dim ris As mod_RisultatiBT.cls_BTRis = If(mcat IsNot Nothing, getRisBTEvento(mcat.event.id), Nothing)
             Dim GoalCasaAtt As Integer
             Dim GoalOspiteAtt As Integer
 
@@ -297,7 +300,7 @@ Partial Public Class frmEventi
                 SR_VariazioneRisultati()
             End If
 
-        ElseIf "2" Then
+        ElseIf idsport = "2" Then
 
             ' A change for sport "2" also refreshes a form showing sport "7522".
             If m_idsport = "2" Or m_idsport = "7522" Then
@@ -316,6 +319,14 @@ Partial Public Class frmEventi
 
         'rimuovo le risorse grafiche
         disposeGraphicResources()
+        If m_cursoreMercato IsNot Nothing Then
+            m_cursoreMercato.Dispose()
+            m_cursoreMercato = Nothing
+        End If
+        If m_hiconMercato <> IntPtr.Zero Then
+            DistruggiIcona(m_hiconMercato)
+            m_hiconMercato = IntPtr.Zero
+        End If
     End Sub
 
     Public Sub AggiornaIconeLVMercati(Optional ByRef eventualemkt As clsBTMercato = Nothing)
@@ -457,7 +468,11 @@ Partial Public Class frmEventi
         Try
             e.UseDefaultCursors = False
             ' While dragging, the market icon replaces the default cursors.
-            System.Windows.Forms.Cursor.Current = New Cursor((My.Resources.RisorseBT._16_mercato.GetHicon))
+            If m_cursoreMercato Is Nothing Then
+                m_hiconMercato = My.Resources.RisorseBT._16_mercato.GetHicon
+                m_cursoreMercato = New Cursor(m_hiconMercato)
+            End If
+            System.Windows.Forms.Cursor.Current = m_cursoreMercato
 
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
