@@ -52,8 +52,7 @@ Partial Public Class frmEventi
 
             'se arrivano errori....
             Dim errorObj As System.Exception = ex : Dim MB As MethodBase = MethodBase.GetCurrentMethod()
-            Const errorFormat As String = "{0}.{1}({2})"
-            String.Format(errorFormat, MB.ReflectedType.FullName, MB.Name, String.Join(",", (From x In MB.GetParameters Select $"{x.ParameterType} {x.Name}").ToArray()))
+            LogError(errorObj, MB)
 
         End Try
 
@@ -84,8 +83,7 @@ Partial Public Class frmEventi
 
             'se arrivano errori....
             Dim errorObj As System.Exception = ex : Dim MB As MethodBase = MethodBase.GetCurrentMethod()
-            Const errorFormat As String = "{0}.{1}({2})"
-            String.Format(errorFormat, MB.ReflectedType.FullName, MB.Name, String.Join(",", (From x In MB.GetParameters Select $"{x.ParameterType} {x.Name}").ToArray()))
+            LogError(errorObj, MB)
 
         End Try
 
@@ -99,10 +97,9 @@ Partial Public Class frmEventi
 
         'aggiorno time refresh
         LASTACTIVITYTIME = Now
-        ' SR_AggiornaListeNazioniECompetizioni is an Async Sub and cannot be awaited, so it
-        ' returns at its first Await and SR_LeggiListaEventi can start before the competition list
-        ' has finished refreshing.
-        SR_AggiornaListeNazioniECompetizioni()
+        ' SR_AggiornaListeNazioniECompetizioni is awaited, so SR_LeggiListaEventi starts only
+        ' after the competition list has finished refreshing.
+        Await SR_AggiornaListeNazioniECompetizioni()
 
         '--- stampo la ricerca nella lista
         Await SR_LeggiListaEventi()
@@ -113,13 +110,17 @@ Partial Public Class frmEventi
     '* SR_AggiornaListeNazioniECompetizioni
     '* aggiorna le liste delle nazioni e delle competizioni
     '********************************************
-    Private Async Sub SR_AggiornaListeNazioniECompetizioni()
+    Private Async Function SR_AggiornaListeNazioniECompetizioni() As System.Threading.Tasks.Task
     
         ' Countries are rebuilt only when m_COMPILANAZIONI is set. The competition list is
         ' refreshed in every case, after the country call.
-        If Me.m_COMPILANAZIONI Then : SR_AggiornaListaNazioni(False) : End If : Await SR_AggiornaListaCompetizioni(False)
+        Try
+            If Me.m_COMPILANAZIONI Then : Await SR_AggiornaListaNazioni(False) : End If : Await SR_AggiornaListaCompetizioni(False)
+        Catch ex As Exception
+            LogError(ex, MethodBase.GetCurrentMethod())
+        End Try
 
-    End Sub
+    End Function
 
     '********************************************
     '* txtFiltro_KeyUp
