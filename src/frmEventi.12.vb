@@ -98,7 +98,7 @@ Partial Public Class frmEventi
             If m_modoricerca = modoRicerca.hotEvents Then
                 Await SR_LoadHotEvents()
             ElseIf m_modoricerca = modoRicerca.normale Then
-                SR_AggiornaListeNazioniECompetizioni()
+                Await SR_AggiornaListeNazioniECompetizioni()
                 Await SR_LeggiListaEventi()
             ElseIf m_modoricerca = modoRicerca.filtro Then
                 Await SR_RicercaFiltri(True)
@@ -123,7 +123,7 @@ Partial Public Class frmEventi
             End If
         Catch ex As Exception
             Dim metodo As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, metodo)
         End Try
 
     End Sub
@@ -162,7 +162,7 @@ Partial Public Class frmEventi
             Await SR_LeggiListaEventi()
         Catch ex As Exception
             Dim metodo As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, metodo)
         End Try
 
     End Sub
