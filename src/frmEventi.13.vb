@@ -812,10 +812,12 @@ Partial Public Class frmEventi
         Catch ex As Exception
             Dim metodo As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod()
             Dim nomeMetodo As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, metodo)
             ' On failure the list is unlocked and the guard flag reset, so the next call is not
             ' held at the wait loop.
             Me.lvMercati.EndUpdate()
             Me.m_scrivendomercati = False
+            Me.Cursor = Cursors.Default
         End Try
     End Sub
 
