@@ -182,6 +182,7 @@ Partial Public Class frmEventi
     ''' </summary>
     ''' <remarks></remarks>
     Public Async Function SR_PREFERITI_CompilaPreferiti() As Task
+        Dim aggiornamentoSospeso As Boolean = False
         Try
             ' Se già sta aggiornando esce
             If m_aggiornandoPreferiti Then Exit Function
@@ -195,6 +196,7 @@ Partial Public Class frmEventi
 
             ' Redraw stays suspended while every batch adds rows, until EndUpdate below.
             lvPreferiti.BeginUpdate()
+            aggiornamentoSospeso = True
             lvPreferiti.Items.Clear()
 
             ' 30/09/2013
@@ -256,8 +258,8 @@ Partial Public Class frmEventi
                             lvwItem.Tag = mc.marketId
                             lvwItem.Text = mc.[event].countryCode
                             ' An event with no country code gets its image from the competition
-                            ' name. Otherwise the country code itself is the image key.
-                            If mc.[event].countryCode = "" Then
+                            ' name, when it has one. Otherwise the country code itself is the image key.
+                            If mc.[event].countryCode = "" AndAlso mc.competition IsNot Nothing Then
                                 lvwItem.ImageKey = GetImageKeyFromCompetition(mc.competition.name)
                             Else
                                 lvwItem.ImageKey = mc.[event].countryCode
@@ -295,6 +297,8 @@ Partial Public Class frmEventi
                                 lvwItem.SubItems(1).Tag = ""
                             End If
                         Next
+                    Else
+                        Array_Id_StillPresent.AddRange(idMarkets)
                     End If
 
                 End If
@@ -326,6 +330,7 @@ Partial Public Class frmEventi
 
             With lvPreferiti
                 .EndUpdate()
+                aggiornamentoSospeso = False
                 .Invalidate()
                 If GLOB_ISTEMASCURO Then forzaRidisegnoOltreHeader(lvPreferiti)
 
@@ -347,6 +352,8 @@ Partial Public Class frmEventi
             Dim errMessage As String = String.Format("{0}.{1}({2})", method.ReflectedType.FullName, method.Name,
                                             String.Join(",", method.GetParameters().[Select](
                                                 Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, method)
+            If aggiornamentoSospeso Then lvPreferiti.EndUpdate()
             m_aggiornandoPreferiti = False
         End Try
     End Function
