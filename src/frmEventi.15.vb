@@ -12,6 +12,7 @@ Partial Public Class frmEventi
     ''' </summary>
     Public Async Function SR_LeggiListaEventi() As Task
         If modotodays = True Then Exit Function
+        Dim _listaInAggiornamento As Boolean = False
         Try
             If StatoConnessioneInternet = False Then
                 Me.lblTitoloEventi.Text = RisorseBT.Connessione_Assente_Ripristinare.Replace("%1", " ")
@@ -153,6 +154,7 @@ Partial Public Class frmEventi
             Dim findeventi As Boolean
 
             Me.lvEventi.BeginUpdate()
+            _listaInAggiornamento = True
             Me.lvEventi.Items.Clear()
             Me.lvEventi.Groups.Clear()
 
@@ -285,6 +287,7 @@ Partial Public Class frmEventi
                         ' This tag collects marks for the name cell: V for video, T for valid
                         ' signals, or both.
                         _item.SubItems(1).Tag = ""
+                        _videoDispo = False
 
                         If isVideoAvailable(info.event.id) = True Then
                             _item.SubItems(1).Tag &= "V"
@@ -315,6 +318,7 @@ Partial Public Class frmEventi
 
 
             Me.lvEventi.EndUpdate()
+            _listaInAggiornamento = False
 
 
             If Me.lvEventi.Items.Count = 0 Then
@@ -380,7 +384,11 @@ Partial Public Class frmEventi
 
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, metodo)
+            Me.lvEventi.Items.Clear()
+            If _listaInAggiornamento = True Then Me.lvEventi.EndUpdate()
+            Me.lblTitoloEventi.Text = RisorseBT.Eventi_Err_elenco_eventi
+            Me.lblTitoloEventi.ForeColor = temaSelezionato.testoLVrosso
         End Try
     End Function
 
@@ -472,7 +480,10 @@ Partial Public Class frmEventi
 
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, metodo)
+            Me.lvMercati.Items.Clear()
+            Me.lbltitolomercati.ForeColor = temaSelezionato.testoLVrosso
+            Me.lbltitolomercati.Text = RisorseBT.Nessun_mercato_disp_evento
         End Try
     End Function
 
