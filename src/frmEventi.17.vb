@@ -48,8 +48,8 @@ Partial Public Class frmEventi
 
             m_caricamento = False
         Catch ex As Exception
-            Dim mb As MethodBase = MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            m_caricamento = False
+            LogError(ex, MethodBase.GetCurrentMethod())
         End Try
     End Function
 
@@ -92,7 +92,7 @@ Partial Public Class frmEventi
                     For Each lvi As ListViewItem In lvEventi.Items
                         ' An empty ImageKey marks events still without an icon. Duplicate event
                         ' ids are sent once.
-                        If lvi.ImageKey = "" AndAlso Not l_eventi.Contains(lvi.Tag) Then
+                        If lvi.ImageKey = "" AndAlso Not l_eventi.Contains(lvi.Tag) AndAlso Not m_pairEventCompetition.ContainsKey(lvi.Tag) Then
                             l_eventi.Add(lvi.Tag)
                             ' At most 40 event ids go into one request. Any remaining events keep
                             ' an empty key and are picked up on a later call.
@@ -109,17 +109,21 @@ Partial Public Class frmEventi
                             ' Only the first competition seen for an event is stored, so a
                             ' repeated event id never adds a second entry.
                             If Not m_pairEventCompetition.ContainsKey(marketCatalogue.[event].id) Then
-                                m_pairEventCompetition.Add(marketCatalogue.[event].id, marketCatalogue.competition.name)
+                                m_pairEventCompetition.Add(marketCatalogue.[event].id, marketCatalogue.competition?.name)
                             End If
+                        Next
+                        ' Requested events with no returned market are stored with no competition,
+                        ' so later calls move on to the remaining events.
+                        For Each idevento As String In l_eventi
+                            If Not m_pairEventCompetition.ContainsKey(idevento) Then m_pairEventCompetition.Add(idevento, Nothing)
                         Next
                         For Each lvi As ListViewItem In lvEventi.Items
                             If lvi.ImageKey = "" Then
                                 Dim idevento As String = lvi.Tag
                                 Dim comp As MarketCatalogue = l_elencomercati.Find(Function(o) o.[event].id = idevento)
-                                ' Events with no returned market keep an empty key and are
-                                ' requested again next time.
+                                ' Events with no returned market keep an empty key.
                                 If comp IsNot Nothing Then
-                                    Dim ImageKey As String = GetImageKeyFromCompetition(comp.competition.name)
+                                    Dim ImageKey As String = GetImageKeyFromCompetition(comp.competition?.name)
                                     If ImageKey = "" Then
                                         ' "_" marks an event that was looked up but has no icon,
                                         ' so later calls skip it.
