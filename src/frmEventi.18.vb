@@ -146,6 +146,8 @@ Partial Public Class frmEventi
             TabControl1.Invalidate()
 
         Catch ex As Exception
+            ListaCompetizioni.EndUpdate()
+            m_nocheckListaCompetizioni = False
             Dim metodo As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod
             Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
         End Try
