@@ -278,6 +278,10 @@ Partial Public Class frmEventi
 
                     End If
                 Next
+                If cmbSport.Items.Count = 0 Then
+                    Me.m_idsport = ""
+                    Exit Sub
+                End If
                 cmbSport.SelectedIndex = 0
 
                 Dim idsportold As String = ""
