@@ -11,6 +11,7 @@ Partial Public Class frmEventi
 
 
     Private Async Function SR_LoadHotEvents() As Task
+        Dim aggiornamentoAperto As Boolean = False
         Try
             Dim ris As String
             ris = URLBASE & mod_Cript.AESD("D38yX6Ns/MztxJZuQJWMZV==QA+3Knn+ps1lFVMV9X2K9csIWiql1ii61RINwIDRAkU=", mod_Cript.API_KEY)
@@ -39,6 +40,7 @@ Partial Public Class frmEventi
             ' ora ho in lista la lista dei segnali validi,
             ' leggiamo le info degli eventi con le quote per costruire la lista
             lvEventi.BeginUpdate()
+            aggiornamentoAperto = True
             ' The list is cleared even when no ids matched, so an empty result ends in the "no hot
             ' events" title below.
             lvEventi.Items.Clear()
@@ -181,6 +183,7 @@ Partial Public Class frmEventi
 
 
             lvEventi.EndUpdate()
+            aggiornamentoAperto = False
 
             ' The title changes text and colour for zero, one or many events.
             If lvEventi.Items.Count = 0 Then
@@ -213,8 +216,12 @@ Partial Public Class frmEventi
             If GLOB_ISTEMASCURO Then forzaRidisegnoOltreHeader(lvEventi)
 
         Catch ex As Exception
+            If aggiornamentoAperto Then lvEventi.EndUpdate()
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
             Dim firma As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, metodo)
+            lblTitoloEventi.Text = My.Resources.RisorseBT.Eventi_Err_elenco_eventi
+            lblTitoloEventi.ForeColor = temaSelezionato.testoLVrosso
         End Try
 
     End Function
