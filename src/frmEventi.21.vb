@@ -22,8 +22,11 @@ Partial Public Class frmEventi
             PALI_totevtypes = 0
 
             Dim cat = Await modApiBetfair.getPalinsesto
-            ' Returning here leaves the tree cleared and the loading label visible.
-            If cat Is Nothing Then Return False
+            ' Returning here leaves the tree cleared; the loading label is hidden first.
+            If cat Is Nothing Then
+                lblLoading.Visible = False
+                Return False
+            End If
             TreeView1.Visible = False
             ' Batching the inserts avoids a repaint per node on a large schedule.
             TreeView1.BeginUpdate()
