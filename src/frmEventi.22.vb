@@ -58,11 +58,11 @@ Partial Public Class frmEventi
                 Dim cnt As Integer = 0
                 For Each item In ContextMenu_TipiMKT.Items.OfType(Of ToolStripMenuItem)()
                     If item.Tag = "GAME_BY_GAME" Then
-                        cnt = cnt + 1
+                        cnt = cnt + 65
                     Else
                         If item.Tag = "TUOU" Or item.Tag = "TU" Or item.Tag = "NE" Then
                         Else
-                            cnt = cnt + 65
+                            cnt = cnt + 1
                         End If
                     End If
 
@@ -93,6 +93,7 @@ Partial Public Class frmEventi
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
             Dim firma As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
         End Try
 
     End Sub
@@ -231,6 +232,8 @@ Partial Public Class frmEventi
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
             Dim firma As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, metodo)
+            If msgover100 Then MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
         End Try
 
     End Function
