@@ -73,7 +73,8 @@ Partial Public Class frmEventi
 
         Catch ex As Exception
             Dim mb As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod
-            Call String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, mb)
+            MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
         End Try
 
     End Sub
@@ -112,7 +113,8 @@ Partial Public Class frmEventi
 
         Catch ex As Exception
             Dim mb As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod
-            Call String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, mb)
+            MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
         End Try
 
     End Sub
@@ -140,7 +142,7 @@ Partial Public Class frmEventi
 
         Catch ex As Exception
             Dim mb As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod
-            Call String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, mb)
         End Try
 
     End Sub
