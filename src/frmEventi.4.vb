@@ -73,6 +73,7 @@ Partial Public Class frmEventi
             Const separator As String = ","
             Dim methodBase As System.Reflection.MethodBase = System.Reflection.MethodInfo.GetCurrentMethod()
             Dim descrMetodo As String = $"{methodBase.ReflectedType.FullName}.{methodBase.Name}({String.Join(separator, methodBase.GetParameters().Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray())})"
+            LogError(ex, methodBase)
 
         End Try
     End Sub
@@ -323,7 +324,8 @@ Partial Public Class frmEventi
                                         ' "4-2", differs from a non-empty stored value, the result
                                         ' column gets a timestamp. A first sighting with an empty
                                         ' Tag is not flagged; it only stores the score below.
-                                        If (Not R.score.home.games Is Nothing) AndAlso (Not R.score.away.games Is Nothing) _
+                                        If (Not R.score.home Is Nothing) AndAlso (Not R.score.away Is Nothing) _
+                                            AndAlso (Not R.score.home.games Is Nothing) AndAlso (Not R.score.away.games Is Nothing) _
                                             AndAlso ((itemListview.SubItems(COLONNAMKTTEMPOPARTITA).Tag <> R.score.home.games.ToString & "-" & R.score.away.games.ToString) _
                                                     And (itemListview.SubItems(COLONNAMKTTEMPOPARTITA).Tag <> "")) _
                                                     AndAlso (COLONNAMKTRISULTATO > -1) Then
@@ -418,6 +420,7 @@ Partial Public Class frmEventi
             Const separator As String = ","
             Dim methodBase As System.Reflection.MethodBase = System.Reflection.MethodInfo.GetCurrentMethod()
             Dim descrMetodo As String = $"{methodBase.ReflectedType.FullName}.{methodBase.Name}({String.Join(separator, methodBase.GetParameters().Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray())})"
+            LogError(ex, methodBase)
 
         End Try
     End Sub
