@@ -100,6 +100,11 @@ Partial Public Class frmEventi
                         colTipsterWidth = CHTipster.Width
                         lvEventi.Columns.Remove(CHTipster)
                     End If
+                    For Each lvi As ListViewItem In lvEventi.Items
+                        If lvi.SubItems.Count > COLEVENTINMERCATI Then
+                            lvi.SubItems(3).Text = lvi.SubItems(COLEVENTINMERCATI).Text
+                        End If
+                    Next
                     COLEVENTINMERCATI = 3
                 End If
             End If
@@ -243,7 +248,9 @@ Partial Public Class frmEventi
                         e.Graphics.DrawString(e.SubItem.Text, e.SubItem.Font, SystemBrushes.HighlightText, e.SubItem.Bounds.Location.X + 3, e.SubItem.Bounds.Location.Y)
                     Else
                         e.DrawBackground()
-                        e.Graphics.DrawString(e.SubItem.Text, e.SubItem.Font, New SolidBrush(e.SubItem.ForeColor), e.SubItem.Bounds.Location.X + 3, e.SubItem.Bounds.Location.Y)
+                        Using br As New SolidBrush(e.SubItem.ForeColor)
+                            e.Graphics.DrawString(e.SubItem.Text, e.SubItem.Font, br, e.SubItem.Bounds.Location.X + 3, e.SubItem.Bounds.Location.Y)
+                        End Using
                     End If
                     e.Graphics.DrawImage(My.Resources.RisorseBT._16_tv, e.Bounds.X + e.Bounds.Width - 16, e.Bounds.Y, 16, 16)
                 Else
