@@ -441,8 +441,10 @@ Partial Public Class frmEventi
                     e.Graphics.DrawString(sender.Items(e.Index).ToString(), sender.Font, IdealTextBrush(paint0), e.Bounds.X + 20, e.Bounds.Y)
 
                 Else
-                    e.Graphics.FillRectangle(New SolidBrush(sender.backcolor), e.Bounds)
-                    e.Graphics.DrawString(sender.Items(e.Index).ToString(), sender.Font, New SolidBrush(sender.ForeColor), e.Bounds.X + 20, e.Bounds.Y)
+                    Using bgBrush As New SolidBrush(sender.backcolor), fgBrush As New SolidBrush(sender.ForeColor)
+                        e.Graphics.FillRectangle(bgBrush, e.Bounds)
+                        e.Graphics.DrawString(sender.Items(e.Index).ToString(), sender.Font, fgBrush, e.Bounds.X + 20, e.Bounds.Y)
+                    End Using
 
                 End If
 
