@@ -234,6 +234,7 @@ Partial Public Class frmEventi
                             e.Graphics.DrawString(cs_goalsh.ToString & " - " & cs_goalsa.ToString, m_fontRIS, Brushes.LightGray, RECT_rapp, GLOB_sf_centrato)
 
                         End If
+                        brushRISULT.Dispose()
 
                         ' A value of 1 marks the current score and -1 an impossible one. The 10x10
                         ' badge is inset 2 px from the cell's top-left corner and is drawn last so
@@ -334,6 +335,7 @@ Partial Public Class frmEventi
                         e.Graphics.DrawString(stit, m_fontRIS, Brushes.LightGray, RECT_altrirapp, GLOB_sf_centrato)
 
                     End If
+                    brushRISULT_altri.Dispose()
                     If CORRECT_SCORE_RISIMPATT(CORRECT_SCORE_altriHDA(cs_latri)) = 1 Then
                         Dim rectrisatt = RECT_altrirapp
                         rectrisatt.Width = 10
