@@ -149,6 +149,8 @@ Partial Public Class frmEventi
             Dim mName = System.Reflection.MethodInfo.GetCurrentMethod
             Dim sNomeMetodo = String.Format("{0}.{1}({2})", mName.ReflectedType.FullName, mName.Name, String.Join(",", mName.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
             m_nocheckListaNazioni = False
+            listaNazioni.EndUpdate()
+            LogError(ex, mName)
         End Try
     End Function
 
