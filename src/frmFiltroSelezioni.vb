@@ -350,6 +350,7 @@ Public Class frmFiltroSelezioni
 
             TSB_Remove.Enabled = (ListView1.SelectedItems.Count = 1)
         Catch ex As Exception
+            faseimposta = False
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod
             Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray))
         End Try
