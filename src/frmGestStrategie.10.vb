@@ -19,7 +19,7 @@ Partial Public Class frmGestStrategie
                 Exit Sub
             End If
 
-            Dim FRMRG As New frmEditRegola
+            Using FRMRG As New frmEditRegola
 
             Dim ridx As String
             Dim rsel As clRegola
@@ -211,7 +211,7 @@ Partial Public Class frmGestStrategie
                             FRMRG.NUP_UnitaTStop.Value = Math.Abs(unitatempo)
 
                         Case STRTG_tipoTempoRegola.avvioStrategia
-                            FRMRG.rbAvvioStrategia.Checked = True
+                            FRMRG.rbAvvioStrategiaStop.Checked = True
                             If rsel.unitamisuraDISATT = STRTG_tipoUnitaTempo.secondi Then
                                 FRMRG.CmbUnita2.SelectedIndex = 0
                                 unitatempo = CInt(Fix(rsel.deltatDISATT.TotalSeconds))
@@ -422,7 +422,7 @@ Partial Public Class frmGestStrategie
                             rsel.deltatDISATT = TimeSpan.FromHours(unitatempo)
                             rsel.unitamisuraDISATT = STRTG_tipoUnitaTempo.ore
                         End If
-                    ElseIf FRMRG.rbAvvioStrategia.Checked Then
+                    ElseIf FRMRG.rbAvvioStrategiaStop.Checked Then
                         rsel.tipoDisattivazione = STRTG_tipoTempoRegola.avvioStrategia
                         unitatempo = Convert.ToInt32(FRMRG.NUP_UnitaTStop.Value)
                         If FRMRG.CmbUnita2.SelectedIndex = 0 Then
@@ -495,10 +495,11 @@ Partial Public Class frmGestStrategie
                 If nuova Then tree.SelectedNode.Expand()
 
             End If
+            End Using
 
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod
-            String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray))
+            ShowBT_MSGBOX(Me, String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray)) & ": " & ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning)
         End Try
     End Sub
 
