@@ -27,7 +27,7 @@ Partial Public Class frmGestStrategie
                 Exit Sub
             End If
 
-            Dim form As New frmEditNodoCondiz
+            Using form As New frmEditNodoCondiz
             ' The tree node Tag holds the element id. When adding, this is the id of the parent
             ' group that will receive the new group.
             Dim idnodocond As String = nodotree.Tag
@@ -109,10 +109,11 @@ Partial Public Class frmGestStrategie
                 ' Reselect by id because the redraw for a new group replaces the tree nodes.
                 modStrategiaTree.TreeSelectNodeByTag(tree, Nothing, nodocond.id.ToString)
             End If
+            End Using
 
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod
-            String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray))
+            ShowBT_MSGBOX(Me, String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray)) & ": " & ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning)
         End Try
     End Sub
 
@@ -184,7 +185,7 @@ Partial Public Class frmGestStrategie
                 Exit Sub
             End If
 
-            Dim form As New frmValorePredefinito
+            Using form As New frmValorePredefinito
 
             If nuovo Then
                 form.Text = My.Resources.RisorseBT.Nuovo_VP
@@ -220,7 +221,7 @@ Partial Public Class frmGestStrategie
                     Dim vp As modStrategie.clValorePredefinito
                     If nuovo Then
                         ' The duplicate-name check runs only when adding, not when editing.
-                        If Me.GESTSTRTG_strategia.ValoriPredefiniti.Find(Function(x) x.nome Like form.txtNome.Text) Is Nothing Then
+                        If Me.GESTSTRTG_strategia.ValoriPredefiniti.Find(Function(x) x.nome = form.txtNome.Text) Is Nothing Then
                             vp = New modStrategie.clValorePredefinito
                             vp.nome = form.txtNome.Text
                             vp.tipo = form.CmbTipo.SelectedIndex
@@ -273,10 +274,11 @@ Partial Public Class frmGestStrategie
                     afterElementEdit(False)
                 End If
             Loop While riprova
+            End Using
 
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod
-            String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray))
+            ShowBT_MSGBOX(Me, String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray)) & ": " & ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning)
         End Try
     End Sub
 
@@ -354,6 +356,7 @@ Partial Public Class frmGestStrategie
 
 
     Private Sub TSB_NuovaAzione_Click(sender As Object, e As EventArgs) Handles TSB_NuovaAzione.Click
+        If tree.SelectedNode Is Nothing Then Exit Sub
         EditaAzione(tree.SelectedNode, True, tree.SelectedNode.ImageKey = "AZ")
     End Sub
 
