@@ -162,9 +162,11 @@ Partial Public Class frmGestStrategie
         Try
             Dim savedsomething As Boolean = False
             ' Copies the strategy open in the form back into its list entry before the loop, so
-            ' the in-form edits are what get written. This needs m_IndiceSelezionato to be a valid
-            ' index; if it is not, the exception ends the whole save.
-            ElencoFilesStrategie(m_IndiceSelezionato).strategia = GESTSTRTG_strategia
+            ' the in-form edits are what get written. This is skipped when m_IndiceSelezionato is
+            ' not a valid index.
+            If m_IndiceSelezionato >= 0 AndAlso m_IndiceSelezionato < ElencoFilesStrategie.Count Then
+                ElencoFilesStrategie(m_IndiceSelezionato).strategia = GESTSTRTG_strategia
+            End If
             For Each item As clStrategiaFile In ElencoFilesStrategie
                 If item.salvato = False Then
                     ' Files that still exist on disk are overwritten in place without asking.
@@ -213,6 +215,8 @@ Partial Public Class frmGestStrategie
         Catch ex As Exception
             Dim metodo As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod()
             Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o As Reflection.ParameterInfo) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza,
+                          BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
         End Try
     End Sub
     Private Sub txtdescrizionestrategia_TextChanged(sender As Object, e As EventArgs) Handles txtdescrizionestrategia.TextChanged
