@@ -45,9 +45,12 @@ Partial Public Class frmGestStrategie
                 e.Graphics.FillRectangle(Brushes.LightGreen, e.Bounds)
                 e.Graphics.DrawString(e.SubItem.Text, Me.m_font8Bold, Brushes.Black, rect1, textFormat)
             Else
-                e.Graphics.FillRectangle(New SolidBrush(e.Item.BackColor), e.Bounds)
-                e.Graphics.DrawString(e.SubItem.Text, Me.m_font8Bold, New SolidBrush(e.SubItem.ForeColor), rect1, textFormat)
+                Using backBrush As New SolidBrush(e.Item.BackColor), foreBrush As New SolidBrush(e.SubItem.ForeColor)
+                    e.Graphics.FillRectangle(backBrush, e.Bounds)
+                    e.Graphics.DrawString(e.SubItem.Text, Me.m_font8Bold, foreBrush, rect1, textFormat)
+                End Using
             End If
+            textFormat.Dispose()
 
             If e.ColumnIndex = 0 Then
                 ' Slots 1 to 5 are compared with the item Tag, ignoring case. The first match
@@ -97,6 +100,7 @@ Partial Public Class frmGestStrategie
                         sf.Alignment = StringAlignment.Center
                         sf.LineAlignment = StringAlignment.Center
                         e.Graphics.DrawString("S", Me.m_font8Bold, Brushes.White, rect2, sf)
+                        sf.Dispose()
                     End If
 
 
@@ -158,7 +162,7 @@ Partial Public Class frmGestStrategie
 
     Private Sub tree_KeyUp(sender As Object, e As KeyEventArgs) Handles tree.KeyUp
         Try
-            If e.KeyCode = Keys.F2 Then
+            If e.KeyCode = Keys.F2 AndAlso tree.SelectedNode IsNot Nothing Then
                 ' Only S, R, C, A and CN nodes can be renamed. LabelEdit must be True before
                 ' BeginEdit, or BeginEdit throws.
                 Select Case tree.SelectedNode.ImageKey
@@ -188,6 +192,7 @@ Partial Public Class frmGestStrategie
 
             End If
         Catch ex As Exception
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
             Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
         End Try
