@@ -82,11 +82,12 @@ Partial Public Class frmGestStrategie
 
 
     ''' <summary>
-    ''' A double-click on a TreeView node toggles its expansion. Setting this flag makes the next
-    ''' BeforeExpand or BeforeCollapse cancel that toggle.
+    ''' A double-click on a TreeView node toggles its expansion. The flag is set on the second
+    ''' MouseDown (tree_MouseDown), before that toggle, and cleared here once the double-click has
+    ''' been handled.
     ''' </summary>
     Private Sub tree_DoubleClick(sender As Object, e As EventArgs) Handles tree.DoubleClick
-        m_PrevieniEspandiNodo = True
+        m_PrevieniEspandiNodo = False
     End Sub
 
     Private Sub TSB_NuovoNodoCondiz_Click(sender As Object, e As EventArgs) Handles TSB_NuovoNodoCondiz.Click
@@ -156,7 +157,7 @@ Partial Public Class frmGestStrategie
     End Sub
 
     Private Sub tree_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles tree.MouseDoubleClick
-        m_PrevieniEspandiNodo = True
+        m_PrevieniEspandiNodo = False
     End Sub
 
     ''' <summary>
@@ -286,19 +287,20 @@ Partial Public Class frmGestStrategie
                 RinominaCartellaToolStripMenuItem.Visible = CStr(lvfile.SelectedItems(0).ImageKey) = "folder"
                 ' Rename and clone are enabled only for a strategy file whose protection status is
                 ' Free or MyUnlocked.
-                RinominaStrategiaToolStripMenuItem.Enabled = CStr(lvfile.SelectedItems(0).ImageKey) <> "folder" And (ElencoFilesStrategie(m_IndiceSelezionato).strategia.PWprotected(False) = STRTG_protectionStatus.Free Or ElencoFilesStrategie(m_IndiceSelezionato).strategia.PWprotected(False) = STRTG_protectionStatus.MyUnlocked)
-                ClonaStrategiaToolStripMenuItem.Enabled = CStr(lvfile.SelectedItems(0).ImageKey) <> "folder" And (ElencoFilesStrategie(m_IndiceSelezionato).strategia.PWprotected(False) = STRTG_protectionStatus.Free Or ElencoFilesStrategie(m_IndiceSelezionato).strategia.PWprotected(False) = STRTG_protectionStatus.MyUnlocked)
+                RinominaStrategiaToolStripMenuItem.Enabled = CStr(lvfile.SelectedItems(0).ImageKey) <> "folder" AndAlso (ElencoFilesStrategie(m_IndiceSelezionato).strategia.PWprotected(False) = STRTG_protectionStatus.Free Or ElencoFilesStrategie(m_IndiceSelezionato).strategia.PWprotected(False) = STRTG_protectionStatus.MyUnlocked)
+                ClonaStrategiaToolStripMenuItem.Enabled = CStr(lvfile.SelectedItems(0).ImageKey) <> "folder" AndAlso (ElencoFilesStrategie(m_IndiceSelezionato).strategia.PWprotected(False) = STRTG_protectionStatus.Free Or ElencoFilesStrategie(m_IndiceSelezionato).strategia.PWprotected(False) = STRTG_protectionStatus.MyUnlocked)
             Else
                 EliminaCartellaToolStripMenuItem.Visible = False
                 RinominaCartellaToolStripMenuItem.Visible = False
                 RinominaStrategiaToolStripMenuItem.Enabled = False
+                ClonaStrategiaToolStripMenuItem.Enabled = False
             End If
             ' The StratPredef items are enabled only when the selected file has been saved.
-            StratPredef1_TSMI.Enabled = ElencoFilesStrategie(m_IndiceSelezionato).salvato
-            StratPredef2_TSMI.Enabled = ElencoFilesStrategie(m_IndiceSelezionato).salvato
-            StratPredef3_TSMI.Enabled = ElencoFilesStrategie(m_IndiceSelezionato).salvato
-            StratPredef4_TSMI.Enabled = ElencoFilesStrategie(m_IndiceSelezionato).salvato
-            StratPredef5_TSMI.Enabled = ElencoFilesStrategie(m_IndiceSelezionato).salvato
+            StratPredef1_TSMI.Enabled = m_IndiceSelezionato >= 0 AndAlso ElencoFilesStrategie(m_IndiceSelezionato).salvato
+            StratPredef2_TSMI.Enabled = m_IndiceSelezionato >= 0 AndAlso ElencoFilesStrategie(m_IndiceSelezionato).salvato
+            StratPredef3_TSMI.Enabled = m_IndiceSelezionato >= 0 AndAlso ElencoFilesStrategie(m_IndiceSelezionato).salvato
+            StratPredef4_TSMI.Enabled = m_IndiceSelezionato >= 0 AndAlso ElencoFilesStrategie(m_IndiceSelezionato).salvato
+            StratPredef5_TSMI.Enabled = m_IndiceSelezionato >= 0 AndAlso ElencoFilesStrategie(m_IndiceSelezionato).salvato
         Catch ex As Exception
             Dim st As Reflection.MethodBase = Reflection.MethodInfo.GetCurrentMethod()
             String.Format("{0}.{1}({2})",
