@@ -55,6 +55,7 @@ Partial Public Class frmGestStrategie
                 End If
             End If
         Catch ex As Exception
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
 
         End Try
     End Sub
@@ -91,7 +92,9 @@ Partial Public Class frmGestStrategie
                 ' Draws only in dark theme. It fills the background, then draws a vertical line in
                 ' the middle from y=4 to Height-8. For example, a 6x25 clip gives a line at x=3
                 ' from y=4 to y=17.
-                e.Graphics.FillRectangle(New SolidBrush(sender.backcolor), e.ClipRectangle)
+                Using pennello As New SolidBrush(sender.backcolor)
+                    e.Graphics.FillRectangle(pennello, e.ClipRectangle)
+                End Using
                 e.Graphics.DrawLine(temaSelezionato.menuItemSeparator, CInt(e.ClipRectangle.Width / 2), 4, CInt(e.ClipRectangle.Width / 2), e.ClipRectangle.Height - 8)
             End If
         Catch ex As Exception
