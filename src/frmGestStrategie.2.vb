@@ -110,6 +110,8 @@ Partial Public Class frmGestStrategie
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
             Dim methodName As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            AggiornaLVStrategie(CStr(lvfile.Tag))
+            ShowBT_MSGBOX(Me, methodName + vbCrLf + ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
         End Try
     End Sub
     Private Sub AggiornaLVStrategie(nomefolder As String, Optional selezionanomefile As String = "")
@@ -221,6 +223,9 @@ Partial Public Class frmGestStrategie
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
             Dim methodName As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            lvfile.EndUpdate()
+            m_notextchangeddescr = False
+            ShowBT_MSGBOX(Me, methodName + vbCrLf + ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
         End Try
 
     End Sub
@@ -267,6 +272,8 @@ Partial Public Class frmGestStrategie
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
             Dim methodName As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            AggiornaLVStrategie(CStr(lvfile.Tag))
+            ShowBT_MSGBOX(Me, methodName + vbCrLf + ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
         End Try
     End Sub
 
