@@ -106,6 +106,7 @@ Partial Public Class frmGestStrategie
             Dim currentMethod = MethodBase.GetCurrentMethod()
             Dim parameters = currentMethod.GetParameters()
             Dim methodName = String.Format("{0}.{1}({2})", currentMethod.ReflectedType.FullName, currentMethod.Name, String.Join(",", parameters.Select(Function(x) $"{x.ParameterType} {x.Name}").ToArray()))
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
         End Try
     End Sub
 
@@ -245,6 +246,7 @@ Partial Public Class frmGestStrategie
             Dim currentMethod = MethodBase.GetCurrentMethod()
             Dim parameters = currentMethod.GetParameters()
             Dim methodName = String.Format("{0}.{1}({2})", currentMethod.ReflectedType.FullName, currentMethod.Name, String.Join(",", parameters.Select(Function(x) $"{x.ParameterType} {x.Name}").ToArray()))
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
         End Try
     End Sub
 
@@ -346,6 +348,7 @@ Partial Public Class frmGestStrategie
             Dim currentMethod = MethodBase.GetCurrentMethod()
             Dim parameters = currentMethod.GetParameters()
             Dim methodName = String.Format("{0}.{1}({2})", currentMethod.ReflectedType.FullName, currentMethod.Name, String.Join(",", parameters.Select(Function(x) $"{x.ParameterType} {x.Name}").ToArray()))
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
         End Try
     End Sub
 
@@ -392,6 +395,7 @@ Partial Public Class frmGestStrategie
             Dim currentMethod = MethodBase.GetCurrentMethod()
             Dim parameters = currentMethod.GetParameters()
             Dim methodName = String.Format("{0}.{1}({2})", currentMethod.ReflectedType.FullName, currentMethod.Name, String.Join(",", parameters.Select(Function(x) $"{x.ParameterType} {x.Name}").ToArray()))
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
         End Try
     End Sub
 
