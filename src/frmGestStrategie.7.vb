@@ -12,6 +12,7 @@ Partial Public Class frmGestStrategie
 
         'Creo la nuova condizione o ne acquisisco il riferimento
         Dim nc As clCondizione
+        Dim frmecc As frmEditCondizione = Nothing
 
         ' Any exception during loading or saving jumps to the Catch below. Nothing after the
         ' failing line runs.
@@ -28,7 +29,7 @@ Partial Public Class frmGestStrategie
                 Exit Sub
             End If
 
-            Dim frmecc As New frmEditCondizione
+            frmecc = New frmEditCondizione
             Dim nodoCond As clNodoCondizioni
             If nuova Then
                 ' A new condition attaches to the node whose id is in the tag. An existing one is
@@ -2410,7 +2411,10 @@ Partial Public Class frmGestStrategie
 
             Dim metodo As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod()
             Dim firmaMetodo As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(p) p.ParameterType.Name).ToArray()))
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
 
+        Finally
+            If frmecc IsNot Nothing Then frmecc.Dispose()
         End Try
 
     End Sub
