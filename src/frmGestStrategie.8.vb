@@ -13,6 +13,7 @@ Partial Public Class frmGestStrategie
     Private Sub EditaAzione(ByRef nodo As TreeNode, nuova As Boolean, IFCondTRUE As Boolean)
         Dim az As modStrategie.clAzione
         Dim rg As modStrategie.clRegola
+        Dim EditForm As frmEditAzione = Nothing
         Try
             ' A locked strategy shows a warning and leaves through Exit Try, so no dialog is
             ' opened and nothing is changed.
@@ -20,7 +21,7 @@ Partial Public Class frmGestStrategie
                 ShowBT_MSGBOX(Me, My.Resources.RisorseBT.PW_Strategia_Disabled, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
                 Exit Try
             End If
-            Dim EditForm As New frmEditAzione
+            EditForm = New frmEditAzione
             Dim lstSelComboBox As New List(Of ElementoComboConTag)
             ' Index 0 is a placeholder whose value is "0". Rule ids are added as strings so that
             ' SelectedValue can be matched with idregola.ToString.
@@ -125,7 +126,6 @@ Partial Public Class frmGestStrategie
                         Else
                             EditForm.NUP_Piazza_FokTime.Value = 10
                         End If
-                        EditForm.NUP_Piazza_FokTime.Value = Math.Max(azPS.fokseconds, 1)
                         EditForm.chkFOKIstPiazza.Checked = azPS.fok_istantaneo
                         EditForm.chkTrading.Checked = azPS.trading
                         EditForm.chkSmart.Checked = azPS.tradingSmart
@@ -1538,6 +1538,8 @@ Partial Public Class frmGestStrategie
             ' and swallowed. The caller gets no signal, and the strategy stays as it was at the
             ' point of failure.
             Log(New StackFrame(), ex)
+        Finally
+            If EditForm IsNot Nothing Then EditForm.Dispose()
         End Try
     End Sub
 #End Region
