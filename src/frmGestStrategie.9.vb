@@ -12,7 +12,7 @@ Partial Public Class frmGestStrategie
                 Call ShowBT_MSGBOX(Me, My.Resources.RisorseBT.PW_Strategia_Disabled, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
                 Exit Sub
             End If
-            Dim f = New frmEditStrategia
+            Using f As New frmEditStrategia
             Call f.setStrategia(GESTSTRTG_strategia)
             f.Text = String.Format(My.Resources.RisorseBT.Proprieta_Strategia_nome, GESTSTRTG_strategia.nome)
             ' In VB, comparing a Date to Nothing tests for the default value (01/01/0001). A
@@ -121,8 +121,10 @@ Partial Public Class frmGestStrategie
 
             f.Close()
             f.Dispose()
+            End Using
         Catch ex As Exception
             Dim errInfo As String = $"{MethodBase.GetCurrentMethod().ReflectedType.FullName}.{MethodBase.GetCurrentMethod().Name}({String.Join(",", MethodBase.GetCurrentMethod.GetParameters.Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray)})"
+            Call ShowBT_MSGBOX(Me, errInfo & vbCrLf & ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
         End Try
     End Sub
 
@@ -209,6 +211,7 @@ Partial Public Class frmGestStrategie
             End If
         Catch ex As Exception
             Dim errInfo As String = $"{MethodBase.GetCurrentMethod().ReflectedType.FullName}.{MethodBase.GetCurrentMethod().Name}({String.Join(",", MethodBase.GetCurrentMethod.GetParameters.Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray)})"
+            Call ShowBT_MSGBOX(Me, errInfo & vbCrLf & ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
         End Try
     End Sub
 
@@ -250,6 +253,7 @@ Partial Public Class frmGestStrategie
             End If
         Catch ex As Exception
             Dim errInfo As String = $"{MethodBase.GetCurrentMethod().ReflectedType.FullName}.{MethodBase.GetCurrentMethod().Name}({String.Join(",", MethodBase.GetCurrentMethod.GetParameters.Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray)})"
+            Call ShowBT_MSGBOX(Me, errInfo & vbCrLf & ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
         End Try
     End Sub
 
@@ -288,6 +292,7 @@ Partial Public Class frmGestStrategie
             End If
         Catch ex As Exception
             Dim errInfo As String = $"{MethodBase.GetCurrentMethod().ReflectedType.FullName}.{MethodBase.GetCurrentMethod().Name}({String.Join(",", MethodBase.GetCurrentMethod.GetParameters.Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray)})"
+            Call ShowBT_MSGBOX(Me, errInfo & vbCrLf & ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
         End Try
     End Sub
 
