@@ -50,11 +50,13 @@ Public Class frmLoading
             If Not ModoSIMULAZIONE Or NoSimulationDetails Then
 
 
-                Dim pen As Pen = New Pen(Brushes.DarkGray, 1.0F)  'cambiare il colore
-                e.Graphics.DrawRectangle(pen, rect)
+                Using pen As Pen = New Pen(Brushes.DarkGray, 1.0F)  'cambiare il colore
+                    e.Graphics.DrawRectangle(pen, rect)
+                End Using
             Else
-                Dim pen As Pen = New Pen(Brushes.DarkOrange, 2.0F)  'cambiare il colore
-                e.Graphics.DrawRectangle(pen, rect)
+                Using pen As Pen = New Pen(Brushes.DarkOrange, 2.0F)  'cambiare il colore
+                    e.Graphics.DrawRectangle(pen, rect)
+                End Using
             End If
 
         Catch ex As Exception
