@@ -331,9 +331,10 @@ Public Class frmMKTTime
             ' Width and height are reduced by 1 so the right and bottom edges of the 1-pixel
             ' border fall inside the client area.
             Dim WrapperRectangle = New Rectangle(0, 0, Me.ClientSize.Width - 1, Me.ClientSize.Height - 1)
-            Dim Pen = New Pen(Brushes.LightGray, 1)
+            Using Pen = New Pen(Brushes.LightGray, 1)
 
-            e.Graphics.DrawRectangle(Pen, WrapperRectangle)
+                e.Graphics.DrawRectangle(Pen, WrapperRectangle)
+            End Using
         Catch ex As Exception
 
         End Try
