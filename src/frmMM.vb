@@ -48,6 +48,15 @@ Public Class frmMM
         End Sub
 
     End Class
+
+    Private NotInheritable Class MMBinder
+        Inherits System.Runtime.Serialization.SerializationBinder
+        Public Overrides Function BindToType(assemblyName As String, typeName As String) As Type
+            Dim t As Type = Type.GetType(typeName & ", " & assemblyName, False)
+            If t Is GetType(cl_BT_MM) OrElse t Is GetType(cl_BT_MM_Trade) OrElse t Is GetType(List(Of cl_BT_MM_Trade)) OrElse t Is GetType(cl_BT_MM_Trade()) OrElse t Is GetType(TipoPiano) OrElse t Is GetType(esitoScommessa) Then Return t
+            Throw New System.Runtime.Serialization.SerializationException(typeName)
+        End Function
+    End Class
     Public eratopmost As Boolean
 
     Private m_MM As cl_BT_MM
@@ -202,12 +211,22 @@ Public Class frmMM
                 SetLVSubItem(riga.SubItems(COLONNASTAKE), m_MM.trades(i - 1).stake.ToString("C2", BTNUMBERFORMAT), Nothing, Nothing, False)
                 SetLVSubItem(riga.SubItems(COLONNAESITO), GetEnumDescriptionLoc(m_MM.trades(i - 1).esito), Nothing, Nothing, False)
 
-                If m_MM.trades(i - 1).esito = esitoScommessa.POSITIVO Then
-                    PL = m_MM.trades(i - 1).stake * (m_MM.trades(i - 1).quota - 1) * (1 - (m_MM.commissione / 100))
-                ElseIf m_MM.trades(i - 1).esito = esitoScommessa.NEGATIVO Then
-                    PL = -m_MM.trades(i - 1).stake
+                If m_MM.trades(i - 1).punta Then
+                    If m_MM.trades(i - 1).esito = esitoScommessa.POSITIVO Then
+                        PL = m_MM.trades(i - 1).stake * (m_MM.trades(i - 1).quota - 1) * (1 - (m_MM.commissione / 100))
+                    ElseIf m_MM.trades(i - 1).esito = esitoScommessa.NEGATIVO Then
+                        PL = -m_MM.trades(i - 1).stake
+                    Else
+                        PL = 0
+                    End If
                 Else
-                    PL = 0
+                    If m_MM.trades(i - 1).esito = esitoScommessa.POSITIVO Then
+                        PL = m_MM.trades(i - 1).stake * (1 - (m_MM.commissione / 100))
+                    ElseIf m_MM.trades(i - 1).esito = esitoScommessa.NEGATIVO Then
+                        PL = -m_MM.trades(i - 1).stake * (m_MM.trades(i - 1).quota - 1)
+                    Else
+                        PL = 0
+                    End If
                 End If
                 If m_MM.trades(i - 1).esito <> esitoScommessa.INDEFINITO Then
                     SetLVSubItem(riga.SubItems(COLONNAPL), PL.ToString("C2", BTNUMBERFORMAT), Nothing, getColorFromDecimal(PL, False), True)
@@ -386,7 +405,7 @@ Public Class frmMM
             'finiti gli eventi: aggiungi un trade aggiuntivo se possibile
             If Not cassaterminata Then
                 If ListMM.Items(ListMM.Items.Count - 1).SubItems(COLONNAESITO).Text <> GetEnumDescriptionLoc(esitoScommessa.INDEFINITO) Then
-                    m_MM.trades.Add(New cl_BT_MM_Trade With {.quota = m_MM.quotamedia, .punta = True})
+                    m_MM.trades.Add(New cl_BT_MM_Trade With {.quota = m_MM.quotamedia, .punta = m_MM.trades.Last.punta})
                     AggiornaTabella()
                 End If
             Else
@@ -649,7 +668,8 @@ Public Class frmMM
     Private Function MMLeggiDaFile(nomefile As String) As cl_BT_MM
         Try
             Dim serial As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-            Dim archimm As New IO.FileStream(nomefile, IO.FileMode.Open, IO.FileAccess.Read)
+            serial.Binder = New MMBinder
+            Using archimm As New IO.FileStream(nomefile, IO.FileMode.Open, IO.FileAccess.Read)
 
             Dim mm As New cl_BT_MM
 
@@ -663,10 +683,12 @@ Public Class frmMM
             Else
                 Return Nothing
             End If
+            End Using
         Catch ex As Exception
             Dim currentMethodInfo = System.Reflection.MethodBase.GetCurrentMethod()
             Dim paramInfoList = currentMethodInfo.GetParameters()
             String.Format("{0}.{1}({2})", currentMethodInfo.ReflectedType.FullName, currentMethodInfo.Name, String.Join(",", paramInfoList.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.RisorseBT.Errore)
             Return Nothing
         End Try
     End Function
@@ -674,12 +696,14 @@ Public Class frmMM
     Private Function MMSalvaSuFile(nomefile As String, ByRef mm As cl_BT_MM) As Boolean
         Try
             Dim serial As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-            Dim archimm As New IO.FileStream(nomefile, IO.FileMode.Create, IO.FileAccess.Write)
-            serial.Serialize(archimm, mm)
-            archimm.Close()
-            archimm.Dispose()
+            Using archimm As New IO.FileStream(nomefile, IO.FileMode.Create, IO.FileAccess.Write)
+                serial.Serialize(archimm, mm)
+                archimm.Close()
+                archimm.Dispose()
+            End Using
             Return True
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.RisorseBT.Errore)
             Return False
         End Try
     End Function
@@ -712,6 +736,7 @@ Public Class frmMM
                 ed.NUD_ET.Value = m_MM.eventi_totali
                 ed.NUD_Perc_Stake.Value = m_MM.perc_stake
                 ed.NUD_NRecupero.Value = m_MM.eventi_recupero
+                ed.NUD_CommPerc.Value = m_MM.commissione
 
             End If
 
@@ -903,6 +928,8 @@ Public Class frmMM
                     m_MM.trades.Last.esito = esitoScommessa.INDEFINITO
 
                     AggiornaTabella()
+                    m_salvato = False
+                    TSB_Salva.Enabled = Not m_salvato
 
                     If ListMM.Items.Count > 0 Then
                         ListMM.Items(ListMM.Items.Count - 1).Selected = True
@@ -992,7 +1019,9 @@ Public Class frmMM
 
     Private Sub ToolStripSeparator1_Paint(sender As Object, e As PaintEventArgs) Handles ToolStripSeparator1.Paint
         If GLOB_ISTEMASCURO Then
-            e.Graphics.FillRectangle(New SolidBrush(sender.backcolor), e.ClipRectangle)
+            Using br As New SolidBrush(sender.backcolor)
+                e.Graphics.FillRectangle(br, e.ClipRectangle)
+            End Using
             e.Graphics.DrawLine(temaSelezionato.menuItemSeparator, CInt(e.ClipRectangle.Width / 2), 4, CInt(e.ClipRectangle.Width / 2), e.ClipRectangle.Height - 8)
         End If
     End Sub
