@@ -3,6 +3,10 @@ Public Class frmMMEdit
     Sub New()
         InitializeComponent()
 
+        ' Filled here, not in Load, so the caller can select the plan's odds before ShowDialog.
+        fillUPDownQuote(DUD_Quota, True)
+        DUD_Quota.SelectedItem = "2"
+
         ' Order matters: aggResamax reads index 0 as the first of these two items.
         CmbLato.Items.Add(My.Resources.RisorseBT.STRTG_tipoLato_PUNTA)
         CmbLato.Items.Add(My.Resources.RisorseBT.STRTG_tipoLato_BANCA)
@@ -22,9 +26,6 @@ Public Class frmMMEdit
     '------------LOAD------------------------------------------------------------------------------------------------------------
     Private Sub frmMMEdit_Load(sender As Object, e As EventArgs) Handles Me.Load
 
-        fillUPDownQuote(DUD_Quota, True)
-        ' The selection is only possible once fillUPDownQuote has filled the list.
-        DUD_Quota.SelectedItem = "2"
         DUD_Quota.Validate()
 
     End Sub
@@ -126,7 +127,7 @@ Public Class frmMMEdit
     '-----------DUD QUOTA KEY PRESS--------------------------------------------------------------------------------------------
     Private Sub DUD_Quota_KeyPress(sender As Object, e As KeyPressEventArgs) Handles DUD_Quota.KeyPress
 
-        If e.KeyChar = "." And BTNUMBERFORMAT.NumberDecimalSeparator = "," Or e.KeyChar = "." And BTNUMBERFORMAT.NumberDecimalSeparator = "," Then
+        If e.KeyChar = "." And BTNUMBERFORMAT.NumberDecimalSeparator = "," Or e.KeyChar = "," And BTNUMBERFORMAT.NumberDecimalSeparator = "." Then
             ShowBT_MSGBOX(Me, String.Format(My.Resources.RisorseBT.Avviso_Separatore_Decimale, e.KeyChar, BTNUMBERFORMAT.NumberDecimalSeparator), My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
         End If
         ' Enter confirms the odds and skips the character filter below.
