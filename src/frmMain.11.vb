@@ -98,6 +98,8 @@ Partial Public Class frmMain
         Catch ex As Exception
             Dim x As System.Reflection.MethodBase = System.Reflection.MethodInfo.GetCurrentMethod
             Dim m As String = String.Format("{0}.{1}({2})", x.ReflectedType.FullName, x.Name, String.Join(",", x.GetParameters.Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray))
+            ScriviLogFile("Error", m, "")
+            ScriviLogFile("Error", ex.Message, "")
 
         End Try
 
@@ -150,6 +152,8 @@ Partial Public Class frmMain
         Catch ex As Exception
             Dim x As System.Reflection.MethodBase = System.Reflection.MethodInfo.GetCurrentMethod
             Dim m As String = String.Format("{0}.{1}({2})", x.ReflectedType.FullName, x.Name, String.Join(",", x.GetParameters.Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray))
+            ScriviLogFile("Error", m, "")
+            ScriviLogFile("Error", ex.Message, "")
 
         End Try
     End Sub
@@ -166,16 +170,21 @@ Partial Public Class frmMain
                 Dim aStreamFromFile As FileStream
 
                 aStreamFromFile = New FileStream(GLOBAL_cartellafilescomuni & "TSMarkers.dat", FileMode.Open, FileAccess.Read)
-                aStreamFromFile.Position = 0
-                listaTSMarker = s.Deserialize(aStreamFromFile)
-                aStreamFromFile.Close()
-                aStreamFromFile.Dispose()
+                Try
+                    aStreamFromFile.Position = 0
+                    listaTSMarker = s.Deserialize(aStreamFromFile)
+                Finally
+                    aStreamFromFile.Close()
+                    aStreamFromFile.Dispose()
+                End Try
             End If
 
 
         Catch ex As Exception
             Dim x As System.Reflection.MethodBase = System.Reflection.MethodInfo.GetCurrentMethod
             Dim m As String = String.Format("{0}.{1}({2})", x.ReflectedType.FullName, x.Name, String.Join(",", x.GetParameters.Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray))
+            ScriviLogFile("Error", m, "")
+            ScriviLogFile("Error", ex.Message, "")
 
         End Try
     End Sub
@@ -186,6 +195,7 @@ Partial Public Class frmMain
 
             Dim monitorfilestream As StreamWriter
             monitorfilestream = My.Computer.FileSystem.OpenTextFileWriter(GLOBAL_cartellafilescomuni & "monitor.dat", False)
+            Try
 
             If GLOB_frmmonitor IsNot Nothing Then
                 For Each el As ListViewItem In GLOB_frmmonitor.lvmonitor.Items
@@ -197,12 +207,16 @@ Partial Public Class frmMain
 
             End If
 
-            monitorfilestream.Close()
-            monitorfilestream.Dispose()
+            Finally
+                monitorfilestream.Close()
+                monitorfilestream.Dispose()
+            End Try
 
         Catch ex As Exception
             Dim x As System.Reflection.MethodBase = System.Reflection.MethodInfo.GetCurrentMethod
             Dim m As String = String.Format("{0}.{1}({2})", x.ReflectedType.FullName, x.Name, String.Join(",", x.GetParameters.Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray))
+            ScriviLogFile("Error", m, "")
+            ScriviLogFile("Error", ex.Message, "")
 
         End Try
 
@@ -265,6 +279,7 @@ Partial Public Class frmMain
         Try
             Dim FRM As frmStopLoss
             FRM = New frmStopLoss
+            Try
             With FRM
                 .chkTrading.Checked = BTOptions.Trading.TRADING_ATTIVO
                 .UDTradingOffset.Value = BTOptions.Trading.TRADING_TICKS
@@ -352,13 +367,17 @@ Partial Public Class frmMain
                 End If
             End With
 
-            FRM.Dispose()
-            FRM = Nothing
+            Finally
+                FRM.Dispose()
+                FRM = Nothing
+            End Try
 
 
         Catch ex As Exception
             Dim x As System.Reflection.MethodBase = System.Reflection.MethodInfo.GetCurrentMethod
             Dim m As String = String.Format("{0}.{1}({2})", x.ReflectedType.FullName, x.Name, String.Join(",", x.GetParameters.Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray))
+            ScriviLogFile("Error", m, "")
+            ScriviLogFile("Error", ex.Message, "")
 
         End Try
     End Sub
@@ -373,6 +392,8 @@ Partial Public Class frmMain
         Catch ex As Exception
             Dim x As System.Reflection.MethodBase = System.Reflection.MethodInfo.GetCurrentMethod
             Dim m As String = String.Format("{0}.{1}({2})", x.ReflectedType.FullName, x.Name, String.Join(",", x.GetParameters.Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray))
+            ScriviLogFile("Error", m, "")
+            ScriviLogFile("Error", ex.Message, "")
 
         End Try
     End Sub
