@@ -45,6 +45,7 @@ Partial Public Class frmMain
             Const argSep As String = ","
             With System.Reflection.MethodBase.GetCurrentMethod
                 Dim msg As String = String.Format("{0}.{1}({2})", .ReflectedType.FullName, .Name, String.Join(argSep, (From p In .GetParameters Select $"{p.ParameterType} {p.Name}").ToArray))
+                ShowBT_MSGBOX(Me, ex.Message, msg, BTMSGBoxIcon.errore, "", "", Nothing, 0, 0, True, "")
             End With
 
         End Try
@@ -177,17 +178,19 @@ Partial Public Class frmMain
 
                         End If
                     ' This branch is also reached on each tick where the probe sees a connection
-                    ' but the ping does not confirm it. The loss time and the market logs are then
-                    ' written again on each of those ticks.
+                    ' but the ping does not confirm it. The loss time and the market logs are
+                    ' written only on the tick where the probe itself reports the loss.
                     Case Else
 
-                        m_datamancanzaconnessione = Now
-                        TSSL_Status.Text = m_datamancanzaconnessione.ToString("T") & " | " & My.Resources.RisorseBT.Warning_Connessione_Assente
-                        TSSL_Status.ForeColor = temaSelezionato.testoLVrosso
-                        If BTListaMercati IsNot Nothing Then
-                            For Each mercato In BTListaMercati
-                                mercato.AddLogMercato("", My.Resources.RisorseBT.Connessione_Assente, temaSelezionato.testoLVblu, False, "", "")
-                            Next
+                        If Not InternetActive Then
+                            m_datamancanzaconnessione = Now
+                            TSSL_Status.Text = m_datamancanzaconnessione.ToString("T") & " | " & My.Resources.RisorseBT.Warning_Connessione_Assente
+                            TSSL_Status.ForeColor = temaSelezionato.testoLVrosso
+                            If BTListaMercati IsNot Nothing Then
+                                For Each mercato In BTListaMercati
+                                    mercato.AddLogMercato("", My.Resources.RisorseBT.Connessione_Assente, temaSelezionato.testoLVblu, False, "", "")
+                                Next
+                            End If
                         End If
 
                 End Select
@@ -428,9 +431,9 @@ Partial Public Class frmMain
             SaldoTotaleOADATE = Nothing
             EsposizioneOADATE = Nothing
 
-            ' Max starts at 0 and Min at 1000000. If every balance is 0 or below, Max stays 0 and
-            ' gdatamax keeps Date's default; if every balance is 1000000 or more, the same happens
-            ' to Min and datamin.
+            ' Max starts at 0 and is replaced by the first row's balance, and Min starts at 1000000.
+            ' If every balance is 1000000 or more, Min stays 1000000 and datamin keeps Date's
+            ' default.
             guadagnomax = 0
             guadagnomin = 1000000
             Me.Cursor = Cursors.WaitCursor
@@ -452,7 +455,7 @@ Partial Public Class frmMain
                 EsposizioneOADATE(indice) = CDbl(riga.esposizione)
                 ' Strict comparisons keep the earliest date when a balance ties the current
                 ' extreme.
-                If riga.saldotot > guadagnomax Then
+                If indice = 0 OrElse riga.saldotot > guadagnomax Then
                     guadagnomax = riga.saldotot
                     gdatamax = riga.data
                 End If
@@ -500,9 +503,11 @@ Partial Public Class frmMain
             End With
 
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             Const argSep As String = ","
             With System.Reflection.MethodBase.GetCurrentMethod
                 Dim msg As String = String.Format("{0}.{1}({2})", .ReflectedType.FullName, .Name, String.Join(argSep, (From p In .GetParameters Select $"{p.ParameterType} {p.Name}").ToArray))
+                ScriviLogFile("", msg & " " & ex.Message, "")
             End With
         End Try
 
