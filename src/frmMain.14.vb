@@ -93,10 +93,10 @@ Partial Public Class frmMain
         component_resource_manager.ApplyResources(item, item.Name, culture_info)
         Dim tsddb As ToolStripDropDownButton = CType(item, ToolStripDropDownButton)
         For Each tscb As ToolStripComboBox In tsddb.DropDownItems.OfType(Of ToolStripComboBox)
-          component_resource_manager.ApplyResources(item, item.Name, culture_info)
+          component_resource_manager.ApplyResources(tscb, tscb.Name, culture_info)
         Next
-        For Each ts As ToolStripDropDownMenu In tsddb.DropDownItems.OfType(Of ToolStripDropDownMenu)
-          component_resource_manager.ApplyResources(item, item.Name, culture_info)
+        For Each ts As ToolStripMenuItem In tsddb.DropDownItems.OfType(Of ToolStripMenuItem)
+          ApplyLocaleToToolStripItem(ts, component_resource_manager, culture_info)
         Next
       End If
     Catch ex As Exception
@@ -112,7 +112,7 @@ Partial Public Class frmMain
   Private Function pingtest(hostNameOrAddress As String, ByRef risultato As String) As Integer
     Try
       Dim RTT As Integer
-      Dim Sender As New System.Net.NetworkInformation.Ping
+      Using Sender As New System.Net.NetworkInformation.Ping
       Dim Reply As System.Net.NetworkInformation.PingReply
       ' Ping.Send(string) blocks the calling thread for up to its default 5-second timeout. The
       ' connection test makes four such calls in a row on the UI thread.
@@ -120,6 +120,7 @@ Partial Public Class frmMain
       risultato = Reply.Status.ToString()
       RTT = Reply.RoundtripTime
       Return RTT
+      End Using
 
     Catch ex As Exception
       Dim currentMethod As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod
