@@ -190,14 +190,15 @@ Partial Public Class frmMain
             If listaTSMarker Is Nothing Then Exit Sub
             Dim fileDeposito As String = GLOBAL_cartellafilescomuni & "TSMarkers.dat"
             Dim binFormatter As New BinaryFormatter
-            Dim fsdep As New FileStream(fileDeposito, FileMode.Create, FileAccess.Write)
-            binFormatter.Serialize(fsdep, listaTSMarker)
-            fsdep.Close()
-            fsdep.Dispose()
+            Using fsdep As New FileStream(fileDeposito, FileMode.Create, FileAccess.Write)
+                binFormatter.Serialize(fsdep, listaTSMarker)
+                fsdep.Close()
+                fsdep.Dispose()
+            End Using
 
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, metodo)
         End Try
 
     End Sub
@@ -207,10 +208,9 @@ Partial Public Class frmMain
 
             Dim fileShortCut As String = GLOBAL_cartellafilescomuni & "shortcuts.dat"
             Dim binFF As New BinaryFormatter
-            Dim fss As New FileStream(fileShortCut, FileMode.Create, FileAccess.Write)
-            binFF.Serialize(fss, BTOptions.ShortCuts)
-            fss.Close()
-            fss.Dispose()
+            Using fss As New FileStream(fileShortCut, FileMode.Create, FileAccess.Write)
+                binFF.Serialize(fss, BTOptions.ShortCuts)
+            End Using
 
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
@@ -225,10 +225,9 @@ Partial Public Class frmMain
 
             Dim fileFiltri As String = GLOBAL_cartellafilescomuni & "marketfilters.dat"
             Dim binFiltri As New BinaryFormatter
-            Dim fsFiltri As New FileStream(fileFiltri, FileMode.Create, FileAccess.Write)
-            binFiltri.Serialize(fsFiltri, ListaFiltriMercati)
-            fsFiltri.Close()
-            fsFiltri.Dispose()
+            Using fsFiltri As New FileStream(fileFiltri, FileMode.Create, FileAccess.Write)
+                binFiltri.Serialize(fsFiltri, ListaFiltriMercati)
+            End Using
 
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
@@ -243,11 +242,12 @@ Partial Public Class frmMain
             Dim fileFiltri As String = GLOBAL_cartellafilescomuni & "marketfilters.dat"
             If File.Exists(fileFiltri) Then
                 Dim binFiltri As New BinaryFormatter
-                Dim fsFiltri As New FileStream(fileFiltri, FileMode.Open, FileAccess.Read)
-                fsFiltri.Position = 0
-                ListaFiltriMercati = binFiltri.Deserialize(fsFiltri)
-                fsFiltri.Close()
-                fsFiltri.Dispose()
+                Using fsFiltri As New FileStream(fileFiltri, FileMode.Open, FileAccess.Read)
+                    fsFiltri.Position = 0
+                    ListaFiltriMercati = binFiltri.Deserialize(fsFiltri)
+                    fsFiltri.Close()
+                    fsFiltri.Dispose()
+                End Using
 
                 For Each filter As clFiltroMercati In ListaFiltriMercati
                     If filter.id = Nothing Then filter.id = staccaID()
@@ -274,11 +274,16 @@ Partial Public Class frmMain
             Dim fileShortCut As String = GLOBAL_cartellafilescomuni & "shortcuts.dat"
             If File.Exists(fileShortCut) Then
                 Dim binFmr As New BinaryFormatter
-                Dim fsPreferiti As New FileStream(fileShortCut, FileMode.Open, FileAccess.Read)
-                fsPreferiti.Position = 0
-                BTOptions.ShortCuts = binFmr.Deserialize(fsPreferiti)
-                fsPreferiti.Close()
-                fsPreferiti.Dispose()
+                Using fsPreferiti As New FileStream(fileShortCut, FileMode.Open, FileAccess.Read)
+                    Try
+                        fsPreferiti.Position = 0
+                        BTOptions.ShortCuts = binFmr.Deserialize(fsPreferiti)
+                    Catch exDes As Exception
+                        LogError(exDes, System.Reflection.MethodBase.GetCurrentMethod())
+                    End Try
+                    fsPreferiti.Close()
+                    fsPreferiti.Dispose()
+                End Using
             End If
             ShortCuts_CreateMissing()
 
@@ -309,16 +314,16 @@ Partial Public Class frmMain
 
                 Dim fileBanc As String = GLOBAL_cartellafilescomuni & vendorClientid & ".bkr"
                 Dim binFormatterBanc As New BinaryFormatter
-                Dim fsBanc As New FileStream(fileBanc, FileMode.Create, FileAccess.Write)
-                binFormatterBanc.Serialize(fsBanc, listaSaldo)
-                fsBanc.Close()
-                fsBanc.Dispose()
+                Using fsBanc As New FileStream(fileBanc, FileMode.Create, FileAccess.Write)
+                    binFormatterBanc.Serialize(fsBanc, listaSaldo)
+                End Using
 
             End If
 
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
             Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            MessaggioErroreTemporizzato(ex.Message, 350, 200)
         End Try
 
 
@@ -337,11 +342,12 @@ Partial Public Class frmMain
 
             If File.Exists(fileSaldo) Then
                 Dim binF As New BinaryFormatter
-                Dim fs As New FileStream(fileSaldo, FileMode.Open, FileAccess.Read)
-                fs.Position = 0
-                listaSaldo = binF.Deserialize(fs)
-                fs.Close()
-                fs.Dispose()
+                Using fs As New FileStream(fileSaldo, FileMode.Open, FileAccess.Read)
+                    fs.Position = 0
+                    listaSaldo = binF.Deserialize(fs)
+                    fs.Close()
+                    fs.Dispose()
+                End Using
                 If listaSaldo Is Nothing Then listaSaldo = New List(Of rigaSaldo)
             End If
 
