@@ -205,6 +205,7 @@ Partial Public Class frmMain
             GLOB_frmchat.WindowState = FormWindowState.Normal
             GLOB_frmchat.BringToFront()
         Catch ex As Exception
+            MessageBox.Show(ex.Message, GLOB_APPNAME & " Chats", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Dim metodo As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod
             Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray))
         End Try
@@ -285,6 +286,7 @@ Partial Public Class frmMain
                     fs.Close()
                 End Using
             Catch ex As Exception
+                MessaggioErroreTemporizzato(ex.Message, 350, 200)
                 Dim metodo As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod
                 Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray))
             End Try
@@ -301,13 +303,14 @@ Partial Public Class frmMain
 
             If IO.File.Exists(filepath) Then
                 Dim bf As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
-                Dim fs As New IO.FileStream(filepath, IO.FileMode.Open, IO.FileAccess.Read)
-                ' A zero-length file is skipped rather than deserialized.
-                If fs.Length > 0 Then
-                    fs.Position = 0
-                    ValoriMemorizzatiApplicazione = bf.Deserialize(fs)
-                End If
-                fs.Close()
+                Using fs As New IO.FileStream(filepath, IO.FileMode.Open, IO.FileAccess.Read)
+                    ' A zero-length file is skipped rather than deserialized.
+                    If fs.Length > 0 Then
+                        fs.Position = 0
+                        ValoriMemorizzatiApplicazione = bf.Deserialize(fs)
+                    End If
+                    fs.Close()
+                End Using
             End If
 
         Catch ex As Exception
