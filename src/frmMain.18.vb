@@ -129,6 +129,10 @@ Partial Public Class frmMain
 
                 .SetMarketItem(btmkt, nomeTabPresel)
 
+                If modotrading <> modMain.modoFinMercato.indefinito AndAlso .modo_FinMercato <> modotrading Then
+                    .CambiaModoTrading(modotrading)
+                End If
+
                 Dim newSubmenu As ToolStripItem = MercatiToolStripMenuItem.DropDownItems.Add(btmkt.getTitoloMercato)
                 newSubmenu.Tag = btmkt.idMercato
                 newSubmenu.Image = modMain.getImageMarket(btmkt.btMarketcatalogue.description.marketType)
@@ -225,9 +229,11 @@ Partial Public Class frmMain
             Return True
 
         Catch ex As Exception
-            ' The exception is swallowed and the function ends with its default result, False.
+            ' The exception is logged and the function ends with its default result, False.
+            Me.Cursor = Cursors.Default
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
             Dim firmaMetodo As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            ScriviLogFile("Error", firmaMetodo & ": " & ex.Message)
         End Try
     End Function
 
