@@ -262,6 +262,7 @@ Partial Public Class frmMain
                             modaleDueMinuti.Height = 200
                             modaleDueMinuti.pickey.Visible = True
                             modaleDueMinuti.ShowDialog()
+                            modaleDueMinuti.Dispose()
                             modaleDueMinuti = Nothing
 
                             Dim esito As Boolean = Await modApiBetfairAccount.getAccountDetails()
@@ -636,6 +637,8 @@ nologin:
 
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
             Dim nomeMetodo As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            ScriviLogFile(nomeMetodo, ex.ToString())
+            Call setInterfaccia(False)
 
         End Try
 
