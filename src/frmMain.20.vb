@@ -49,8 +49,12 @@ Partial Public Class frmMain
             End If
 
         Catch ex As Exception
+            Status_Account.Text = ""
+            Status_Account2.Text = RisorseBT.Errore
             Dim metodo = System.Reflection.MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            If BTOptions.Log.LogAttivo Then
+                ScriviLogFile("Error", String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())) & ": " & ex.Message)
+            End If
         End Try
     End Sub
 
@@ -62,6 +66,7 @@ Partial Public Class frmMain
     ''' state must tolerate re-entry.
     ''' </summary>
     Private Async Sub tmrMonitorAPI_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrMonitorAPI.Tick
+        Dim avviatoRilogin As Boolean = False
         Try
 
             If GLOB_PrenotaNotificaVarMercMonitor Then
@@ -102,12 +107,13 @@ Partial Public Class frmMain
             End If
 
             If listaidmercatiaprifinestra IsNot Nothing Then
-                ' Iterating a copy lets each request be removed after its window is created
+                ' Iterating a copy lets each request be removed before its window is created
                 ' without breaking the enumeration.
                 Dim cloneprenotaz = listaidmercatiaprifinestra.ToList 'va in errore se si modifica listaidmercatiaprifinestra
                 For Each prenotazFinestra In cloneprenotaz
-                    Await creaFinestraMercato(prenotazFinestra.idsport, prenotazFinestra.idevento, prenotazFinestra.idmercato, prenotazFinestra.titolopagina, "", prenotazFinestra.modotrading)
-                    listaidmercatiaprifinestra.Remove(prenotazFinestra)
+                    If listaidmercatiaprifinestra.Remove(prenotazFinestra) Then
+                        Await creaFinestraMercato(prenotazFinestra.idsport, prenotazFinestra.idevento, prenotazFinestra.idmercato, prenotazFinestra.titolopagina, "", prenotazFinestra.modotrading)
+                    End If
                 Next
 
             End If
@@ -117,6 +123,7 @@ Partial Public Class frmMain
                 ' State 2 marks recovery in progress, so ticks that fire during the login dialog
                 ' skip this block; every path below returns to 0.
                 StatoRilogin = 2
+                avviatoRilogin = True
                 Dim sLog As String
                 LogoutSessione(sLog)
 
@@ -220,8 +227,8 @@ Partial Public Class frmMain
                     ' Attempts are spaced more than 14 s apart; the hour is recorded only on a
                     ' positive rate, so failures retry until minute 5.
                     If (Now - m_LastTryAccountCurrencyRate).TotalSeconds > 14 Then
-                        Dim rt = Await getAccountCurrencyRate(ACCOUNTCURRENCY)
                         m_LastTryAccountCurrencyRate = Now
+                        Dim rt = Await getAccountCurrencyRate(ACCOUNTCURRENCY)
                         If rt > 0 Then
                             RATEVERSUSGBP = rt
                             LASTHOUR_CURRENCYRATE = Now.Hour
@@ -322,8 +329,11 @@ Partial Public Class frmMain
             End If
 
         Catch ex As Exception
+            If avviatoRilogin AndAlso StatoRilogin = 2 Then StatoRilogin = 0
             Dim metodo = System.Reflection.MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            If BTOptions.Log.LogAttivo Then
+                ScriviLogFile("Error", String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())) & ": " & ex.Message)
+            End If
         End Try
 
     End Sub
