@@ -20,7 +20,7 @@ Partial Public Class frmMain
             If System.IO.File.Exists(GLOBAL_cartellafilescomuni & "monitor.dat") Then
                 Dim argomenti() As String
 
-                Dim myreader = My.Computer.FileSystem.OpenTextFileReader(GLOBAL_cartellafilescomuni & "monitor.dat")
+                Using myreader = My.Computer.FileSystem.OpenTextFileReader(GLOBAL_cartellafilescomuni & "monitor.dat")
                 While Not myreader.EndOfStream
                     Dim myriga As String = myreader.ReadLine()
                     ' Expected layout is bf market name, bt market name, bt market id, an optional
@@ -35,7 +35,7 @@ Partial Public Class frmMain
                             bf_marketname = argomenti(0)
                             btmarketname = argomenti(1)
                             bt_marketid = argomenti(2)
-                            ' A market already in the list is not created again and is not set to
+                            ' A market already in the list is not created again; it is only set to
                             ' monitor here.
                             Dim tmpmerc As clsBTMercato = getBTMercatobyID(bt_marketid)
                             If tmpmerc Is Nothing Then
@@ -59,15 +59,20 @@ Partial Public Class frmMain
                                 End If
 
 
+                            Else
+                                tmpmerc.monitor = True
+                                contatore = contatore + 1
                             End If
                         End If
                     End If
                 End While
                 myreader.Close()
                 myreader.Dispose()
+                End Using
             End If
 
-            ' Subscriptions or NG timers are only rebuilt when at least one market was added.
+            ' Subscriptions or NG timers are only rebuilt when at least one market was added or
+            ' set to monitor.
             If contatore > 0 Then
                 If BTOptions.Betfair.modoESA Then
                     modBetFairESA.ResubscribeMarkets()
@@ -84,9 +89,9 @@ Partial Public Class frmMain
     End Sub
 
     Private Async Sub SimulationModeSwitch(ByVal chiediconferma As Boolean, ByVal dalogin As Boolean)
+        Dim mieforms As New List(Of Form)
         Try
 
-            Dim mieforms As New List(Of Form)
             LASTACTIVITYTIME = Now
             ' Forms that are TopMost are lowered so the message boxes appear above them. They are
             ' restored further down.
@@ -102,6 +107,9 @@ Partial Public Class frmMain
                     ' unchanged.
                     If ShowBT_MSGBOX(Me, My.Resources.RisorseBT.Avvertenza_SImulazione_2, My.Resources.RisorseBT.Attivazione_Simulazione, BTMSGBoxIcon.question, My.Resources.RisorseBT.NO, My.Resources.RisorseBT.SI, Nothing, 0, 250, False, "") = MsgBoxResult.Cancel Then
                         TSMI_ModalitàSimulazione.Checked = False
+                        For Each ifrm As Form In mieforms
+                            ifrm.TopMost = True
+                        Next
                         Exit Sub
                     End If
                 End If
@@ -164,6 +172,9 @@ Partial Public Class frmMain
                 End If
             End If
         Catch ex As Exception
+            For Each ifrm As Form In mieforms
+                ifrm.TopMost = True
+            Next
             Dim currentMethodName As System.Reflection.MethodBase = System.Reflection.MethodInfo.GetCurrentMethod
             Dim errstring As String = String.Format("{0}.{1}({2})", currentMethodName.ReflectedType.FullName, currentMethodName.Name, String.Join(",", (From x In currentMethodName.GetParameters Select (String.Format("{0} {1}", x.ParameterType, x.Name))).ToArray))
         End Try
