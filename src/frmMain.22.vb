@@ -26,6 +26,7 @@ Partial Public Class frmMain
         Catch ex As Exception
             Dim mb As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod
             Call String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray))
+            MessaggioErroreTemporizzato(ex.Message)
         End Try
     End Sub
 
@@ -45,6 +46,7 @@ Partial Public Class frmMain
                 End If
             End If
         Catch ex As Exception
+            lastLiveVideo = Now.AddMinutes(-230)
             Dim mb As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod
             Call String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray))
         End Try
