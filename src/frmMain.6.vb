@@ -175,8 +175,8 @@ Partial Public Class frmMain
     ''' written only after a successful login, and messaggioerrore receives the login error.
     ''' </summary>
     Private Function ShowLoginDialog(ByRef cancelbtn As Boolean, ByRef messaggioerrore As String, ByRef simulationmode As Boolean, ByRef darkmodechecked As Boolean) As Boolean
+        Dim myForm As New frmLogin
         Try
-            Dim myForm As New frmLogin
             If CBool(leggiChiaveINI("BetFair", "saveusername", "0")) Then
                 myForm.chkRicordaUsername.Checked = True
                 Dim tempusr = INIWrapper.GetINIValue(GLOBAL_cartellafilescomuni & GLOBAL_nomefileini, "BetFair", "username")
@@ -234,8 +234,8 @@ Partial Public Class frmMain
                         scriviChiaveINI("BetFair", "DefaultEndpoint", myForm.cmbEndpoint.SelectedIndex.ToString())
                     End If
                     BFUser = myForm.txtUser.Text
-                    ' Assigning to the function name sets the result without leaving, so the form
-                    ' is still closed and disposed below; a Return here would skip that.
+                    ' Assigning to the function name sets the result without leaving; the form
+                    ' is closed and disposed in Finally below.
                     ShowLoginDialog = True
                 Else
                     BFUser = ""
@@ -246,10 +246,11 @@ Partial Public Class frmMain
                 cancelbtn = True
                 ShowLoginDialog = False
             End If
-            myForm.Close()
-            myForm.Dispose()
         Catch ex As Exception
             Return False
+        Finally
+            myForm.Close()
+            myForm.Dispose()
         End Try
     End Function
 #End Region
