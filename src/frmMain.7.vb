@@ -330,6 +330,8 @@ Partial Public Class frmMain
             ' their previous state.
             Dim thisMethod As System.Reflection.MethodBase = System.Reflection.MethodInfo.GetCurrentMethod()
             Dim metodo As String = $"{thisMethod.ReflectedType.FullName}.{thisMethod.Name}({String.Join(",", thisMethod.GetParameters().Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray())})"
+            ScriviLogFile("Error", metodo, "")
+            ScriviLogFile("Error", ex.Message, "")
         End Try
 
     End Sub
@@ -354,6 +356,8 @@ Partial Public Class frmMain
         Catch ex As Exception
             Dim thisMethod As System.Reflection.MethodBase = System.Reflection.MethodInfo.GetCurrentMethod()
             Dim metodo As String = $"{thisMethod.ReflectedType.FullName}.{thisMethod.Name}({String.Join(",", thisMethod.GetParameters().Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray())})"
+            ScriviLogFile("Error", metodo, "")
+            ScriviLogFile("Error", ex.Message, "")
         End Try
 
     End Sub
