@@ -8,6 +8,7 @@ Partial Public Class frmMain
     Public Sub doOpzioni(Optional indicepagina As Integer = -1)
 
 
+        Dim formloading As frmLoading = Nothing
         Try
 
             Dim opz As New frmOpzioni
@@ -39,7 +40,7 @@ Partial Public Class frmMain
                 ' The ESA choice is written to the INI file even when unchanged. The warning above
                 ' appears only when it differs from the current mode.
                 scriviChiaveINIBool("BetfairBook", "ESAMode", opz.rbAPIStream.Checked)
-                Dim formloading As New frmLoading
+                formloading = New frmLoading
 
                 formloading.TopLevel = True
 
@@ -296,6 +297,11 @@ Partial Public Class frmMain
             opz.Close()
             ReTopMostAll(Me)
         Catch ex As Exception
+            If formloading IsNot Nothing AndAlso Not formloading.IsDisposed Then
+                formloading.Close()
+                formloading.Dispose()
+            End If
+            ReTopMostAll(Me)
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
             String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
 
@@ -337,6 +343,7 @@ Partial Public Class frmMain
             ValoriMemTSMI.ShortcutKeys = 0
 
             CalcolatriceToolStripMenuItem.ShortcutKeys = 0
+            SegnaliMenuTSMI.ShortcutKeys = 0
 
             TSMI_GuidaDelProgramma.ShortcutKeys = 0
             DisabilitaTuttiISuoniTSMI.ShortcutKeys = 0
