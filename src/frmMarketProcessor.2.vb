@@ -118,8 +118,10 @@ Partial Public Class frmMarketProcessor
     End Sub
 
     Private Sub frmMarketProcessor_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        e.Cancel = True
-        Me.Hide()
+        If e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            Me.Hide()
+        End If
 
     End Sub
 
@@ -152,6 +154,7 @@ Partial Public Class frmMarketProcessor
 
             coloraProcessorAttuale()
         Catch ex As Exception
+            ScriviLogFile("Error", ex.Message & " (elencaProcessori)", "")
             Dim msg As String = System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.FullName &
                 "." & System.Reflection.MethodBase.GetCurrentMethod().Name & "(" &
                 String.Join(",", System.Reflection.MethodBase.GetCurrentMethod().GetParameters().Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray()) & ")"
@@ -170,11 +173,14 @@ Partial Public Class frmMarketProcessor
 
                 Dim stream As FileStream = New FileStream(nomefile, FileMode.Open, FileAccess.Read)
 
-                If stream.Length > 0 Then
-                    stream.Position = 0
-                    GLOB_listaProcessori = formatter.Deserialize(stream)
-                End If
-                stream.Close()
+                Try
+                    If stream.Length > 0 Then
+                        stream.Position = 0
+                        GLOB_listaProcessori = formatter.Deserialize(stream)
+                    End If
+                Finally
+                    stream.Close()
+                End Try
 
                 'decorazione processor dopo lettura (IMPORTANTISSIMA)
                 'resetto lo stato dei processor (tutti spenti)
@@ -194,6 +200,7 @@ Partial Public Class frmMarketProcessor
             End If
 
         Catch ex As Exception
+            ScriviLogFile("Error", ex.Message & " (MKTProcessors.dat)", "")
             Dim msg As String = System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.FullName &
                 "." & System.Reflection.MethodBase.GetCurrentMethod().Name & "(" &
                 String.Join(",", System.Reflection.MethodBase.GetCurrentMethod().GetParameters().Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray()) & ")"
