@@ -259,7 +259,7 @@ Partial Public Class frmMarketProcessor
                                         ' The market is added to the list before the strategy is
                                         ' applied, so it stays there even if application fails.
                                         BTListaMercati.Add(presentenelmonitor)
-                                        Dim codiceInserimentoStrategia As Integer = Me.ApplicaStratABTMKT(presentenelmonitor, processore.percorsostrategia, ProcessoreSelezionato.sostituisciStratFerme)
+                                        Dim codiceInserimentoStrategia As Integer = Me.ApplicaStratABTMKT(presentenelmonitor, processore.percorsostrategia, processore.sostituisciStratFerme)
                                         If codiceInserimentoStrategia > 0 Then
                                             processore.creaElementoLog(Now, My.Resources.RisorseBT.LOG_Applicazione_Strategia & ": " & processore.nomestrategia & " | Slot: " & codiceInserimentoStrategia.ToString)
                                             If Not processore.listaidmktapplicati.Contains(presentenelmonitor.idMercato) Then
@@ -325,6 +325,7 @@ Partial Public Class frmMarketProcessor
             ' Any exception ends the pass with False and leaves the processor status unchanged.
             Dim MCB As System.Reflection.MethodBase = System.Reflection.MethodInfo.GetCurrentMethod()
             Dim ret As String = String.Format("{0}.{1}({2})", MCB.ReflectedType.FullName, MCB.Name, String.Join(",", MCB.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray))
+            processore?.creaElementoLog(Now, ret & ": " & ex.Message)
 
             Return False
 
