@@ -130,14 +130,22 @@ Partial Public Class frmMercato
                             .Width = CInt(Fix(LarghezzaDisponibile * 2 / 12))
                             .Height = m_panelscore.Height - 3
                             ' Font size follows the label width: under 100 px uses 10 pt, under
-                            ' 200 px uses 14 pt, otherwise 16 pt. A new Font is created on every
-                            ' layout pass.
+                            ' 200 px uses 14 pt, otherwise 16 pt. A new Font is created only when
+                            ' the size or style changes.
+                            Dim dimensioneFont As Single
                             If .Width < 100 Then
-                                .Font = New Font(lblTempoTrascorso.Font.FontFamily, 10, FontStyle.Bold)
+                                dimensioneFont = 10
                             ElseIf .Width < 200 Then
-                                .Font = New Font(lblTempoTrascorso.Font.FontFamily, 14, FontStyle.Bold)
+                                dimensioneFont = 14
                             Else
-                                .Font = New Font(lblTempoTrascorso.Font.FontFamily, 16, FontStyle.Bold)
+                                dimensioneFont = 16
+                            End If
+                            If .Font.Size <> dimensioneFont OrElse .Font.Style <> FontStyle.Bold Then
+                                Dim vecchioFont As Font = .Font
+                                .Font = New Font(vecchioFont.FontFamily, dimensioneFont, FontStyle.Bold)
+                                If .Parent Is Nothing OrElse Not vecchioFont Is .Parent.Font Then
+                                    vecchioFont.Dispose()
+                                End If
                             End If
                         End With
                         ' STADIO
