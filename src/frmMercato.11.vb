@@ -25,7 +25,7 @@ Partial Public Class frmMercato
     ''' <param name="e">Variabile di Sistema</param>
     Private Sub frmMercato_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
 
-        ' Any exception jumps to the Catch, which only builds the method signature. e.Cancel keeps
+        ' Any exception jumps to the Catch, which logs it with the method signature. e.Cancel keeps
         ' whatever value it had, so the window can still close with the rest of the cleanup
         ' skipped.
         Try
@@ -262,6 +262,7 @@ Partial Public Class frmMercato
         Catch ex As Exception
             Dim metodo As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod()
             Dim nomeMetodo As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            ScriviLogFile("UI", nomeMetodo & ": " & ex.ToString(), FRMMKT_idMercato)
         End Try
 
     End Sub
