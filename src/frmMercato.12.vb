@@ -245,7 +245,7 @@ Partial Public Class frmMercato
 
                             ' Names longer than altezzasingolastat (25) characters get font7bold.
                             If m_btmercato.BTRunner(index).selectionNameWH.Length > altezzasingolastat Then
-                                .Rows(pos - 1).Cells(0).Style.Font = font7bold
+                                .Rows(pos - 1).Cells(GRIGLIACOLSELEZIONE).Style.Font = font7bold
                             End If
 
                             .Rows(pos - 1).Cells(GRIGLIACOLSELEZIONE).Value = m_btmercato.BTRunner(index).selectionNameWH
@@ -299,7 +299,7 @@ Partial Public Class frmMercato
 
         Catch ex As Exception
 
-            Call String.Format("{0}.{1}({2})", MethodBase.GetCurrentMethod().ReflectedType.FullName, MethodBase.GetCurrentMethod().Name, String.Join(",", (From o In MethodBase.GetCurrentMethod().GetParameters Select String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray))
+            LogError(ex, MethodBase.GetCurrentMethod())
 
         End Try
     End Sub
