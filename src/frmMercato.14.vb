@@ -90,7 +90,7 @@ Partial Public Class frmMercato
             Next
             W = 0
             For J As Integer = 1 To BTOptions.TradingGrid.NUMCOLONNEPUNTA
-                If griglia.Columns(J - 1).Visible Then
+                If griglia.Columns(PRIMACOLONNAPUNTA - 1 + J).Visible Then
                     W += griglia.GetCellDisplayRectangle(PRIMACOLONNAPUNTA - 1 + J, -1, False).Width
                 End If
             Next
