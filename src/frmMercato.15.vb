@@ -257,7 +257,9 @@ Partial Public Class frmMercato
                 appoggio.races = m_btmercato.idSport = "7" Or m_btmercato.idSport = "4339"
                 ' A new icon handle is made from the toolbar button image each time a new video
                 ' window is opened.
-                appoggio.Icon = Drawing.Icon.FromHandle(New Bitmap(TSB_Video.Image).GetHicon())
+                Dim iconaVideo As Drawing.Icon = IconaPagina(TSB_Video.Image)
+                appoggio.Icon = iconaVideo
+                AddHandler appoggio.Disposed, Sub() iconaVideo.Dispose()
                 appoggio.modoVideo = True
                 appoggio.Text = m_btmercato.getTitoloMercato(False)
                 With appoggio
