@@ -111,7 +111,7 @@ Partial Public Class frmMercato
                             If GLOB_AccountSaldo > 0 Then
                                 TS_BTN_Cashout.ToolTipText = ((m_btmercato.MKT_cashoutTOT / GLOB_AccountSaldo) * 100).ToString("#0.00", BTNUMBERFORMAT) & " % | " & My.Resources.RisorseBT.Cash_out_totale & descrSceltaRapidaCashTot
                             Else
-                                TS_BTN_Cashout.ToolTipText = My.Resources.RisorseBT.Tooltip_Se_Vince & descrSceltaRapidaCashTot
+                                TS_BTN_Cashout.ToolTipText = My.Resources.RisorseBT.Cash_out_totale & descrSceltaRapidaCashTot
                             End If
                         End If
                         m_lastBtnCashOutAmount = m_btmercato.MKT_cashoutTOT
