@@ -166,7 +166,10 @@ Partial Public Class frmMercato
                 ' element 0 is never used.
                 Dim impossibili(m_numero_runners) As Boolean
                 For i = 1 To m_numero_runners
-                    If nascondiRisImposs Then
+                    If nascondiRisImposs AndAlso BTOptions.Risultati.RisultatiImpossibili AndAlso
+                        m_btmercato.btMarketbook.runners(m_btmercato.BTRunner(i).idB0SuMarketBook).status <> RunnerStatus.LOSER AndAlso
+                        m_btmercato.btMarketbook.runners(m_btmercato.BTRunner(i).idB0SuMarketBook).status <> RunnerStatus.PLACED AndAlso
+                        m_btmercato.btMarketbook.runners(m_btmercato.BTRunner(i).idB0SuMarketBook).status <> RunnerStatus.WINNER Then
                         If FRMMKT_idsport = "1" AndAlso risCalcio IsNot Nothing Then
                             If mercati_ris_impossibili.Contains(m_MarketType) Then
                                 ' BTRunner is 1-based and catalogue runners are 0-based, hence i -
@@ -217,6 +220,7 @@ Partial Public Class frmMercato
                 If m_btmercato.btMarketbook.runners(m_btmercato.BTRunner(i).idB0SuMarketBook).status <> RunnerStatus.HIDDEN Then
                     Dim impossibile As Boolean
                     impossibile = False
+                    prossimo_win = False
                     ' Impossibility is only evaluated for runners not yet settled as LOSER, PLACED
                     ' or WINNER.
                     If (Not (m_btmercato.btMarketbook.runners(m_btmercato.BTRunner(i).idB0SuMarketBook).status = RunnerStatus.LOSER)) And
