@@ -78,9 +78,9 @@ Partial Public Class frmMercato
                     Dim r As Rectangle
                     r = e.Bounds
 
-                    ' X is derived from the width alone. It sits 3 px inside the right edge only
-                    ' while Bounds starts at 0. A width of 120 gives a box from 87 to 117.
-                    r.X = r.Width - 33
+                    ' X is derived from the cell's left edge and its width, so the box sits 3 px
+                    ' inside the right edge. A width of 120 at X 0 gives a box from 87 to 117.
+                    r.X = r.X + r.Width - 33
                     r.Width = 30
 
                     r.Y += 3
@@ -94,7 +94,7 @@ Partial Public Class frmMercato
                     Dim r As Rectangle
                     r = e.Bounds
 
-                    r.X = r.Width - 33
+                    r.X = r.X + r.Width - 33
                     r.Width = 30
 
                     r.Y += 3
@@ -110,7 +110,7 @@ Partial Public Class frmMercato
                     Dim r As Rectangle
                     r = e.Bounds
 
-                    r.X = r.Width - 33
+                    r.X = r.X + r.Width - 33
                     r.Width = 30
 
                     r.Y += 3
@@ -125,7 +125,7 @@ Partial Public Class frmMercato
                     Dim r As Rectangle
                     r = e.Bounds
 
-                    r.X = r.Width - 33
+                    r.X = r.X + r.Width - 33
                     r.Width = 30
 
                     r.Y += 3
@@ -140,7 +140,7 @@ Partial Public Class frmMercato
                     Dim r As Rectangle
                     r = e.Bounds
 
-                    r.X = r.Width - 33
+                    r.X = r.X + r.Width - 33
                     r.Width = 30
 
                     r.Y += 3
@@ -158,7 +158,7 @@ Partial Public Class frmMercato
                     r = e.Bounds
 
 
-                    r.X = r.Width - 33
+                    r.X = r.X + r.Width - 33
                     r.Width = 30
 
                     r.Y += 3
@@ -173,7 +173,7 @@ Partial Public Class frmMercato
                     r = e.Bounds
 
 
-                    r.X = r.Width - 33
+                    r.X = r.X + r.Width - 33
                     r.Width = 30
 
                     r.Y += 3
@@ -200,7 +200,7 @@ Partial Public Class frmMercato
                         ' LEAD uses the same 30 px box as the status badges and is drawn after
                         ' them and after the text, so it covers any badge on that row.
                         r_2dx = e.Bounds
-                        r_2dx.X = r_2dx.Width - 33
+                        r_2dx.X = r_2dx.X + r_2dx.Width - 33
                         r_2dx.Width = 30
                         r_2dx.Y += 3
                         r_2dx.Height -= 6
