@@ -12,6 +12,8 @@ Imports Betfair.ESAClient.Cache
 Partial Public Class frmMercato
     Inherits System.Windows.Forms.Form
 
+    Private Shared ReadOnly m_rndColoriPredictor As New Random()
+
 
     Private Sub DrawPredictorEvents()
         Try
@@ -343,7 +345,7 @@ Partial Public Class frmMercato
                                 If k <= 45 Then
                                     mycolor = BTOptions.Colori.ColoriSel(k)
                                 Else
-                                    Dim r As New Random()
+                                    Dim r As Random = m_rndColoriPredictor
 
 
                                     mycolor = Drawing.Color.FromArgb(r.Next(0, 256), r.Next(0, 256), r.Next(0, 256))
@@ -354,6 +356,7 @@ Partial Public Class frmMercato
                                 predictorplots(k - 1) = Me.FormsPlot1.Plot.AddScatter(Me.datix90, ScottPlot.Tools.Log10(datiy90), color:=mycolor, lineWidth:=3, markerSize:=0, markerShape:=ScottPlot.MarkerShape.none, lineStyle:=ScottPlot.LineStyle.Solid, label:=Me.m_btmercato.BTRunner(k).selectionNameWH)
                                 predictorplots(k - 1).OnNaN = ScottPlot.Plottable.ScatterPlot.NanBehavior.Gap
                                 pointsplots(k - 1) = Me.FormsPlot1.Plot.AddScatter(Me.xpuntipredictor, ScottPlot.Tools.Log10(Me.listadatiypredictor(k - 1).dati), color:=mycolor, lineWidth:=1, markerSize:=8, markerShape:=ScottPlot.MarkerShape.filledCircle, lineStyle:=ScottPlot.LineStyle.None, label:=Me.m_btmercato.BTRunner(k).selectionNameWH & " [" & My.Resources.RisorseBT.Quote_reali & "]")
+                                pointsplots(k - 1).OnNaN = ScottPlot.Plottable.ScatterPlot.NanBehavior.Gap
                             Else
                                 ' ReDim Preserve gave xpuntipredictor a new array, so the current
                                 ' reference has to be passed on every update.
