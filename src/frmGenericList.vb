@@ -119,7 +119,7 @@ Public Partial Class frmGenericList
                 TSL_RaceStatus.Visible = True
                 ToolStripSeparator8.Visible = True
                 ' The race status label is hidden while the status is DATA_UNAVAILABLE, and
-                ' RaceStatusChanged later only updates its text.
+                ' RaceStatusChanged later updates its text and shows it once a status is available.
                 If btmercato.MKT_RaceStatus.ToString = "DATA_UNAVAILABLE" Then
                     'latenza su mercati pre-at-the-Off
                     TSL_RaceStatus.Visible = False
@@ -354,7 +354,7 @@ Public Partial Class frmGenericList
                 Dim scolore_testo As Color
 
                 If risultatoimpossibile Then
-                    scfondo_campi = New Pen(BTOptions.Colori.COLORERISULTATOIMPOSSIBILE).Color
+                    scfondo_campi = BTOptions.Colori.COLORERISULTATOIMPOSSIBILE
                 Else
                     scfondo_campi = temaselezionato.listvwSfondo
                 End If
@@ -568,6 +568,7 @@ Public Partial Class frmGenericList
                     configlabel = "DetailsColumns"
                 End If
                 scriviChiaveINI(MKTCONFIGSECTION, configlabel, String.Join(",", coldis))
+                scriviChiaveINI("TopMostForms", "MarketDetail", CStr(IIf(Me.TSB_OnTop.Checked, "1", "0")))
             End If
         Catch ex As Exception
 
@@ -662,7 +663,9 @@ Public Partial Class frmGenericList
                         ptTagresult.Height -= 8
 
                         e.Graphics.FillRectangle(BRUSHRISULTATOIMPOSSIBILE, ptTagresult)
-                        e.Graphics.DrawString(My.Resources.RisorseBT.Risultato_impossibile_Abbr, New Font(Me.ListView1.Font.FontFamily.Name, 7, FontStyle.Regular), New SolidBrush(IdealTextColor(New Pen(BTOptions.Colori.COLORERISULTATOIMPOSSIBILE).Color)), ptTagresult, GLOB_sf_centrato)
+                        Using fontBadge As New Font(Me.ListView1.Font.FontFamily.Name, 7, FontStyle.Regular)
+                            e.Graphics.DrawString(My.Resources.RisorseBT.Risultato_impossibile_Abbr, fontBadge, IdealTextBrush(BRUSHRISULTATOIMPOSSIBILE), ptTagresult, GLOB_sf_centrato)
+                        End Using
 
                     ElseIf Not e.Item.SubItems(1).Tag Is Nothing AndAlso e.Item.SubItems(1).Tag = "A" Then
                         ptTagresult = e.SubItem.Bounds
@@ -672,7 +675,9 @@ Public Partial Class frmGenericList
                         ptTagresult.Height -= 8
 
                         e.Graphics.FillRectangle(BRUSHRISULTATOATTUALE, ptTagresult)
-                        e.Graphics.DrawString(My.Resources.RisorseBT.Risultato_attuale_Abbr, New Font(Me.ListView1.Font.FontFamily.Name, 7, FontStyle.Regular), Brushes.Black, ptTagresult, GLOB_sf_centrato)
+                        Using fontBadge As New Font(Me.ListView1.Font.FontFamily.Name, 7, FontStyle.Regular)
+                            e.Graphics.DrawString(My.Resources.RisorseBT.Risultato_attuale_Abbr, fontBadge, Brushes.Black, ptTagresult, GLOB_sf_centrato)
+                        End Using
                     End If
 
 
@@ -811,7 +816,7 @@ Public Partial Class frmGenericList
                 ' Create a comparer.
                 Dim lvComparer As New clsListViewItemComparer(e.Column)
                 ' These columns are compared as decimals, all others as text.
-                lvComparer.isDecimal = e.Column = COLONNA_ID Or e.Column = COLONNA_UQS Or e.Column = COLONNA_QMIN Or e.Column = 8 Or e.Column = COLONNA_DISPB Or e.Column = COLONNA_QMAX Or e.Column = COLONNA_MQB Or e.Column = COLONNA_VOLUME Or e.Column = COLONNA_ESITO
+                lvComparer.isDecimal = e.Column = COLONNA_ID Or e.Column = COLONNA_UQS Or e.Column = COLONNA_QMIN Or e.Column = 8 Or e.Column = COLONNA_DISPB Or e.Column = COLONNA_QMAX Or e.Column = COLONNA_MQP Or e.Column = COLONNA_MQB Or e.Column = COLONNA_VOLUME Or e.Column = COLONNA_ESITO
                 lvComparer.sortOrder = ordinamento_LV(e.Column)
 
                 ' Set the ListViewItemSorter property to a new ListViewItemComparer 
@@ -1006,6 +1011,9 @@ Public Partial Class frmGenericList
 
     Private Sub m_BTMercato_RaceStatusChanged(ByRef sender As Object) Handles m_BTMercato.RaceStatusChanged
         Me.TSL_RaceStatus.Text = Me.m_BTMercato.MKT_RaceStatus.ToString
+        If Me.m_BTMercato.idSport = "7" Or Me.m_BTMercato.idSport = "4339" Then
+            Me.TSL_RaceStatus.Visible = (Me.m_BTMercato.MKT_RaceStatus.ToString <> "DATA_UNAVAILABLE")
+        End If
     End Sub
     Private Sub m_BTMercato_DivieneAperto(ByRef sender As Object, dastatoprecedente As Boolean) Handles m_BTMercato.DivieneAperto
         Me.TSB_Abbina.Enabled = True
