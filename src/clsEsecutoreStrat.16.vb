@@ -305,11 +305,11 @@ Partial Public Class clsEsecutoreStrat
             ElseIf avm.tipostake = STRTG_tipoStake.valoreMem Then
                 Dim sv As clBT_StoredValue = Nothing
                 If avm.svStakeDove = STRTG_SVDove.selezione Then
-                    sv = mercatoaz.MarketStoredValues.Find(Function(x) x.nome Like avm.svStakeNome)
+                    sv = mercatoaz.MarketStoredValues.Find(Function(x) x.nome = avm.svStakeNome)
                 ElseIf avm.svStakeDove = STRTG_SVDove.mercato Then
-                    sv = ValoriMemorizzatiStrategia.Find(Function(x) x.nome Like avm.svStakeNome)
+                    sv = ValoriMemorizzatiStrategia.Find(Function(x) x.nome = avm.svStakeNome)
                 ElseIf avm.svStakeDove = STRTG_SVDove.strategia Then
-                    sv = modMain.ValoriMemorizzatiApplicazione.Find(Function(x) x.nome Like avm.svStakeNome)
+                    sv = modMain.ValoriMemorizzatiApplicazione.Find(Function(x) x.nome = avm.svStakeNome)
                 End If
                 ' With no matching stored value stk stays 0, and the minimum-stake check below
                 ' stops the rule.

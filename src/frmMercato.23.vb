@@ -490,7 +490,7 @@ Partial Public Class frmMercato
                         .Icon = Icon.FromHandle(New Bitmap(TSB_Animazione.Image).GetHicon)
                         ' For idSport "7" and "4339" the title is not set here.
                         If m_btmercato.idSport <> "7" And m_btmercato.idSport <> "4339" Then
-                            .Text = m_btmercato.btMarketcatalogue.event.name & " | " & m_btmercato.btMarketcatalogue.competition.name
+                            .Text = m_btmercato.btMarketcatalogue.event.name & " | " & m_btmercato.btMarketcatalogue.competition?.name
                         End If
                         .Show()
                         ' The window state is set after Show so a window restored from minimized
