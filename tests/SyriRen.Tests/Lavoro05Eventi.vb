@@ -34,6 +34,18 @@ Public Class Lavoro05Eventi
         Assert.Contains("Juventus v Napoli", eventi)
         Assert.DoesNotContain("Sinner - Alcaraz", eventi)
 
+        ' colonne dei risultati tolte (come dopo l'accesso), mostrate e tolte di nuovo: il numero
+        ' dei mercati torna sotto la sua intestazione
+        Dim conteggi As List(Of String) = AmbienteProva.SuUI(Function()
+                                                                 ev.SR_SetColonneRisAttive(False)
+                                                                 ev.SR_SetColonneRisAttive(True)
+                                                                 ev.SR_SetColonneRisAttive(False)
+                                                                 Dim c As List(Of String) = Nomi(ev.lvEventi, ev.CHNumMerc.Index)
+                                                                 If ev.DevonoEsserciColonneRis() Then ev.SR_SetColonneRisAttive(True)
+                                                                 Return c
+                                                             End Function)
+        Assert.DoesNotContain("", conteggi)
+
         AmbienteProva.SuUIAttendi(Function() ev.SR_LeggiCatalogoMercati(False, "33000001"))
         Dim mercati As List(Of String) = AmbienteProva.SuUI(Function() ev.lvMercati.Items.Cast(Of ListViewItem).Select(Function(i) CStr(i.Tag)).ToList())
         Assert.Contains("1.200000001", mercati)

@@ -1,6 +1,7 @@
 ' Lavoro 8: il dutching (frmDutching) su Under/Over: con stake totale fisso gli stake vanno in
 ' proporzione inversa alle quote (stessa vincita su ogni esito) e sommano il totale; le puntate
-' della griglia partono con LanciaDutching come dopo OK.
+' della griglia partono con LanciaDutching come dopo OK. In bancata con profitto minimo ogni esito
+' rende almeno il profitto chiesto.
 Imports SyriRen
 
 <Collection("Betfair")>
@@ -45,6 +46,34 @@ Public Class Lavoro08Dutching
         ' LanciaDutching restituisce il testo del registro (una riga per puntata), "" solo se fallisce
         Assert.Contains("Dutching 2/2", esito)
         Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 1).Any(Function(o) o.size = 5.09F) AndAlso AmbienteProva.Ordini(m, 2).Any(Function(o) o.size = 4.91F)), AmbienteProva.UscitaServer())
+    End Sub
+
+    <Fact>
+    Public Sub DutchingInBancataConProfittoMinimo()
+        Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
+        ' Bancata di tutti e tre gli esiti (2,12, 3,95, 3,55: book 100,66 %) con profitto minimo di
+        ' 10 €: stake positivi e su ogni esito almeno il profitto chiesto.
+        Dim f As frmDutching = AmbienteProva.SuUI(Function()
+                                                      Dim d As New frmDutching
+                                                      d.rbBanca.Checked = True
+                                                      d.SetDati(m, True)
+                                                      d.Show()
+                                                      d.cmbTipoDutching.SelectedIndex = 1
+                                                      d.UDStake2.Value = 10D
+                                                      d.TutteToolStripMenuItem.PerformClick()
+                                                      Return d
+                                                  End Function)
+        AmbienteProva.AggiornaLibro(m)
+        Dim righe = AmbienteProva.SuUI(Function()
+                                           Dim r = f.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(x) New With {
+                                                   .stake = ValoreDecDaTXT(CStr(x.Cells(f.COLONNASTAKE).Value)),
+                                                   .pl = ValoreDecDaTXT(CStr(x.Cells(9).Value))}).ToList()
+                                           f.Close()
+                                           Return r
+                                       End Function)
+        Assert.Equal(3, righe.Count)
+        Assert.All(righe, Sub(r) Assert.True(r.stake > 0D, r.ToString()))
+        Assert.All(righe, Sub(r) Assert.InRange(r.pl, 9.95D, 10.1D))
     End Sub
 
 End Class

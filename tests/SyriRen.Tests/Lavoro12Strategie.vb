@@ -5,7 +5,8 @@
 ' file si rilegge uguale. Nel gestore delle strategie aperto dalla finestra principale la finestra
 ' dell'albero nasce nel suo pannello e, dopo "Nuova strategia", vi sta dove l'utente clicca il
 ' nodo delle azioni; la lista delle strategie sta nel suo pannello e vi mostra la strategia appena
-' creata.
+' creata. Nel dialogo della regola la fine "dall'avvio della strategia" si salva come tale e alla
+' riapertura torna scelta tra le opzioni della fine, non dell'avvio.
 Imports SyriRen
 Imports SyriRen.modStrategie
 
@@ -122,6 +123,87 @@ Public Class Lavoro12Strategie
                                    Assert.True(DentroLaForm(lista))
                                    Assert.True(lista.ClientRectangle.Contains(lista.Items(lista.Items.Count - 1).Bounds))
                                End Sub)
+        Finally
+            AmbienteProva.SuUI(Sub() g.Dispose())
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub EditorDellaCondizione()
+        AmbienteProva.SuUI(Sub()
+                               Using f As New frmEditCondizione
+                                   ' il tipo di mercato della condizione e l'altro mercato si scelgono ciascuno per sé
+                                   f.CmbSceltaMercato.SelectedIndex = 2
+                                   f.CmbTipoMercato.SelectedIndex = 5
+                                   Assert.Equal(2, f.CmbSceltaMercato.SelectedIndex)
+                                   ' il nome creato di una condizione negata comincia con [NON]
+                                   f.CmbTipoCondizione.SelectedValue = STRTG_tipoCondizione.ContaScommesse.ToString
+                                   f.chkNega.Checked = True
+                                   Chiama(f, "BtnCreaNome_Click", Nothing, EventArgs.Empty)
+                                   Assert.StartsWith("[" & SyriRen.My.Resources.RisorseBT.NON & "] ", f.txtNomeCondizione.Text)
+                               End Using
+                           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub NomeAzioneConQuotaDaFormula()
+        AmbienteProva.SuUI(Sub()
+                               Using f As New frmEditAzione
+                                   f.CmbTipoAzione.SelectedValue = STRTG_tipoAzione.PiazzaScommessa.ToString
+                                   f.Quota_Scommessa.cmbTipoQuota.SelectedIndex = 12
+                                   f.Quota_Scommessa.txtFormulaQuota.Text = "M.N * 2"
+                                   Chiama(f, "BtnCreaNome_Click", Nothing, EventArgs.Empty)
+                                   Assert.Contains(" @ [M.N * 2]", f.txtNomeAzione.Text)
+                               End Using
+                           End Sub)
+    End Sub
+
+    ''' <summary>Apre il dialogo della regola del nodo come da doppio clic; il dialogo è modale e lo si comanda mentre è aperto.</summary>
+    Private Shared Function ApriRegola(g As frmGestStrategie, nodo As TreeNode) As frmEditRegola
+        AmbienteProva.SuUI(Sub() g.BeginInvoke(Sub() Chiama(g, "EditaRegola", nodo, False, False)))
+        Assert.True(AmbienteProva.Attendi(Function() Application.OpenForms.OfType(Of frmEditRegola).Any(Function(d) d.Visible)))
+        Return AmbienteProva.SuUI(Function() Application.OpenForms.OfType(Of frmEditRegola).First(Function(d) d.Visible))
+    End Function
+
+    <Fact>
+    Public Sub FineRegolaDallAvvioStrategia()
+        Dim f As frmMain = Principale()
+        Dim g As frmGestStrategie = AmbienteProva.SuUI(Function()
+                                                           f.chiamaFinestraAutomazione("")
+                                                           Return Application.OpenForms.OfType(Of frmGestStrategie).First()
+                                                       End Function)
+        Try
+            ' la nuova strategia ha una regola: la si ferma 5 minuti dopo l'avvio della strategia
+            Dim nodo As TreeNode = AmbienteProva.SuUI(Function()
+                                                          g.NuovaStrategiaToolStripMenuItem.PerformClick()
+                                                          Dim n As TreeNode = g.tree.Nodes(0)
+                                                          Do Until n.ImageKey = "R"
+                                                              n = n.NextVisibleNode
+                                                          Loop
+                                                          Return n
+                                                      End Function)
+            Dim d As frmEditRegola = ApriRegola(g, nodo)
+            AmbienteProva.SuUI(Sub()
+                                   d.chkStop.Checked = True
+                                   d.rbAvvioStrategiaStop.Checked = True
+                                   d.NUP_UnitaTStop.Value = 5
+                                   d.CmbUnita2.SelectedIndex = 1
+                                   d.BtnOk.PerformClick()
+                               End Sub)
+            Assert.True(AmbienteProva.Attendi(Function() Not Application.OpenForms.OfType(Of frmEditRegola).Any(Function(x) x.Visible)))
+            Dim r As clRegola = AmbienteProva.SuUI(Function() CType(Campo(g, "GESTSTRTG_strategia"), clStrategia).getRegolaById(CStr(nodo.Tag)))
+            Assert.True(r.fineimpostata)
+            Assert.Equal(STRTG_tipoTempoRegola.avvioStrategia, r.tipoDisattivazione)
+            Assert.Equal(TimeSpan.FromMinutes(5), r.deltatDISATT)
+            ' riaperta, la regola mostra la sua fine e lascia com'era l'avvio
+            d = ApriRegola(g, nodo)
+            Dim scelte As Boolean() = AmbienteProva.SuUI(Function()
+                                                             Dim v = {d.rbAvvioStrategiaStop.Checked, d.rbAvvioStrategia.Checked}
+                                                             d.BtnAnnulla.PerformClick()
+                                                             Return v
+                                                         End Function)
+            Assert.Equal({True, False}, scelte)
+            Assert.True(AmbienteProva.Attendi(Function() Not Application.OpenForms.OfType(Of frmEditRegola).Any(Function(x) x.Visible)))
         Finally
             AmbienteProva.SuUI(Sub() g.Dispose())
         End Try

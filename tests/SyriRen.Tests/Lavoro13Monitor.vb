@@ -79,6 +79,32 @@ Public Class Lavoro13Monitor
         End Try
     End Sub
 
+    <Fact>
+    Public Sub DettaglioMercato_InPrimoPianoSalvatoAllaChiusura()
+        amb.Mercato("1", "33000001", "1.200000001")
+        AmbienteProva.ScriviINI("TopMostForms", "MarketDetail", "0")
+        ' il dettaglio come dal pulsante della finestra del mercato; "in primo piano" premuto, poi chiuso
+        Dim dett As frmGenericList = AmbienteProva.SuUI(Function()
+                                                            Dim fm = Application.OpenForms.OfType(Of frmMercato).First(Function(x) x.FRMMKT_idMercato = "1.200000001")
+                                                            Chiama(fm, "ToolStripButton1_Click_1", Nothing, EventArgs.Empty)
+                                                            Return CType(Campo(fm, "myfrmDettagli"), frmGenericList)
+                                                        End Function)
+        Try
+            AmbienteProva.SuUI(Sub()
+                                   Chiama(dett, "BtnOnTop_Click", Nothing, EventArgs.Empty)
+                                   dett.Close()
+                               End Sub)
+            Assert.Equal("1", AmbienteProva.SuUI(Function() leggiChiaveINI("TopMostForms", "MarketDetail", "0")))
+        Finally
+            AmbienteProva.SuUI(Sub()
+                                   dett.TSB_OnTop.Checked = False
+                                   dett.TopMost = False
+                                   dett.Hide()
+                               End Sub)
+            AmbienteProva.ScriviINI("TopMostForms", "MarketDetail", "0")
+        End Try
+    End Sub
+
     ''' <summary>Apre il monitor e, come dal suo menu, la scelta delle colonne; la scelta è modale e la si comanda mentre è aperta.</summary>
     Private Function ApriSelColonne() As frmMonitorMercati
         amb.Accedi()

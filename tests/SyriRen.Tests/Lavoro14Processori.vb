@@ -54,4 +54,44 @@ Public Class Lavoro14Processori
         Assert.Equal(2, notifiche)
     End Sub
 
+    <Fact>
+    Public Sub DaFiltro_NuovoMercatoConLaStrategiaSenzaSelezione()
+        amb.Accedi()
+        Principale()
+        Dim strategia As String = FileProva("processore.str")
+        Assert.True(SalvaStrategiaSuFile(strategia, New modStrategie.clStrategia With {.nome = "Proc"}))
+        Dim filtro As New clFiltroMercati With {.nomeFiltro = "Tennis", .operativita = 2, .ingioco = 2}
+        Dim p As New clMKTProcessor With {.name = "P3", .idSport = "2", .idFiltro = filtro.id, .percorsostrategia = strategia,
+            .nomestrategia = "Proc", .iniziotraore = 6, .refTimeSeconds = 3600, .maxmarketsinreftime = 5}
+        p.status = True
+        Dim f = AmbienteProva.SuUI(Function() New frmMarketProcessor())
+        Dim gia As clsBTMercato = Nothing
+        Try
+            ' il mercato di tennis deve essere nuovo per il programma; nessun processore selezionato nella finestra
+            AmbienteProva.SuUI(Sub()
+                                   If ListaFiltriMercati Is Nothing Then ListaFiltriMercati = New List(Of clFiltroMercati)
+                                   ListaFiltriMercati.Add(filtro)
+                                   BTOptions.Generale.NMAXmktMonitor = 50
+                                   gia = getBTMercatobyID("1.200000004")
+                                   If gia IsNot Nothing Then BTListaMercati.Remove(gia)
+                               End Sub)
+            Assert.True(AmbienteProva.SuUIAttendi(Function() f.ExecProcessor(p)), String.Join(vbLf, p.listalog.Select(Function(l) l.descrizione)))
+            Assert.Equal({"1.200000004"}, p.listaidmktapplicati)
+        Finally
+            AmbienteProva.SuUI(Sub()
+                                   ListaFiltriMercati.Remove(filtro)
+                                   Dim nuovo As clsBTMercato = getBTMercatobyID("1.200000004")
+                                   If nuovo IsNot Nothing AndAlso nuovo IsNot gia Then
+                                       For Each ese In nuovo.EsecutoriStrategia
+                                           ese.Strategia(False) = Nothing
+                                       Next
+                                       nuovo.monitor = False
+                                       BTListaMercati.Remove(nuovo)
+                                   End If
+                                   If gia IsNot Nothing AndAlso Not BTListaMercati.Contains(gia) Then BTListaMercati.Add(gia)
+                                   f.Dispose()
+                               End Sub)
+        End Try
+    End Sub
+
 End Class

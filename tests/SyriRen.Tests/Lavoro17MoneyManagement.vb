@@ -69,6 +69,9 @@ Public Class Lavoro17MoneyManagement
         ' recupero perdite: dopo una perdita di 10 lo stake recupera 10 in un evento (non il 10% di 90)
         f = ApriPiano(RECUPERO, 100D, 10D, 0D, Passo(True, 2D, NEGATIVO))
         Assert.Equal(10D, Stake(f, 1))
+        ' recupero in banca: 10 bancati a quota 3 e persi costano 20 (la responsabilità), lo stake dopo recupera 20
+        f = ApriPiano(RECUPERO, 100D, 10D, 0D, Passo(False, 3D, NEGATIVO))
+        Assert.Equal(20D, Stake(f, 1))
     End Sub
 
     <Fact>
