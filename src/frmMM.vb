@@ -154,6 +154,16 @@ Public Class frmMM
         End Try
     End Sub
 
+    ' Profit or loss of a settled trade on the given side; a win is net of commission.
+    Private Function PLTrade(trade As cl_BT_MM_Trade, punta As Boolean) As Decimal
+        If trade.esito = esitoScommessa.POSITIVO Then
+            Return If(punta, trade.stake * (trade.quota - 1), trade.stake) * (1 - (m_MM.commissione / 100))
+        ElseIf trade.esito = esitoScommessa.NEGATIVO Then
+            Return If(punta, -trade.stake, -trade.stake * (trade.quota - 1))
+        End If
+        Return 0
+    End Function
+
     Private Sub aggiornaTabella_Recupero()
 
         Try
@@ -211,23 +221,7 @@ Public Class frmMM
                 SetLVSubItem(riga.SubItems(COLONNASTAKE), m_MM.trades(i - 1).stake.ToString("C2", BTNUMBERFORMAT), Nothing, Nothing, False)
                 SetLVSubItem(riga.SubItems(COLONNAESITO), GetEnumDescriptionLoc(m_MM.trades(i - 1).esito), Nothing, Nothing, False)
 
-                If m_MM.trades(i - 1).punta Then
-                    If m_MM.trades(i - 1).esito = esitoScommessa.POSITIVO Then
-                        PL = m_MM.trades(i - 1).stake * (m_MM.trades(i - 1).quota - 1) * (1 - (m_MM.commissione / 100))
-                    ElseIf m_MM.trades(i - 1).esito = esitoScommessa.NEGATIVO Then
-                        PL = -m_MM.trades(i - 1).stake
-                    Else
-                        PL = 0
-                    End If
-                Else
-                    If m_MM.trades(i - 1).esito = esitoScommessa.POSITIVO Then
-                        PL = m_MM.trades(i - 1).stake * (1 - (m_MM.commissione / 100))
-                    ElseIf m_MM.trades(i - 1).esito = esitoScommessa.NEGATIVO Then
-                        PL = -m_MM.trades(i - 1).stake * (m_MM.trades(i - 1).quota - 1)
-                    Else
-                        PL = 0
-                    End If
-                End If
+                PL = PLTrade(m_MM.trades(i - 1), m_MM.trades(i - 1).punta)
                 If m_MM.trades(i - 1).esito <> esitoScommessa.INDEFINITO Then
                     SetLVSubItem(riga.SubItems(COLONNAPL), PL.ToString("C2", BTNUMBERFORMAT), Nothing, getColorFromDecimal(PL, False), True)
                 End If
@@ -357,23 +351,7 @@ Public Class frmMM
 
                 Dim PL As Decimal
 
-                If m_MM.trades(i - 1).punta Then
-                    If m_MM.trades(i - 1).esito = esitoScommessa.POSITIVO Then
-                        PL = m_MM.trades(i - 1).stake * (m_MM.trades(i - 1).quota - 1) * (1 - (m_MM.commissione / 100))
-                    ElseIf m_MM.trades(i - 1).esito = esitoScommessa.NEGATIVO Then
-                        PL = -m_MM.trades(i - 1).stake
-                    Else
-                        PL = 0
-                    End If
-                Else
-                    If m_MM.trades(i - 1).esito = esitoScommessa.POSITIVO Then
-                        PL = m_MM.trades(i - 1).stake * (1 - (m_MM.commissione / 100))
-                    ElseIf m_MM.trades(i - 1).esito = esitoScommessa.NEGATIVO Then
-                        PL = -m_MM.trades(i - 1).stake * (m_MM.trades(i - 1).quota - 1)
-                    Else
-                        PL = 0
-                    End If
-                End If
+                PL = PLTrade(m_MM.trades(i - 1), m_MM.trades(i - 1).punta)
 
                 If m_MM.trades(i - 1).esito <> esitoScommessa.INDEFINITO Then
                     SetLVSubItem(riga.SubItems(COLONNAPL), PL.ToString("C2", BTNUMBERFORMAT), Nothing, getColorFromDecimal(PL, False), True)
@@ -521,23 +499,7 @@ Public Class frmMM
 
                 Dim PL As Decimal
 
-                If m_MM.punta Then
-                    If m_MM.trades(i - 1).esito = esitoScommessa.POSITIVO Then
-                        PL = m_MM.trades(i - 1).stake * (m_MM.trades(i - 1).quota - 1) * (1 - (m_MM.commissione / 100))
-                    ElseIf m_MM.trades(i - 1).esito = esitoScommessa.NEGATIVO Then
-                        PL = -m_MM.trades(i - 1).stake
-                    Else
-                        PL = 0
-                    End If
-                Else
-                    If m_MM.trades(i - 1).esito = esitoScommessa.POSITIVO Then
-                        PL = m_MM.trades(i - 1).stake * (1 - (m_MM.commissione / 100))
-                    ElseIf m_MM.trades(i - 1).esito = esitoScommessa.NEGATIVO Then
-                        PL = -m_MM.trades(i - 1).stake * (m_MM.trades(i - 1).quota - 1)
-                    Else
-                        PL = 0
-                    End If
-                End If
+                PL = PLTrade(m_MM.trades(i - 1), m_MM.punta)
                 If m_MM.trades(i - 1).esito <> esitoScommessa.INDEFINITO Then
                     SetLVSubItem(riga.SubItems(COLONNAPL), PL.ToString("C2", BTNUMBERFORMAT), Nothing, getColorFromDecimal(PL, False), True)
                 End If
