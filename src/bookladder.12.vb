@@ -47,11 +47,7 @@ Partial Public Class bookladder
             fd.Panel1.Visible = True
             ' The minimum height reuses m_TEMPOEVID, which is 400 px.
             fd.MinimumSize = New System.Drawing.Size(getLarghezzaTot() + 18, m_TEMPOEVID)
-            Dim c As Bitmap = New Bitmap(My.Resources.RisorseBT._16_ladder)
-            Dim hIcon As IntPtr = c.GetHicon
-            c.Dispose()
-            fd.Icon = Icon.FromHandle(hIcon)
-            AddHandler fd.FormClosed, Sub() DistruggiIcona(hIcon)
+            fd.Icon = IconaDaImmagine(My.Resources.RisorseBT._16_ladder)
             fd.Show()
             fd.TopMost = True
             Me.Cursor = Cursors.Default

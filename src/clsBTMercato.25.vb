@@ -52,15 +52,9 @@ Partial Public Class clsBTMercato
             newhandicap.Height = 250
             newhandicap.ListView1.Columns.Add(String.Format(My.Resources.RisorseBT.Handicap_Risultato_Squadra, nomesquadra), 300, HorizontalAlignment.Left)
             newhandicap.ListView1.Columns.Add(My.Resources.RisorseBT.Handicap_Esito_Scommessa, LETTURAPLFINALEMAXTSEC, HorizontalAlignment.Left)
-            Using bmpIcona As New Bitmap(My.Resources.RisorseBT._16_handicap)
-                Dim hIcona As IntPtr = bmpIcona.GetHicon()
-                Using iconaTemp As Icon = Icon.FromHandle(hIcona)
-                    Dim iconaForm As Icon = CType(iconaTemp.Clone(), Icon)
-                    newhandicap.Icon = iconaForm
-                    AddHandler newhandicap.FormClosed, Sub(s As Object, e As FormClosedEventArgs) iconaForm.Dispose()
-                End Using
-                DistruggiIcona(hIcona)
-            End Using
+            Dim iconaForm As Icon = IconaDaImmagine(My.Resources.RisorseBT._16_handicap)
+            newhandicap.Icon = iconaForm
+            AddHandler newhandicap.FormClosed, Sub(s As Object, e As FormClosedEventArgs) iconaForm.Dispose()
             ' Decimal equality matches only these exact quarter steps. Any other value, such as
             ' -10.25, 11 or 13, matches no Case. The window then still opens with headers but no
             ' rows.

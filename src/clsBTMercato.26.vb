@@ -32,12 +32,8 @@ Partial Public Class clsBTMercato
                 .ListView1.HeaderStyle = ColumnHeaderStyle.None
                 If pettorine IsNot Nothing Then
                     If pettorine(idBTR) IsNot Nothing Then
-                        Dim bmpPett As New Bitmap(pettorine(idBTR))
-                        Dim hIconPett As IntPtr = bmpPett.GetHicon()
-                        bmpPett.Dispose()
                         .ShowIcon = True : .Icon =
-                         Icon.FromHandle(hIconPett)
-                        AddHandler frm.Disposed, Sub(s, e) DistruggiIcona(hIconPett)
+                         IconaDaImmagine(pettorine(idBTR))
                     End If
                 End If
 

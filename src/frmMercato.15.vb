@@ -257,7 +257,7 @@ Partial Public Class frmMercato
                 appoggio.races = m_btmercato.idSport = "7" Or m_btmercato.idSport = "4339"
                 ' A new icon handle is made from the toolbar button image each time a new video
                 ' window is opened.
-                Dim iconaVideo As Drawing.Icon = IconaPagina(TSB_Video.Image)
+                Dim iconaVideo As Drawing.Icon = IconaDaImmagine(TSB_Video.Image)
                 appoggio.Icon = iconaVideo
                 AddHandler appoggio.Disposed, Sub() iconaVideo.Dispose()
                 appoggio.modoVideo = True

@@ -197,19 +197,6 @@ Partial Public Class frmMercato
 
         End Try
     End Sub
-    Private Shared Function IconaPagina(img As Image) As Icon
-        Using bmp As New Bitmap(img)
-            Dim h As IntPtr = bmp.GetHicon
-            Try
-                Using tmp As Icon = System.Drawing.Icon.FromHandle(h)
-                    Return CType(tmp.Clone, Icon)
-                End Using
-            Finally
-                DistruggiIcona(h)
-            End Try
-        End Using
-    End Function
-
     ''' <summary>
     ''' Moves the selected tab page into a new always-on-top window and sets the flag that marks
     ''' that page as detached.
@@ -223,28 +210,28 @@ Partial Public Class frmMercato
             Dim maxlarghezza = 0
             If TabControl1.SelectedTab Is TP_LogEventi Then
                 fc.tipo = tipoFinestraStaccata.tab_log
-                fc.Icon = IconaPagina(imlPages.Images("LOG"))
+                fc.Icon = IconaDaImmagine(imlPages.Images("LOG"))
                 tabLog_staccata = True
             ElseIf TabControl1.SelectedTab Is TP_Griglia Then
                 fc.tipo = tipoFinestraStaccata.tab_griglia
-                fc.Icon = IconaPagina(imlPages.Images("GRID"))
+                fc.Icon = IconaDaImmagine(imlPages.Images("GRID"))
                 fc.MinimumSize = New Size(300, 250)
                 tabGrid_staccata = True
             ElseIf TabControl1.SelectedTab Is TP_Scommesse Then
                 fc.tipo = tipoFinestraStaccata.tab_casi
-                fc.Icon = IconaPagina(imlPages.Images("SCOMMESSE"))
+                fc.Icon = IconaDaImmagine(imlPages.Images("SCOMMESSE"))
                 tabCasi_staccata = True
             ElseIf TabControl1.SelectedTab Is TP_Stats Then
                 fc.tipo = tipoFinestraStaccata.tab_statistiche
-                fc.Icon = IconaPagina(imlPages.Images("STATS"))
+                fc.Icon = IconaDaImmagine(imlPages.Images("STATS"))
                 tabStat_staccata = True
             ElseIf TabControl1.SelectedTab Is TP_InAttesa Then
                 fc.tipo = tipoFinestraStaccata.tab_inattesa
-                fc.Icon = IconaPagina(imlPages.Images("INATTESA"))
+                fc.Icon = IconaDaImmagine(imlPages.Images("INATTESA"))
                 tabInAttesa_staccata = True
             ElseIf TabControl1.SelectedTab Is TP_Ladder Then
                 fc.tipo = tipoFinestraStaccata.tab_ladder
-                fc.Icon = IconaPagina(imlPages.Images("LADDER"))
+                fc.Icon = IconaDaImmagine(imlPages.Images("LADDER"))
                 ' The window is as wide as all ladder columns plus 30 each. For example, 3 columns
                 ' of 200 give 690, and the window is then aligned to the right edge of the working
                 ' area.
@@ -256,19 +243,19 @@ Partial Public Class frmMercato
                 m_rifFRMLadderstaccata = fc
             ElseIf TabControl1.SelectedTab Is TP_Predictor Then
                 fc.tipo = tipoFinestraStaccata.tab_predictor
-                fc.Icon = IconaPagina(imlPages.Images("PREDICTOR"))
+                fc.Icon = IconaDaImmagine(imlPages.Images("PREDICTOR"))
                 tabPredictor_staccata = True
             ElseIf TabControl1.SelectedTab Is TP_EqPrices Then
                 fc.tipo = tipoFinestraStaccata.tab_quoteEQ
-                fc.Icon = IconaPagina(imlPages.Images("EQUIVALENTI"))
+                fc.Icon = IconaDaImmagine(imlPages.Images("EQUIVALENTI"))
                 tabQE_staccata = True
             ElseIf TabControl1.SelectedTab Is TP_ValoriMemorizzati Then
                 fc.tipo = tipoFinestraStaccata.tab_storedvalues
-                fc.Icon = IconaPagina(imlPages.Images("STORED"))
+                fc.Icon = IconaDaImmagine(imlPages.Images("STORED"))
                 tabVM_staccata = True
             ElseIf TabControl1.SelectedTab Is TP_Traderscopio Then
                 fc.tipo = tipoFinestraStaccata.tab_traderscopio
-                fc.Icon = IconaPagina(imlPages.Images("TRADERSCOPIO"))
+                fc.Icon = IconaDaImmagine(imlPages.Images("TRADERSCOPIO"))
                 tabTS_staccata = True
                 fc.MinimumSize = New Size(600, 400)
             End If

@@ -449,6 +449,23 @@ Partial Public Module modMain
         If Type.GetType("Mono.Runtime") Is Nothing Then DestroyIcon(hIcon)
     End Sub
 
+    ''' <summary>
+    ''' An icon made from an image. It is a copy, so the native handle made on the way is released
+    ''' at once.
+    ''' </summary>
+    Public Function IconaDaImmagine(ByVal img As System.Drawing.Image) As System.Drawing.Icon
+        Using bmp As New System.Drawing.Bitmap(img)
+            Dim h As IntPtr = bmp.GetHicon
+            Try
+                Using tmp As System.Drawing.Icon = System.Drawing.Icon.FromHandle(h)
+                    Return CType(tmp.Clone, System.Drawing.Icon)
+                End Using
+            Finally
+                DistruggiIcona(h)
+            End Try
+        End Using
+    End Function
+
     Public Function IdealTextColor(ByVal bg As Color) As Color
         Try
             Dim nThreshold As Integer = ERR_BT_INVALIDSESSIONONKEEPALIVE
