@@ -178,43 +178,43 @@ Partial Public Class frmEditCondizione
 
             ' Text starts at X + 20 to clear the icon drawn at X + 4 with width 12.
             Using fntBold As New Font(e.Font, FontStyle.Bold)
-            e.Graphics.DrawString(CType(sender, ComboBox).Items(e.Index).Description, fntBold, Brushes.Black, e.Bounds.X + 20, e.Bounds.Y)
+                e.Graphics.DrawString(CType(sender, ComboBox).Items(e.Index).Description, fntBold, Brushes.Black, e.Bounds.X + 20, e.Bounds.Y)
 
-            ' "S" marks runner conditions, "M" market conditions, and "MS" both. Types not listed
-            ' get no tag.
-            Select Case CType(sender, ComboBox).Items(e.Index).idselezione
-                Case STRTG_tipoCondizione.QuotaPrimoLivBook.ToString,
-             STRTG_tipoCondizione.SpreadPuntaBancaSelezione.ToString,
-            STRTG_tipoCondizione.VolumePercentuale.ToString,
-             STRTG_tipoCondizione.ValoreScambiatoSelezione.ToString,
-             STRTG_tipoCondizione.ConfrontaQuoteSelezioni.ToString,
-             STRTG_tipoCondizione.ConfrontoQuoteStorico.ToString,
-             STRTG_tipoCondizione.ConfrontaVolumeSelezioni.ToString,
-             STRTG_tipoCondizione.PosizioneTradingSelezione.ToString,
-             STRTG_tipoCondizione.PosizioneMieScommesse.ToString,
-             STRTG_tipoCondizione.ErisultatoImpossibile.ToString,
-             STRTG_tipoCondizione.StatoSelezione.ToString(),
-             STRTG_tipoCondizione.PosSelOrd.ToString
-                    e.Graphics.DrawString("S", fntBold, Brushes.Gray, e.Bounds, GLOB_sf_centrodx)
-                Case STRTG_tipoCondizione.TempoNonSospesoMKT.ToString(),
-                STRTG_tipoCondizione.PercentualeBookMKT.ToString(),
-                STRTG_tipoCondizione.StatoMercato.ToString(),
-                              STRTG_tipoCondizione.MercatoInGioco.ToString(),
-                              STRTG_tipoCondizione.TipoMercato.ToString(),
-                              STRTG_tipoCondizione.NumeroSelezioniMercato.ToString(),
-                              STRTG_tipoCondizione.Formula.ToString,
-                              STRTG_tipoCondizione.StrategiaApplicata.ToString
-                    e.Graphics.DrawString("M", fntBold, Brushes.Gray, e.Bounds, GLOB_sf_centrodx)
-                Case STRTG_tipoCondizione.LiquiditaDisponibile.ToString,
-                     STRTG_tipoCondizione.VolumeScambiato.ToString,
-                     STRTG_tipoCondizione.CashoutDisponibile.ToString,
-                     STRTG_tipoCondizione.ContaScommesse.ToString,
-                     STRTG_tipoCondizione.ProfittoPerdita.ToString,
-                     STRTG_tipoCondizione.ScommessaInPiazzamento.ToString,
-                     STRTG_tipoCondizione.TempoUltimoAbbin.ToString,
-                     STRTG_tipoCondizione.ValoreMemorizzato.ToString
-                    e.Graphics.DrawString("MS", fntBold, Brushes.Gray, e.Bounds, GLOB_sf_centrodx)
-            End Select
+                ' "S" marks runner conditions, "M" market conditions, and "MS" both. Types not listed
+                ' get no tag.
+                Select Case CType(sender, ComboBox).Items(e.Index).idselezione
+                    Case STRTG_tipoCondizione.QuotaPrimoLivBook.ToString,
+                 STRTG_tipoCondizione.SpreadPuntaBancaSelezione.ToString,
+                STRTG_tipoCondizione.VolumePercentuale.ToString,
+                 STRTG_tipoCondizione.ValoreScambiatoSelezione.ToString,
+                 STRTG_tipoCondizione.ConfrontaQuoteSelezioni.ToString,
+                 STRTG_tipoCondizione.ConfrontoQuoteStorico.ToString,
+                 STRTG_tipoCondizione.ConfrontaVolumeSelezioni.ToString,
+                 STRTG_tipoCondizione.PosizioneTradingSelezione.ToString,
+                 STRTG_tipoCondizione.PosizioneMieScommesse.ToString,
+                 STRTG_tipoCondizione.ErisultatoImpossibile.ToString,
+                 STRTG_tipoCondizione.StatoSelezione.ToString(),
+                 STRTG_tipoCondizione.PosSelOrd.ToString
+                        e.Graphics.DrawString("S", fntBold, Brushes.Gray, e.Bounds, GLOB_sf_centrodx)
+                    Case STRTG_tipoCondizione.TempoNonSospesoMKT.ToString(),
+                    STRTG_tipoCondizione.PercentualeBookMKT.ToString(),
+                    STRTG_tipoCondizione.StatoMercato.ToString(),
+                                  STRTG_tipoCondizione.MercatoInGioco.ToString(),
+                                  STRTG_tipoCondizione.TipoMercato.ToString(),
+                                  STRTG_tipoCondizione.NumeroSelezioniMercato.ToString(),
+                                  STRTG_tipoCondizione.Formula.ToString,
+                                  STRTG_tipoCondizione.StrategiaApplicata.ToString
+                        e.Graphics.DrawString("M", fntBold, Brushes.Gray, e.Bounds, GLOB_sf_centrodx)
+                    Case STRTG_tipoCondizione.LiquiditaDisponibile.ToString,
+                         STRTG_tipoCondizione.VolumeScambiato.ToString,
+                         STRTG_tipoCondizione.CashoutDisponibile.ToString,
+                         STRTG_tipoCondizione.ContaScommesse.ToString,
+                         STRTG_tipoCondizione.ProfittoPerdita.ToString,
+                         STRTG_tipoCondizione.ScommessaInPiazzamento.ToString,
+                         STRTG_tipoCondizione.TempoUltimoAbbin.ToString,
+                         STRTG_tipoCondizione.ValoreMemorizzato.ToString
+                        e.Graphics.DrawString("MS", fntBold, Brushes.Gray, e.Bounds, GLOB_sf_centrodx)
+                End Select
             End Using
 
         Catch ex As Exception

@@ -119,8 +119,6 @@ Partial Public Class frmGestStrategie
                 Call afterElementEdit(True)
             End If
 
-            f.Close()
-            f.Dispose()
             End Using
         Catch ex As Exception
             Dim errInfo As String = $"{MethodBase.GetCurrentMethod().ReflectedType.FullName}.{MethodBase.GetCurrentMethod().Name}({String.Join(",", MethodBase.GetCurrentMethod.GetParameters.Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray)})"

@@ -633,18 +633,16 @@ Public Class frmMM
             serial.Binder = New MMBinder
             Using archimm As New IO.FileStream(nomefile, IO.FileMode.Open, IO.FileAccess.Read)
 
-            Dim mm As New cl_BT_MM
+                Dim mm As New cl_BT_MM
 
-            If System.IO.File.Exists(nomefile) Then
-                'rewind necessario altrimenti si trova con un bel file mm serializzato di 0 bytes
-                archimm.Position = 0
-                mm = DirectCast(serial.Deserialize(archimm), cl_BT_MM)
-                archimm.Close()
-                archimm.Dispose()
-                Return mm
-            Else
-                Return Nothing
-            End If
+                If System.IO.File.Exists(nomefile) Then
+                    'rewind necessario altrimenti si trova con un bel file mm serializzato di 0 bytes
+                    archimm.Position = 0
+                    mm = DirectCast(serial.Deserialize(archimm), cl_BT_MM)
+                    Return mm
+                Else
+                    Return Nothing
+                End If
             End Using
         Catch ex As Exception
             Dim currentMethodInfo = System.Reflection.MethodBase.GetCurrentMethod()
@@ -660,8 +658,6 @@ Public Class frmMM
             Dim serial As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
             Using archimm As New IO.FileStream(nomefile, IO.FileMode.Create, IO.FileAccess.Write)
                 serial.Serialize(archimm, mm)
-                archimm.Close()
-                archimm.Dispose()
             End Using
             Return True
         Catch ex As Exception

@@ -192,8 +192,6 @@ Partial Public Class frmMain
             Dim binFormatter As New BinaryFormatter
             Using fsdep As New FileStream(fileDeposito, FileMode.Create, FileAccess.Write)
                 binFormatter.Serialize(fsdep, listaTSMarker)
-                fsdep.Close()
-                fsdep.Dispose()
             End Using
 
         Catch ex As Exception
@@ -245,8 +243,6 @@ Partial Public Class frmMain
                 Using fsFiltri As New FileStream(fileFiltri, FileMode.Open, FileAccess.Read)
                     fsFiltri.Position = 0
                     ListaFiltriMercati = binFiltri.Deserialize(fsFiltri)
-                    fsFiltri.Close()
-                    fsFiltri.Dispose()
                 End Using
 
                 For Each filter As clFiltroMercati In ListaFiltriMercati
@@ -281,8 +277,6 @@ Partial Public Class frmMain
                     Catch exDes As Exception
                         LogError(exDes, System.Reflection.MethodBase.GetCurrentMethod())
                     End Try
-                    fsPreferiti.Close()
-                    fsPreferiti.Dispose()
                 End Using
             End If
             ShortCuts_CreateMissing()
@@ -345,8 +339,6 @@ Partial Public Class frmMain
                 Using fs As New FileStream(fileSaldo, FileMode.Open, FileAccess.Read)
                     fs.Position = 0
                     listaSaldo = binF.Deserialize(fs)
-                    fs.Close()
-                    fs.Dispose()
                 End Using
                 If listaSaldo Is Nothing Then listaSaldo = New List(Of rigaSaldo)
             End If

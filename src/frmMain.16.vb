@@ -283,7 +283,6 @@ Partial Public Class frmMain
                 ' content.
                 Using fs As New IO.FileStream(filepath, IO.FileMode.Create, IO.FileAccess.Write)
                     bf.Serialize(fs, ValoriMemorizzatiApplicazione)
-                    fs.Close()
                 End Using
             Catch ex As Exception
                 MessaggioErroreTemporizzato(ex.Message, 350, 200)
@@ -309,7 +308,6 @@ Partial Public Class frmMain
                         fs.Position = 0
                         ValoriMemorizzatiApplicazione = bf.Deserialize(fs)
                     End If
-                    fs.Close()
                 End Using
             End If
 

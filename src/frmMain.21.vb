@@ -66,8 +66,6 @@ Partial Public Class frmMain
                         End If
                     End If
                 End While
-                myreader.Close()
-                myreader.Dispose()
                 End Using
             End If
 
