@@ -20,7 +20,8 @@ Partial Public Class frmSelettore
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
             Dim firma As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
             m_premutocheck_competizioni = False
-            MessageBox.Show(ex.Message)
+            LogError(ex, metodo)
+            MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
         End Try
     End Sub
 
@@ -50,7 +51,8 @@ Partial Public Class frmSelettore
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
             Dim firma As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
-            MessageBox.Show(ex.Message)
+            LogError(ex, metodo)
+            MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
         End Try
 
     End Sub
@@ -261,7 +263,8 @@ Partial Public Class frmSelettore
             Dim firma As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
             m_selezione_filtro_predef = False 'messo forse tardi ma meglio prima.
             m_blocca_aggLista = False
-            MessageBox.Show(ex.Message)
+            LogError(ex, metodo)
+            MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
 
         End Try
 
