@@ -35,7 +35,7 @@ Partial Public Class clsEsecutoreStrat
 
             SelIDS = New List(Of Integer)
             If par.sceltaSelezione <> STRTG_tipoSelezione.Qualsiasi_VM Then
-                If Not GetSelIDSbyPAR(SelIDS, mercato, par) AndAlso Not Me.GetSelIDSbyPAR(SelIDS, mercato, par) Then
+                If Not GetSelIDSbyPAR(SelIDS, mercato, par) Then
                     ' A manual selection that cannot be resolved fails this check but does not
                     ' stop the rule. The number shown is one higher than the stored
                     ' SelezioneManuale.
