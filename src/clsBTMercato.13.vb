@@ -88,7 +88,7 @@ Partial Public Class clsBTMercato
 
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
-            ScriviLogFile("Trading", String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())) & " " & ex.Message, idMercato)
+            ScriviLogFile("Trading", NomeMetodo(metodo) & " " & ex.Message, idMercato)
             Return Nothing
 
         End Try
@@ -154,7 +154,7 @@ Partial Public Class clsBTMercato
 
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
-            ScriviLogFile("Trading", String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())) & " " & ex.Message, idMercato)
+            ScriviLogFile("Trading", NomeMetodo(metodo) & " " & ex.Message, idMercato)
         End Try
 
     End Sub

@@ -457,7 +457,7 @@ Partial Public Class clsBTMercato
 
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            ScriviLogFile("Error", String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())) & " | " & ex.Message, idMercato)
+            ScriviLogFile("Error", NomeMetodo(metodo) & " | " & ex.Message, idMercato)
         End Try
 
     End Function
@@ -517,7 +517,7 @@ Partial Public Class clsBTMercato
 
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            ScriviLogFile("Error", String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())) & " | " & ex.Message, idMercato)
+            ScriviLogFile("Error", NomeMetodo(metodo) & " | " & ex.Message, idMercato)
             LanciaDutching = ""
         End Try
 

@@ -92,9 +92,7 @@ Partial Public Class clsBTMercato
                                                              String.Join(",", .GetParameters().
                                                              Select(Function(o) String.Format("{0} {1}",
                                                                                               o.ParameterType, o.Name)).ToArray()))
-                If BTOptions.Log.LogAttivo = True Then
-                    modMain.ScriviLogFile("Error", timeOutMessage & " " & ex.Message, (idMercato))
-                End If
+                modMain.ScriviLogFile("Error", timeOutMessage & " " & ex.Message, (idMercato))
 
             End With
 
@@ -123,9 +121,7 @@ Partial Public Class clsBTMercato
                                                              String.Join(",", .GetParameters().
                                                              Select(Function(o) String.Format("{0} {1}",
                                                                                               o.ParameterType, o.Name)).ToArray()))
-                If BTOptions.Log.LogAttivo = True Then
-                    modMain.ScriviLogFile("Error", timeOutMessage & " " & ex.Message, (idMercato))
-                End If
+                modMain.ScriviLogFile("Error", timeOutMessage & " " & ex.Message, (idMercato))
 
             End With
 
@@ -236,9 +232,7 @@ Partial Public Class clsBTMercato
                                                              String.Join(",", .GetParameters().
                                                              Select(Function(o) String.Format("{0} {1}",
                                                                                               o.ParameterType, o.Name)).ToArray()))
-                If BTOptions.Log.LogAttivo = True Then
-                    modMain.ScriviLogFile("Error", timeOutMessage & " " & ex.Message, (idMercato))
-                End If
+                modMain.ScriviLogFile("Error", timeOutMessage & " " & ex.Message, (idMercato))
 
             End With
 

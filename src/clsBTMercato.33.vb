@@ -52,7 +52,7 @@ Partial Public Class clsBTMercato
             End If
         Catch ex As Exception
             Dim method As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod()
-            Me.AddLogMercato("", String.Format("{0}.{1}({2})", method.ReflectedType.FullName, method.Name, String.Join(",", method.GetParameters().[Select](Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())) & ": " & ex.Message, modOpzioni.temaSelezionato.testoLVblu, True, "", "")
+            Me.AddLogMercato("", NomeMetodo(method) & ": " & ex.Message, modOpzioni.temaSelezionato.testoLVblu, True, "", "")
         End Try
     End Sub
 

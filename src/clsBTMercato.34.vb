@@ -359,7 +359,7 @@ Partial Public Class clsBTMercato
 
             Catch ex As Exception
                 Dim metodo As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod()
-                Dim firma As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+                Dim firma As String = NomeMetodo(metodo)
                 If inCorsoImpostati Then
                     For Each ordF In listaparametriscommesse
                         Me.ListaIBTRScommesseInCorso.Remove(Me.getiBTRDaIdeHandicap(ordF.selectionID, ordF.handicap))

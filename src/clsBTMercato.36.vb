@@ -269,7 +269,7 @@ Partial Public Class clsBTMercato
             End If
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            modMain.ScriviLogFile("Error", String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())) & ": " & ex.Message, idMercato)
+            modMain.ScriviLogFile("Error", NomeMetodo(metodo) & ": " & ex.Message, idMercato)
             If idOrdineInCorso <> "" Then
                 ListaIBTRScommesseInCorso.Remove(iBTR)
                 ImportoScommesseInCorso = 0D

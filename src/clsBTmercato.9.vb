@@ -91,7 +91,7 @@ Partial Public Class clsBTMercato
             Next
         Catch ex As Exception
             Dim methodInfo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            AddLogMercato(modMain.staccaID, String.Format("{0}.{1}({2})", methodInfo.ReflectedType.FullName, methodInfo.Name, String.Join(",", methodInfo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())) & " " & ex.Message, modOpzioni.temaSelezionato.testoLVrosso, False, modOpzioni.BTOptions.Trading.BetTag, "")
+            AddLogMercato(modMain.staccaID, NomeMetodo(methodInfo) & " " & ex.Message, modOpzioni.temaSelezionato.testoLVrosso, False, modOpzioni.BTOptions.Trading.BetTag, "")
         End Try
     End Sub
 
@@ -158,7 +158,7 @@ Partial Public Class clsBTMercato
 
         Catch ex As Exception
             Dim methodInfo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            AddLogMercato(modMain.staccaID, String.Format("{0}.{1}({2})", methodInfo.ReflectedType.FullName, methodInfo.Name, String.Join(",", methodInfo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())) & " " & ex.Message, modOpzioni.temaSelezionato.testoLVrosso, False, modOpzioni.BTOptions.Trading.BetTag, "")
+            AddLogMercato(modMain.staccaID, NomeMetodo(methodInfo) & " " & ex.Message, modOpzioni.temaSelezionato.testoLVrosso, False, modOpzioni.BTOptions.Trading.BetTag, "")
         End Try
     End Sub
 
@@ -226,7 +226,7 @@ Partial Public Class clsBTMercato
 
         Catch ex As Exception
             Dim methodInfo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            ScriviLogFile("Error", String.Format("{0}.{1}({2})", methodInfo.ReflectedType.FullName, methodInfo.Name, String.Join(",", methodInfo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())) & " " & ex.Message, idMercato)
+            ScriviLogFile("Error", NomeMetodo(methodInfo) & " " & ex.Message, idMercato)
         End Try
     End Sub
 

@@ -235,7 +235,7 @@ Partial Public Class clsEsecutoreStrat
                 End If
 
             Catch ex As Exception
-                ScriviLogFile("Automation", "Slot " & indiceEsecutore1to5.ToString & " | " & String.Format("{0}.{1}({2})", System.Reflection.MethodInfo.GetCurrentMethod.ReflectedType.FullName, System.Reflection.MethodInfo.GetCurrentMethod.Name, String.Join(",", System.Reflection.MethodInfo.GetCurrentMethod.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray)) & " | " & ex.Message, m_mercato.idMercato)
+                ScriviLogFile("Automation", "Slot " & indiceEsecutore1to5.ToString & " | " & NomeMetodo(System.Reflection.MethodInfo.GetCurrentMethod) & " | " & ex.Message, m_mercato.idMercato)
                 MessaggioErroreTemporizzato("Slot " & indiceEsecutore1to5.ToString & " | " & ex.Message & vbCrLf & My.Resources.RisorseBT.Applic_Strategia_Annullata, 400, 200, 5000, -1, -1, False)
             End Try
         End Set

@@ -459,7 +459,7 @@ Partial Public Class clsEsecutoreStrat
 
         Catch ex As Exception
             Dim currentMethod = MethodBase.GetCurrentMethod
-            addLogStrategia(String.Format("{0}.{1}({2})", currentMethod.ReflectedType.FullName, currentMethod.Name, String.Join(",", currentMethod.GetParameters.Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray)) & ": " & ex.Message, "")
+            addLogStrategia(NomeMetodo(currentMethod) & ": " & ex.Message, "")
         End Try
 
     End Sub

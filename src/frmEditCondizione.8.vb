@@ -110,7 +110,7 @@ Partial Public Class frmEditCondizione
 
         Catch ex As Exception
             Dim currentMethod As Reflection.MethodBase = Reflection.MethodInfo.GetCurrentMethod()
-            ShowBT_MSGBOX(Me, String.Format("{0}.{1}({2})", currentMethod.ReflectedType.FullName, currentMethod.Name, String.Join(",", currentMethod.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())) & vbCrLf & ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
+            ShowBT_MSGBOX(Me, NomeMetodo(currentMethod) & vbCrLf & ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
         End Try
     End Sub
 

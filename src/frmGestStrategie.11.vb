@@ -113,7 +113,7 @@ Partial Public Class frmGestStrategie
 
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod
-            ShowBT_MSGBOX(Me, String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray)) & ": " & ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning)
+            ShowBT_MSGBOX(Me, NomeMetodo(metodo) & ": " & ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning)
         End Try
     End Sub
 
@@ -278,7 +278,7 @@ Partial Public Class frmGestStrategie
 
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod
-            ShowBT_MSGBOX(Me, String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray)) & ": " & ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning)
+            ShowBT_MSGBOX(Me, NomeMetodo(metodo) & ": " & ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning)
         End Try
     End Sub
 

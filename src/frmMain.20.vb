@@ -52,9 +52,7 @@ Partial Public Class frmMain
             Status_Account.Text = ""
             Status_Account2.Text = RisorseBT.Errore
             Dim metodo = System.Reflection.MethodBase.GetCurrentMethod()
-            If BTOptions.Log.LogAttivo Then
-                ScriviLogFile("Error", String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())) & ": " & ex.Message)
-            End If
+            ScriviLogFile("Error", NomeMetodo(metodo) & ": " & ex.Message)
         End Try
     End Sub
 
@@ -331,9 +329,7 @@ Partial Public Class frmMain
         Catch ex As Exception
             If avviatoRilogin AndAlso StatoRilogin = 2 Then StatoRilogin = 0
             Dim metodo = System.Reflection.MethodBase.GetCurrentMethod()
-            If BTOptions.Log.LogAttivo Then
-                ScriviLogFile("Error", String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())) & ": " & ex.Message)
-            End If
+            ScriviLogFile("Error", NomeMetodo(metodo) & ": " & ex.Message)
         End Try
 
     End Sub

@@ -9,7 +9,7 @@ Public Module modLogErrori
         AddLogDebug(testo)
     End Sub
 
-    Private Function NomeMetodo(ByVal metodo As MethodBase) As String
+    Public Function NomeMetodo(ByVal metodo As MethodBase) As String
         If metodo Is Nothing Then Return ""
         Return String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
     End Function
