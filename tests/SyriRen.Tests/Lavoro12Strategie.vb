@@ -92,13 +92,18 @@ Public Class Lavoro12Strategie
         Assert.Equal("1 < 2", CType(co.ParametriCond, clPC_Formula).formula)
     End Sub
 
+    ''' <summary>Apre il gestore delle strategie dalla finestra principale, come il suo menu.</summary>
+    Private Shared Function ApriGestore() As frmGestStrategie
+        Dim f As frmMain = Principale()
+        Return AmbienteProva.SuUI(Function()
+                                      f.chiamaFinestraAutomazione("")
+                                      Return Application.OpenForms.OfType(Of frmGestStrategie).First()
+                                  End Function)
+    End Function
+
     <Fact>
     Public Sub AlberoNelSuoPannello()
-        Dim f As frmMain = Principale()
-        Dim g As frmGestStrategie = AmbienteProva.SuUI(Function()
-                                                           f.chiamaFinestraAutomazione("")
-                                                           Return Application.OpenForms.OfType(Of frmGestStrategie).First()
-                                                       End Function)
+        Dim g As frmGestStrategie = ApriGestore()
         Try
             Dim tree As TreeView = g.tree
             ' il pannello dell'albero è chiuso all'apertura: l'albero non ha ancora una finestra fuori da esso
@@ -167,11 +172,7 @@ Public Class Lavoro12Strategie
 
     <Fact>
     Public Sub FineRegolaDallAvvioStrategia()
-        Dim f As frmMain = Principale()
-        Dim g As frmGestStrategie = AmbienteProva.SuUI(Function()
-                                                           f.chiamaFinestraAutomazione("")
-                                                           Return Application.OpenForms.OfType(Of frmGestStrategie).First()
-                                                       End Function)
+        Dim g As frmGestStrategie = ApriGestore()
         Try
             ' la nuova strategia ha una regola: la si ferma 5 minuti dopo l'avvio della strategia
             Dim nodo As TreeNode = AmbienteProva.SuUI(Function()

@@ -12,13 +12,20 @@ Public Class Lavoro22Simulazione
         amb = a
     End Sub
 
+    ''' <summary>Accende o spegne la simulazione come SimulationModeSwitch: il modo e il reset del mercato.</summary>
+    Private Shared Sub Simulazione(m As clsBTMercato, accesa As Boolean)
+        AmbienteProva.SuUI(Sub()
+                               ModoSIMULAZIONE = accesa
+                               m.ResetModoSimulazione()
+                           End Sub)
+    End Sub
+
     <Fact>
     Public Sub PuntataSimulataNonVaAllExchange()
         Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
         Try
+            Simulazione(m, True)
             AmbienteProva.SuUI(Sub()
-                                   ModoSIMULAZIONE = True
-                                   m.ResetModoSimulazione()
                                    ' Inter punta 2,34 € a 4,1: sopra la migliore quota, resta in attesa
                                    m.MKT_gestisciPiazzaScommessa("", Nothing, 4.1D, ModApiBetfair.Side.BACK, 2.34D, 1, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True)
                                End Sub)
@@ -29,10 +36,7 @@ Public Class Lavoro22Simulazione
             Assert.Equal(ModApiBetfair.Side.BACK, o.side)
             Assert.False(String.IsNullOrEmpty(o.betId))
         Finally
-            AmbienteProva.SuUI(Sub()
-                                   ModoSIMULAZIONE = False
-                                   m.ResetModoSimulazione()
-                               End Sub)
+            Simulazione(m, False)
         End Try
         ' il libro letto dal sostituto non ha la puntata
         AmbienteProva.AggiornaLibro(m)
@@ -43,11 +47,10 @@ Public Class Lavoro22Simulazione
     Public Sub BancataSimulataAbbinataDaDuePuntate()
         Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
         Try
+            Simulazione(m, True)
             ' Inter (punta 2,1 / banca 2,12): banca 5 € a 2,0 e punta 2 € e 3 € a 2,2, fuori dal
             ' libro restano in attesa e si abbinano tra loro
             AmbienteProva.SuUI(Sub()
-                                   ModoSIMULAZIONE = True
-                                   m.ResetModoSimulazione()
                                    m.MKT_gestisciPiazzaScommessa("", Nothing, 2D, ModApiBetfair.Side.LAY, 5D, 1, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True)
                                    m.MKT_gestisciPiazzaScommessa("", Nothing, 2.2D, ModApiBetfair.Side.BACK, 2D, 1, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True)
                                    m.MKT_gestisciPiazzaScommessa("", Nothing, 2.2D, ModApiBetfair.Side.BACK, 3D, 1, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True)
@@ -56,10 +59,7 @@ Public Class Lavoro22Simulazione
             Dim bancata As BookOrder = m.BTRunner(1).OrdiniSIMULAZIONE.Find(Function(o) o.side = ModApiBetfair.Side.LAY)
             Assert.Equal(5, bancata.sizeMatched, 3)
         Finally
-            AmbienteProva.SuUI(Sub()
-                                   ModoSIMULAZIONE = False
-                                   m.ResetModoSimulazione()
-                               End Sub)
+            Simulazione(m, False)
         End Try
     End Sub
 
