@@ -31,6 +31,11 @@ Partial Public Class frmMercato
         End Try
     End Sub
 
+    Private Sub chkLBSelezioni_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles chkLBSelezioni.ItemCheck
+        ' ItemCheck fires before the new state is stored, so the update runs afterwards.
+        If Me.m_PREDICTOR_primarappr_fatta Then Me.BeginInvoke(New Action(Sub() chkLBSelezioni_SelectedValueChanged(sender, EventArgs.Empty)))
+    End Sub
+
     Private Sub BtnPredictorCentra_Click(sender As Object, e As EventArgs) Handles BtnPredictorCentra.Click
         ' Rescales both axes to the plotted data, undoing any pan or zoom.
         Me.FormsPlot1.Plot.AxisAuto()
@@ -107,6 +112,7 @@ Partial Public Class frmMercato
                     Me.predictorplots(ixcat - 1).IsVisible = chkLBSelezioni.GetItemChecked(ixcat - 1)
                     Me.pointsplots(ixcat - 1).IsVisible = chkLBSelezioni.GetItemChecked(ixcat - 1) And chkPredictorQuoteReali.Checked
                 Next
+                mylegend.UpdateLegendItems(Me.FormsPlot1.Plot, False)
                 Me.FormsPlot1.Update()
                 Me.FormsPlot1.Refresh()
             End If
@@ -128,6 +134,7 @@ Partial Public Class frmMercato
                     Me.predictorplots(ixcat - 1).IsVisible = chkLBSelezioni.GetItemChecked(ixcat - 1)
                     Me.pointsplots(ixcat - 1).IsVisible = chkLBSelezioni.GetItemChecked(ixcat - 1) And chkPredictorQuoteReali.Checked
                 Next
+                mylegend.UpdateLegendItems(Me.FormsPlot1.Plot, False)
                 Me.FormsPlot1.Update()
                 Me.FormsPlot1.Refresh()
             End If
@@ -355,7 +362,9 @@ Partial Public Class frmMercato
 
     Private Sub FormsPlot1_MouseLeave(sender As Object, e As EventArgs) Handles FormsPlot1.MouseLeave
         ' Only the flag is cleared here; the crosshair disappears at the next Refresh.
-        chplot.IsVisible = False
+        If Me.chplot IsNot Nothing Then
+            chplot.IsVisible = False
+        End If
     End Sub
 
     Private Sub UltimaQuotaScambiataToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles UltimaQuotaScambiataToolStripMenuItem.Click
