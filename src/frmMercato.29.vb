@@ -100,7 +100,8 @@ Partial Public Class frmMercato
             End If
         Catch ex As Exception
             Dim mb As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, mb)
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
         End Try
     End Sub
 
