@@ -42,6 +42,7 @@ Partial Public Class frmMercato
             m_penChiusoTratt?.Dispose()
             m_peninizioGrafico?.Dispose()
             m_penna_griglia_grafico?.Dispose()
+            m_penna_bordo?.Dispose()
 
             m_pennablusp2?.Dispose()
             m_pennabiancasp2?.Dispose()
@@ -97,7 +98,9 @@ Partial Public Class frmMercato
             m_pennabiancasp2 = New Pen(Brushes.White) With {.Width = 2}
             m_pennagiallasp2 = New Pen(Brushes.Yellow, 2)
 
-            m_colore_tabcontrolBG = (New Pen(temaSelezionato.TabControlBG)).Color
+            Using penTabControlBG As New Pen(temaSelezionato.TabControlBG)
+                m_colore_tabcontrolBG = penTabControlBG.Color
+            End Using
 
             font7small = New Font("Small", 7, FontStyle.Regular, GraphicsUnit.Point)
 
