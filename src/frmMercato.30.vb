@@ -244,11 +244,13 @@ Partial Public Class frmMercato
 
             ' A thin grey border is used outside simulation or when simulation details are off. A
             ' thicker orange border marks detailed simulation.
+            Dim pennaPrecedente As Pen = m_penna_bordo
             If (ModoSIMULAZIONE = False) Or (NoSimulationDetails = True) Then
                 m_penna_bordo = New Pen(Brushes.DarkGray, 1)
             Else
                 m_penna_bordo = New Pen(Brushes.DarkOrange, 2)
             End If
+            If pennaPrecedente IsNot Nothing Then pennaPrecedente.Dispose()
 
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
