@@ -316,7 +316,7 @@ Partial Public Class frmMercato
 
             ' The position is read before the form leaves the panel, because the conversion
             ' depends on where the form currently sits.
-            Dim pos As Point = Me.PointToScreen(Me.Location)
+            Dim pos As Point = Me.Parent.PointToScreen(Me.Location)
             ' The form leaves the panel and its parent is cleared before TopLevel is set, so it
             ' becomes its own window rather than a child control.
             GLOB_MAINFORM.SplitContainerMain.Panel2.Controls.Remove(Me)
