@@ -110,7 +110,7 @@ Partial Public Class frmMercato
                 .rifFRMMercato = Me
                 .chkONTOP.Visible = True
                 .tipo = tipoFinestraStaccata.lvordini
-                .Icon = System.Drawing.Icon.FromHandle(New Bitmap(TSB_Abbinate.Image).GetHicon)
+                .Icon = IconaDaImmagine(TSB_Abbinate.Image)
                 .FormBorderStyle = Windows.Forms.FormBorderStyle.Sizable
                 .ControlBox = True
                 .StartPosition = FormStartPosition.CenterScreen
