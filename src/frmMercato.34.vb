@@ -71,6 +71,7 @@ Partial Public Class frmMercato
             Dim rettStat2 As Rectangle = rettStat
             rettStat2.X = Xstart + STAT_larghezzatitoli + STAT_larghezzavalori
             g.FillRectangle(brushFondoLadder, rettStat2)
+            If GLOB_ISTEMASCURO Then brushFondoLadder.Dispose()
             '------------termina contorno
             Dim rettEsito As Rectangle
             rettEsito.Y = ystart + CInt((altezzasingolastat - altezzabarra) / 2)
@@ -80,8 +81,11 @@ Partial Public Class frmMercato
                 ' computed back from that edge and Width is the distance to it.
                 rettEsito.X = Xstart - STAT_larghezzavalori - CInt(valore1 / scala * larghezzabarra)
                 rettEsito.Width = Xstart - STAT_larghezzavalori - rettEsito.X
-                Dim brushLinColoreP As New LinearGradientBrush(rettEsito, colore1, colore2, LinearGradientMode.ForwardDiagonal)
-                g.FillRectangle(brushLinColoreP, rettEsito)
+                If rettEsito.Width > 0 Then
+                    Dim brushLinColoreP As New LinearGradientBrush(rettEsito, colore1, colore2, LinearGradientMode.ForwardDiagonal)
+                    g.FillRectangle(brushLinColoreP, rettEsito)
+                    brushLinColoreP.Dispose()
+                End If
             End If
             If valore2 > 0 Then
                 rettEsito.X = Xstart + STAT_larghezzatitoli + STAT_larghezzavalori
@@ -91,6 +95,7 @@ Partial Public Class frmMercato
                 If rettEsito.Width > 0 Then
                     Dim brushLinColoreB As New LinearGradientBrush(rettEsito, colore1, colore2, LinearGradientMode.BackwardDiagonal)
                     g.FillRectangle(brushLinColoreB, rettEsito)
+                    brushLinColoreB.Dispose()
                 End If
             End If
 
@@ -224,6 +229,7 @@ Partial Public Class frmMercato
                 Else
                     ' A zero or negative stake shows the invalid-stake message instead of any
                     ' figures.
+                    abl.rtfScommessa.Text = ""
                     abl.ScriviTXTScomm(My.Resources.RisorseBT.Valore_stake_non_valido, True, Color.Red, temaSelezionato.genericBG)
                 End If
                 abl.rtfScommessa.Visible = True
