@@ -9,6 +9,8 @@ Partial Public Class frmMercato
 
     Private Const PERCCASHOUTBUTTON As Decimal = 0.75D
 
+    Private Shared m_cursoreMercato As System.Windows.Forms.Cursor = Nothing
+
     ' COLONNE
 
     Private Class datiypredictor
@@ -253,7 +255,12 @@ Partial Public Class frmMercato
             ' Default cursors must be switched off, or WinForms resets the cursor after this
             ' handler and the market icon never shows.
             e.UseDefaultCursors = False
-            Cursor.Current = New System.Windows.Forms.Cursor(My.Resources.RisorseBT._16_mercato.GetHicon)
+            If m_cursoreMercato Is Nothing Then
+                Using bmp As System.Drawing.Bitmap = My.Resources.RisorseBT._16_mercato
+                    m_cursoreMercato = New System.Windows.Forms.Cursor(bmp.GetHicon)
+                End Using
+            End If
+            Cursor.Current = m_cursoreMercato
         Catch ex As Exception
             Dim msg As String = String.Format("{0}.{1}({2})", System.Reflection.MethodInfo.GetCurrentMethod().ReflectedType.FullName, _
                         System.Reflection.MethodInfo.GetCurrentMethod().Name, _
