@@ -11,7 +11,7 @@ Partial Public Class frmMercato
     ''' <remarks></remarks>
     Private Async Sub mnumercatievento_click(sender As Object, e As EventArgs)
 
-        ' Any failure ends the handler without opening a window.
+        ' Any failure is logged and shown, and ends the handler without opening a window.
         Try
             ' For this sport the menu tag holds two comma-separated values, which go into the
             ' second and third arguments. Other sports pass the current event and the tag alone.
@@ -24,6 +24,8 @@ Partial Public Class frmMercato
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod
             Dim firmaMetodo As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray))
+            LogError(ex, metodo)
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
         End Try
 
     End Sub
@@ -259,6 +261,7 @@ Partial Public Class frmMercato
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod
             Dim firmaMetodo As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray))
+            LogError(ex, metodo)
         End Try
 
     End Sub
