@@ -85,6 +85,7 @@ Partial Public Class frmMercato
                                     m_btmercato.MKT_gestisciPiazzaScommessa(My.Resources.RisorseBT.Pagina_griglia, Me, quotaP, ModApiBetfair.Side.BACK, stakeP, ibtr, False, tipoPersistenza, False, BTOptions.Trading.CANCELLA_NONABB_SELEZIONE, False, True, False)
                                     m_btmercato.MKT_gestisciPiazzaScommessa(My.Resources.RisorseBT.Pagina_griglia, Me, quotaL, ModApiBetfair.Side.LAY, stakeL, ibtr, False, tipoPersistenza, False, BTOptions.Trading.CANCELLA_NONABB_SELEZIONE, False, True, False)
                                 End If
+                                frmScommessa.Dispose()
                             Else
                                 m_btmercato.MKT_gestisciPiazzaScommessa(My.Resources.RisorseBT.Pagina_griglia, Me, quotaP, ModApiBetfair.Side.BACK, stakeP, ibtr, False, GLOB_MAINFORM.getTipoPersistenzaSel(), False, BTOptions.Trading.CANCELLA_NONABB_SELEZIONE, False, True, False)
                                 m_btmercato.MKT_gestisciPiazzaScommessa(My.Resources.RisorseBT.Pagina_griglia, Me, quotaL, ModApiBetfair.Side.LAY, stakeL, ibtr, False, GLOB_MAINFORM.getTipoPersistenzaSel(), False, BTOptions.Trading.CANCELLA_NONABB_SELEZIONE, False, True, False)
@@ -124,8 +125,8 @@ Partial Public Class frmMercato
                             frmCash.Location = Control.MousePosition
                             ' This keeps the popup's right edge on screen. With a 1920 px screen,
                             ' a 300 px popup and the mouse at X 1800, X becomes 1620.
-                            If frmCash.Location.X + frmCash.Size.Width > Screen.GetBounds(frmParent).Width Then
-                                frmCash.Location = New Point(Screen.GetBounds(frmParent).Width - frmCash.Size.Width, frmCash.Location.Y)
+                            If frmCash.Location.X + frmCash.Size.Width > Screen.GetBounds(frmParent).Right Then
+                                frmCash.Location = New Point(Screen.GetBounds(frmParent).Right - frmCash.Size.Width, frmCash.Location.Y)
                             End If
                             ' The popup copies the owner's TopMost so it is not hidden behind it.
                             frmCash.TopMost = frmParent.TopMost
@@ -143,7 +144,7 @@ Partial Public Class frmMercato
 
                 ElseIf (e.ColumnIndex > PRIMACOLONNAPUNTA - 1 And e.ColumnIndex <= PRIMACOLONNAPUNTA - 1 + BTOptions.TradingGrid.NUMCOLONNEPUNTA Or e.ColumnIndex > PRIMACOLONNAPUNTA + BTOptions.TradingGrid.NUMCOLONNEPUNTA And e.ColumnIndex <= PRIMACOLONNAPUNTA + BTOptions.TradingGrid.NUMCOLONNEPUNTA + BTOptions.TradingGrid.NUMCOLONNEBANCA) And m_btmercato.btMarketbook.status = MarketStatus.OPEN Then
                     ' Only ACTIVE runners accept clicks on price cells.
-                    If m_btmercato.btMarketbook.runners(m_btmercato.BTRunner(ibtr).idB0SuMarketCat).status = ModApiBetfair.RunnerStatus.ACTIVE Then
+                    If m_btmercato.btMarketbook.runners(m_btmercato.BTRunner(ibtr).idB0SuMarketBook).status = ModApiBetfair.RunnerStatus.ACTIVE Then
                         Dim quota As Decimal = CDec(griglia.Rows(e.RowIndex).Cells(e.ColumnIndex).Tag)
                         ' The row is looked up with the same ladder flag used for the stake
                         ' lookup, so map indices match the ladder in use.
@@ -357,6 +358,7 @@ Partial Public Class frmMercato
                                 m_btmercato.API_PiazzaSP_Caller(parametri)
                             End If
                             frmSP.Close()
+                            frmSP.Dispose()
                         End If
                     Else
                         MostraGraficoWOM()
@@ -489,7 +491,8 @@ Partial Public Class frmMercato
             ' Exceptions are caught so that an error in this Async Sub handler does not escape to
             ' the UI thread.
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, metodo)
+            MessaggioErroreTemporizzato(ex.Message, 300, 150, 10000, -1, -1, False)
         End Try
     End Sub
 
