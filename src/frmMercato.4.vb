@@ -336,7 +336,7 @@ Partial Public Class frmMercato
         picSegnale.Image = My.Resources.RisorseBT._16_segnale
         picSegnale.BackColor = Color.Transparent
 
-        Task.Run(Sub()
+        Dim impostaImmagini As Action = Sub()
                      If GLOB_ISTEMASCURO Then
                          BtnWindowClose.Image = InvertImageColors(My.Resources.RisorseBT._12_close)
                          BtnWindowMax.Image = InvertImageColors(My.Resources.RisorseBT._12_maximize)
@@ -359,7 +359,8 @@ Partial Public Class frmMercato
                      TSB_AddMonitorMercati.Image = My.Resources.RisorseBT._16_addmonitor
                      TSB_SalvaLog.Image = My.Resources.RisorseBT._16_save
                      BtnOpzioniGriglia.Image = My.Resources.RisorseBT._16_opzioni
-                 End Sub)
+                 End Sub
+        impostaImmagini()
 
         TSB_Cancella_Tutte.Image = My.Resources.RisorseBT._16_deleteall
         CreaSegnaleTSMI.Image = My.Resources.RisorseBT._16_addsegnale
