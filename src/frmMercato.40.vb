@@ -72,9 +72,9 @@ Partial Public Class frmMercato
                                 frmP.ComboBox1.Items.Add(My.Resources.RisorseBT.LAPSE)
                                 frmP.ComboBox1.Items.Add(My.Resources.RisorseBT.PERSIST)
                                 frmP.PictureBox1.Image = My.Resources.RisorseBT._48_question
-                                ' MARKET_ON_CLOSE is offered only on a BSP market that is not yet
-                                ' in play, so index 2 exists only then.
-                                If m_btmercato.btMarketcatalogue.description.bspMarket And m_btmercato.btMarketbook.inplay = False Then
+                                ' MARKET_ON_CLOSE is offered on a BSP market that is not yet in play,
+                                ' or when the order already has it, so index 2 exists whenever it is selected.
+                                If (m_btmercato.btMarketcatalogue.description.bspMarket And m_btmercato.btMarketbook.inplay = False) Or corder.persistenceType = ModApiBetfair.PersistenceType.MARKET_ON_CLOSE Then
                                     frmP.ComboBox1.Items.Add(My.Resources.RisorseBT.MARKET_ON_CLOSE)
                                 End If
                                 frmP.ComboBox1.Top = frmP.Label1.Top + frmP.Label1.Height + 20
@@ -108,6 +108,7 @@ Partial Public Class frmMercato
                                         End If
                                     End If
                                 End If
+                                frmP.Dispose()
                             Else
                                 Dim fnPersistenza As ModApiBetfair.PersistenceType
                                 If corder.persistenceType = ModApiBetfair.PersistenceType.LAPSE Then
@@ -131,6 +132,8 @@ Partial Public Class frmMercato
         Catch ex As Exception
             Dim currentSub = System.Reflection.MethodInfo.GetCurrentMethod
             Dim msg As String = String.Format("{0}.{1}({2})", currentSub.ReflectedType.FullName, currentSub.Name, String.Join(",", currentSub.GetParameters().[Select](Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, currentSub)
+            modMain.ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, modMain.BTMSGBoxIcon.warning)
         End Try
     End Sub
 
@@ -139,12 +142,14 @@ Partial Public Class frmMercato
     Private Async Sub mnumercatiMonitor_click(sender As Object, e As EventArgs)
         Try
             ' The Tag holds "eventType|event|market". With fewer than three parts the indexing
-            ' throws, and the Catch below absorbs it.
+            ' throws, and the Catch below logs and shows it.
             Dim datiTag As String() = CType(sender.tag.Split("|"), String())
             Await GLOB_MAINFORM.creaFinestraMercato(datiTag(0), datiTag(1), datiTag(2))
         Catch ex As Exception
             Dim currentSub = System.Reflection.MethodInfo.GetCurrentMethod
             Dim msg As String = String.Format("{0}.{1}({2})", currentSub.ReflectedType.FullName, currentSub.Name, String.Join(",", currentSub.GetParameters().[Select](Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, currentSub)
+            modMain.ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, modMain.BTMSGBoxIcon.warning)
         End Try
     End Sub
 
@@ -187,6 +192,8 @@ Partial Public Class frmMercato
         Catch ex As Exception
             Dim currentSub = System.Reflection.MethodInfo.GetCurrentMethod
             Dim msg As String = String.Format("{0}.{1}({2})", currentSub.ReflectedType.FullName, currentSub.Name, String.Join(",", currentSub.GetParameters().[Select](Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, currentSub)
+            modMain.ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, modMain.BTMSGBoxIcon.warning)
         End Try
     End Sub
 
