@@ -206,11 +206,13 @@ Partial Public Class frmMercato
                     PanelStakeGriglia.Visible = BTOptions.TradingGrid.PulsStake
                     PulsantiStakeGrigliaToolStripMenuItem.Checked = BTOptions.TradingGrid.PulsStake
 
+                    m_penSospesoTratt?.Dispose()
                     m_penSospesoTratt = New Pen(BTOptions.Colori.COLOREMERCATOSOSPESO)
                     m_penSospesoTratt.Width = 2
                     m_penSospesoTratt.DashStyle = Drawing2D.DashStyle.Dash
                     m_penSospesoTratt.DashOffset = 5
 
+                    m_penChiusoTratt?.Dispose()
                     m_penChiusoTratt = New Pen(BTOptions.Colori.COLOREMERCATOCHIUSO)
                     m_penChiusoTratt.Width = 2
                     m_penChiusoTratt.DashStyle = Drawing2D.DashStyle.Dash
@@ -375,11 +377,17 @@ Partial Public Class frmMercato
 
                 ' The chart pens and text brushes are rebuilt on every call so colour changes take
                 ' effect without reopening the window. All three chart pens are 3 pixels wide.
+                m_penna_grafico_quota_costante?.Dispose()
+                m_penna_grafico_quota_crescente?.Dispose()
+                m_penna_grafico_quota_decrescente?.Dispose()
                 m_penna_grafico_quota_costante = New Pen(BTOptions.Colori.COLOREGRAFICOQUOTACOSTANTE, 3)
                 m_penna_grafico_quota_crescente = New Pen(BTOptions.Colori.COLOREGRAFICOQUOTACRESCENTE, 3)
                 m_penna_grafico_quota_decrescente = New Pen(BTOptions.Colori.COLOREGRAFICOQUOTADECRESCENTE, 3)
                 ' Back and lay text colours are derived from their background colours with
                 ' IdealTextColor so the text contrasts with each background.
+                m_brushtestobanca?.Dispose()
+                m_brushtestopunta?.Dispose()
+                m_brushfavorita?.Dispose()
                 m_brushtestobanca = New SolidBrush(IdealTextColor(BTOptions.Colori.COLORESFONDOBANCA))
                 m_brushtestopunta = New SolidBrush(IdealTextColor(BTOptions.Colori.COLORESFONDOPUNTA))
                 m_brushfavorita = New SolidBrush(BTOptions.Colori.COLORESELEZFAVORITA)
