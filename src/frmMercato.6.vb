@@ -7,8 +7,8 @@ Partial Public Class frmMercato
 
     ''' <summary>
     ''' Binds this window to one market and fills every panel from it. Steps run in order inside one
-    ''' Try; if any step throws, the catch ends the method, so the later steps never run,
-    ''' m_caricamento stays True and m_dataAperturaFinestra is not set.
+    ''' Try; if any step throws, the catch logs the error and ends the method, so the later steps
+    ''' never run, m_caricamento stays True and m_dataAperturaFinestra is not set.
     ''' </summary>
     Public Sub SetMarketItem(ByRef mybtm As clsBTMercato, nometabpresel As String)
         Try
@@ -30,7 +30,7 @@ Partial Public Class frmMercato
             FRMMKT_idsport = mybtm.idSport
             Dim myimgname As Bitmap = getImageBySportId(FRMMKT_idsport)
             If Not myimgname Is Nothing Then
-                Me.Icon = Drawing.Icon.FromHandle(CType(myimgname, Bitmap).GetHicon)
+                Me.Icon = IconaDaImmagine(myimgname)
                 Me.PicWindowIcon.Image = myimgname
                 Me.PicWindowIcon.BackColor = Color.Transparent
             End If
@@ -743,6 +743,7 @@ Partial Public Class frmMercato
         Catch ex As Exception
             Dim metodo As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod()
             Dim infoErrore As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray))
+            LogError(ex, metodo)
         End Try
 
 
