@@ -87,15 +87,20 @@ Partial Public Class frmMercato
             ' FASE 1: crea la nuova tabella con il nuovo numero di colonne
             With TableLayoutPanel_Ladders
                 If .Controls.Count > 0 Then
+                    Dim vecchiControlli = .Controls.Cast(Of Control)().ToArray()
                     .Controls.Clear()
+                    For Each c In vecchiControlli
+                        c.Dispose()
+                    Next
                 End If
 
                 ' There is one column per ladder plus one trailing column.
                 .ColumnCount = m_numeroladders + 1
+                .ColumnStyles.Clear()
 
                 ' Every ladder column starts at zero width; centraLadders runs after layout
                 ' resumes.
-                For colNum = 0 To .ColumnCount - 1
+                For colNum = 0 To .ColumnCount - 2
                     .ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 0))
                 Next
 
