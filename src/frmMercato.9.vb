@@ -71,6 +71,7 @@ Partial Public Class frmMercato
                     ' to a 40% lighter shade.
                     Dim br As LinearGradientBrush = New LinearGradientBrush(rect, BTOptions.Colori.ColoriSel(1), ControlPaint.Light(BTOptions.Colori.ColoriSel(1), 0.4), LinearGradientMode.Vertical)
                     e.Graphics.FillRectangle(br, rect)
+                    br.Dispose()
                     e.Graphics.DrawRectangle(Pens.DarkGray, rect)
 
                     Dim msbar As LinearGradientBrush = Nothing
@@ -78,6 +79,7 @@ Partial Public Class frmMercato
                     msbar = New LinearGradientBrush(rectAW, BTOptions.Colori.ColoriSel(2), ControlPaint.Light(BTOptions.Colori.ColoriSel(2), 0.4), LinearGradientMode.Vertical)
 
                     e.Graphics.FillRectangle(msbar, rectAW)
+                    msbar.Dispose()
                     e.Graphics.DrawRectangle(Pens.DarkGray, rectAW)
 
 
@@ -104,17 +106,19 @@ Partial Public Class frmMercato
             Me.TableLayoutPanel_Ladders.SuspendLayout()
 
 
-            For Each curbl As bookladder In listaladders
-                If TypeOf (curbl.Parent) Is TableLayoutPanel Then
-                    ' Ladders still in the panel get their content width plus a 6 px margin.
-                    ' Ladders moved elsewhere have their column collapsed to zero.
-                    TableLayoutPanel_Ladders.ColumnStyles(TableLayoutPanel_Ladders.GetCellPosition(curbl).Column).Width = curbl.getLarghezzaTot() + 6
-                Else
-                    TableLayoutPanel_Ladders.ColumnStyles(TableLayoutPanel_Ladders.GetCellPosition(curbl).Column).Width = 0
-                End If
-            Next
-
-            Me.TableLayoutPanel_Ladders.ResumeLayout()
+            Try
+                For Each curbl As bookladder In listaladders
+                    If TypeOf (curbl.Parent) Is TableLayoutPanel Then
+                        ' Ladders still in the panel get their content width plus a 6 px margin.
+                        ' Ladders moved elsewhere have their column collapsed to zero.
+                        TableLayoutPanel_Ladders.ColumnStyles(TableLayoutPanel_Ladders.GetCellPosition(curbl).Column).Width = curbl.getLarghezzaTot() + 6
+                    Else
+                        TableLayoutPanel_Ladders.ColumnStyles(TableLayoutPanel_Ladders.GetCellPosition(curbl).Column).Width = 0
+                    End If
+                Next
+            Finally
+                Me.TableLayoutPanel_Ladders.ResumeLayout()
+            End Try
             ' Mono leaves the docked ladders out of the scroll area: it takes the width of their columns.
             TableLayoutPanel_Ladders.AutoScrollMinSize = New Size(CInt(TableLayoutPanel_Ladders.ColumnStyles.Cast(Of ColumnStyle).Where(Function(c) c.SizeType = SizeType.Absolute).Sum(Function(c) c.Width)), TableLayoutPanel_Ladders.AutoScrollMinSize.Height)
 
