@@ -196,6 +196,8 @@ Partial Public Class frmMonitorMercati
 
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
             Dim ErrMessage As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().[Select](Function(o) $"{o.ParameterType} {o.Name}").ToArray()))
+            LogError(ex, metodo)
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Errore, BTMSGBoxIcon.errore, "", "", Nothing, 0, 0, True, "")
 
         End Try
     End Sub
@@ -239,6 +241,7 @@ Partial Public Class frmMonitorMercati
 
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
             Dim ErrMessage As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().[Select](Function(o) $"{o.ParameterType} {o.Name}").ToArray()))
+            LogError(ex, metodo)
 
         End Try
     End Sub
@@ -310,6 +313,8 @@ Partial Public Class frmMonitorMercati
 
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
             Dim ErrMessage As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().[Select](Function(o) $"{o.ParameterType} {o.Name}").ToArray()))
+            LogError(ex, metodo)
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Errore, BTMSGBoxIcon.errore, "", "", Nothing, 0, 0, True, "")
 
         End Try
     End Sub
