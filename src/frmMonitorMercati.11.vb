@@ -135,12 +135,8 @@ Partial Public Class frmMonitorMercati
             Call GLOB_MAINFORM.InvocaFormWatchList()
         Catch ex As Exception
             Dim mb As MethodBase = MethodBase.GetCurrentMethod
-            String.Format("{0}.{1}({2})",
-                          mb.ReflectedType.FullName,
-                          mb.Name,
-                          String.Join(",", (From x In mb.GetParameters() Select String.Format("{0} {1}", x.ParameterType, x.Name)).ToArray
-                                )
-                          )
+            LogError(ex, mb)
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Errore, BTMSGBoxIcon.errore, "", "", Nothing, 0, 0, True, "")
         End Try
 
     End Sub
@@ -192,12 +188,8 @@ Partial Public Class frmMonitorMercati
             End If
         Catch ex As Exception
             Dim mb As MethodBase = MethodBase.GetCurrentMethod
-            String.Format("{0}.{1}({2})",
-                          mb.ReflectedType.FullName,
-                          mb.Name,
-                          String.Join(",", (From x In mb.GetParameters() Select String.Format("{0} {1}", x.ParameterType, x.Name)).ToArray
-                                )
-                          )
+            ' Runs while signing out (frmMain setInterfaccia): the error is only logged.
+            LogError(ex, mb)
         End Try
 
     End Sub
