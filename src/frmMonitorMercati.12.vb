@@ -77,11 +77,11 @@ Partial Public Class frmMonitorMercati
                     Case "CHINGIOCO"
                         lvmonitor.Columns.Insert(indice, CHINGIOCO)
                         COLONNAINPLAY = indice
-                        ' A saved width is used only when the width list holds at least indice
-                        ' entries; otherwise the column's w_ default applies. Example: with 5
+                        ' A saved width is used only when the width list holds an entry at
+                        ' indice - 4; otherwise the column's w_ default applies. Example: with 5
                         ' saved widths, the column at indice 6 reads entry 2, but the one at
                         ' indice 9 falls back to its default.
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             ' A saved width of zero or less counts as unset, so the default is
                             ' used instead of a collapsed or invalid column.
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
@@ -98,7 +98,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHSTATO"
                         lvmonitor.Columns.Insert(indice, CHSTATO)
                         COLONNASTATO = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHSTATO.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -110,7 +110,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHBOOKP"
                         lvmonitor.Columns.Insert(indice, CHBOOKP)
                         COLONNAPERCPUNTA = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHBOOKP.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -125,7 +125,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHBOOKB"
                         lvmonitor.Columns.Insert(indice, CHBOOKB)
                         COLONNAPERCBANCA = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHBOOKB.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -138,7 +138,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHVOLUME"
                         lvmonitor.Columns.Insert(indice, CHVOLUME)
                         COLONNAVOLUMI = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHVOLUME.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -150,7 +150,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHDELAY"
                         lvmonitor.Columns.Insert(indice, CHDELAY)
                         COLONNADELAY = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHDELAY.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -162,7 +162,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHMINPL"
                         lvmonitor.Columns.Insert(indice, CHMINPL)
                         COLONNAMINPL = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHMINPL.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -174,7 +174,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHMAXPL"
                         lvmonitor.Columns.Insert(indice, CHMAXPL)
                         COLONNAMAXPL = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHMAXPL.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -186,7 +186,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHCASHOUT"
                         lvmonitor.Columns.Insert(indice, CHCASHOUT)
                         COLONNACASHOUT = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHCASHOUT.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -198,7 +198,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHPL"
                         lvmonitor.Columns.Insert(indice, CHPL)
                         COLONNAPL = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHPL.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -210,7 +210,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHNONABB"
                         lvmonitor.Columns.Insert(indice, CHNONABB)
                         COLONNASCOMM_NA = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHNONABB.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -222,7 +222,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHABBPARZ"
                         lvmonitor.Columns.Insert(indice, CHABBPARZ)
                         COLONNASCOMM_AP = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHABBPARZ.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -234,7 +234,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHABB"
                         lvmonitor.Columns.Insert(indice, CHABB)
                         COLONNASCOMM_A = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHABB.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -246,7 +246,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHTR"
                         lvmonitor.Columns.Insert(indice, CHTR)
                         COLONNASCOMM_TR = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHTR.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -258,7 +258,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHSL"
                         lvmonitor.Columns.Insert(indice, CHSL)
                         COLONNASCOMM_SL = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHSL.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -270,7 +270,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHHT"
                         lvmonitor.Columns.Insert(indice, CHHT)
                         COLONNAHT = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHHT.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -287,7 +287,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHRIS"
                         lvmonitor.Columns.Insert(indice, CHRIS)
                         COLONNARIS = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHRIS.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -299,7 +299,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHTime"
                         lvmonitor.Columns.Insert(indice, CHTime)
                         COLONNATEMPO = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHTime.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -311,7 +311,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHLASTAGG"
                         lvmonitor.Columns.Insert(indice, CHLASTAGG)
                         COLONNALASTAGG = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHLASTAGG.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -323,7 +323,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHStrategia"
                         lvmonitor.Columns.Insert(indice, CHStrategia)
                         COLONNASTRAT = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHStrategia.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -335,7 +335,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHStratStato"
                         lvmonitor.Columns.Insert(indice, CHStratStato)
                         COLONNASTATOSTRAT = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHStratStato.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -347,7 +347,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHStratLog"
                         lvmonitor.Columns.Insert(indice, CHStratLog)
                         COLONNALOGSTRAT = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHStratLog.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -359,7 +359,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHDataCH"
                         lvmonitor.Columns.Insert(indice, CHDataCH)
                         COLONNADATACH = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHDataCH.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -374,7 +374,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHWinner"
                         lvmonitor.Columns.Insert(indice, CHWinner)
                         COLONNAWINNER = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHWinner.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -386,7 +386,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHFormula1"
                         lvmonitor.Columns.Insert(indice, CHFormula1)
                         COLONNAFORMULA1 = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHFormula1.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -399,7 +399,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHFormula2"
                         lvmonitor.Columns.Insert(indice, CHFormula2)
                         COLONNAFORMULA2 = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHFormula2.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -412,7 +412,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHFormula3"
                         lvmonitor.Columns.Insert(indice, CHFormula3)
                         COLONNAFORMULA3 = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHFormula3.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -424,7 +424,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHSel1"
                         lvmonitor.Columns.Insert(indice, CHSel1)
                         COLONNASEL1 = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHSel1.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -436,7 +436,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHSel2"
                         lvmonitor.Columns.Insert(indice, CHSel2)
                         COLONNASEL2 = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHSel2.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -448,7 +448,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHSel3"
                         lvmonitor.Columns.Insert(indice, CHSel3)
                         COLONNASEL3 = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHSel3.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -460,7 +460,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHSel4"
                         lvmonitor.Columns.Insert(indice, CHSel4)
                         COLONNASEL4 = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHSel4.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -472,7 +472,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHSel5"
                         lvmonitor.Columns.Insert(indice, CHSel5)
                         COLONNASEL5 = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHSel5.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -484,7 +484,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHCompetition"
                         lvmonitor.Columns.Insert(indice, CHCompetition)
                         COLONNACOMPETITION = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHCompetition.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -496,7 +496,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHNota"
                         lvmonitor.Columns.Insert(indice, CHNota)
                         COLONNANOTA = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHNota.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -508,7 +508,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHLastSusp"
                         lvmonitor.Columns.Insert(indice, CHLastSusp)
                         COLONNALASTSUSP = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHLastSusp.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -520,7 +520,7 @@ Partial Public Class frmMonitorMercati
                     Case "CHRaceStatus"
                         lvmonitor.Columns.Insert(indice, CHRaceStatus)
                         COLONNARACESTATUS = indice
-                        If listaWIDTHColonneVis.Count >= indice Then
+                        If listaWIDTHColonneVis.Count > indice - 4 Then
                             If listaWIDTHColonneVis(indice - 4) > 0 Then
                                 CHRaceStatus.Width = listaWIDTHColonneVis(indice - 4)
                             Else
@@ -565,7 +565,9 @@ Partial Public Class frmMonitorMercati
             MonitorAggiornaLista()
 
             ' Subscribes AggiornatiPreferiti to the favourites-updated event of modPreferiti. This
-            ' is done on every call, after the columns and list are set up.
+            ' is done on every call, after the columns and list are set up; any earlier
+            ' subscription is removed first so the handler is attached only once.
+            RemoveHandler modPreferiti.AggiornatiPreferiti, AddressOf AggiornatiPreferiti
             AddHandler modPreferiti.AggiornatiPreferiti, AddressOf AggiornatiPreferiti
         Catch ex As Exception
             ' On any exception the rebuild stops at the failing step. This block then builds the
