@@ -32,7 +32,7 @@ Partial Public Class frmMonitorMercati
                 If PREF_GiaPreferito(marketID, idevento, descr) Then
                     ' SubItems(1).Tag holds a string of flag letters, and "P" marks a favourite.
                     ' The Contains check adds the letter only once.
-                    If Not item.SubItems(1).Tag.Contains("P") Then
+                    If item.SubItems(1).Tag Is Nothing OrElse Not item.SubItems(1).Tag.Contains("P") Then
                         item.SubItems(1).Tag &= "P"
                     End If
                 ElseIf item.SubItems(1).Tag IsNot Nothing AndAlso item.SubItems(1).Tag.Contains("P") Then
@@ -216,6 +216,7 @@ Partial Public Class frmMonitorMercati
 
 
     Private Sub ColonneVisualizzateToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles ColonneVisualizzateToolStripMenuItem1.Click
+        Dim sganciati As Boolean = False
         Try
             Dim lCol As New frmSelColonne
             lCol.LeggiListaConfigMonitor()
@@ -236,6 +237,7 @@ Partial Public Class frmMonitorMercati
                 ' This is paired with ReTopMostAll further down, which runs whether the dialog
                 ' returns OK or not.
                 UnTopMostAll()
+                sganciati = True
                 If lCol.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                     ' Modifica delle colonne visualizzate
                     ' Applica le modifiche
@@ -298,8 +300,10 @@ Partial Public Class frmMonitorMercati
                 forzaRidisegnoOltreHeader(lvmonitor)
             End If
         Catch ex As Exception
+            ' Windows are put back on top only if UnTopMostAll ran above.
+            If sganciati Then ReTopMostAll(Me)
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(par) String.Format("{0} {1}", par.ParameterType, par.Name)).ToArray()))
+            LogError(ex, metodo)
         End Try
     End Sub
 
