@@ -70,6 +70,7 @@ Partial Public Class frmMonitorMercati
                 ElseIf COLONNASTRAT > -1 AndAlso Item.SubItem Is Item.Item.SubItems(COLONNASTRAT) Then
                     If Item.SubItem.Text.Length > 0 Then
                         Dim btmkt As clsBTMercato = getBTMercatobyID(Item.Item.SubItems(3).Tag)
+                        If btmkt Is Nothing Then Exit Sub
                         If e.Button = Windows.Forms.MouseButtons.Left Then
                             'apro il log strategia
                             Dim nuovoformlog As Boolean = False
@@ -299,7 +300,9 @@ Partial Public Class frmMonitorMercati
                 ' EventoCambiatoRunnersSpecificiStrategia shows as an empty cell.
                 Dim nuovoiBTR As Integer = cmbSelezioni.SelectedIndex
                 Dim btmkt As clsBTMercato = getBTMercatobyID(idmercato)
-                btmkt.EsecutoriStrategia(Me.m_currentStrategySlot - 1).cambiaRunnerSpecificoStrategia(esecutore1to5, nuovoiBTR)
+                If btmkt IsNot Nothing Then
+                    btmkt.EsecutoriStrategia(Me.m_currentStrategySlot - 1).cambiaRunnerSpecificoStrategia(esecutore1to5, nuovoiBTR)
+                End If
                 ' The combo is hidden only after a change is applied; a Tag without a comma leaves
                 ' it visible.
                 cmbSelezioni.Hide()
