@@ -69,7 +69,7 @@ Partial Public Class frmMonitorMercati
                             ' The EVENT and EVENT_TYPE projections are required, because the
                             ' loop below reads mktCat.event and mktCat.eventType. Without them
                             ' those fields stay Nothing, and the resulting exception is
-                            ' swallowed by the Catch with no market added. At most 1000
+                            ' reported by the Catch with no market added. At most 1000
                             ' markets are returned per call.
                             json = Await PostHttpClientRequest("[" & "{ " & Chr(34) & "jsonrpc" & Chr(34) & ": " & Chr(34) & "2.0" & Chr(34) & ", " & Chr(34) & "method" & Chr(34) & ": " & Chr(34) & "SportsAPING/v1.0/listMarketCatalogue" & Chr(34) & ", " & Chr(34) & "params" & Chr(34) & ": { " & Chr(34) & "filter" & Chr(34) & ":  { " & Chr(34) & "eventIds" & Chr(34) & ": [ " & stringa & " ], " & Chr(34) & "withOrders" & Chr(34) & " : " & "[ " & Chr(34) & "EXECUTABLE" & Chr(34) & "," & Chr(34) & "EXECUTION_COMPLETE" & Chr(34) & "] } " & ", " & Chr(34) & "maxResults" & Chr(34) & ": " & Chr(34) & "1000" & Chr(34) & ",  " & Chr(34) & "currencyCode" & Chr(34) & ": " & Chr(34) & ACCOUNTCURRENCY & Chr(34) & ", " & Chr(34) & "locale" & Chr(34) & ": " & Chr(34) & BTOptions.Generale.language & Chr(34) & ", " & Chr(34) & "marketProjection" & Chr(34) & ": [ " & Chr(34) & "COMPETITION" & Chr(34) & ", " & Chr(34) & "EVENT" & Chr(34) & ", " & Chr(34) & "EVENT_TYPE" & Chr(34) & ",  " & Chr(34) & "MARKET_START_TIME" & Chr(34) & "] }, " & Chr(34) & "id" & Chr(34) & ": 1 }" & "]")
                             If json IsNot Nothing AndAlso Not json.Contains("INVALID_APP_KEY") Then
@@ -116,6 +116,8 @@ Partial Public Class frmMonitorMercati
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
             Dim descrMetodo As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, metodo)
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.info, "", "", Nothing, 300, 200, True, "")
         End Try
     End Sub
 
@@ -175,6 +177,8 @@ Partial Public Class frmMonitorMercati
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
             Dim descrMetodo As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, metodo)
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.info, "", "", Nothing, 300, 200, True, "")
         End Try
     End Sub
 
@@ -187,6 +191,8 @@ Partial Public Class frmMonitorMercati
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
             Dim descrMetodo As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, metodo)
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.info, "", "", Nothing, 300, 200, True, "")
         End Try
     End Sub
 
