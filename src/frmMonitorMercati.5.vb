@@ -21,6 +21,7 @@ Partial Public Class frmMonitorMercati
     ''' and any exception is caught so it does not reach the raiser.
     ''' </summary>
     Private Sub EventoElaboratoBookMercato(ByRef sender As Object)
+        Dim eliminando As Boolean
         Try
             Dim mercato As clsBTMercato = CType(sender, clsBTMercato)
             ' The event may arrive after the market stopped being monitored. The empty-list check
@@ -62,6 +63,7 @@ Partial Public Class frmMonitorMercati
                                         'non è coinvolto in alcuna strategia negli altri mercati
                                         'arresto le eventuali strategie
                                         m_eliminazioneincorso = True
+                                        eliminando = True
                                         ' Strategies are stopped and detached before the market's
                                         ' events are unhooked.
                                         For Each stratx As clsEsecutoreStrat In .EsecutoriStrategia
@@ -446,7 +448,8 @@ Partial Public Class frmMonitorMercati
 
         Catch ex As Exception
             Dim metodo As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray))
+            LogError(ex, metodo)
+            If eliminando Then m_eliminazioneincorso = False
         End Try
     End Sub
 
