@@ -146,11 +146,12 @@ Partial Public Class frmMonitorMercati
                         ' must skip the fill.
                         If rett.Width > 0 Then
                             'disego il rettangolo gradazione linear
-                            Dim lgb As New System.Drawing.Drawing2D.LinearGradientBrush(rett,
+                            Using lgb As New System.Drawing.Drawing2D.LinearGradientBrush(rett,
                                                                                        Color.YellowGreen,
                                                                                      Color.LightGreen,
                                                                                        System.Drawing.Drawing2D.LinearGradientMode.ForwardDiagonal)
-                            e.Graphics.FillRectangle(lgb, rett)
+                                e.Graphics.FillRectangle(lgb, rett)
+                            End Using
                         End If
                     End If
 
