@@ -98,6 +98,7 @@ Partial Public Class frmMonitorMercati
         Try
             For Each li As ListViewItem In lvmonitor.SelectedItems
                 Dim bm As clsBTMercato = getBTMercatobyID(li.SubItems(3).Tag)
+                If bm Is Nothing Then Continue For
                 bm.wl = Not bm.wl
             Next
             ' The watchlist change is only flagged and the list repainted when at least one row
@@ -115,6 +116,7 @@ Partial Public Class frmMonitorMercati
         Try
             If lvmonitor.SelectedItems.Count <> 1 Then Exit Sub
             Dim bm As clsBTMercato = getBTMercatobyID(lvmonitor.SelectedItems(0).SubItems(3).Tag)
+            If bm Is Nothing Then Exit Sub
             bm.Dutching(Me, True, "", 0D)
         Catch ex As Exception
             Dim mb As MethodBase = MethodBase.GetCurrentMethod()
@@ -167,7 +169,7 @@ Partial Public Class frmMonitorMercati
 
             ' Only this subitem's bounds are repainted, so a timer tick does not redraw the whole
             ' list.
-            lvmonitor.Invalidate(li.SubItems(COLONNARACESTATUS).Bounds)
+            If li IsNot Nothing Then lvmonitor.Invalidate(li.SubItems(COLONNARACESTATUS).Bounds)
         Catch ex As Exception
             Dim mb As MethodBase = MethodBase.GetCurrentMethod()
             Call String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
