@@ -188,12 +188,15 @@ Public Class frmMyMarkets
     ''' </summary>
     Public Async Sub CompilaMieiMercati()
 
+        Dim aggiornando As Boolean
+
         Try
 
             If compilando Then Exit Sub
             compilando = True
 
             Me.lvMyMarkets.BeginUpdate()
+            aggiornando = True
 
             Me.lvMyMarkets.Items.Clear()
 
@@ -437,6 +440,7 @@ mercatotrovato:
             Me.TSB_CancellaTutte.Enabled = (nroscommesse > 0)
 
             Me.lvMyMarkets.EndUpdate()
+            aggiornando = False
 
             ' VISUALIZZAZIONE CONTATORE MERCATI TROVATI.
             If Me.lvMyMarkets.Items.Count > 1 Then
@@ -457,6 +461,11 @@ mercatotrovato:
             compilando = False
 
         Catch ex As Exception
+            If aggiornando Then
+                Me.lvMyMarkets.EndUpdate()
+            End If
+            Me.TSL_Contatore.Text = ex.Message
+            LogError(ex, Reflection.MethodBase.GetCurrentMethod())
             compilando = False
         End Try
 
@@ -483,6 +492,9 @@ mercatotrovato:
         Catch ex As Exception
             Dim metodo As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod()
             Dim firmaMetodo As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, metodo)
+            MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
+            Me.CompilaMieiMercati()
         End Try
 
 
