@@ -121,7 +121,7 @@ Partial Public Class frmOpzioni
             TabOpzioni.TabPages.Remove(Page_RaceTimes)
         End If
 
-        Task.Run(Sub()
+        Dim impostaImmagini As Action = Sub()
                      BtnCFGSave.Image = My.Resources.RisorseBT._16_save
                      BtnCFGRename.Image = My.Resources.RisorseBT._16_rename
                      If GLOB_ISTEMASCURO = True Then
@@ -156,7 +156,8 @@ Partial Public Class frmOpzioni
                          BtnDefaultLadder.Image = My.Resources.RisorseBT._16_restore_default
                          BtnCFGDelete.Image = My.Resources.RisorseBT._16_trash
                      End If
-                 End Sub)
+                 End Sub
+        impostaImmagini()
 
         ' MODOXTRADER takes precedence, so in that mode the IT and ES branches below never run and
         ' they do not remove the race-times tab. If no branch matches, HelpNamespace keeps its
