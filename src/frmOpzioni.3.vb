@@ -165,10 +165,10 @@ Partial Public Class frmOpzioni
         OpenFileDialog1.Filter = My.Resources.RisorseBT.File_Audio_Filter
         If OpenFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             ' Paths under the application or common data folder are stored back as placeholders so
-            ' they still resolve after a move. Both sides are lowercased only to match the prefix,
-            ' but the stored label text stays lowercase.
-            testo = Replace(OpenFileDialog1.FileName.ToLower, Application.StartupPath.ToLower, "[APPLICATION]\")
-            lbl.Text = Replace(testo.ToLower, GLOBAL_cartellafilescomuni.ToLower, "[PROGRAMDATA]\")
+            ' they still resolve after a move. The prefix is matched ignoring case, and the stored
+            ' label text keeps its original case.
+            testo = Replace(OpenFileDialog1.FileName, Application.StartupPath, "[APPLICATION]\", 1, -1, CompareMethod.Text)
+            lbl.Text = Replace(testo, GLOBAL_cartellafilescomuni, "[PROGRAMDATA]\", 1, -1, CompareMethod.Text)
         End If
         ' This is set even when the dialog is cancelled.
         editati_suoni = True
