@@ -149,10 +149,11 @@ Partial Public Class frmOpzioni
                     Dim nomefile As String = GLOBAL_cartellafilescomuni & GLOB_SETTINGS_FOLDER_NAME & "\" & nuovonome & ".bto"
 
                     Dim set_opzioni As SetOpzioni = LeggiSetOpzioniDaFile(cmbConfigurazioni.SelectedItem.idSelezione)
-                    ' The original file is deleted before the new one is written, and the save
-                    ' result is not checked.
-                    File.Delete(cmbConfigurazioni.SelectedItem.idSelezione)
-                    SalvaSetOpzioniSuFile(nomefile, set_opzioni)
+                    ' The original file is deleted only after the new one is saved, and only when
+                    ' the path has changed.
+                    If set_opzioni IsNot Nothing AndAlso SalvaSetOpzioniSuFile(nomefile, set_opzioni) Then
+                        If Not String.Equals(Path.GetFullPath(nomefile), Path.GetFullPath(cmbConfigurazioni.SelectedItem.idSelezione), StringComparison.OrdinalIgnoreCase) Then File.Delete(cmbConfigurazioni.SelectedItem.idSelezione)
+                    End If
                     LeggiConfigurazioni()
                 End If
                 ReTopMostAll(Me)
@@ -185,9 +186,9 @@ Partial Public Class frmOpzioni
                     End If
 
                     If retdlg Then
-                        ' File.Copy does not overwrite here. If the chosen target already exists,
-                        ' it throws and the handler's catch ends the export.
-                        File.Copy(nomefile, nomefile_esportazione)
+                        ' File.Copy overwrites here, since the dialog has already asked the user to
+                        ' confirm replacing an existing target.
+                        File.Copy(nomefile, nomefile_esportazione, True)
                     End If
                 Else
                     MsgBox(My.Resources.RisorseBT.File_non_trovato, vbApplicationModal, My.Resources.RisorseBT.Errore)
@@ -220,7 +221,7 @@ Partial Public Class frmOpzioni
                     ' the combo comes from that file.
                     nomefile_importazione = GLOBAL_cartellafilescomuni & GLOB_SETTINGS_FOLDER_NAME & "\" & Path.GetFileName(nomefile)
 
-                    If nomefile.Length > 0 Then
+                    If nomefile.Length > 0 AndAlso Not String.Equals(Path.GetFullPath(nomefile), Path.GetFullPath(nomefile_importazione), StringComparison.OrdinalIgnoreCase) Then
                         If File.Exists(nomefile_importazione) Then
                             ' If the user does not confirm, importa stays False and the existing
                             ' set is left untouched.
