@@ -54,8 +54,6 @@ Public Class frmOrdineCondizionato
             m_btmkt = btmkt
             fillUPDownQuote(UDQuota1, m_btmkt.RigaLadderMax = 349)
             fillUPDownQuote(UDQuota2, m_btmkt.RigaLadderMax = 349)
-            ' The SP persistence option is shown only for BSP markets not yet reconciled.
-            Me.rbPersistSP.Visible = (btmkt.btMarketcatalogue.description.bspMarket And (Not btmkt.btMarketbook.bspReconciled))
             ' Closed is tested before suspended. For any other status BtnInvia keeps its current
             ' state.
             If m_btmkt.btMarketbook.status = MarketStatus.CLOSED Then
@@ -63,9 +61,10 @@ Public Class frmOrdineCondizionato
             ElseIf m_btmkt.btMarketbook.status = MarketStatus.SUSPENDED Then
                 SetSospeso()
             End If
+            ' The SP persistence option is shown only for BSP markets not yet reconciled.
+            Me.rbPersistSP.Visible = (btmkt.btMarketcatalogue.description.bspMarket And (Not btmkt.btMarketbook.bspReconciled))
         Catch ex As Exception
-            Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, System.Reflection.MethodBase.GetCurrentMethod())
         End Try
     End Sub
 
@@ -220,6 +219,7 @@ Public Class frmOrdineCondizionato
     End Sub
 
     Private Sub m_btmkt_DivieneAperto(ByRef sender As Object, apertodasospeso As Boolean) Handles m_btmkt.DivieneAperto
+        Me.BtnInvia.Enabled = True
         lblNomeEvento.Text = m_btmkt.btMarketcatalogue.event.name & " | " & m_btmkt.btMarketcatalogue.marketName
         lblNomeEvento.BackColor = Color.WhiteSmoke
     End Sub
