@@ -152,8 +152,12 @@ Partial Public Class frmOrdini
                     b.Checked = False
                 End If
             Next
-            ' Reloads the closed orders whatever tab is showing.
-            LeggiScommesseChiuse()
+            ' Reloads the orders of the tab that is showing.
+            If TabControl1.SelectedTab Is TabPage2 Then
+                LeggiScommesseChiuse()
+            Else
+                LeggiScommesseAperte()
+            End If
         Catch ex As Exception
             Dim mb As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
             Call String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
