@@ -40,11 +40,11 @@ Partial Public Class frmOrdini
             ' the final menu order.
             For Each ditem In newdditems.OrderBy(Function(d) d.Value)
                 Dim addeddd As ToolStripItem = dditems.Add(ditem.Value)
-                ' The part before the first "~" is the file path; its lowercase form is compared
+                ' The part before the last "~" is the file path; its lowercase form is compared
                 ' with GLOB_strategieImmediate(1) to (5) to pick an icon, and any other path gets
                 ' the automation icon.
-                Dim tiporis As String = ditem.Key.Split("~")(0)
-                Dim idstr As String = ditem.Key.Split("~")(1)
+                Dim tiporis As String = ditem.Key.Substring(0, ditem.Key.LastIndexOf("~"))
+                Dim idstr As String = ditem.Key.Substring(ditem.Key.LastIndexOf("~") + 1)
                 ' The Tag holds the strategy id; an empty Tag later gives the chart the general
                 ' performance title.
                 addeddd.Tag = idstr
@@ -93,9 +93,8 @@ Partial Public Class frmOrdini
 
 
         Catch ex As Exception
-            With System.Reflection.MethodBase.GetCurrentMethod()
-                String.Format("{0}.{1}({2})", .ReflectedType.FullName, .Name, String.Join(",", (From p In .GetParameters Select $"{p.ParameterType} {p.Name}").ToArray()))
-            End With
+            LogError(ex, System.Reflection.MethodBase.GetCurrentMethod())
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, modMain.BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
         End Try
     End Sub
 
@@ -160,9 +159,9 @@ Partial Public Class frmOrdini
             nfrm.BringToFront()
 
         Catch ex As Exception
-            With System.Reflection.MethodBase.GetCurrentMethod()
-                String.Format("{0}.{1}({2})", .ReflectedType.FullName, .Name, String.Join(",", (From p In .GetParameters Select $"{p.ParameterType} {p.Name}").ToArray()))
-            End With
+            Me.Cursor = Cursors.Default
+            LogError(ex, System.Reflection.MethodBase.GetCurrentMethod())
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, modMain.BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
         End Try
     End Sub
 
