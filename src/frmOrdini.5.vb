@@ -9,7 +9,7 @@ Partial Public Class frmOrdini
 
     ''' <summary>
     ''' Rebuilds the order list from simulated orders or from listCurrentOrders; any exception is
-    ''' swallowed and leaves the view as it got.
+    ''' logged, and the view is left as it got apart from the count and the refresh icon.
     ''' </summary>
     Async Sub LeggiScommesseAperte()
 
@@ -213,6 +213,10 @@ Partial Public Class frmOrdini
 
         Catch ex As Exception
 
+            LogError(ex, System.Reflection.MethodBase.GetCurrentMethod())
+            lbltotscommaperte.Text = String.Format(My.Resources.RisorseBT.Scommesse_Elencate, listAttuali.Items.Count.ToString)
+            BtnAggiorna.Image = My.Resources.RisorseBT._24_gear
+
         End Try
 
     End Sub
@@ -263,7 +267,9 @@ Partial Public Class frmOrdini
             Next
 
             ' con listamercati legge i dati mercato occorrenti
+            Dim datiAvvio = DatiOrdiniAperti
             Dim listacatmercati = Await ModApiBetfair.ListMarketCatalogue("", Nothing, Nothing, listamercati, Nothing, Nothing, Nothing, Nothing, "", 0, "", "", False, False, True, False, "", 1000, Nothing, Nothing, False, False)
+            If Not datiAvvio Is DatiOrdiniAperti Then Exit Sub
 
             If Not listacatmercati Is Nothing Then
                 For Each dat As clDatiOrdine In DatiOrdiniAperti
@@ -312,6 +318,10 @@ Partial Public Class frmOrdini
                         listAttuali.Items.Remove(itemlv)
                     End If
                 Next
+
+                lbltotscommaperte.Text = String.Format(My.Resources.RisorseBT.Scommesse_Elencate, listAttuali.Items.Count.ToString)
+                If ModoSIMULAZIONE Then lbltotscommaperte.Text &= " | " & My.Resources.RisorseBT.Disclaimer_Orrdini_Simul
+                BtnCancTutte.Enabled = listAttuali.Items.Cast(Of ListViewItem)().Any(Function(r) DatiOrdiniAperti.Exists(Function(d) d.incorso AndAlso d.betId = CStr(r.Tag)))
 
             End If
 
