@@ -602,8 +602,11 @@ Partial Public Class frmOrdini
             ToolStrip1.Enabled = True
             ricercaincorso = False
 
-            ' Rows already added stay in the list, and the totals labels are not updated.
+            ' Rows already added stay in the list, and the count label shows the error instead of
+            ' the totals.
             listchiuse.EndUpdate()
+            lblNumTotScommesse.Text = ex.Message
+            LogError(ex, System.Reflection.MethodBase.GetCurrentMethod())
 
         End Try
 
