@@ -27,8 +27,9 @@ Partial Public Class frmOrdini
             LeggiScommesseAperte()
             BtnCancTutte.Image = My.Resources.RisorseBT._16_cancel
         Catch ex As Exception
-            Dim methodInfo = System.Reflection.MethodBase.GetCurrentMethod()
-            Dim msg = $"{methodInfo.ReflectedType.FullName}.{methodInfo.Name}({String.Join(",", methodInfo.GetParameters().Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray())})"
+            cancellatutteincorso = False
+            BtnCancTutte.Image = My.Resources.RisorseBT._16_cancel
+            LogError(ex, System.Reflection.MethodBase.GetCurrentMethod())
         End Try
 
     End Sub
