@@ -57,13 +57,16 @@ Public Class frmOutput
                     Dim sw As System.IO.StreamWriter
                     ' CreateText writes UTF-8 and overwrites an existing file.
                     sw = File.CreateText(SaveFileDialog1.FileName)
-                    sw.Write(TextBox1.Text)
-                    sw.Close()
+                    Try
+                        sw.Write(TextBox1.Text)
+                    Finally
+                        sw.Close()
+                    End Try
                 End If
             End With
         Catch ex As Exception
-            Dim currentMethod As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", currentMethod.ReflectedType.FullName, currentMethod.Name, String.Join(",", currentMethod.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, System.Reflection.MethodBase.GetCurrentMethod())
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Errore, BTMSGBoxIcon.errore, "", "", Nothing, 0, 0, True, "")
         End Try
     End Sub
 
