@@ -101,12 +101,8 @@ Partial Public Class frmScommessaSingola
 
             End With
         Catch ex As Exception
-            ' Errors here are never shown or rethrown, so a failure leaves the grid filled only up
-            ' to that point.
-            Const FORMAT_ERRORE As String = "{0}.{1}({2})"
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
-            Dim messaggio As String = String.Format(FORMAT_ERRORE, metodo.ReflectedType.FullName,
-                                          metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, metodo)
         End Try
     End Sub
 
@@ -274,7 +270,7 @@ Partial Public Class frmScommessaSingola
                     ' ones get no swatch.
                     setlblicon(BTOptions.Colori.ColoriSel(m_iBTR))
                 End If
-            ElseIf (mybtmkt.idSport = "1" AndAlso mybtmkt.btMarketcatalogue.description.marketType = "MATCH_ODDS") Or mybtmkt.btMarketcatalogue.description.marketType = "HALF_TIME" Then
+            ElseIf mybtmkt.idSport = "1" AndAlso (mybtmkt.btMarketcatalogue.description.marketType = "MATCH_ODDS" Or mybtmkt.btMarketcatalogue.description.marketType = "HALF_TIME") Then
                 Dim geve As clGaglEventoCalcio = listaGaglEventiCalcio.Find(Function(d) d.eventId = mybtmkt.idEvento And d.sportid = "1")
 
                 If Not geve Is Nothing Then
@@ -323,11 +319,12 @@ Partial Public Class frmScommessaSingola
     Private Sub setlblicon(ByVal colore As Color)
         Try
             Dim bm As New Bitmap(24, 24) 'larghezza e altezza
-            Dim g As Graphics = Graphics.FromImage(bm)
-            g.FillRectangle(New SolidBrush(colore), 0, 0, bm.Width, bm.Height)
+            Using g As Graphics = Graphics.FromImage(bm), br As New SolidBrush(colore)
+                g.FillRectangle(br, 0, 0, bm.Width, bm.Height)
 
-            ' Width - 1 and height - 1 keep the 1-pixel border inside the 24 × 24 bitmap.
-            g.DrawRectangle(Pens.Black, 0, 0, bm.Width - 1, bm.Height - 1) 'bordi
+                ' Width - 1 and height - 1 keep the 1-pixel border inside the 24 × 24 bitmap.
+                g.DrawRectangle(Pens.Black, 0, 0, bm.Width - 1, bm.Height - 1) 'bordi
+            End Using
 
 
             lblSelezione.Image = bm
