@@ -113,7 +113,7 @@ Partial Public Class frmScommessaSingola
             lblfill1.ForeColor = IdealTextColor(lblfill1.BackColor)
 
             ' This also runs in single-leg modes, where the second-leg controls are hidden.
-            myStakeTot = UDStake2.Value
+            myStakeTot = CType(lblStake2.Tag, Decimal)
 
             If myStakeTot > 0 Then
 
@@ -301,15 +301,11 @@ Partial Public Class frmScommessaSingola
                 myOddLA = ValoreDecDaTXT(UDQuota2.Text)
                 If myOddLA = 0 Then
                     situazionequotazero = True
-                Else
-                    situazionequotazero = False
                 End If
 
                 myStakeLA = lblStake2.Tag
                 If myStakeLA < 0.01 Then
                     situazionestakezero = True
-                Else
-                    situazionestakezero = False
                 End If
 
                 If Not VerificaProfitRatioLay(myOddLA, myStakeLA) Then
@@ -389,15 +385,11 @@ Partial Public Class frmScommessaSingola
                 myOddBK = ValoreDecDaTXT(UDQuota2.Text)
                 If myOddBK = 0 Then
                     situazionequotazero = True
-                Else
-                    situazionequotazero = False
                 End If
 
                 myStakeBK = lblStake2.Tag
                 If myStakeBK < 0.01 Then
                     situazionestakezero = True
-                Else
-                    situazionestakezero = False
                 End If
 
                 If Not VerificaProfitRatioBack(myOddBK, myStakeBK) Then
@@ -471,8 +463,7 @@ Partial Public Class frmScommessaSingola
 
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name,
-                String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, metodo)
         End Try
 
     End Sub
@@ -579,8 +570,7 @@ Partial Public Class frmScommessaSingola
 
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name,
-                String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, metodo)
         End Try
     End Sub
 
