@@ -144,7 +144,7 @@ Partial Public Class frmScommessaSingola
                 If RBPuntaBanca.Checked Or RBPBSubito.Checked Then
                     CmbStakeTipo2.SelectedIndex = 0
                     UDStake2.Value = Math.Round(lblStake1.Tag * (ValoreDecDaTXT(UDQuota1.Text) / ValoreDecDaTXT(UDQuota2.Text)), 2)
-                ElseIf RBBancaPunta.Checked Then
+                ElseIf RBBancaPunta.Checked Or RbBPSubito.Checked Then
                     CmbStakeTipo1.SelectedIndex = 0
                     UDStake1.Value = Math.Round(UDStake2.Value * (ValoreDecDaTXT(UDQuota2.Text) / ValoreDecDaTXT(UDQuota1.Text)), 2)
                 End If
