@@ -54,7 +54,7 @@ Partial Public Class frmScommessaSingola
             For Each item As ListViewItem In LVCasi.Items
                 Dim iRunner As Integer = CInt(item.Tag)
                 Dim iB0RunnerBook = mybtmkt.BTRunner(iRunner).idB0SuMarketBook
-                Dim iB0RunnerCat = mybtmkt.BTRunner(iRunner).idB0SuMarketBook
+                Dim iB0RunnerCat = mybtmkt.BTRunner(iRunner).idB0SuMarketCat
 
                 If mybtmkt.btMarketbook.runners(iB0RunnerBook).status <> RunnerStatus.REMOVED Then
 
@@ -194,7 +194,7 @@ Partial Public Class frmScommessaSingola
             Next
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, metodo)
         End Try
     End Sub
 
@@ -297,7 +297,7 @@ Partial Public Class frmScommessaSingola
                             ' When a guard fails, the proposed price is 0.
                             If QuotaColssiCO > 1.01 Then QuotaBanca = modLadder.getQuotaRiga(modLadder.getRigaQuota(QuotaColssiCO, mybtmkt.RigaLadderMax = 349) + 1, mybtmkt.RigaLadderMax = 349) Else QuotaBanca = 0
                         Case modStrategie.STRTG_tipoQuoteCashoutGlob.davantialbook
-                            If QuotaColssi < 1000 Then QuotaBanca = modLadder.getQuotaRiga(modLadder.getRigaQuota(QuotaColssi, mybtmkt.RigaLadderMax = 349) - 1, mybtmkt.RigaLadderMax = 349) Else QuotaBanca = 0 'l'altro tipo lo uso solo se clicco uno stars e indietreggio di uno 
+                            If QuotaColssi > 0 AndAlso QuotaColssi < 1000 Then QuotaBanca = modLadder.getQuotaRiga(modLadder.getRigaQuota(QuotaColssi, mybtmkt.RigaLadderMax = 349) - 1, mybtmkt.RigaLadderMax = 349) Else QuotaBanca = 0 'l'altro tipo lo uso solo se clicco uno stars e indietreggio di uno 
                         Case modStrategie.STRTG_tipoQuoteCashoutGlob.piuredditizia
                             QuotaBanca = QuotaColssi
                     End Select
