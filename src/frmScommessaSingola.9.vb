@@ -188,6 +188,9 @@ Partial Public Class frmScommessaSingola
         Try
             ' Runner indexes start at 1, so 0 and -1 both mean no button under the pointer.
             If (m_rigapulsante > 0) Then
+                If m_iBTR <> m_rigapulsante Then
+                    m_prenotaaggquote = True
+                End If
                 m_iBTR = m_rigapulsante
                 m_idmktb = mybtmkt.BTRunner(m_iBTR).idB0SuMarketBook
                 setlblSelezione()
