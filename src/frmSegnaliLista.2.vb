@@ -11,7 +11,7 @@ Partial Public Class frmSegnaliLista
         InitializeComponent()
         TSB_DeleteAll.Image = My.Resources.RisorseBT._16_deleteall
         TSB_AggiungiAMonitor.Image = My.Resources.RisorseBT._16_addmonitor
-        Me.Icon = Icon.FromHandle(New Bitmap(My.Resources.RisorseBT._16_segnale).GetHicon)
+        Me.Icon = IconaDaImmagine(My.Resources.RisorseBT._16_segnale)
         ' ListView.DoubleBuffered is protected, so it is set through reflection to cut flicker
         ' while both owner-drawn lists repaint.
         lvFonti.GetType.GetProperty("DoubleBuffered", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(lvFonti, True, Nothing)
@@ -180,6 +180,7 @@ Partial Public Class frmSegnaliLista
                 Dim BrushSoldi As Brush = New SolidBrush(e.SubItem.ForeColor)
                 If e.Item.Selected And sender.Focused Then
                     e.Graphics.FillRectangle(BRUSHSYSTEMHIGHLIGHT, e.Bounds)
+                    BrushSoldi.Dispose()
                     BrushSoldi = Brushes.White
                 Else
                     e.DrawBackground()
@@ -199,6 +200,7 @@ Partial Public Class frmSegnaliLista
                 txtratingRect.X += COL_BETID
                 txtratingRect.Width -= COL_BETID
                 e.Graphics.DrawString(e.SubItem.Text, sender.font, BrushSoldi, txtratingRect, GLOB_sf_centrosx)
+                If BrushSoldi IsNot Brushes.White Then BrushSoldi.Dispose()
 
                 If GLOB_ISTEMASCURO Then
                     e.Graphics.DrawRectangle(temaSelezionato.pennaGriglia, e.Bounds)
@@ -207,7 +209,9 @@ Partial Public Class frmSegnaliLista
             ElseIf e.ColumnIndex = COL_BETTYPE Then
 
                 e.DrawBackground()
-                e.Graphics.DrawString(e.SubItem.Text, font9Bold, New SolidBrush(e.SubItem.ForeColor), e.Bounds, GLOB_sf_centrato)
+                Using BrushTipo As New SolidBrush(e.SubItem.ForeColor)
+                    e.Graphics.DrawString(e.SubItem.Text, font9Bold, BrushTipo, e.Bounds, GLOB_sf_centrato)
+                End Using
 
                 If GLOB_ISTEMASCURO Then
                     e.Graphics.DrawRectangle(temaSelezionato.pennaGriglia, e.Bounds)
@@ -218,12 +222,14 @@ Partial Public Class frmSegnaliLista
                 Dim BrushTitolo As Brush = New SolidBrush(e.SubItem.ForeColor)
                 If e.Item.Selected And sender.Focused Then
                     e.Graphics.FillRectangle(BRUSHSYSTEMHIGHLIGHT, e.Bounds)
+                    BrushTitolo.Dispose()
                     BrushTitolo = Brushes.White
                 Else
                     e.DrawBackground()
                 End If
 
                 e.Graphics.DrawString(e.SubItem.Text, font9Bold, BrushTitolo, e.Bounds, GLOB_sf_centrosx)
+                If BrushTitolo IsNot Brushes.White Then BrushTitolo.Dispose()
 
                 If GLOB_ISTEMASCURO Then
                     e.Graphics.DrawRectangle(temaSelezionato.pennaGriglia, e.Bounds)
