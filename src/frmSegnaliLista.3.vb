@@ -59,9 +59,10 @@ Partial Public Class frmSegnaliLista
             Dim filter_mkt As String = TSTB_FitroMarketId.Text.Trim
 
             Me.lvSegnali.BeginUpdate()
+            Dim n As Integer = 0
+            Try
             Me.lvSegnali.Items.Clear()
 
-            Dim n As Integer = 0
 
             ' An empty m_idsportfiltro matches every signal. Each filter below rejects by leaving
             ' the rest of the body unrun.
@@ -203,7 +204,12 @@ Partial Public Class frmSegnaliLista
                 End If
             Next
 
-            Me.lvSegnali.EndUpdate()
+            Catch exRiga As Exception
+                ' The rows built so far stay listed, and the counters below still run.
+                LogError(exRiga, System.Reflection.MethodBase.GetCurrentMethod)
+            Finally
+                Me.lvSegnali.EndUpdate()
+            End Try
 
             TSB_DeleteAll.Enabled = Me.lvSegnali.Items.Count > 0
 
