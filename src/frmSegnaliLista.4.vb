@@ -15,11 +15,13 @@ Partial Public Class frmSegnaliLista
 #Enable Warning IDE1006 ' Stili di denominazione
 
     Public Sub ricreaTabFonti()
+        Dim inAggiornamento As Boolean = False
         Try
             ' The flag stays set while rows are removed, added and checked below, and it is
-            ' cleared only after the rebuild finishes.
+            ' cleared when the rebuild ends, after an error too.
             m_bloccaagglista_check = True
             lvFonti.BeginUpdate()
+            inAggiornamento = True
             'svuoto lista fonti
             For Each litem As ListViewItem In lvFonti.Items.Cast(Of ListViewItem).ToList()
                 ' The fixed rows tagged "-1" (imported signals) and "-2" (created signals) are
@@ -98,14 +100,17 @@ Partial Public Class frmSegnaliLista
             End If
 
 
+            inAggiornamento = False
             lvFonti.EndUpdate()
             If GLOB_ISTEMASCURO = True Then
                 forzaRidisegnoOltreHeader(lvFonti)
             End If
             m_bloccaagglista_check = False
         Catch ex As Exception
+            If inAggiornamento Then lvFonti.EndUpdate()
+            m_bloccaagglista_check = False
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters.Select(Function(par) String.Format("{0} {1}", par.ParameterType, par.Name)).ToArray))
+            LogError(ex, metodo)
         End Try
     End Sub
 
