@@ -182,7 +182,8 @@ Partial Public Class frmSegnaliLista
                 Me.Cursor = System.Windows.Forms.Cursors.Default
             End If
         Catch ex As Exception
-
+            Me.Cursor = System.Windows.Forms.Cursors.Default
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 400, 250, True, "")
         End Try
     End Sub
 End Class
