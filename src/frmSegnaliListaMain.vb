@@ -24,7 +24,7 @@ Partial Public Class frmSegnaliLista
             If (OpenFileDialog1.ShowDialog = DialogResult.OK) Then
                 ' A file missing at this point ends the handler with no message.
                 If Not File.Exists(OpenFileDialog1.FileName) Then Exit Sub
-                Dim fs As New frmSegnaliFonteEdit
+                Using fs As New frmSegnaliFonteEdit
                 fs.Text = sender.tooltiptext
                 fs.lblNomeServizio.Visible = False
                 fs.txtNomeServizio.Visible = False
@@ -80,6 +80,7 @@ Partial Public Class frmSegnaliLista
                     Await GLOB_GestoreSegnali.ValidaListasegnali("")
                     AggiornaListaSegnali()
                 End If
+                End Using
             End If
         Catch ex As Exception
             ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.Warning, "", "", Nothing, 400, 250, True, "")
