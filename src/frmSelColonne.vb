@@ -2,6 +2,7 @@ Imports System.ComponentModel
 
 Public Class frmSelColonne
     Private Const NUMEROMAXFORMULE As Integer = 30
+    Private letturaCFGFallita As Boolean = False
     Public Sub New()
         InitializeComponent()
         BtnAnnulla.Image = My.Resources.RisorseBT._16_cancel
@@ -66,7 +67,7 @@ Public Class frmSelColonne
 
             If SelectedIndex < lvColonneVisualizzate.Items.Count Then
                 lvColonneVisualizzate.SelectedIndices.Add(SelectedIndex)
-            ElseIf SelectedIndex > 1 Then
+            ElseIf SelectedIndex > 0 Then
                 lvColonneVisualizzate.SelectedIndices.Add(SelectedIndex - 1)
             End If
 
@@ -280,7 +281,8 @@ Public Class frmSelColonne
             NuovaFormula.Close()
 
         Catch ex As Exception
-
+            LogError(ex, System.Reflection.MethodBase.GetCurrentMethod())
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
         End Try
     End Sub
 
@@ -455,14 +457,14 @@ Public Class frmSelColonne
 
     Public Sub LeggiListaConfigMonitor()
         Try
+            letturaCFGFallita = False
             Dim filedest As String = GLOBAL_cartellafilescomuni & "MonitorCFG.dat"
             If System.IO.File.Exists(filedest) Then
                 Dim bf1 As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
-                Dim fs1 As New System.IO.FileStream(filedest, System.IO.FileMode.Open, System.IO.FileAccess.Read)
-                fs1.Position = 0
-                listaCFGMonitor = bf1.Deserialize(fs1)
-                fs1.Close()
-                fs1.Dispose()
+                Using fs1 As New System.IO.FileStream(filedest, System.IO.FileMode.Open, System.IO.FileAccess.Read)
+                    fs1.Position = 0
+                    listaCFGMonitor = bf1.Deserialize(fs1)
+                End Using
             Else
                 listaCFGMonitor = New List(Of cl_Configurazione_Monitor)
             End If
@@ -470,6 +472,8 @@ Public Class frmSelColonne
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
             Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            letturaCFGFallita = True
+            MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
             listaCFGMonitor = New List(Of cl_Configurazione_Monitor)
         End Try
     End Sub
@@ -477,17 +481,23 @@ Public Class frmSelColonne
     Private Sub SalvaListaConfigMonitor()
         Try
 
+            ' An unreadable file is not replaced by an empty list.
+            If letturaCFGFallita AndAlso listaCFGMonitor.Count = 0 Then Exit Sub
             Dim filedest As String = GLOBAL_cartellafilescomuni & "MonitorCFG.dat"
 
             Dim bf1 As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
-            Dim fs1 As New System.IO.FileStream(filedest, System.IO.FileMode.Create, System.IO.FileAccess.Write)
-            bf1.Serialize(fs1, listaCFGMonitor)
-            fs1.Close()
-            fs1.Dispose()
+            Using ms As New System.IO.MemoryStream()
+                bf1.Serialize(ms, listaCFGMonitor)
+                Using fs1 As New System.IO.FileStream(filedest, System.IO.FileMode.Create, System.IO.FileAccess.Write)
+                    ms.WriteTo(fs1)
+                End Using
+            End Using
 
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
             Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, System.Reflection.MethodBase.GetCurrentMethod())
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
         End Try
     End Sub
 
