@@ -172,6 +172,7 @@ Partial Public Class frmSelettore
                     frm_wait.Refresh()
                     frm_wait.Show()
 
+                    Try
                     Dim step_id As Integer = 0
                     Dim rec_cnt As Integer = 0
                     For Each appmkt In objListaMercati
@@ -232,7 +233,9 @@ Partial Public Class frmSelettore
 
                     Next
 
-                    frm_wait.Close()
+                    Finally
+                        frm_wait.Close()
+                    End Try
 
                 End If
 
@@ -375,14 +378,16 @@ Partial Public Class frmSelettore
                 forzaRidisegnoOltreHeader(ListSelettore)
             End If
 
-            m_blocca_aggLista = False
-
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray))
+            LogError(ex, metodo)
+            ListSelettore.Items.Clear()
+            ListSelettore.EndUpdate()
+            TSSLMercatiSel.Text = ex.Message
         Finally
             ' The cursor is restored on both the success and the exception path.
             Me.Cursor = Cursors.Default
+            m_blocca_aggLista = False
         End Try
 
     End Sub
