@@ -89,12 +89,13 @@ Partial Public Class frmSelettore
                     ' A new list replaces the old one rather than clearing it, so the list already
                     ' passed to ListMarketCatalogue is not modified.
                     conta = 0
+                    contaMercati = 0
                     elencoCompetizioni = New List(Of String)
                 End If
             Next
         Catch ex As Exception
             Dim M As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod
-            Call String.Format("{0}.{1}({2})", M.ReflectedType.FullName, M.Name, String.Join(",", (From x In M.GetParameters Select $"{x.ParameterType} {x.Name}").ToArray))
+            LogError(ex, M)
         End Try
     End Sub
 
@@ -111,7 +112,8 @@ Partial Public Class frmSelettore
             ListSelettore.Invalidate()
         Catch ex As Exception
             Dim M As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod
-            Call String.Format("{0}.{1}({2})", M.ReflectedType.FullName, M.Name, String.Join(",", (From x In M.GetParameters Select $"{x.ParameterType} {x.Name}").ToArray))
+            LogError(ex, M)
+            MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
         End Try
     End Sub
 
@@ -127,7 +129,8 @@ Partial Public Class frmSelettore
             ListSelettore.Invalidate()
         Catch ex As Exception
             Dim M As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod
-            Call String.Format("{0}.{1}({2})", M.ReflectedType.FullName, M.Name, String.Join(",", (From x In M.GetParameters Select $"{x.ParameterType} {x.Name}").ToArray))
+            LogError(ex, M)
+            MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
         End Try
     End Sub
 
@@ -164,7 +167,8 @@ Partial Public Class frmSelettore
             End If
         Catch ex As Exception
             Dim M As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod
-            Call String.Format("{0}.{1}({2})", M.ReflectedType.FullName, M.Name, String.Join(",", (From x In M.GetParameters Select $"{x.ParameterType} {x.Name}").ToArray))
+            LogError(ex, M)
+            MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
         End Try
     End Sub
 End Class
