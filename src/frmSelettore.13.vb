@@ -50,8 +50,8 @@ Partial Public Class frmSelettore
             cmbOperativita.SelectedIndex = 0
 
             ' Only 0, 1 and 2 select an in-play option; any other value leaves the radio buttons
-            ' unchanged.
-            Dim inp = ValoreDecDaTXT(leggiChiaveINI(MKTSELCFGSEC, "InPlay", "0"))
+            ' unchanged. Without a saved choice both are shown.
+            Dim inp = ValoreDecDaTXT(leggiChiaveINI(MKTSELCFGSEC, "InPlay", "2"))
             If inp = 0 Then
                 rbInGiocoNo.Checked = True
             ElseIf inp = 1 Then
@@ -82,7 +82,6 @@ Partial Public Class frmSelettore
             ' NumericUpDown throws if the saved value is outside its Minimum and Maximum.
             NUP_Abbinate.Value = ValoreDecDaTXT(leggiChiaveINI(MKTSELCFGSEC, "MatchedMinimum", "0"))
 
-            rbInGiocoEntrambi.Checked = True
             chkLiveStream.Checked = False
             m_blocca_aggLista = False
 
@@ -92,6 +91,7 @@ Partial Public Class frmSelettore
             RequestAggiornaListaSelettore(DefaultAggiornaDelayMs)
             QuestoFiltroMercati = New clFiltroMercati
         Catch ex As Exception
+            m_blocca_aggLista = False
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
             Dim info As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
         End Try
