@@ -276,6 +276,7 @@ Partial Public Class frmSelettore
                     End If
                 End If
                 f.Close()
+                f.Dispose()
                 ReTopMostAll(Me)
             End If
 
