@@ -353,7 +353,9 @@ Partial Public Class frmSelettore
     Private Sub ToolStripSeparator1_Paint(sender As Object, e As PaintEventArgs) Handles ToolStripSeparator2.Paint, ToolStripSeparator3.Paint, ToolStripSeparator5.Paint, ToolStripSeparator4.Paint, ToolStripSeparator7.Paint
         If GLOB_ISTEMASCURO = True Then
             ' The clip area is filled with the separator's own BackColor before the line is drawn.
-            e.Graphics.FillRectangle(New SolidBrush(sender.backcolor), e.ClipRectangle)
+            Using sfondo As New SolidBrush(sender.backcolor)
+                e.Graphics.FillRectangle(sfondo, e.ClipRectangle)
+            End Using
             ' The line is drawn at mid-width from y=4 to Height-8. CInt rounds halves to even, so
             ' Width 7 gives x=4 and Width 5 gives x=2.
             e.Graphics.DrawLine(temaSelezionato.menuItemSeparator, CInt(e.ClipRectangle.Width / 2), 4, CInt(e.ClipRectangle.Width / 2), e.ClipRectangle.Height - 8)
