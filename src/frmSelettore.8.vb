@@ -39,6 +39,8 @@ Partial Public Class frmSelettore
         Catch ex As Exception
             Dim currentMethod = System.Reflection.MethodInfo.GetCurrentMethod()
             Dim msg As String = $"{currentMethod.ReflectedType.FullName}.{currentMethod.Name}({String.Join(",", currentMethod.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())})"
+            LogError(ex, currentMethod)
+            MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
         End Try
     End Sub
 
@@ -52,6 +54,8 @@ Partial Public Class frmSelettore
         Catch ex As Exception
             Dim currentMethod = System.Reflection.MethodInfo.GetCurrentMethod()
             Dim msg As String = $"{currentMethod.ReflectedType.FullName}.{currentMethod.Name}({String.Join(",", currentMethod.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())})"
+            LogError(ex, currentMethod)
+            MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
         End Try
     End Sub
 
@@ -80,7 +84,7 @@ Partial Public Class frmSelettore
             Dim s As String = ""
 
             ' Stays raised while all three lists are rebuilt and their saved checks restored. It
-            ' is lowered only if every step completes.
+            ' is lowered when every step completes, or when a step fails.
             m_blocca_aggLista = True
 
             ' nazioni
@@ -151,12 +155,18 @@ Partial Public Class frmSelettore
         Catch ex As Exception
             Dim currentMethod = System.Reflection.MethodInfo.GetCurrentMethod()
             Dim msg As String = $"{currentMethod.ReflectedType.FullName}.{currentMethod.Name}({String.Join(",", currentMethod.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())})"
+            Me.m_blocca_listanaz_ItemChecked = False
+            Me.m_blocca_listacomp_ItemChecked = False
+            Me.m_blocca_listatipimkt_ItemChecked = False
+            m_blocca_aggLista = False
+            LogError(ex, currentMethod)
         End Try
 
     End Sub
 
     Private Async Function CreaListatipimercati(mantieniselezioniprec As Boolean) As Task
 
+        Dim inAggiornamento As Boolean = False
         Try
 
             ' Read before the list is cleared. After that, the earlier selection could no longer
@@ -170,6 +180,7 @@ Partial Public Class frmSelettore
             ' If nothing is returned, the current list is kept as it is.
             If Not ltypes Is Nothing Then
                 listTipiMercato.BeginUpdate()
+                inAggiornamento = True
                 listTipiMercato.Items.Clear()
                 m_blocca_listatipimkt_ItemChecked = True
                 If Not ltypes.result Is Nothing Then
@@ -189,6 +200,7 @@ Partial Public Class frmSelettore
                 End If
                 m_blocca_listatipimkt_ItemChecked = False
                 listTipiMercato.EndUpdate()
+                inAggiornamento = False
             End If
 
             TitoloTipiMkt(0)
@@ -196,11 +208,17 @@ Partial Public Class frmSelettore
         Catch ex As Exception
             Dim currentMethod = System.Reflection.MethodInfo.GetCurrentMethod()
             Dim msg As String = $"{currentMethod.ReflectedType.FullName}.{currentMethod.Name}({String.Join(",", currentMethod.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())})"
+            If inAggiornamento Then
+                m_blocca_listatipimkt_ItemChecked = False
+                listTipiMercato.EndUpdate()
+            End If
+            LogError(ex, currentMethod)
         End Try
     End Function
 
     Private Async Function CreaListaVenues(mantieniselezioniprec As Boolean) As Task
 
+        Dim inAggiornamento As Boolean = False
         Try
 
             Dim snaz = GetStringaVirgoletteFromList(GetListaNazioniSelezionate())
@@ -211,6 +229,7 @@ Partial Public Class frmSelettore
             If Not lvenue Is Nothing Then
 
                 listCompetizioni.BeginUpdate()
+                inAggiornamento = True
 
                 Me.listCompetizioni.Items.Clear()
 
@@ -221,12 +240,15 @@ Partial Public Class frmSelettore
                 End If
 
                 listCompetizioni.EndUpdate()
+                inAggiornamento = False
 
             End If
 
         Catch ex As Exception
             Dim currentMethod = System.Reflection.MethodInfo.GetCurrentMethod()
             Dim msg As String = $"{currentMethod.ReflectedType.FullName}.{currentMethod.Name}({String.Join(",", currentMethod.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())})"
+            If inAggiornamento Then listCompetizioni.EndUpdate()
+            LogError(ex, currentMethod)
         End Try
     End Function
 
