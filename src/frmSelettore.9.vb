@@ -40,7 +40,7 @@ Partial Public Class frmSelettore
 
         Catch ex As Exception
             Dim method As Reflection.MethodBase = Reflection.MethodInfo.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", method.ReflectedType.FullName, method.Name, String.Join(",", method.GetParameters().Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray()))
+            LogError(ex, method)
         End Try
     End Function
     Private Async Function CreaListaNazioni() As Task
@@ -53,6 +53,7 @@ Partial Public Class frmSelettore
 
                 With listaNazioni
                     .BeginUpdate()
+                    Try
                     .Items.Clear()
                     ' The flag stays True only while items are added and is reset before sorting.
                     m_blocca_listanaz_ItemChecked = True
@@ -82,8 +83,10 @@ Partial Public Class frmSelettore
                     .Sort()
                     .ListViewItemSorter = Nothing
 
-
+                    Finally
+                    m_blocca_listanaz_ItemChecked = False
                     .EndUpdate()
+                    End Try
                 End With
 
 
@@ -93,7 +96,7 @@ Partial Public Class frmSelettore
 
         Catch ex As Exception
             Dim method As Reflection.MethodBase = Reflection.MethodInfo.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", method.ReflectedType.FullName, method.Name, String.Join(",", method.GetParameters().Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray()))
+            LogError(ex, method)
         End Try
 
     End Function
@@ -125,7 +128,8 @@ Partial Public Class frmSelettore
 
         Catch ex As Exception
             Dim method As Reflection.MethodBase = Reflection.MethodInfo.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", method.ReflectedType.FullName, method.Name, String.Join(",", method.GetParameters().Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray()))
+            LogError(ex, method)
+            MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
 
         End Try
 
@@ -152,7 +156,8 @@ Partial Public Class frmSelettore
 
         Catch ex As Exception
             Dim method As Reflection.MethodBase = Reflection.MethodInfo.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", method.ReflectedType.FullName, method.Name, String.Join(",", method.GetParameters().Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray()))
+            LogError(ex, method)
+            MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
 
         End Try
 
