@@ -383,7 +383,9 @@ Public Class frmTT
             ElseIf e.ColumnIndex = 5 Or e.ColumnIndex = 7 Or e.ColumnIndex = 9 Or e.ColumnIndex = 10 Then
                 e.DrawBackground()
                 e.DrawFocusRectangle(e.Bounds)
-                e.Graphics.DrawString(e.SubItem.Text, New Font(e.SubItem.Font, FontStyle.Bold), getBrushFromDecimal(ValoreDecDaTXT(e.SubItem.Text.Replace(" %", "")), False), e.Bounds, GLOB_sf_centrodx)
+                Using fnt As New Font(e.SubItem.Font, FontStyle.Bold)
+                    e.Graphics.DrawString(e.SubItem.Text, fnt, getBrushFromDecimal(ValoreDecDaTXT(e.SubItem.Text.Replace(" %", "")), False), e.Bounds, GLOB_sf_centrodx)
+                End Using
                 ' gestione temi scuro/chiaro
                 If GLOB_ISTEMASCURO Then
                     e.Graphics.DrawRectangle(temaSelezionato.pennaGriglia, e.Bounds)
@@ -499,7 +501,7 @@ Public Class frmTT
         OpenFileDialog1.FileName = ""
         OpenFileDialog1.Filter = My.Resources.RisorseBT.File_Tabella_Trader
         OpenFileDialog1.DefaultExt = "tat"
-        If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+        If (m_salvato OrElse ShowBT_MSGBOX(Me, My.Resources.RisorseBT.TT_Non_Salvata, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.question, My.Resources.RisorseBT.NO, My.Resources.RisorseBT.SI, Nothing, 400, 200, False, "") <> vbCancel) AndAlso OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Dim filename As String = OpenFileDialog1.FileName
             If filename.Length > 0 Then
                 If System.IO.File.Exists(filename) Then
@@ -547,16 +549,16 @@ Public Class frmTT
         Try
             Dim interf_formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
             ' Open the file that will contain the serialized data.
-            Dim fs As New System.IO.FileStream(nomefile, FileMode.Create, FileAccess.Write)
+            Using fs As New System.IO.FileStream(nomefile, FileMode.Create, FileAccess.Write)
 
             ' Serialize the object to the file
 
             interf_formatter.Serialize(fs, tt)
             ' Close the file.
-            fs.Close()
-            fs.Dispose()
+            End Using
             Return True
         Catch ex As Exception
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
             Return False
         End Try
     End Function
@@ -566,18 +568,19 @@ Public Class frmTT
             ' deserializza il file e lo carica in TabellaTrader
             Dim interf_formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
             ' Open the file containing the serialized data.
-            Dim fs As New FileStream(nomefile, FileMode.Open, FileAccess.Read)
+            Using fs As New FileStream(nomefile, FileMode.Open, FileAccess.Read)
             Dim tts As New clTT
             If File.Exists(nomefile) Then
                 ' It's a valid file name - read from the file
                 fs.Position = 0
                 ' Deserialization
                 tts = interf_formatter.Deserialize(fs)
-                fs.Close()
-                fs.Dispose()
                 Return tts
             End If
+            End Using
         Catch ex As Exception
+            LogError(ex, System.Reflection.MethodBase.GetCurrentMethod())
+            MessaggioErroreTemporizzato(ex.Message)
         End Try
         Return Nothing
     End Function
@@ -751,11 +754,11 @@ Public Class frmTT
                         If g.id = l.Tag Then m_TabellaTrader.giorniTT.Remove(g)
                     Next
                 Next
+                RicalcolaTabella()
+                ' modifica la variabile che indicea che le tabella non è stata salvata
+                m_salvato = False
+                TSB_Salva.Enabled = Not m_salvato
             End If
-            RicalcolaTabella()
-            ' modifica la variabile che indicea che le tabella non è stata salvata
-            m_salvato = False
-            TSB_Salva.Enabled = Not m_salvato
         End If
     End Sub
 
