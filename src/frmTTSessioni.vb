@@ -189,9 +189,8 @@ Public Class frmTTSessioni
         ToolStrip1.Renderer = New clBTRender
     End Sub
     Private Async Sub ImportaOdierneBF()
+        Dim frm As New frmLoading
         Try
-
-            Dim frm As New frmLoading
 
             frm.lblmessage.Text = My.Resources.RisorseBT.Loading_Dati_Scommesse
             frm.TopLevel = True
@@ -257,6 +256,8 @@ Public Class frmTTSessioni
 
 
         Catch ex As Exception
+            frm.Hide()
+            frm.Close()
             Dim errorMessage As String = String.Format("{0}.{1}({2})", System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.FullName, System.Reflection.MethodBase.GetCurrentMethod().Name, String.Join(",", System.Reflection.MethodBase.GetCurrentMethod().GetParameters().[Select](Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
         End Try
     End Sub
