@@ -30,6 +30,7 @@ Public Class frmTerminate
         Me.ToolStrip1.Renderer = New clBTRender()
     End Sub
     Private Sub frmTerminate_Closing(sender As Object, e As CancelEventArgs) Handles Me.Closing
+        scriviChiaveINI("TopMostForms", "LapsedEvents", IIf(Me.TSB_OnTop.Checked, "1", "0"))
         Me.Hide()
         e.Cancel = True
     End Sub
