@@ -189,7 +189,9 @@ Public Class frmTipster
         ' Only the first column is drawn by hand, centred; the other cells use default drawing.
         If e.ColumnIndex = 0 Then
             e.DrawBackground()
-            e.Graphics.DrawString(e.Item.Text, e.Item.Font, New SolidBrush(e.Item.ForeColor), e.Bounds, GLOB_sf_centrato)
+            Using pennello As New SolidBrush(e.Item.ForeColor)
+                e.Graphics.DrawString(e.Item.Text, e.Item.Font, pennello, e.Bounds, GLOB_sf_centrato)
+            End Using
             Exit Sub
         End If
         e.DrawDefault = True
