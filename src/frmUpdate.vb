@@ -32,13 +32,14 @@ Public Class frmUpdate
                     filenovita = StrReverse(filenovita)
                     path = GLOBAL_cartellafilescomuni & filenovita
                     If File.Exists(path) Then File.Delete(path)
-                    Dim wc As New WebClient()
+                    Using wc As New WebClient()
                     wc.DownloadFile(remoteUrl, path)
                     If IO.File.Exists(path) Then
                         txtnovita.LoadFile(path)
                         IO.File.Delete(path)
                         wc.Dispose()
                     End If
+                    End Using
                 End If
             End If
         Catch ex As Exception
@@ -67,6 +68,9 @@ Public Class frmUpdate
             wc.DownloadFileAsync(New Uri(URLBASE & percorsorelativo & "/" & nomefile), percorsolocalefileagg)
             wc.Dispose()
         Catch ex As Exception
+            LogError(ex, System.Reflection.MethodBase.GetCurrentMethod())
+            BtnAnnulla.Enabled = True
+            BtnOk.Enabled = True
         End Try
 
     End Sub
