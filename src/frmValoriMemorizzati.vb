@@ -237,10 +237,14 @@ Public Class frmValoriMemorizzati
             End If
             frm.Close()
             frm.Invalidate()
+            frm.Dispose()
             ReTopMostAll(Me)
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
             Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(p) String.Format("{0} {1}", p.ParameterType, p.Name)).ToArray()))
+            LogError(ex, metodo)
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Errore, BTMSGBoxIcon.errore, "", "", Nothing, 0, 0, True, "")
+            ReTopMostAll(Me)
         End Try
     End Sub
 
@@ -315,11 +319,15 @@ Public Class frmValoriMemorizzati
                 End If
                 frm.Close()
                 frm.Invalidate()
+                frm.Dispose()
             End If
             ReTopMostAll(Me)
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
             Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(p) String.Format("{0} {1}", p.ParameterType, p.Name)).ToArray()))
+            LogError(ex, metodo)
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Errore, BTMSGBoxIcon.errore, "", "", Nothing, 0, 0, True, "")
+            ReTopMostAll(Me)
         End Try
     End Sub
 
