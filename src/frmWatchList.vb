@@ -9,7 +9,7 @@ Public Class frmWatchList
         ' Chiamata richiesta da Progettazione Windows Form.
         InitializeComponent()
         m_RicevitoreRis = ricevitoreris
-        Me.Icon = System.Drawing.Icon.FromHandle(New Bitmap(My.Resources.RisorseBT._16_tabellone_mercati).GetHicon)
+        Me.Icon = IconaDaImmagine(My.Resources.RisorseBT._16_tabellone_mercati)
 
 
         TSCB_Tipo.Items.Add(My.Resources.RisorseBT.Pagina_griglia)
@@ -101,6 +101,7 @@ Public Class frmWatchList
         Try
             ' salva le opzioni di visualizzazione
             scriviChiaveINI("MarketsBoard", "BoardColumns", TSC_Colonne.SelectedIndex.ToString)
+            scriviChiaveINI("TopMostForms", "WatchList", CStr(IIf(TSB_OnTop.Checked, "1", "0")))
             Me.Hide()
             e.Cancel = True
         Catch ex As Exception
@@ -128,7 +129,7 @@ Public Class frmWatchList
 
 
         ' A missing key reads as "0", so the form is not topmost by default. The value is written
-        ' back in frmWatchList_Closed.
+        ' back in frmWatchList_Closing.
         TSB_OnTop.Checked = CBool(leggiChiaveINI("TopMostForms", "WatchList", "0"))
         Me.TopMost = TSB_OnTop.Checked
 
@@ -901,18 +902,24 @@ Public Class frmWatchList
     ''' <summary>
     ''' Works on the ids collected at the last rebuild or left after a removal. It cancels orders,
     ''' conditional bets and stop-loss trading on both sides over the full 1.01–1000 price range,
-    ''' with no confirmation. The Try wraps the whole loop, so an exception on one market skips the
-    ''' markets after it.
+    ''' with no confirmation. Each market has its own Try, so an exception on one market does not
+    ''' skip the markets after it.
     ''' </summary>
     Private Sub TSB_CancellaTutte_Click(sender As Object, e As EventArgs) Handles TSB_CancellaTutte.Click
         ' cancella tutti gli ordini, gli stoploss trading e le scommesse condizionali
         Try
             For Each idmkt As String In listaIDLadderTabellone
-                Dim mkt As clsBTMercato = getBTMercatobyID(idmkt)
-                ' Il primo parametro è il tipo di cancellazione che deve essere 0 (CANCELLA_TUTTI)
-                mkt.GestisciCancellaScommesse(GESTORE_CANCELLA_ORDINI.CANCELLA_TUTTI, STRTG_tipoLato.Entrambi, 1.01D, 1000, 0, "")
-                mkt.DeleteScommessaCond("", False, STRTG_tipoLato.Entrambi, -1, 1.01D, 1000, False, "")
-                mkt.DeleteStopLossTrading("", STRTG_tipoLato.Entrambi, -1, 1.01D, 1000, False)
+                Try
+                    Dim mkt As clsBTMercato = getBTMercatobyID(idmkt)
+                    If mkt Is Nothing Then Continue For
+                    ' Il primo parametro è il tipo di cancellazione che deve essere 0 (CANCELLA_TUTTI)
+                    mkt.GestisciCancellaScommesse(GESTORE_CANCELLA_ORDINI.CANCELLA_TUTTI, STRTG_tipoLato.Entrambi, 1.01D, 1000, 0, "")
+                    mkt.DeleteScommessaCond("", False, STRTG_tipoLato.Entrambi, -1, 1.01D, 1000, False, "")
+                    mkt.DeleteStopLossTrading("", STRTG_tipoLato.Entrambi, -1, 1.01D, 1000, False)
+                Catch exMkt As Exception
+                    LogError(exMkt, Reflection.MethodBase.GetCurrentMethod())
+                    MessaggioErroreTemporizzato(exMkt.Message, 300, 220, 10000, -1, -1, False)
+                End Try
             Next
 
         Catch ex As Exception
