@@ -19,10 +19,13 @@ Public Module modApplicatoreStrat
     ''' </summary>
     Public Sub DisegnaApplicatoreStrategie(ByRef mercato As clsBTMercato, ByRef g As Graphics, slotSottoMouse As Integer, idPredefSottoMouse As Integer, rettCella As Rectangle, iBTR_dadisegnare As Integer, disegnadescrizione As Boolean, iBTR_mouse As Integer, soloprimarigapuls As Boolean)
 
+        Dim mediofont As Font = Nothing
+        Dim smallfont As Font = Nothing
+
         Try
 
-            Dim mediofont As Font = New Font("Small", 7, FontStyle.Regular, GraphicsUnit.Point)
-            Dim smallfont As Font = New Font("Small", 8, FontStyle.Bold, GraphicsUnit.Point)
+            mediofont = New Font("Small", 7, FontStyle.Regular, GraphicsUnit.Point)
+            smallfont = New Font("Small", 8, FontStyle.Bold, GraphicsUnit.Point)
 
             ' One pixel is taken off the width and height, so the last column and row of the cell
             ' are not painted.
@@ -32,7 +35,7 @@ Public Module modApplicatoreStrat
 
             g.FillRectangle(temaSelezionato.brush_genericBG, r)
 
-            If (mercato.btMarketbook.status = MarketStatus.OPEN) Then
+            If (mercato.btMarketbook.status = MarketStatus.OPEN OrElse mercato.btMarketbook.status = MarketStatus.SUSPENDED) Then
 
                 Dim rOnOff As Rectangle = rettCella
                 rOnOff.Width = AS_LATOPULS
@@ -79,9 +82,13 @@ Public Module modApplicatoreStrat
 
                         If drawstep2 Then
                             If es.StatoStrategia Then
-                                g.FillRectangle(New SolidBrush(COLORESTRATPLAY), rOnOff)
+                                Using brushStato As New SolidBrush(COLORESTRATPLAY)
+                                    g.FillRectangle(brushStato, rOnOff)
+                                End Using
                             Else
-                                g.FillRectangle(New SolidBrush(COLORESTRATSTOP), rOnOff)
+                                Using brushStato As New SolidBrush(COLORESTRATSTOP)
+                                    g.FillRectangle(brushStato, rOnOff)
+                                End Using
                             End If
 
                             'icona strategia
@@ -91,7 +98,8 @@ Public Module modApplicatoreStrat
                             ' The first match wins, and with no match the generic strategy icon
                             ' stays.
                             For iicona As Integer = 1 To 5
-                                If GLOB_strategieImmediate(iicona).ToLower = es(False).FileName.ToLower Then
+                                If GLOB_strategieImmediate(iicona) IsNot Nothing AndAlso GLOB_strategieImmediate(iicona).ToLower = es(False).FileName.ToLower Then
+                                    bmpIcon.Dispose()
                                     Select Case iicona
                                         Case 1
                                             bmpIcon = My.Resources.RisorseBT._16_strat1
@@ -115,6 +123,7 @@ Public Module modApplicatoreStrat
                             rItem.Height = 16
 
                             g.DrawImage(bmpIcon, rItem)
+                            bmpIcon.Dispose()
 
                             ' The "S" badge sits over the icon's lower-right corner and marks a
                             ' strategy tied to a start selection.
@@ -134,6 +143,7 @@ Public Module modApplicatoreStrat
                             If slotSottoMouse = es.indiceEsecutore1to5 And iBTR_dadisegnare = iBTR_mouse Then
                                 Dim myPen As System.Drawing.Pen = New Pen(Brushes.Blue, 2)
                                 g.DrawRectangle(myPen, rOnOff)
+                                myPen.Dispose()
                             End If
 
                         End If
@@ -180,7 +190,7 @@ Public Module modApplicatoreStrat
                         ' isn't yet applied to this runner, or it isn't applied to the market at
                         ' all. Otherwise a grey empty box holds its place. A Nothing or empty
                         ' preset name fails both tests.
-                        If (GLOB_strategieImmediateStartSel(ip) AndAlso GLOB_strategieImmediate(ip)?.Length > 0 AndAlso Not enabledStrategiesMatchSelection.Contains(GLOB_strategieImmediate(ip))) Or (GLOB_strategieImmediate(ip) IsNot Nothing AndAlso GLOB_strategieImmediate(ip).Length > 0 AndAlso Not enabledStrategies.Contains(GLOB_strategieImmediate(ip).ToLower)) Then
+                        If (GLOB_strategieImmediateStartSel(ip) AndAlso GLOB_strategieImmediate(ip)?.Length > 0 AndAlso Not enabledStrategiesMatchSelection.Contains(GLOB_strategieImmediate(ip)?.ToLower)) Or (GLOB_strategieImmediate(ip) IsNot Nothing AndAlso GLOB_strategieImmediate(ip).Length > 0 AndAlso Not enabledStrategies.Contains(GLOB_strategieImmediate(ip).ToLower)) Then
 
                             Dim bmpPulsante As Bitmap = Nothing
 
@@ -236,6 +246,8 @@ Public Module modApplicatoreStrat
                                 End If
 
                             End If
+
+                            bmpPulsante?.Dispose()
 
                         Else
 
@@ -308,6 +320,9 @@ Public Module modApplicatoreStrat
             ' Any exception is caught here, so a drawing failure leaves the cell partly painted
             ' instead of leaving this method.
             Dim msg As String = String.Format("{0}.{1}({2})", System.Reflection.MethodBase.GetCurrentMethod().ReflectedType.FullName, System.Reflection.MethodBase.GetCurrentMethod().Name, String.Join(",", System.Reflection.MethodBase.GetCurrentMethod().GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+        Finally
+            mediofont?.Dispose()
+            smallfont?.Dispose()
         End Try
 
     End Sub
