@@ -565,14 +565,14 @@ Module modBetFairESA
 
                 End If
             Next
-            Dim dxMatched As Single = Math.Round(e.Snap.TradedVolume * RATEVERSUSGBP, 2)
+            Dim dxMatched As Decimal = Math.Round(e.Snap.TradedVolume * RATEVERSUSGBP, 2)
             ' The old total must be read before it is overwritten below. LastMatchTime moves only
             ' when the converted matched volume has grown, not on every update.
             If dxMatched > mercato.btMarketbook.totalMatched Then
                 mercato.btMarketbook.LastMatchTime = Now
             End If
             mercato.btMarketbook.totalMatched = dxMatched
-            mercato.btMarketbook.totalAvailable = Math.Round(imoneypool * RATEVERSUSGBP, 2)
+            mercato.btMarketbook.totalAvailable = Math.Round(imoneypool, 2)
             mercato.btMarketbook.betDelay = s.MarketDefinition.BetDelay
             mercato.btMarketbook.numberOfActiveRunners = s.MarketDefinition.NumberOfActiveRunners
             mercato.btMarketbook.bspReconciled = s.MarketDefinition.BspReconciled
