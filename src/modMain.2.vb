@@ -148,6 +148,7 @@ Partial Public Module modMain
             Next
 
             ' sostituisco le funzioni
+            espressione = espressione.Replace("ODDSHIFT (", "ODDSHIFT(")
             While espressione.Contains("ODDSHIFT(")
                 Dim parametri() As String = getParametriFormula("ODDSHIFT", espressione)
                 Dim quotaoriginale As Decimal = ValoreDecDaTXT(parametri(0))
@@ -183,7 +184,7 @@ Partial Public Module modMain
         ' On any error this returns Nothing, because the Catch sets no return value.
         Try
             ' isolo i parametri della formula
-            Dim parameter = espressione.Substring(InStr(espressione, nomefunzione & " (") + nomefunzione.Length + 1).Trim
+            Dim parameter = espressione.Substring(espressione.IndexOf("(", espressione.IndexOf(nomefunzione) + nomefunzione.Length) + 1).Trim
             ' InStr gives the 1-based position of the first ")", so subtracting 1 keeps only the
             ' text before it: "4.0, 3)" becomes "4.0, 3". An argument that contains parentheses is
             ' cut at the first ")".
@@ -268,8 +269,8 @@ Partial Public Module modMain
             If nomecompetizione.ToLower.Contains("uefa youth league") Then Return "YOUTH_LEAGUE"
             If nomecompetizione.ToLower.Contains("the atlantic cup") Then Return "ATLANTIC_CUP"
             ' These checks run before the language-specific ones, so they apply whatever the
-            ' language.
-            If nomecompetizione.ToLower.StartsWith("uefa - nations league") Or nomecompetizione.ToLower.StartsWith("uefa nations league") Then Return "UEFANATIONS"
+            ' language, except women's Nations League names handled by the language checks.
+            If (nomecompetizione.ToLower.StartsWith("uefa - nations league") Or nomecompetizione.ToLower.StartsWith("uefa nations league")) And Not (nomecompetizione.ToLower.StartsWith("uefa nations league") And ((BTOptions.Generale.language = "it" And nomecompetizione.ToLower.Contains("donne")) Or (BTOptions.Generale.language = "en" And nomecompetizione.ToLower.Contains("women")))) Then Return "UEFANATIONS"
             If nomecompetizione.ToLower.StartsWith("fifa series") Then Return "FIFA_SERIES"
             ' Languages other than it, en and es get an empty key.
             If BTOptions.Generale.language = "it" Then
@@ -418,8 +419,8 @@ Partial Public Module modMain
             If BTOptions.Generale.language = "it" Then
                 Return numero.ToString & "°"
             ElseIf BTOptions.Generale.language = "en" Then
-                ' Only exactly 1, 2 and 3 take "st", "nd" and "rd". Every other number takes "th".
-                Select Case numero
+                ' Numbers ending in 1, 2 and 3 take "st", "nd" and "rd", except 11 to 13. Every other number takes "th".
+                Select Case If(numero Mod 100 >= 11 And numero Mod 100 <= 13, 0, numero Mod 10)
                     Case 1
                         Return numero.ToString & "st"
                     Case 2
