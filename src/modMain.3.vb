@@ -55,6 +55,7 @@ Partial Public Module modMain 'inizializzazioni
                 Else
                     SR = File.CreateText(NomeFileLog)
                 End If
+                Try
 
                 ' Only CRLF starts a new line; a bare LF stays inside one line.
                 Dim sTmp() As String = Split(testo, vbCrLf)
@@ -75,8 +76,10 @@ Partial Public Module modMain 'inizializzazioni
                 Next
                 ' The file is opened and closed on every call, so no handle stays open between
                 ' writes.
-                SR.Close()
-                SR.Dispose()
+                Finally
+                    SR.Close()
+                    SR.Dispose()
+                End Try
             End If
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
@@ -399,6 +402,8 @@ Partial Public Module modMain 'inizializzazioni
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
             Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, metodo)
+            ShowBT_MSGBOX(GLOB_MAINFORM, ex.Message, My.Resources.RisorseBT.Errore, BTMSGBoxIcon.errore, "", "", Nothing, 0, 0, True, "")
         End Try
     End Sub
 #End Region
