@@ -208,6 +208,7 @@ Partial Public Module modMain
       ShowBT_MSGBOX = frm.risposta
       frm.Close()
       Call frm.Invalidate()
+      frm.Dispose()
 
       'Genera deselect
       If GLOB_MAINFORM IsNot Nothing Then GLOB_MAINFORM.Select()
