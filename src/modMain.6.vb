@@ -37,7 +37,10 @@ Partial Public Module modMain
                         e.Graphics.DrawString(e.Header.Text, e.Font, temaSelezionato.listviewTestoBrush, e.Bounds, GLOB_sf_centrosx)
 
                     Case HorizontalAlignment.Right
-                        e.Graphics.DrawString(e.Header.Text, e.Font, temaSelezionato.listviewTestoBrush, e.Bounds, GLOB_sf_centrato)
+                        Using sfDestra As New StringFormat(GLOB_sf_centrato)
+                            sfDestra.Alignment = StringAlignment.Far
+                            e.Graphics.DrawString(e.Header.Text, e.Font, temaSelezionato.listviewTestoBrush, e.Bounds, sfDestra)
+                        End Using
                 End Select
 
                 ' Only the rightmost displayed column, in the dark theme, paints the area beyond
@@ -83,11 +86,14 @@ Partial Public Module modMain
                     foregbrush = Brushes.Gray
                 End If
                 e.Graphics.FillRectangle(bkgbrush, e.Bounds)
+                Dim pennelliCreati As Boolean = sender.enabled AndAlso (e.State And DrawItemState.Selected) = 0
+                If pennelliCreati Then bkgbrush.Dispose()
 
                 ' Each item must expose a Description member; the call is late-bound, and an item
                 ' without it throws into the catch.
                 Dim strTesto As String = CType(sender, ComboBox).Items(e.Index).Description.ToString
                 e.Graphics.DrawString(strTesto, sender.Font, foregbrush, e.Bounds)
+                If pennelliCreati Then foregbrush.Dispose()
 
                 e.DrawFocusRectangle()
 
@@ -123,9 +129,12 @@ Partial Public Module modMain
                     foregbrush = Brushes.Gray
                 End If
                 e.Graphics.FillRectangle(bkgbrush, e.Bounds)
+                Dim pennelliCreati As Boolean = sender.enabled AndAlso (e.State And DrawItemState.Selected) = 0
+                If pennelliCreati Then bkgbrush.Dispose()
 
                 ' Unlike BT_COMBO_DrawItem2, this shows each item's ToString text.
                 e.Graphics.DrawString(sender.Items(e.Index).ToString, sender.Font, foregbrush, e.Bounds)
+                If pennelliCreati Then foregbrush.Dispose()
 
                 e.DrawFocusRectangle()
 
@@ -142,11 +151,11 @@ Partial Public Module modMain
             ' Separators are tried in this order, so a name holding both " - " and " v " is split
             ' on " - ".
             If nomeevento.Contains(" - ") Then
-                Return nomeevento.Split(" - ")
+                Return nomeevento.Split(New String() {" - "}, StringSplitOptions.None)
             ElseIf nomeevento.Contains(" v ") Then
-                Return nomeevento.Split(" v ")
+                Return nomeevento.Split(New String() {" v "}, StringSplitOptions.None)
             ElseIf nomeevento.Contains(" @ ") Then
-                Return nomeevento.Split(" @ ")
+                Return nomeevento.Split(New String() {" @ "}, StringSplitOptions.None)
             End If
             ' Nothing comes back when no separator is found, and also when nomeevento is Nothing,
             ' since Contains then throws into the catch.
