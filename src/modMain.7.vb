@@ -43,7 +43,7 @@ Partial Public Module modMain
                     End If
                 Next
             Else
-                Dim indicescelta As Integer
+                Dim indicescelta As Integer = 0
                 Select Case filtrosel.SEL_sceltaSelezione
                 Case FiltroSel_TipoSelezione.PosizioneBF
                     If filtrosel.SEL_invertipos Then
@@ -97,7 +97,7 @@ Partial Public Module modMain
                         indicesortito = filtrosel.SEL_valorepos
                     End If
                     ' If the position is beyond the ranked runners, no runner is chosen.
-                    If listaid.Count >= indicesortito Then
+                    If indicesortito > 0 AndAlso listaid.Count >= indicesortito Then
                         Dim id As String = listaid(indicesortito - 1)
                         'lo scelgo come posizione
                         For k = 1 To mc.runners.Count
@@ -134,7 +134,7 @@ Partial Public Module modMain
                     Else
                         indicesortito = filtrosel.SEL_valorepos
                     End If
-                    If listaid.Count >= indicesortito Then
+                    If indicesortito > 0 AndAlso listaid.Count >= indicesortito Then
                         Dim id As String = listaid(indicesortito - 1)
                         'lo scelgo come posizione
                         For k = 1 To mc.runners.Count
@@ -171,7 +171,7 @@ Partial Public Module modMain
                     Else
                         indicesortito = filtrosel.SEL_valorepos
                     End If
-                    If listaid.Count >= indicesortito Then
+                    If indicesortito > 0 AndAlso listaid.Count >= indicesortito Then
                         Dim id As String = listaid(indicesortito - 1)
                         'lo scelgo come posizione
                         For k = 1 To mc.runners.Count
@@ -208,7 +208,7 @@ Partial Public Module modMain
                     Else
                         indicesortito = filtrosel.SEL_valorepos
                     End If
-                    If listaid.Count >= indicesortito Then
+                    If indicesortito > 0 AndAlso listaid.Count >= indicesortito Then
                         Dim id As String = listaid(indicesortito - 1)
                         'lo scelgo come posizione
                         For k = 1 To mc.runners.Count
@@ -444,10 +444,11 @@ Partial Public Module modMain
             Else
                 penna = New Pen(Color.FromArgb(150, 150, 150), 2)
             End If
-            Dim rett As Rectangle = e.ClipRectangle
+            Dim rett As Rectangle = DirectCast(sender, Control).ClientRectangle
             rett.Inflate(-3, -3)
             e.Graphics.Clear(sender.BackColor)
             e.Graphics.DrawRectangle(penna, rett)
+            penna.Dispose()
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
             Dim outST = $"{metodo.ReflectedType.FullName}.{metodo.Name}({String.Join(",", metodo.GetParameters().[Select](Function(o) $"{o.ParameterType} {o.Name}").ToArray())})"
