@@ -26,7 +26,9 @@ Partial Public Module modMain
                     Using client As New System.Net.Http.HttpClient()
                         'lo scarica solo se ce in url
                         Using s = Await client.GetStreamAsync(imgBT.urlgagliardettoa)
-                            imageaway = Image.FromStream(s)
+                            Using img = Image.FromStream(s)
+                                imageaway = New Bitmap(img)
+                            End Using
                         End Using
                     End Using
                 Catch ex As Exception
@@ -40,7 +42,9 @@ Partial Public Module modMain
                     Using client As New System.Net.Http.HttpClient()
                         'lo scarica solo se ce in url
                         Using s = Await client.GetStreamAsync(imgBT.urlgagliardettoh)
-                            imagehome = Image.FromStream(s)
+                            Using img = Image.FromStream(s)
+                                imagehome = New Bitmap(img)
+                            End Using
                         End Using
                     End Using
                 Catch ex As Exception
