@@ -87,8 +87,9 @@ Partial Public Class frmMercato
                     Dim rx As New Rectangle With {.X = 6, .Y = 6, .Width = 10, .Height = 10}
                     g.FillRectangle(Brushes.LightCoral, rx)
                     g.DrawRectangle(Pens.DarkRed, rx)
-                    g.DrawString("S", font8bold, Brushes.White, rx, New StringFormat() _
-                                 With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center})
+                    Using sf As New StringFormat() With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center}
+                        g.DrawString("S", font8bold, Brushes.White, rx, sf)
+                    End Using
                     g.Dispose()
                 End If
 
@@ -122,6 +123,8 @@ Partial Public Class frmMercato
                                                           String.Join(",", .GetParameters.Select(
                                                           Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray))
             End With
+            LogError(ex, MethodBase.GetCurrentMethod())
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
         End Try
     End Sub
 
@@ -182,7 +185,7 @@ Partial Public Class frmMercato
             ' Draws a grey separator at the bottom edge of each even row from 2 to 16.
             Select Case e.ItemIndex
                 Case 2, 4, 6, 8, 10, 12, 14, 16
-                    e.Graphics.DrawLine(New Pen(Brushes.DarkGray, 1), e.Bounds.X, e.Bounds.Y + e.Bounds.Height,
+                    e.Graphics.DrawLine(Pens.DarkGray, e.Bounds.X, e.Bounds.Y + e.Bounds.Height,
                                         e.Bounds.X + e.Bounds.Width, e.Bounds.Y + e.Bounds.Height)
             End Select
 
@@ -389,9 +392,10 @@ Partial Public Class frmMercato
                 ' This exit also skips the time text below.
                 If xRect.Width = 0 Then Exit Sub
 
-                Dim lgb As New LinearGradientBrush(xRect, Color.YellowGreen, Color.LightGreen,
+                Using lgb As New LinearGradientBrush(xRect, Color.YellowGreen, Color.LightGreen,
                                                    LinearGradientMode.ForwardDiagonal)
-                e.Graphics.FillRectangle(lgb, xRect)
+                    e.Graphics.FillRectangle(lgb, xRect)
+                End Using
             End If
             ' The remaining time is drawn only while positive, as mm:ss.
             If m_btmercato.RACE_timeleft.TotalSeconds > 0 Then _
