@@ -137,7 +137,7 @@ Partial Public Module modMain
             If BTOptions.Generale.language = "it" Then
                 frmtip.lblScommessaSugg.Text = avv.advice.Replace("No predictions available", "Nessuno").Replace(" and -", " e < ").Replace(" and +", " e > ").Replace("or draw", "o Pareggio").Replace(" draw or ", " Pareggio o ")
             Else
-                frmtip.lblScommessaSugg.Text = avv.advice.Replace(" and -", " e < ").Replace(" and +", " e > ")
+                frmtip.lblScommessaSugg.Text = avv.advice.Replace(" and -", " and < ").Replace(" and +", " and > ")
             End If
 
             'under/over
