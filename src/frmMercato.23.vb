@@ -487,7 +487,7 @@ Partial Public Class frmMercato
                     With myfrmanimazione
                         .idevento = FRMMKT_ideventoRIS
                         .modoVideo = False
-                        .Icon = Icon.FromHandle(New Bitmap(TSB_Animazione.Image).GetHicon)
+                        .Icon = IconaDaImmagine(TSB_Animazione.Image)
                         ' For idSport "7" and "4339" the title is not set here.
                         If m_btmercato.idSport <> "7" And m_btmercato.idSport <> "4339" Then
                             .Text = m_btmercato.btMarketcatalogue.event.name & " | " & m_btmercato.btMarketcatalogue.competition?.name
