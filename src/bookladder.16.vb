@@ -123,6 +123,9 @@ Partial Public Class bookladder
             End If
 
 
+            ' A removed ladder must stop handling the market's and the results' events.
+            BL_BTmercato = Nothing
+            m_RicevitoreRis = Nothing
             myclientgrafico.Dispose() 'clients per chartt e RT
             DisposeGraphicsResources()
         Catch ex As Exception
