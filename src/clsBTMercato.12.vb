@@ -238,6 +238,7 @@ Partial Public Class clsBTMercato
             End If
             Return ritorno
         Catch e1 As Exception
+            LogError(e1, System.Reflection.MethodBase.GetCurrentMethod())
         End Try
     End Function
     Public Function DoCashoutTotaleSilent(ByVal idMercatoEsecStrategia As String, ByRef ese As clsEsecutoreStrat,
@@ -344,6 +345,7 @@ Partial Public Class clsBTMercato
                 Return ""
             End If
         Catch e1 As Exception
+            LogError(e1, System.Reflection.MethodBase.GetCurrentMethod())
             Return ""
         End Try
     End Function

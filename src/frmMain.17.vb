@@ -365,7 +365,7 @@ Partial Public Class frmMain
             GLOB_frmwatchlist.BringToFront()
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray))
+            LogError(ex, metodo)
         End Try
     End Sub
 

@@ -76,7 +76,7 @@ Module modBetFairESA
             GLOB_PrenotaSottoscrizioneESA = False
         Catch ex As Exception
             Dim MName As System.Reflection.MethodBase = System.Reflection.MethodInfo.GetCurrentMethod()
-            String.Format("{0}.{1}({2})", MName.ReflectedType.FullName, MName.Name, String.Join(",", MName.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, MName)
         End Try
     End Sub
     Public Function ESA_Login(ByVal appkey As String, ByVal username As String, ByVal password As String, ByRef errormsg As String, Optional ByVal tokensessione As String = "") As Boolean
