@@ -128,6 +128,7 @@ Partial Public Class frmMonitorMercati
         Try
             If lvmonitor.SelectedItems.Count <> 1 Then Exit Sub
             Dim bm As clsBTMercato = getBTMercatobyID(lvmonitor.SelectedItems(0).SubItems(3).Tag)
+            If bm Is Nothing Then Exit Sub
             bm.ScommessaMultipla(Me, True)
         Catch ex As Exception
             Dim mb As MethodBase = MethodBase.GetCurrentMethod()
@@ -223,6 +224,8 @@ Partial Public Class frmMonitorMercati
         Catch ex As Exception
             Dim mb As MethodBase = MethodBase.GetCurrentMethod()
             Call String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, mb)
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.info, "", "", Nothing, 300, 200, True, "")
         End Try
     End Sub
 
@@ -237,6 +240,8 @@ Partial Public Class frmMonitorMercati
         Catch ex As Exception
             Dim mb As MethodBase = MethodBase.GetCurrentMethod()
             Call String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, mb)
+            ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.info, "", "", Nothing, 300, 200, True, "")
         End Try
     End Sub
 End Class
