@@ -245,8 +245,8 @@ Partial Public Class frmEditAzione
         OpenFileDialog1.FileName = If(IO.File.Exists(testo), testo, "")
         OpenFileDialog1.Filter = My.Resources.RisorseBT.File_Audio_Filter
         If OpenFileDialog1.ShowDialog = DialogResult.OK Then
-            testo = Replace(OpenFileDialog1.FileName.ToLower, Application.StartupPath.ToLower, "[APPLICATION]\")
-            lblPercorsoSuono.Text = Replace(testo.ToLower, GLOBAL_cartellafilescomuni.ToLower, "[PROGRAMDATA]\")
+            testo = Replace(OpenFileDialog1.FileName, Application.StartupPath, "[APPLICATION]\", 1, -1, CompareMethod.Text)
+            lblPercorsoSuono.Text = Replace(testo, GLOBAL_cartellafilescomuni, "[PROGRAMDATA]\", 1, -1, CompareMethod.Text)
         End If
     End Sub
 
