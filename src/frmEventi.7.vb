@@ -18,7 +18,7 @@ Partial Public Class frmEventi
 			If GLOB_ISTEMASCURO Then forzaRidisegnoOltreHeader(GLOB_frmpreferiti.ListPreferiti)
 		Catch ex As Exception
 			Dim metodo = Reflection.MethodInfo.GetCurrentMethod
-			Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+			LogError(ex, metodo)
 		End Try
 	End Sub
 

@@ -248,7 +248,7 @@ Partial Public Class frmMain
             GLOB_MKTProcessor.BringToFront()
         Catch ex As Exception
             Dim metodo As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray))
+            LogError(ex, metodo)
         End Try
     End Sub
 

@@ -160,7 +160,7 @@ Partial Public Class frmSelettore
 
         Catch ex As Exception
             Dim mb As MethodBase = MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, mb)
         End Try
 
     End Sub
