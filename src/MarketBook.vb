@@ -33,12 +33,8 @@ Public Class MarketBook
     ''' </summary>
     <JsonProperty(PropertyName:="lastMatchTime")>
     Public Property LastMatchTime As Date?
-    ''' <summary>
-    ''' Single keeps about seven significant digits, so large matched totals are rounded;
-    ''' Runner.totalMatched is Double.
-    ''' </summary>
     <JsonProperty(PropertyName:="totalMatched")>
-    Public Property totalMatched As Single
+    Public Property totalMatched As Double
     <JsonProperty(PropertyName:="totalAvailable")>
     Public Property totalAvailable As Single
     <JsonProperty(PropertyName:="crossMatching")>

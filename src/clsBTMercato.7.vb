@@ -489,6 +489,7 @@ Partial Public Class clsBTMercato
       Next indiceRunner
 
       ' ODDSHITF
+      espressione = espressione.Replace("ODDSHIFT (", "ODDSHIFT(")
       While espressione.Contains("ODDSHIFT(")
         ' ODDSHIFT runs after every runner variable has been filled in, so both arguments must
         ' already be literal numbers. CDec and CInt throw on a leftover token, and the whole call
