@@ -99,4 +99,27 @@ Public Class Lavoro05Eventi
         Assert.Equal({"1.200000002"}, AmbienteProva.SuUI(Function() sel.ListSelettore.Items.Cast(Of ListViewItem).Select(Function(i) CStr(i.Tag)).ToArray()))
     End Sub
 
+    <Fact>
+    Public Sub AzzeraFiltriDelSelettore_RipristinaInGiocoSalvato()
+        amb.Accedi()
+        Dim f = AmbienteProva.FormPrincipale()
+        Dim sel As frmSelettore = AmbienteProva.SuUI(Function()
+                                                         Chiama(f, "TSBFiltroMercati_Click", Nothing, EventArgs.Empty)
+                                                         Return GLOB_frmselettore
+                                                     End Function)
+        Assert.True(AmbienteProva.Attendi(Function() Not CBool(Campo(sel, "m_blocca_aggLista"))))
+        ' "non in gioco" salvato come scelta dell'utente (saveSel scrive InPlay=0)
+        AmbienteProva.ScriviINI("MarketSelector", "InPlay", "0")
+        Try
+            Dim prima = AmbienteProva.SuUI(Function() Campo(sel, "QuestoFiltroMercati"))
+            AmbienteProva.SuUI(Sub() Chiama(sel, "TSB_ResetFilters_Click", Nothing, EventArgs.Empty))
+            ' il filtro vuoto è l'ultimo passo dell'azzeramento
+            Assert.True(AmbienteProva.Attendi(Function() Campo(sel, "QuestoFiltroMercati") IsNot prima))
+            Assert.True(AmbienteProva.SuUI(Function() sel.rbInGiocoNo.Checked))
+        Finally
+            AmbienteProva.ScriviINI("MarketSelector", "InPlay", "2")
+            AmbienteProva.SuUI(Sub() sel.rbInGiocoEntrambi.Checked = True)
+        End Try
+    End Sub
+
 End Class

@@ -44,6 +44,24 @@ Public Class Lavoro06Mercato
         Assert.True(l.Item2 >= l.Item1 AndAlso l.Item3 >= l.Item1, l.ToString())
     End Sub
 
+    <Fact>
+    Public Sub StaccataLaFinestraRestaDovEra()
+        amb.Mercato("1", "33000001", "1.200000002")
+        Dim pos = AmbienteProva.SuUI(Function()
+                                         Dim f = Application.OpenForms.OfType(Of frmMercato).First(Function(x) x.FRMMKT_idMercato = "1.200000002")
+                                         f.WindowState = FormWindowState.Normal
+                                         f.Location = New Drawing.Point(60, 40)
+                                         ' il pulsante sposta la finestra di 10 px in alto a sinistra
+                                         Dim atteso = f.Parent.PointToScreen(New Drawing.Point(50, 30))
+                                         f.BtnWindowDetach.PerformClick()
+                                         Dim esito = (atteso, f.Location, f.TopLevel)
+                                         f.Close()
+                                         Return esito
+                                     End Function)
+        Assert.True(pos.Item3)
+        Assert.Equal(pos.Item1, pos.Item2)
+    End Sub
+
 End Class
 
 Public Class Lavoro06Scala

@@ -3,7 +3,8 @@
 ' si annulla dalla sua riga della scala; una bancata a quota disponibile si abbina subito. Una
 ' scommessa condizionata già raggiunta dal libro parte una volta sola e lascia la lista del mercato;
 ' una condizionata inseguita segue la quota che si allontana e parte quando torna. Col trading subito
-' la bancata e la sua contropuntata, in una sola chiamata, si confermano ciascuna col suo bet id.
+' la bancata e la sua contropuntata, in una sola chiamata, si confermano ciascuna col suo bet id. Nel
+' dialogo d'ordine una banca-punta senza puntata sulla prima gamba non si può inviare.
 Imports SyriRen
 
 <Collection("Betfair")>
@@ -50,6 +51,32 @@ Public Class Lavoro07Scommesse
                             righe.All(Function(r) AmbienteProva.Ordini(m, 2).Any(Function(o) o.betId = r.BetIdBF))), "bet id delle righe: " & String.Join(" / ", righe.Select(Function(r) r.BetIdBF)))
         Finally
             t.TRADING_ATTIVO = prima.Item1 : t.TRADING_SUBITO = prima.Item2 : t.TRADING_TICKS = prima.Item3
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub BancaPuntaSenzaPrimaPuntataNonSiInvia()
+        Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
+        ' dialogo d'ordine: Inter banca 0 € a 2,2, poi punta 2 € a 2,3
+        Dim f As frmScommessaSingola = AmbienteProva.SuUI(Function()
+                                                              Dim d As New frmScommessaSingola With {.caricamento = True}
+                                                              d.setModoOrdine(m, 1, False)
+                                                              d.RBBancaPunta.Checked = True
+                                                              d.UDQuota1.SelectedItem = (2.2D).ToString("#.##", BTNUMBERFORMAT)
+                                                              d.UDQuota2.SelectedItem = (2.3D).ToString("#.##", BTNUMBERFORMAT)
+                                                              d.UDStake2.Value = 2D
+                                                              d.aggiornaFinestra()
+                                                              Return d
+                                                          End Function)
+        Try
+            ' il pulsante d'invio segue il libro del mercato, come a ogni suo aggiornamento
+            AmbienteProva.SuUI(Sub() Chiama(f, "mybtmkt_ElaboratoBook", m))
+            Assert.False(AmbienteProva.SuUI(Function() f.BtnInvia.Enabled))
+        Finally
+            AmbienteProva.SuUI(Sub()
+                                   Chiama(f, "BtnAnnulla_Click", Nothing, EventArgs.Empty)
+                                   f.Dispose()
+                               End Sub)
         End Try
     End Sub
 

@@ -30,6 +30,17 @@ Public Class Lavoro11Ordini
             Dim riga As ListViewItem = AmbienteProva.SuUI(Function() f.listAttuali.Items.Cast(Of ListViewItem).First(Function(i) CStr(i.Tag) = betId))
             Assert.Equal(SyriRen.My.Resources.RisorseBT.OrderStatus_EXECUTABLE, AmbienteProva.SuUI(Function() riga.SubItems(11).Text))
 
+            ' con il solo tennis selezionato la puntata sul calcio, col nome dell'evento letto dal catalogo, esce dalla lista e il conteggio la segue
+            Assert.True(AmbienteProva.Attendi(Function() riga.SubItems(4).Text <> ""))
+            Dim tennis As ToolStripButton = AmbienteProva.SuUI(Function() f.ToolStrip1.Items.OfType(Of ToolStripButton).First(Function(b) b.Name.StartsWith("SPORT") AndAlso CStr(b.Tag) = "2"))
+            AmbienteProva.SuUI(Sub()
+                                   tennis.Checked = True
+                                   f.LeggiScommesseAperte()
+                               End Sub)
+            Assert.True(AmbienteProva.Attendi(Function() Not f.listAttuali.Items.Cast(Of ListViewItem).Any(Function(i) CStr(i.Tag) = betId)))
+            Assert.Equal(String.Format(SyriRen.My.Resources.RisorseBT.Scommesse_Elencate, AmbienteProva.SuUI(Function() f.listAttuali.Items.Count)), AmbienteProva.SuUI(Function() f.lbltotscommaperte.Text))
+            AmbienteProva.SuUI(Sub() tennis.Checked = False)
+
             Assert.True(AmbienteProva.SuUIAttendi(Function() CancellaTutte()) >= 1)
             AmbienteProva.SuUI(Sub() f.LeggiScommesseAperte())
             Assert.True(AmbienteProva.Attendi(Function() Not f.listAttuali.Items.Cast(Of ListViewItem).Any(Function(i) CStr(i.Tag) = betId)))

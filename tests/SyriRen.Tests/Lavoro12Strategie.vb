@@ -42,6 +42,9 @@ Public Class Lavoro12Strategie
         CType(formula.ParametriCond, clPC_Formula).formula = "M.[Squadra] = 'Inter'"
         Assert.True(Verifica(ese, formula), sintesi)
         AmbienteProva.SuUI(Sub() m.deleteStoredValue("Squadra", 0))
+        ' ODDSHIFT dopo un altro termine: 2 spostata di un tick vale 2,02
+        CType(formula.ParametriCond, clPC_Formula).formula = "M.N > ODDSHIFT(2, 1)"
+        Assert.True(Verifica(ese, formula), sintesi)
 
         Dim nsel As New clCondizione With {.tipo = STRTG_tipoCondizione.NumeroSelezioniMercato,
             .ParametriCond = New clPC_RiferimentoValore With {.operatore = STRTG_tipoOperatoreConfronto.Uguale, .RiferimentoInt = 3}}

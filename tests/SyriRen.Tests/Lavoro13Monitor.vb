@@ -2,7 +2,8 @@
 ' viene caricato dal sostituto di Betfair e compare una volta sola nell'elenco del monitor; il
 ' limite di mercati monitorati ferma le aggiunte; più mercati in una chiamata entrano tutti e la
 ' finestra di caricamento si chiude; le colonne scelte in frmSelColonne compaiono nel monitor;
-' "Add tutte" vi porta fra le visualizzate tutte le colonne disponibili.
+' "Add tutte" vi porta fra le visualizzate tutte le colonne disponibili; un file delle configurazioni
+' di colonne illeggibile non è riscritto chiudendo la scelta.
 Imports System.Threading
 Imports SyriRen
 
@@ -89,19 +90,55 @@ Public Class Lavoro13Monitor
                                                             Chiama(fm, "ToolStripButton1_Click_1", Nothing, EventArgs.Empty)
                                                             Return CType(Campo(fm, "myfrmDettagli"), frmGenericList)
                                                         End Function)
+        PrimoPianoSalvatoAllaChiusura(dett, dett.TSB_OnTop, "BtnOnTop_Click", "MarketDetail")
+    End Sub
+
+    <Fact>
+    Public Sub WatchList_InPrimoPianoSalvatoAllaChiusura()
+        amb.Accedi()
+        Dim f = Principale()
+        AmbienteProva.ScriviINI("TopMostForms", "WatchList", "0")
+        ' aperta dal menu
+        Dim wl As frmWatchList = AmbienteProva.SuUI(Function()
+                                                        f.InvocaFormWatchList()
+                                                        Return GLOB_frmwatchlist
+                                                    End Function)
+        Assert.NotNull(wl)
+        PrimoPianoSalvatoAllaChiusura(wl, wl.TSB_OnTop, "TSB_OnTop_Click", "WatchList")
+    End Sub
+
+    ''' <summary>"In primo piano" premuto sulla finestra, poi chiusa (la chiusura la nasconde soltanto): la scelta resta nell'INI.</summary>
+    Private Shared Sub PrimoPianoSalvatoAllaChiusura(finestra As Form, pulsante As ToolStripButton, gestore As String, chiave As String)
         Try
             AmbienteProva.SuUI(Sub()
-                                   Chiama(dett, "BtnOnTop_Click", Nothing, EventArgs.Empty)
-                                   dett.Close()
+                                   Chiama(finestra, gestore, Nothing, EventArgs.Empty)
+                                   finestra.Close()
                                End Sub)
-            Assert.Equal("1", AmbienteProva.SuUI(Function() leggiChiaveINI("TopMostForms", "MarketDetail", "0")))
+            Assert.Equal("1", AmbienteProva.SuUI(Function() leggiChiaveINI("TopMostForms", chiave, "0")))
         Finally
             AmbienteProva.SuUI(Sub()
-                                   dett.TSB_OnTop.Checked = False
-                                   dett.TopMost = False
-                                   dett.Hide()
+                                   pulsante.Checked = False
+                                   finestra.TopMost = False
+                                   finestra.Hide()
                                End Sub)
-            AmbienteProva.ScriviINI("TopMostForms", "MarketDetail", "0")
+            AmbienteProva.ScriviINI("TopMostForms", chiave, "0")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ConfigurazioniIlleggibili_NonSovrascritteAllaChiusura()
+        ' un MonitorCFG.dat troncato non si legge: aprire e annullare la scelta delle colonne non lo riscrive
+        Dim nomefile As String = FileProva("MonitorCFG.dat")
+        SerializzaSuFile(nomefile, New List(Of cl_Configurazione_Monitor) From {New cl_Configurazione_Monitor With {.nome = "mia"}})
+        Dim dati As Byte() = IO.File.ReadAllBytes(nomefile).Take(100).ToArray()
+        IO.File.WriteAllBytes(nomefile, dati)
+        Try
+            ApriSelColonne()
+            AmbienteProva.SuUI(Sub() Application.OpenForms.OfType(Of frmSelColonne).First(Function(x) x.Visible).BtnAnnulla.PerformClick())
+            Assert.True(AmbienteProva.Attendi(Function() Not Application.OpenForms.OfType(Of frmSelColonne).Any(Function(d) d.Visible)))
+            Assert.Equal(dati, IO.File.ReadAllBytes(nomefile))
+        Finally
+            IO.File.Delete(nomefile)
         End Try
     End Sub
 
@@ -155,6 +192,30 @@ Public Class Lavoro13Monitor
         Assert.Equal(0, conte(2))
         Assert.Equal(conte(1), conte(3))
         Assert.True(AmbienteProva.Attendi(Function() Not Application.OpenForms.OfType(Of frmSelColonne).Any(Function(d) d.Visible)))
+    End Sub
+
+    <Fact>
+    Public Sub LarghezzeSalvate_RipristinateAllaRiapertura()
+        amb.Accedi()
+        Principale()
+        ' due colonne con le larghezze salvate: ognuna riprende la sua, non quella del designer
+        Dim colonne As String = AmbienteProva.SuUI(Function() leggiChiaveINI("MonitorColumns", "Columns", ""))
+        Dim larghezze As String = AmbienteProva.SuUI(Function() leggiChiaveINI("MonitorColumns", "ColumnsWidth", ""))
+        AmbienteProva.ScriviINI("MonitorColumns", "Columns", "CHINGIOCO,CHSTATO")
+        AmbienteProva.ScriviINI("MonitorColumns", "ColumnsWidth", "77,88")
+        Try
+            Dim w As Integer() = AmbienteProva.SuUI(Function()
+                                                         Dim f As New frmMonitorMercati
+                                                         f.inizializzaForm(Nothing)
+                                                         Dim r = f.lvmonitor.Columns.Cast(Of ColumnHeader).Skip(4).Select(Function(c) c.Width).ToArray()
+                                                         f.Dispose()
+                                                         Return r
+                                                     End Function)
+            Assert.Equal({77, 88}, w)
+        Finally
+            AmbienteProva.ScriviINI("MonitorColumns", "Columns", colonne)
+            AmbienteProva.ScriviINI("MonitorColumns", "ColumnsWidth", larghezze)
+        End Try
     End Sub
 
 End Class
