@@ -146,11 +146,12 @@ Partial Public Class frmMonitorMercati
                         ' must skip the fill.
                         If rett.Width > 0 Then
                             'disego il rettangolo gradazione linear
-                            Dim lgb As New System.Drawing.Drawing2D.LinearGradientBrush(rett,
+                            Using lgb As New System.Drawing.Drawing2D.LinearGradientBrush(rett,
                                                                                        Color.YellowGreen,
                                                                                      Color.LightGreen,
                                                                                        System.Drawing.Drawing2D.LinearGradientMode.ForwardDiagonal)
-                            e.Graphics.FillRectangle(lgb, rett)
+                                e.Graphics.FillRectangle(lgb, rett)
+                            End Using
                         End If
                     End If
 
@@ -325,8 +326,10 @@ Partial Public Class frmMonitorMercati
             ColoraMercatiSlave()
 
         Catch ex As Exception
+            m_applicazionemassivaincorso = False
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod
             Dim firma As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray))
+            LogError(ex, metodo)
         End Try
     End Sub
 #End Region
