@@ -336,31 +336,28 @@ Partial Public Class frmMercato
         picSegnale.Image = My.Resources.RisorseBT._16_segnale
         picSegnale.BackColor = Color.Transparent
 
-        Dim impostaImmagini As Action = Sub()
-                     If GLOB_ISTEMASCURO Then
-                         BtnWindowClose.Image = InvertImageColors(My.Resources.RisorseBT._12_close)
-                         BtnWindowMax.Image = InvertImageColors(My.Resources.RisorseBT._12_maximize)
-                         BtnWindowMin.Image = InvertImageColors(My.Resources.RisorseBT._12_minimize)
-                         BtnWindowDetach.Image = InvertImageColors(My.Resources.RisorseBT._12_detach)
+        If GLOB_ISTEMASCURO Then
+            BtnWindowClose.Image = InvertImageColors(My.Resources.RisorseBT._12_close)
+            BtnWindowMax.Image = InvertImageColors(My.Resources.RisorseBT._12_maximize)
+            BtnWindowMin.Image = InvertImageColors(My.Resources.RisorseBT._12_minimize)
+            BtnWindowDetach.Image = InvertImageColors(My.Resources.RisorseBT._12_detach)
 
-                         TSB_HideBetsPanel.Image = InvertImageColors(My.Resources.RisorseBT._12_close)
-                         TSB_VM_DeleteSelected.Image = InvertImageColors(My.Resources.RisorseBT._16_cancel)
-                     Else
-                         BtnWindowClose.Image = My.Resources.RisorseBT._12_close
-                         BtnWindowMin.Image = My.Resources.RisorseBT._12_minimize
-                         BtnWindowMax.Image = My.Resources.RisorseBT._12_maximize
-                         BtnWindowDetach.Image = My.Resources.RisorseBT._12_detach
+            TSB_HideBetsPanel.Image = InvertImageColors(My.Resources.RisorseBT._12_close)
+            TSB_VM_DeleteSelected.Image = InvertImageColors(My.Resources.RisorseBT._16_cancel)
+        Else
+            BtnWindowClose.Image = My.Resources.RisorseBT._12_close
+            BtnWindowMin.Image = My.Resources.RisorseBT._12_minimize
+            BtnWindowMax.Image = My.Resources.RisorseBT._12_maximize
+            BtnWindowDetach.Image = My.Resources.RisorseBT._12_detach
 
-                         TSB_HideBetsPanel.Image = My.Resources.RisorseBT._12_close
-                         TSB_VM_DeleteSelected.Image = My.Resources.RisorseBT._16_cancel
-                     End If
-                     TSB_VM_DeleteAll.Image = My.Resources.RisorseBT._16_deleteall
-                     TSB_Info.Image = My.Resources.RisorseBT._16_info
-                     TSB_AddMonitorMercati.Image = My.Resources.RisorseBT._16_addmonitor
-                     TSB_SalvaLog.Image = My.Resources.RisorseBT._16_save
-                     BtnOpzioniGriglia.Image = My.Resources.RisorseBT._16_opzioni
-                 End Sub
-        impostaImmagini()
+            TSB_HideBetsPanel.Image = My.Resources.RisorseBT._12_close
+            TSB_VM_DeleteSelected.Image = My.Resources.RisorseBT._16_cancel
+        End If
+        TSB_VM_DeleteAll.Image = My.Resources.RisorseBT._16_deleteall
+        TSB_Info.Image = My.Resources.RisorseBT._16_info
+        TSB_AddMonitorMercati.Image = My.Resources.RisorseBT._16_addmonitor
+        TSB_SalvaLog.Image = My.Resources.RisorseBT._16_save
+        BtnOpzioniGriglia.Image = My.Resources.RisorseBT._16_opzioni
 
         TSB_Cancella_Tutte.Image = My.Resources.RisorseBT._16_deleteall
         CreaSegnaleTSMI.Image = My.Resources.RisorseBT._16_addsegnale

@@ -121,43 +121,40 @@ Partial Public Class frmOpzioni
             TabOpzioni.TabPages.Remove(Page_RaceTimes)
         End If
 
-        Dim impostaImmagini As Action = Sub()
-                     BtnCFGSave.Image = My.Resources.RisorseBT._16_save
-                     BtnCFGRename.Image = My.Resources.RisorseBT._16_rename
-                     If GLOB_ISTEMASCURO = True Then
-                         ' The image is inverted once and the same instance is shared by the other
-                         ' default buttons.
-                         BtnDefaultColors.Image = InvertImageColors(My.Resources.RisorseBT._16_restore_default)
-                         BtnSC_Default.Image = BtnDefaultColors.Image
-                         BtnDefaultRaceTimes.Image = BtnDefaultColors.Image
-                         BtnDefaultMkt.Image = BtnDefaultColors.Image
-                         BtnDefaultGen.Image = BtnDefaultColors.Image
-                         BtnDefaultLive.Image = BtnDefaultColors.Image
-                         BtnDefaultBF.Image = BtnDefaultColors.Image
-                         BtnDefaultGrid.Image = BtnDefaultColors.Image
-                         BtnDefaultTrading.Image = BtnDefaultColors.Image
-                         BtnDefaultCO.Image = BtnDefaultColors.Image
-                         BtnDefaultGrafici.Image = BtnDefaultColors.Image
-                         BtnDefaultLadder.Image = BtnDefaultColors.Image
-                         BtnCFGDelete.Image = InvertImageColors(My.Resources.RisorseBT._16_trash)
+        BtnCFGSave.Image = My.Resources.RisorseBT._16_save
+        BtnCFGRename.Image = My.Resources.RisorseBT._16_rename
+        If GLOB_ISTEMASCURO = True Then
+            ' The image is inverted once and the same instance is shared by the other
+            ' default buttons.
+            BtnDefaultColors.Image = InvertImageColors(My.Resources.RisorseBT._16_restore_default)
+            BtnSC_Default.Image = BtnDefaultColors.Image
+            BtnDefaultRaceTimes.Image = BtnDefaultColors.Image
+            BtnDefaultMkt.Image = BtnDefaultColors.Image
+            BtnDefaultGen.Image = BtnDefaultColors.Image
+            BtnDefaultLive.Image = BtnDefaultColors.Image
+            BtnDefaultBF.Image = BtnDefaultColors.Image
+            BtnDefaultGrid.Image = BtnDefaultColors.Image
+            BtnDefaultTrading.Image = BtnDefaultColors.Image
+            BtnDefaultCO.Image = BtnDefaultColors.Image
+            BtnDefaultGrafici.Image = BtnDefaultColors.Image
+            BtnDefaultLadder.Image = BtnDefaultColors.Image
+            BtnCFGDelete.Image = InvertImageColors(My.Resources.RisorseBT._16_trash)
 
-                     Else
-                         BtnDefaultColors.Image = My.Resources.RisorseBT._16_restore_default
-                         BtnSC_Default.Image = My.Resources.RisorseBT._16_restore_default
-                         BtnDefaultRaceTimes.Image = My.Resources.RisorseBT._16_restore_default
-                         BtnDefaultMkt.Image = My.Resources.RisorseBT._16_restore_default
-                         BtnDefaultGen.Image = My.Resources.RisorseBT._16_restore_default
-                         BtnDefaultLive.Image = My.Resources.RisorseBT._16_restore_default
-                         BtnDefaultBF.Image = My.Resources.RisorseBT._16_restore_default
-                         BtnDefaultGrid.Image = My.Resources.RisorseBT._16_restore_default
-                         BtnDefaultTrading.Image = My.Resources.RisorseBT._16_restore_default
-                         BtnDefaultCO.Image = My.Resources.RisorseBT._16_restore_default
-                         BtnDefaultGrafici.Image = My.Resources.RisorseBT._16_restore_default
-                         BtnDefaultLadder.Image = My.Resources.RisorseBT._16_restore_default
-                         BtnCFGDelete.Image = My.Resources.RisorseBT._16_trash
-                     End If
-                 End Sub
-        impostaImmagini()
+        Else
+            BtnDefaultColors.Image = My.Resources.RisorseBT._16_restore_default
+            BtnSC_Default.Image = My.Resources.RisorseBT._16_restore_default
+            BtnDefaultRaceTimes.Image = My.Resources.RisorseBT._16_restore_default
+            BtnDefaultMkt.Image = My.Resources.RisorseBT._16_restore_default
+            BtnDefaultGen.Image = My.Resources.RisorseBT._16_restore_default
+            BtnDefaultLive.Image = My.Resources.RisorseBT._16_restore_default
+            BtnDefaultBF.Image = My.Resources.RisorseBT._16_restore_default
+            BtnDefaultGrid.Image = My.Resources.RisorseBT._16_restore_default
+            BtnDefaultTrading.Image = My.Resources.RisorseBT._16_restore_default
+            BtnDefaultCO.Image = My.Resources.RisorseBT._16_restore_default
+            BtnDefaultGrafici.Image = My.Resources.RisorseBT._16_restore_default
+            BtnDefaultLadder.Image = My.Resources.RisorseBT._16_restore_default
+            BtnCFGDelete.Image = My.Resources.RisorseBT._16_trash
+        End If
 
         ' MODOXTRADER takes precedence, so in that mode the IT and ES branches below never run and
         ' they do not remove the race-times tab. If no branch matches, HelpNamespace keeps its
