@@ -15,19 +15,7 @@ Public Class Lavoro08Dutching
     <Fact>
     Public Sub StakeDelDutchingEPiazzamento()
         Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000002")
-        ' Come ApriFrmDutching del mercato: le righe nascono senza spunta, l'utente sceglie le
-        ' selezioni (menu Tutte) e la griglia prende le quote dal libro che arriva.
-        Dim f As frmDutching = AmbienteProva.SuUI(Function()
-                                                      Dim d As New frmDutching
-                                                      d.rbPunta.Checked = True
-                                                      d.SetDati(m, True)
-                                                      d.Show()
-                                                      d.cmbTipoDutching.SelectedIndex = 0
-                                                      d.UDStake1.Value = 10D
-                                                      d.TutteToolStripMenuItem.PerformClick()
-                                                      Return d
-                                                  End Function)
-        AmbienteProva.AggiornaLibro(m)
+        Dim f As frmDutching = ApriDutching(m, False, 0)
         Dim righe = AmbienteProva.SuUI(Function()
                                            Dim r = f.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(x) New With {
                                                    .iBTR = CInt(x.Tag),
@@ -53,17 +41,7 @@ Public Class Lavoro08Dutching
         Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
         ' Bancata di tutti e tre gli esiti (2,12, 3,95, 3,55: book 100,66 %) con profitto minimo di
         ' 10 €: stake positivi e su ogni esito almeno il profitto chiesto.
-        Dim f As frmDutching = AmbienteProva.SuUI(Function()
-                                                      Dim d As New frmDutching
-                                                      d.rbBanca.Checked = True
-                                                      d.SetDati(m, True)
-                                                      d.Show()
-                                                      d.cmbTipoDutching.SelectedIndex = 1
-                                                      d.UDStake2.Value = 10D
-                                                      d.TutteToolStripMenuItem.PerformClick()
-                                                      Return d
-                                                  End Function)
-        AmbienteProva.AggiornaLibro(m)
+        Dim f As frmDutching = ApriDutching(m, True, 1)
         Dim righe = AmbienteProva.SuUI(Function()
                                            Dim r = f.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(x) New With {
                                                    .stake = ValoreDecDaTXT(CStr(x.Cells(f.COLONNASTAKE).Value)),
@@ -75,5 +53,24 @@ Public Class Lavoro08Dutching
         Assert.All(righe, Sub(r) Assert.True(r.stake > 0D, r.ToString()))
         Assert.All(righe, Sub(r) Assert.InRange(r.pl, 9.95D, 10.1D))
     End Sub
+
+    ''' <summary>
+    ''' Come ApriFrmDutching del mercato: le righe nascono senza spunta, l'utente sceglie lato, tipo
+    ''' e stake di 10 € e le selezioni (menu Tutte); la griglia prende le quote dal libro che arriva.
+    ''' </summary>
+    Private Shared Function ApriDutching(m As clsBTMercato, banca As Boolean, tipo As Integer) As frmDutching
+        Dim f As frmDutching = AmbienteProva.SuUI(Function()
+                                                      Dim d As New frmDutching
+                                                      If banca Then d.rbBanca.Checked = True Else d.rbPunta.Checked = True
+                                                      d.SetDati(m, True)
+                                                      d.Show()
+                                                      d.cmbTipoDutching.SelectedIndex = tipo
+                                                      If banca Then d.UDStake2.Value = 10D Else d.UDStake1.Value = 10D
+                                                      d.TutteToolStripMenuItem.PerformClick()
+                                                      Return d
+                                                  End Function)
+        AmbienteProva.AggiornaLibro(m)
+        Return f
+    End Function
 
 End Class
