@@ -31,7 +31,7 @@ Public Class Lavoro11Ordini
             Assert.Equal(SyriRen.My.Resources.RisorseBT.OrderStatus_EXECUTABLE, AmbienteProva.SuUI(Function() riga.SubItems(11).Text))
 
             ' con il solo tennis selezionato la puntata sul calcio, col nome dell'evento letto dal catalogo, esce dalla lista e il conteggio la segue
-            Assert.True(AmbienteProva.Attendi(Function() riga.SubItems(4).Text <> ""))
+            Assert.True(AmbienteProva.Attendi(Function() f.listAttuali.Items.Cast(Of ListViewItem).Any(Function(i) CStr(i.Tag) = betId AndAlso i.SubItems(4).Text <> "")), AmbienteProva.UscitaServer())
             Dim tennis As ToolStripButton = AmbienteProva.SuUI(Function() f.ToolStrip1.Items.OfType(Of ToolStripButton).First(Function(b) b.Name.StartsWith("SPORT") AndAlso CStr(b.Tag) = "2"))
             AmbienteProva.SuUI(Sub()
                                    tennis.Checked = True
