@@ -9,7 +9,7 @@ Partial Public Module modOpzioni
     Public Sub Shortcuts_FillDescriptions(ByRef setdiopzioni As SetOpzioni)
 
         ' Any exception ends the loop early. Shortcuts after the failing one keep whatever
-        ' description they already had, and the caller gets no error.
+        ' description they already had. The error is logged, and the caller gets none.
         Try
 
             ' Each description is overwritten on the shortcut objects held by the set. Nothing is
@@ -123,7 +123,7 @@ Partial Public Module modOpzioni
             Next
         Catch ex As Exception
             Dim mb As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters().Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray()))
+            LogError(ex, mb)
         End Try
 
     End Sub
