@@ -370,7 +370,6 @@ Partial Public Module modOpzioni
                     .key_alt = False
                     .key_ = Keys.L
                     .description = My.Resources.RisorseBT.SC_Mkt_Ladders_Footer_OFF
-                    .menuitem = True
             End Select
         End With
 
