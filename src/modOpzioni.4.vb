@@ -1374,7 +1374,6 @@ Partial Public Module modOpzioni
 
                 scriviChiaveINIBool(OPTSectCHARTS, "CandlestickVolume", .Volume)
                 scriviChiaveINI(OPTSectCHARTS, "CandlestickZoomAuto", CStr(.ZoomAuto))
-                scriviChiaveINI(OPTSectCHARTS, "LinearZoomAuto", CStr(.ZoomAuto))
                 scriviChiaveINI(OPTSectCHARTS, "CandlestickTimeframe", CStr(.TimeframeSec))
 
                 'periodo rsi
@@ -1395,6 +1394,9 @@ Partial Public Module modOpzioni
                 .ZoomAuto = 1
             ElseIf f_opt.rbLinZoomAuto2.Checked Then
                 .ZoomAuto = 2
+            End If
+            If salvaini Then
+                scriviChiaveINI(OPTSectCHARTS, "LinearZoomAuto", CStr(.ZoomAuto))
             End If
 
 
