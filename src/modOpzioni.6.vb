@@ -7,14 +7,14 @@ Partial Public Module modOpzioni
     Public Function LeggiSetOpzioniDaFile(nomefile As String) As SetOpzioni
         Try
             Dim formatter As New BinaryFormatter
-            Dim fs As New FileStream(nomefile, FileMode.Open, FileAccess.Read)
-            Dim lopzioni As New SetOpzioni
-            If File.Exists(nomefile) Then
-                fs.Position = 0
-                Dim lletto As SetOpzioni = CType(formatter.Deserialize(fs), SetOpzioni)
-                fs.Close()
-                Return lletto
-            End If
+            Using fs As New FileStream(nomefile, FileMode.Open, FileAccess.Read)
+                Dim lopzioni As New SetOpzioni
+                If File.Exists(nomefile) Then
+                    fs.Position = 0
+                    Dim lletto As SetOpzioni = CType(formatter.Deserialize(fs), SetOpzioni)
+                    Return lletto
+                End If
+            End Using
             Return Nothing
         Catch ex As Exception
             Dim lmetodo As MethodBase = MethodBase.GetCurrentMethod()
@@ -26,10 +26,9 @@ Partial Public Module modOpzioni
     Public Function SalvaSetOpzioniSuFile(nomefile As String, setop As SetOpzioni) As Boolean
         Try
             Dim formatter As New BinaryFormatter
-            Dim fs As New FileStream(nomefile, FileMode.Create, FileAccess.Write)
-            formatter.Serialize(fs, setop)
-            fs.Close()
-            fs.Dispose()
+            Using fs As New FileStream(nomefile, FileMode.Create, FileAccess.Write)
+                formatter.Serialize(fs, setop)
+            End Using
             Return True
         Catch ex As Exception
             Dim lmetodo As MethodBase = MethodBase.GetCurrentMethod()
@@ -191,17 +190,17 @@ Partial Public Module modOpzioni
         End Function
         Sub FromString(descr As String)
             Try
+                Dim lkc As New KeysConverter
+                Dim lkey As Windows.Forms.Keys = CType(lkc.ConvertFromString(descr.Replace("CTRL+", "").Replace("ALT+", "").Replace("SHIFT+", "")), Windows.Forms.Keys)
+
                 key_alt = descr.Contains("ALT+")
                 key_shift = descr.Contains("SHIFT+")
                 key_ctrl = descr.Contains("CTRL+")
-
-                descr = descr.Replace("CTRL+", "").Replace("ALT+", "").Replace("SHIFT+", "")
-                Dim lkc As New KeysConverter
-                key_ = lkc.ConvertFromString(descr)
+                key_ = lkey
 
 
             Catch ex As Exception
-
+                LogError(ex, MethodBase.GetCurrentMethod())
             End Try
         End Sub
     End Class
