@@ -388,8 +388,10 @@ Partial Public Module modOpzioni
             If brush_genericBG IsNot Nothing Then brush_genericBG.Dispose()
             If brush_DataGridCellBG IsNot Nothing Then brush_DataGridCellBG.Dispose()
             If brush_listvwlighterBG IsNot Nothing Then brush_listvwlighterBG.Dispose()
+            If brush_listvwdisabledBG IsNot Nothing Then brush_listvwdisabledBG.Dispose()
             If brush_labelFG IsNot Nothing Then brush_labelFG.Dispose()
             If brush_SfondoCelleLadder IsNot Nothing Then brush_SfondoCelleLadder.Dispose()
+            If brush_listviewSfondoIntestazione IsNot Nothing Then brush_listviewSfondoIntestazione.Dispose()
 
             If brush_menuItemBG IsNot Nothing Then brush_menuItemBG.Dispose()
             If brush_listviewtesto IsNot Nothing Then brush_listviewtesto.Dispose()
