@@ -6,6 +6,7 @@ Public Module modPreferiti
 #Region "Preferiti"
 
     Private m_BTPreferiti As List(Of clPreferito)
+    Private m_FilePreferitiIlleggibile As String = ""
 
     Public Event AggiornatiPreferiti()
     Public Event AggiornatoNotePreferiti()
@@ -163,7 +164,7 @@ Public Module modPreferiti
         Try
             Dim PreferitiDaImportare As List(Of clPreferito)
 
-            If idsport = "" Then m_BTPreferiti = New List(Of clPreferito)
+            If idsport = "" AndAlso Not IO.File.Exists(nomefile) Then m_BTPreferiti = New List(Of clPreferito)
 
             If IO.File.Exists(nomefile) Then
                 Dim nImportati As Integer = 0
@@ -171,15 +172,14 @@ Public Module modPreferiti
                 ' Restricts deserialization to the favourites types.
                 formatter.Binder = New PreferitiBinder
 
-                Dim fstream As System.IO.FileStream = New System.IO.FileStream(nomefile, IO.FileMode.Open, IO.FileAccess.Read)
-
-                If Not fstream Is Nothing Then
-                    fstream.Position = 0
-                    PreferitiDaImportare = formatter.Deserialize(fstream)
-                End If
-
-                fstream.Close()
-                fstream.Dispose()
+                Using fstream As System.IO.FileStream = New System.IO.FileStream(nomefile, IO.FileMode.Open, IO.FileAccess.Read)
+                    If Not fstream Is Nothing Then
+                        fstream.Position = 0
+                        PreferitiDaImportare = formatter.Deserialize(fstream)
+                    End If
+                End Using
+                ' Read back: the file may be overwritten again.
+                If nomefile = m_FilePreferitiIlleggibile Then m_FilePreferitiIlleggibile = ""
 
                 ' Iterates a copy so removing from the list does not break the enumeration.
                 For Each preferito In PreferitiDaImportare.ToList
@@ -187,6 +187,8 @@ Public Module modPreferiti
                         PreferitiDaImportare.Remove(preferito)
                     End If
                 Next
+
+                If idsport = "" Then m_BTPreferiti = New List(Of clPreferito)
 
                 For Each preferito In PreferitiDaImportare
                     ' Duplicates are checked against the growing list, so repeats inside the file
@@ -214,6 +216,15 @@ Public Module modPreferiti
             End If
 
         Catch ex As Exception
+            LogError(ex, System.Reflection.MethodBase.GetCurrentMethod())
+            If m_BTPreferiti Is Nothing Then m_BTPreferiti = New List(Of clPreferito)
+            If perimportazione Then
+                ShowBT_MSGBOX(GLOB_MAINFORM, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
+            Else
+                ' PREF_ScriviPreferiti leaves the unreadable file as it is.
+                m_FilePreferitiIlleggibile = nomefile
+                MessaggioErroreTemporizzato(ex.Message)
+            End If
         End Try
     End Sub
 
@@ -236,14 +247,14 @@ Public Module modPreferiti
     End Class
 
     ''' <summary>
-    ''' FileMode.Create overwrites the file. A sport with no favourites writes an empty list.
-    ''' Nothing is written while the list is Nothing.
+    ''' The file is overwritten. A sport with no favourites writes an empty list.
+    ''' Nothing is written while the list is Nothing or while the file could not be read at load.
     ''' </summary>
     Public Sub PREF_ScriviPreferiti(nomefile As String, idsport As String)
 
         Dim listaScriovere As List(Of clPreferito)
 
-        If Not m_BTPreferiti Is Nothing Then
+        If Not m_BTPreferiti Is Nothing AndAlso nomefile <> m_FilePreferitiIlleggibile Then
 
             listaScriovere = New List(Of clPreferito)
 
@@ -253,12 +264,14 @@ Public Module modPreferiti
 
             Try
                 Dim myf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
-                Dim fstream As System.IO.FileStream = New System.IO.FileStream(nomefile, IO.FileMode.Create, IO.FileAccess.Write)
-                myf.Serialize(fstream, listaScriovere)
-                fstream.Close()
-                fstream.Dispose()
+                Using mstream As New System.IO.MemoryStream()
+                    myf.Serialize(mstream, listaScriovere)
+                    System.IO.File.WriteAllBytes(nomefile, mstream.ToArray())
+                End Using
             Catch ex As Exception
-
+                ' Also called from timers (logout at session expiry): no modal box.
+                LogError(ex, System.Reflection.MethodBase.GetCurrentMethod())
+                MessaggioErroreTemporizzato(ex.Message)
             End Try
         End If
 
@@ -270,33 +283,33 @@ Public Module modPreferiti
             Dim pref = m_BTPreferiti.Find(Function(p) p.idMercato = idmkt)
 
             If Not pref Is Nothing Then
-                Dim frmN As New frmEditPreferito
+                Using frmN As New frmEditPreferito
 
-                frmN.lbldescr.Text = datainizio.ToString("G", BTDATEFORMAT) & vbNewLine & nomeevento & " | " & vbNewLine & nomemercato
+                    frmN.lbldescr.Text = datainizio.ToString("G", BTDATEFORMAT) & vbNewLine & nomeevento & " | " & vbNewLine & nomemercato
 
-                frmN.txtNota.Text = pref.nota
-                frmN.NUD_Secondi.Value = pref.alarmseconds
-                frmN.chkPromemoria.Checked = pref.alarm
+                    frmN.txtNota.Text = pref.nota
+                    frmN.NUD_Secondi.Value = pref.alarmseconds
+                    frmN.chkPromemoria.Checked = pref.alarm
 
-                ' Topmost state is dropped while the modal editor is open and restored for the
-                ' calling form afterwards.
-                UnTopMostAll()
+                    ' Topmost state is dropped while the modal editor is open and restored for the
+                    ' calling form afterwards.
+                    UnTopMostAll()
 
-                frmN.ShowDialog(frmchiamante)
+                    frmN.ShowDialog(frmchiamante)
 
-                ReTopMostAll(frmchiamante)
+                    ReTopMostAll(frmchiamante)
 
-                If frmN.DialogResult = Windows.Forms.DialogResult.OK Then
-                    pref.nota = frmN.txtNota.Text
-                    pref.alarm = frmN.chkPromemoria.Checked
-                    ' The spinner's Decimal value is converted to Long seconds.
-                    pref.alarmseconds = frmN.NUD_Secondi.Value
+                    If frmN.DialogResult = Windows.Forms.DialogResult.OK Then
+                        pref.nota = frmN.txtNota.Text
+                        pref.alarm = frmN.chkPromemoria.Checked
+                        ' The spinner's Decimal value is converted to Long seconds.
+                        pref.alarmseconds = frmN.NUD_Secondi.Value
 
-                    RaiseEvent AggiornatoNotePreferiti()
+                        RaiseEvent AggiornatoNotePreferiti()
 
-                End If
+                    End If
 
-                frmN.Close()
+                End Using
 
             End If
         Catch ex As Exception
