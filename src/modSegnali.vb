@@ -370,6 +370,12 @@ Public Module modSegnali
                                 nuovosegnale.maxPrice = Nothing
                             End If
 
+                            If f.chkPoints.Checked Then
+                                nuovosegnale.points = f.NUD_Points.Value
+                            Else
+                                nuovosegnale.points = Nothing
+                            End If
+
                             If f.rbPunta.Checked Then
                                 nuovosegnale.betType = "BACK"
                             Else
@@ -594,6 +600,8 @@ Public Module modSegnali
             Catch ex As Exception
                 Dim metodo = Reflection.MethodBase.GetCurrentMethod()
                 Dim firma = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+                LogError(ex, metodo)
+                MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
             End Try
         End Sub
 
@@ -647,7 +655,7 @@ Public Module modSegnali
                                         Case "provider" : newsegnale.provider = campi(ncampo).Replace("""", "")
                                         Case "selectionid"
                                             If campi(ncampo).Replace("""", "").Length > 0 Then
-                                                newsegnale.selectionID = campi(ncampo).Replace("""", "")
+                                                Long.TryParse(campi(ncampo).Replace("""", ""), newsegnale.selectionID)
                                             Else
                                                 newsegnale.selectionID = 0
                                             End If
@@ -748,7 +756,12 @@ Public Module modSegnali
                     Dim formatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
                     Dim stream As New IO.FileStream(nome, IO.FileMode.Open, IO.FileAccess.Read)
                     stream.Position = 0
-                    m_Fonti = formatter.Deserialize(stream)
+                    Try
+                        m_Fonti = formatter.Deserialize(stream)
+                    Catch ex As Exception
+                        LogError(ex, Reflection.MethodBase.GetCurrentMethod())
+                        m_Fonti = New List(Of cl_Segnali_Fonte)
+                    End Try
                     stream.Close()
                     stream.Dispose()
 
@@ -816,6 +829,7 @@ Public Module modSegnali
                     For Each fonte In m_Fonti.FindAll(Function(f) f.aggautoattivo)
                         'se ora e lastupdate > intervallo selezionato
                         If (Now() - fonte.lastupdate).TotalSeconds >= fonte.aggautodeltat.TotalSeconds Then
+                            fonte.lastupdate = Now()
                             Await AggiornaSegnaliDaFonte(fonte.id, True)
                             aggiornato = True
                         End If
@@ -860,13 +874,15 @@ Public Module modSegnali
                     Dim listaidmkevento As New List(Of String)
                     Dim listaidtipoele As New List(Of String)
                     Dim listaid As New List(Of String)
+                    Dim listaidbatch As New List(Of String)
                     For Each s In m_listasegnali.FindAll(Function(f) f.valido)
                         If listaidsegele.Contains(s.id) = False Then
                             If listaidmkevento.Contains(s.marketID) = False Then listaidmkevento.Add(s.marketID)
                             If listaidmkevento.Contains(s.eventId) = False Then listaidmkevento.Add(s.eventId)
                             If listaidmkevento.Contains(s.eventTypeId) = False Then listaidmkevento.Add(s.eventTypeId)
                             listaidsegele.Add(s.id)
-                            If listaidmkevento.Count = 200 Then Exit For
+                            listaidbatch.Add(s.id)
+                            If listaidmkevento.Count >= 200 Then Exit For
                         End If
 
                     Next
@@ -875,7 +891,7 @@ Public Module modSegnali
                     'mercati
                     Dim mercati As List(Of MarketCatalogue) = Await ModApiBetfair.ListMarketCatalogue("", listaid, listaidtipoele, listaidmkevento, Nothing, Nothing, Nothing, Nothing, "", 0, "", "", False, False, False, False, "", 1000, Nothing, Nothing, False, False)
 
-                    For Each s In m_listasegnali.FindAll(Function(f) f.valido).ToList
+                    For Each s In m_listasegnali.FindAll(Function(f) f.valido AndAlso listaidbatch.Contains(f.id)).ToList
                         If mercati.Find(Function(m) m.marketId = s.marketID) Is Nothing Then
                             m_listasegnali.Remove(s)
                         End If
@@ -895,6 +911,7 @@ Public Module modSegnali
             AggiornaFontiTimer1sec()
             'avviamo verifica esistenza
             If (Now() - ULTIMAVERESIST).TotalMinutes > INTERVALLOMINVERIFICAESIST Then
+                ULTIMAVERESIST = Now()
                 Await VerificaEsistenzaValidi()
             End If
 
@@ -1085,7 +1102,7 @@ Public Module modSegnali
                 For Each f In m_Fonti
                     m_listasegnali.FindAll(Function(s) s.sourceid = f.id And f.validonly = True And (Not s.valido Or s.starttime.AddHours(8) < Now)).ForEach(Sub(s) m_listasegnali.Remove(s))
                     'se non esclude allora cancelliamo la partita prima di 8 ore
-                    m_listasegnali.FindAll(Function(s) s.sourceid = f.id And s.starttime.AddHours(8) < Now).ForEach(Sub(s) m_listasegnali.Remove(s))
+                    m_listasegnali.FindAll(Function(s) s.sourceid = f.id And s.starttime > Date.MinValue And s.starttime.AddHours(8) < Now).ForEach(Sub(s) m_listasegnali.Remove(s))
                 Next
                 'rimuoviamo per riprovare a cancellare
                 m_listasegnali.FindAll(Function(s) s.dacancellare).ToList.ForEach(Sub(e) m_listasegnali.Remove(e))
@@ -1208,6 +1225,7 @@ Public Module modSegnali
                 Dim metodo = Reflection.MethodBase.GetCurrentMethod()
                 Dim firma = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
                 fonte.lastupdate = Now()
+                If Not silente Then ShowBT_MSGBOX(frmMain, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 400, 250, True, "")
                 Return False
             End Try
         End Function
