@@ -233,9 +233,8 @@ Module modStrategiaTree
         Try
             'svuota nodi
             tree.BeginUpdate()
-            ' Tag stays "Ridis" during the rebuild and is reset only at the end of the strategia
-            ' branch. With a Nothing strategia, or after an exception, it stays "Ridis". An
-            ' exception also skips EndUpdate.
+            ' Tag stays "Ridis" during the rebuild and is reset at the end of the strategia
+            ' branch or in the catch. With a Nothing strategia it stays "Ridis".
             tree.Tag = "Ridis"
             tree.ImageList = frmMain.imlStrategia
             tree.Nodes.Clear()
@@ -414,7 +413,11 @@ Module modStrategiaTree
             End If
             tree.EndUpdate()
         Catch ex As Exception
-            Dim x As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod() : Call String.Format("{0}.{1}({2})", x.ReflectedType.FullName, x.Name, String.Join(",", (From p In x.GetParameters Select String.Format("{0} {1}", p.ParameterType, p.Name)).ToArray))
+            Dim x As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod() : LogError(ex, x)
+            If tree IsNot Nothing Then
+                tree.Tag = ""
+                tree.EndUpdate()
+            End If
         End Try
     End Sub
     ''' <summary>
