@@ -912,11 +912,11 @@ Partial Public Module modStrategie
                         strDescr = strDescr & vbCrLf & My.Resources.RisorseBT.Valutata & " "
                         Select Case pc.unitamisura1
                             Case STRTG_tipoUnitaTempo.secondi
-                                strDescr = strDescr & String.Format(My.Resources.RisorseBT.trascorso_secondi_fa, Math.Abs(pc.deltat1.Seconds).ToString())
+                                strDescr = strDescr & String.Format(My.Resources.RisorseBT.trascorso_secondi_fa, Math.Abs(pc.deltat1.TotalSeconds).ToString())
                             Case STRTG_tipoUnitaTempo.minuti
-                                strDescr = strDescr & String.Format(My.Resources.RisorseBT.trascorso_minuti_fa, Math.Abs(pc.deltat1.Minutes).ToString())
+                                strDescr = strDescr & String.Format(My.Resources.RisorseBT.trascorso_minuti_fa, Math.Abs(pc.deltat1.TotalMinutes).ToString())
                             Case STRTG_tipoUnitaTempo.ore
-                                strDescr = strDescr & String.Format(My.Resources.RisorseBT.trascorso_ore_fa, Math.Abs(pc.deltat1.Hours).ToString())
+                                strDescr = strDescr & String.Format(My.Resources.RisorseBT.trascorso_ore_fa, Math.Abs(pc.deltat1.TotalHours).ToString())
                         End Select
                         strDescr = strDescr & vbCrLf
                     End If
@@ -938,11 +938,11 @@ Partial Public Module modStrategie
                         strDescr = strDescr & vbCrLf & My.Resources.RisorseBT.Valutata
                         Select Case pc.unitamisura2
                             Case STRTG_tipoUnitaTempo.secondi
-                                strDescr = strDescr & String.Format(My.Resources.RisorseBT.trascorso_secondi_fa, Math.Abs(pc.deltat2.Seconds).ToString())
+                                strDescr = strDescr & String.Format(My.Resources.RisorseBT.trascorso_secondi_fa, Math.Abs(pc.deltat2.TotalSeconds).ToString())
                             Case STRTG_tipoUnitaTempo.minuti
-                                strDescr = strDescr & String.Format(My.Resources.RisorseBT.trascorso_minuti_fa, Math.Abs(pc.deltat2.Minutes).ToString())
+                                strDescr = strDescr & String.Format(My.Resources.RisorseBT.trascorso_minuti_fa, Math.Abs(pc.deltat2.TotalMinutes).ToString())
                             Case STRTG_tipoUnitaTempo.ore
-                                strDescr = strDescr & String.Format(My.Resources.RisorseBT.trascorso_ore_fa, Math.Abs(pc.deltat2.Hours).ToString())
+                                strDescr = strDescr & String.Format(My.Resources.RisorseBT.trascorso_ore_fa, Math.Abs(pc.deltat2.TotalHours).ToString())
                         End Select
                         strDescr = strDescr & vbCrLf
                     End If
