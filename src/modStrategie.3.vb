@@ -248,7 +248,7 @@ Partial Public Module modStrategie
                 End If
                 If parametriAZ.piazza_banca Then
                     txt &= My.Resources.RisorseBT.STRTG_tipoLato_BANCA & vbCrLf
-                    txt &= getDescrizioneParametriStake(parametriAZ.stakebanca, strategia, STRTG_tipoLato.Banca)
+                    txt &= getDescrizioneParametriStake(parametriAZ.stakebanca, strategia, STRTG_tipoLato.Banca) & vbCrLf
                     txt &= getDescrizioneParametriQuota(parametriAZ.quotabanca) & vbCrLf
                     If parametriAZ.ignorarangequotebanca Then txt &= My.Resources.RisorseBT.Ignora_limiti_quote_banca & vbCrLf
                 End If
