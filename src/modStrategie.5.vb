@@ -116,7 +116,7 @@ Partial Public Module modStrategie
 
                 Select Case regola.tipoDisattivazione
                     Case STRTG_tipoTempoRegola.orario
-                        txtbox.AppendText(vbTab & My.Resources.RisorseBT.STRTG_Orario_Fisso & " " & regola.dataorafissaDISATT.ToString("G", BTDATEFORMAT))
+                        ScriviTXTDescr(txtbox, vbTab & My.Resources.RisorseBT.STRTG_Orario_Fisso & " " & regola.dataorafissaDISATT.ToString("G", BTDATEFORMAT), True, False, temaSelezionato.genericFG, 10)
                     Case STRTG_tipoTempoRegola.inizioEvento
                         ScriviTXTDescr(txtbox, vbTab & My.Resources.RisorseBT.STRTG_Relativoinizioevento & ": ", True, False, temaSelezionato.genericFG, 10)
                         Select Case regola.unitamisuraDISATT
@@ -263,26 +263,24 @@ Partial Public Module modStrategie
 
 
         Catch ex As Exception
-            Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            ScriviTXTDescr(txtbox, ex.Message, True, False, temaSelezionato.testoLVrosso, 10)
+            LogError(ex, MethodBase.GetCurrentMethod())
         End Try
     End Sub
 
     Public Function SalvaStrategiaSuFile(nomefile As String, strategia As clStrategia) As Boolean
         Try
             Dim binWrt As BinaryFormatter
-            Dim fileid As FileStream
             binWrt = New BinaryFormatter
-            fileid = New FileStream(nomefile, FileMode.Create, FileAccess.Write)
-            strategia.FileName = nomefile
-            strategia.dataLastSave = Now
-            For Each Frm As frmAutomazioneExec In Application.OpenForms.OfType(Of frmAutomazioneExec)()
-                Frm.TSB_Strat_Aggiorna.Enabled = True
-            Next
+            Using fileid As New FileStream(nomefile, FileMode.Create, FileAccess.Write)
+                strategia.FileName = nomefile
+                strategia.dataLastSave = Now
+                For Each Frm As frmAutomazioneExec In Application.OpenForms.OfType(Of frmAutomazioneExec)()
+                    Frm.TSB_Strat_Aggiorna.Enabled = True
+                Next
 
-            binWrt.Serialize(fileid, strategia)
-            fileid.Close()
-            fileid.Dispose()
+                binWrt.Serialize(fileid, strategia)
+            End Using
             Return True
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
