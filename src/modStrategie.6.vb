@@ -202,13 +202,14 @@ Partial Public Module modStrategie
         Try
 
             Dim binary As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-            Dim sysfile As New System.IO.FileStream(nomefile, IO.FileMode.Open, IO.FileAccess.Read)
 
             If System.IO.File.Exists(nomefile) = True Then
 
-                sysfile.Position = 0
-                Dim str As clStrategia = CType(binary.Deserialize(sysfile), clStrategia)
-                sysfile.Close()
+                ' Il file va chiuso prima del salvataggio che assegna l'ID, più sotto.
+                Dim str As clStrategia
+                Using sysfile As New System.IO.FileStream(nomefile, IO.FileMode.Open, IO.FileAccess.Read)
+                    str = CType(binary.Deserialize(sysfile), clStrategia)
+                End Using
 
                 If str.indexSelezioniManualiL Is Nothing Then str.indexSelezioniManualiL = New Long(5) {}
                 If str.indexSelezioniManualiH Is Nothing Then str.indexSelezioniManualiH = New Decimal(5) {}
