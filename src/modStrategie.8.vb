@@ -314,7 +314,7 @@ Partial Public Module modStrategie
             mbformatter.Serialize(mstream, Me)
             mstream.Seek(0, System.IO.SeekOrigin.Begin)
             Dim clonato As clNodoCondizioni = CType(mbformatter.Deserialize(mstream), clNodoCondizioni)
-            clonato.id = staccaID()
+            clonato.setNuoviIdNodiCondizioni()
             clonato.setNuoviIdCondizioni()
             Return clonato
         End Function
