@@ -993,7 +993,7 @@ Partial Public Module modStrategie
         <Description("Selezione")> selezione = 0
         <Description("Mercato")> mercato = 1
         <Description("Strategia")> strategia = 2
-        <Description("Selezione")> applicazione = 3
+        <Description("Applicazione")> applicazione = 3
     End Enum
 
     <Serializable>
