@@ -97,7 +97,7 @@ Partial Public Module modStrategie
                 If OmettiDescrizione = False Then
                     ' A description of only whitespace is skipped along with its heading and blank
                     ' separator.
-                    If strategia.descrizione.Trim.Length > 0 Then
+                    If strategia.descrizione IsNot Nothing AndAlso strategia.descrizione.Trim.Length > 0 Then
                         ScriviTXTDescr(txtbox, "", True, True, temaSelezionato.genericFG, 10)
 
 
@@ -134,7 +134,7 @@ Partial Public Module modStrategie
             End If
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
-            Dim firma As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, metodo)
         End Try
 
 
