@@ -16,6 +16,8 @@ Public Module mod_Cript
 
         Dim sha As SHA256 = SHA256.Create()
         Dim EstraiIV As String = ""
+        Dim aesAlg As Aes = Nothing
+        Dim decryptor As ICryptoTransform = Nothing
 
         Try
             '--------------------
@@ -26,7 +28,6 @@ Public Module mod_Cript
             '----------------------------------------
             '   ESTRAI IV - CHIAVE 
             '----------------------------------------
-            Dim aesAlg As Aes
             aesAlg = Aes.Create()
             ' A 16-byte IV always encodes to 24 Base64 characters ending in "==", so splitting on
             ' "==" separates it. A cipher text that also ends in "==" yields a third, empty piece,
@@ -47,13 +48,17 @@ Public Module mod_Cript
             '----------------------------------------
             '   DECRIPT
             '----------------------------------------
-            Dim decryptor As ICryptoTransform = aesAlg.CreateDecryptor()
+            decryptor = aesAlg.CreateDecryptor()
             Dim cipherbytes As Byte() = Convert.FromBase64String(ciphertext)
             ' Encoding.ASCII maps bytes above 127 to "?", so only ASCII text round-trips
             ' unchanged.
             AESD = Encoding.ASCII.GetString(decryptor.TransformFinalBlock(cipherbytes, 0, cipherbytes.Length))
         Catch ex As Exception
             Return ""
+        Finally
+            If decryptor IsNot Nothing Then decryptor.Dispose()
+            If aesAlg IsNot Nothing Then aesAlg.Dispose()
+            sha.Dispose()
         End Try
 
     End Function
@@ -67,11 +72,12 @@ Public Module mod_Cript
         '----------------------------------
 
         Dim sha As SHA256 = SHA256.Create()
+        Dim aesAlg As Aes = Nothing
+        Dim encryptor As ICryptoTransform = Nothing
         Try
             '----------------------------------------
             '   ESTRAI IV - CHIAVE 
             '----------------------------------------
-            Dim aesAlg As Aes
             aesAlg = Aes.Create()
             '----------------------------------------------------
             '   NUOVO IV 
@@ -82,13 +88,17 @@ Public Module mod_Cript
             '----------------------------------------
             '   ENCRIPT
             '----------------------------------------
-            Dim encryptor As ICryptoTransform = aesAlg.CreateEncryptor()
+            encryptor = aesAlg.CreateEncryptor()
             Dim bytes As Byte() = Encoding.ASCII.GetBytes(plaintext)
             Dim encryptedBase64String As String = Convert.ToBase64String(encryptor.TransformFinalBlock(bytes, 0, bytes.Length))
             AESE = Convert.ToBase64String(aesAlg.IV) & encryptedBase64String
         Catch ex As Exception
             ' On failure the exception message is returned in place of cipher text.
             Return ex.Message
+        Finally
+            If encryptor IsNot Nothing Then encryptor.Dispose()
+            If aesAlg IsNot Nothing Then aesAlg.Dispose()
+            sha.Dispose()
         End Try
     End Function
 
