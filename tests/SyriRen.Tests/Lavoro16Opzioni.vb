@@ -18,13 +18,16 @@ Public Class Lavoro16Opzioni
         amb.Accedi()
         Dim f = Principale()
         Dim prima As SetOpzioni = BTOptions
-        Dim vecchi = (prima.Generale.NMAXmktMonitor, prima.FinestraMercato.mostraStato, prima.Trading.TRADING_TICKS, prima.Trading.Maximum_Liability)
+        Dim vecchi = (prima.Generale.NMAXmktMonitor, prima.FinestraMercato.mostraStato, prima.Trading.TRADING_TICKS, prima.Trading.Maximum_Liability,
+                      prima.LinearCharts.ZoomAuto, prima.CandleStickCharts.ZoomAuto)
         Try
             AmbienteProva.SuUI(Sub()
                                    BTOptions.Generale.NMAXmktMonitor = 77
                                    BTOptions.FinestraMercato.mostraStato = False
                                    BTOptions.Trading.TRADING_TICKS = 5
                                    BTOptions.Trading.Maximum_Liability = 250.5D
+                                   BTOptions.LinearCharts.ZoomAuto = 0
+                                   BTOptions.CandleStickCharts.ZoomAuto = 1
                                    Dim opz As New frmOpzioni
                                    opz.Inizializza()
                                    DaSetOpzioniAFRMOpzioni(opz, BTOptions)
@@ -41,6 +44,9 @@ Public Class Lavoro16Opzioni
             Assert.False(BTOptions.FinestraMercato.mostraStato)
             Assert.Equal(5, BTOptions.Trading.TRADING_TICKS)
             Assert.Equal(250.5D, BTOptions.Trading.Maximum_Liability)
+            ' zoom dei grafici a linea e a candele salvati ciascuno nella propria chiave
+            Assert.Equal(0, BTOptions.LinearCharts.ZoomAuto)
+            Assert.Equal(1, BTOptions.CandleStickCharts.ZoomAuto)
         Finally
             BTOptions = prima
             With prima
@@ -48,6 +54,8 @@ Public Class Lavoro16Opzioni
                 .FinestraMercato.mostraStato = vecchi.Item2
                 .Trading.TRADING_TICKS = vecchi.Item3
                 .Trading.Maximum_Liability = vecchi.Item4
+                .LinearCharts.ZoomAuto = vecchi.Item5
+                .CandleStickCharts.ZoomAuto = vecchi.Item6
             End With
         End Try
     End Sub
