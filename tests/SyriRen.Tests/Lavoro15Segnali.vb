@@ -49,4 +49,50 @@ Public Class Lavoro15Segnali
         AmbienteProva.SuUI(Sub() g.Dispose())
     End Sub
 
+    <Fact>
+    Public Sub SelezioneNonNumericaEFonteCheTieneINonValidati()
+        amb.Accedi()
+        Principale()
+        Dim g = AmbienteProva.SuUI(Function() New clGestoreSegnali())
+        Dim fonte As New cl_Segnali_Fonte With {.nomeservizio = "prova2", .url = "", .nomefile = "", .validonly = False}
+        g.getListaFonti().Add(fonte)
+        Dim righe As New List(Of String) From {
+            "provider,marketId,selectionId,betType",
+            "lettere,1.200000001,x44790,BACK",
+            "lettere,1.200000001,44787,LAY"}
+        AmbienteProva.SuUI(Sub() g.ImportaDaRigheCSV(righe, fonte))
+        ' la selezione non numerica vale 0 e non ferma l'importazione delle righe seguenti
+        Assert.Equal({0L, 44787L}, g.getListaSegnali().FindAll(Function(s) s.sourceid = fonte.id).Select(Function(s) s.selectionID).ToArray())
+        AmbienteProva.SuUIAttendi(Function() g.ValidaListasegnali(""))
+        ' non riconosciuto, quindi senza ora di inizio: la fonte tiene i non convalidati e resta
+        Dim ignoto = g.getListaSegnali().Find(Function(s) s.sourceid = fonte.id AndAlso s.selectionID = 0)
+        Assert.NotNull(ignoto)
+        Assert.False(ignoto.valido)
+        AmbienteProva.SuUI(Sub()
+                               g.getListaSegnali().RemoveAll(Function(s) s.sourceid = fonte.id)
+                               g.getListaFonti().Remove(fonte)
+                               g.Dispose()
+                           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub VerificaEsistenzaPerBlocchi()
+        amb.Accedi()
+        Principale()
+        Dim g = AmbienteProva.SuUI(Function() New clGestoreSegnali())
+        ' 200 segnali validi su mercati inesistenti riempiono il primo blocco di id, quello sul mercato vero va nel secondo
+        Dim finti = Enumerable.Range(1, 200).Select(Function(n) New cl_Segnale With {.provider = "blocchi", .marketID = "1.9" & n.ToString("00000000"), .valido = True}).ToList()
+        Dim vero As New cl_Segnale With {.provider = "blocchi", .marketID = "1.200000002", .valido = True}
+        AmbienteProva.SuUI(Sub()
+                               g.getListaSegnali().AddRange(finti)
+                               g.getListaSegnali().Add(vero)
+                           End Sub)
+        AmbienteProva.SuUIAttendi(Function() g.VerificaEsistenzaValidi())
+        Assert.Equal({vero}, g.getListaSegnali().FindAll(Function(s) s.provider = "blocchi").ToArray())
+        AmbienteProva.SuUI(Sub()
+                               g.getListaSegnali().Remove(vero)
+                               g.Dispose()
+                           End Sub)
+    End Sub
+
 End Class
