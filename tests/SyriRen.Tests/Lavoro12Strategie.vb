@@ -93,6 +93,32 @@ Public Class Lavoro12Strategie
         Dim co As clCondizione = letta.regole(0).nodoCondizioniRegola.condizioni.Single()
         Assert.Equal(STRTG_tipoCondizione.Formula, co.tipo)
         Assert.Equal("1 < 2", CType(co.ParametriCond, clPC_Formula).formula)
+        ' un file rovinato non si legge e non resta aperto: lo si può risalvare
+        IO.File.WriteAllText(file, "rovinato")
+        Assert.Null(LeggiStrategiaDaFile(file))
+        Assert.True(SalvaStrategiaSuFile(file, s))
+        ' il nodo copiato ha id nuovi anche nei nodi figli
+        Dim nodo As New clNodoCondizioni
+        nodo.nodi.Add(New clNodoCondizioni)
+        Dim copia As clNodoCondizioni = CType(nodo.Clone(), clNodoCondizioni)
+        Assert.NotEqual(nodo.id, copia.id)
+        Assert.NotEqual(nodo.nodi(0).id, copia.nodi(0).id)
+    End Sub
+
+    <Fact>
+    Public Sub DescrizioniNelRiquadro()
+        AmbienteProva.SuUI(Sub()
+                               Using box As New RichTextBox
+                                   ' una strategia senza descrizione si descrive fino in fondo
+                                   ShowStrategia(New clStrategia With {.nome = "Senza descrizione", .descrizione = Nothing}, box, False)
+                                   Assert.Contains(SyriRen.My.Resources.RisorseBT.STRTG_NRO_Regole, box.Text)
+                                   ' il confronto con la quota di 90 secondi fa mostra 90, non 30
+                                   Dim co As New clCondizione With {.tipo = STRTG_tipoCondizione.ConfrontoQuoteStorico, .ParametriCond = New clPC_ConfrontoQuoteStorico With {
+                                       .deltat1 = TimeSpan.FromSeconds(90), .unitamisura1 = STRTG_tipoUnitaTempo.secondi, .adesso2 = True}}
+                                   ShowCondizione(Nothing, co, box)
+                                   Assert.Contains(String.Format(SyriRen.My.Resources.RisorseBT.trascorso_secondi_fa, "90"), box.Text)
+                               End Using
+                           End Sub)
     End Sub
 
     ''' <summary>Apre il gestore delle strategie dalla finestra principale, come il suo menu.</summary>
