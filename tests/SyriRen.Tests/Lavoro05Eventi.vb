@@ -122,4 +122,15 @@ Public Class Lavoro05Eventi
         End Try
     End Sub
 
+    <Fact>
+    Public Sub PreferitiIlleggibili_IlSalvataggioNonSovrascriveIlFile()
+        ' un file dei preferiti guasto letto all'accesso: il salvataggio all'uscita lo lascia com'è
+        Dim nome As String = AmbienteProva.Cartella & "pref_guasto.dat"
+        Dim guasto As Byte() = {1, 2, 3, 4, 5}
+        IO.File.WriteAllBytes(nome, guasto)
+        AmbienteProva.SuUI(Sub() PREF_LeggiPreferiti(nome, "", False))
+        PREF_ScriviPreferiti(nome, "")
+        Assert.Equal(guasto, IO.File.ReadAllBytes(nome))
+    End Sub
+
 End Class
