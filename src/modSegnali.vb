@@ -874,14 +874,14 @@ Public Module modSegnali
                     Dim listaidmkevento As New List(Of String)
                     Dim listaidtipoele As New List(Of String)
                     Dim listaid As New List(Of String)
-                    Dim listaidbatch As New List(Of String)
+                    Dim blocco As New List(Of cl_Segnale)
                     For Each s In m_listasegnali.FindAll(Function(f) f.valido)
                         If listaidsegele.Contains(s.id) = False Then
                             If listaidmkevento.Contains(s.marketID) = False Then listaidmkevento.Add(s.marketID)
                             If listaidmkevento.Contains(s.eventId) = False Then listaidmkevento.Add(s.eventId)
                             If listaidmkevento.Contains(s.eventTypeId) = False Then listaidmkevento.Add(s.eventTypeId)
                             listaidsegele.Add(s.id)
-                            listaidbatch.Add(s.id)
+                            blocco.Add(s)
                             If listaidmkevento.Count >= 200 Then Exit For
                         End If
 
@@ -891,7 +891,7 @@ Public Module modSegnali
                     'mercati
                     Dim mercati As List(Of MarketCatalogue) = Await ModApiBetfair.ListMarketCatalogue("", listaid, listaidtipoele, listaidmkevento, Nothing, Nothing, Nothing, Nothing, "", 0, "", "", False, False, False, False, "", 1000, Nothing, Nothing, False, False)
 
-                    For Each s In m_listasegnali.FindAll(Function(f) f.valido AndAlso listaidbatch.Contains(f.id)).ToList
+                    For Each s In blocco.FindAll(Function(f) f.valido)
                         If mercati.Find(Function(m) m.marketId = s.marketID) Is Nothing Then
                             m_listasegnali.Remove(s)
                         End If
