@@ -40,7 +40,7 @@ Public Class Lavoro20Grafici
         Dim esito = AmbienteProva.SuUI(Function()
                                            Dim f = Application.OpenForms.OfType(Of frmMercato).First(Function(x) x.FRMMKT_idMercato = "1.200000001")
                                            f.TabControl1.SelectedTab = f.TP_Traderscopio
-                                           ' sotto l'intestazione una riga per selezione (ctlTraderscopio.4.vb)
+                                           ' sotto l'intestazione una riga per selezione (ctlTraderscopio.Disegno.vb)
                                            Dim ts = f.CtlTraderscopio1
                                            Return (ts.PanelTraderscopio.Height, 25 + CInt(Campo(ts, "SPAZIOTITOLO")) + m.numero_runners_AWLP * CInt(Campo(ts, "m_altezzariga_ts")))
                                        End Function)

@@ -1,4 +1,0 @@
-Partial Class frmGestStrategie
-    Inherits System.Windows.Forms.Form
-
-End Class
