@@ -39,13 +39,13 @@ Partial Public Class bookladder
                 ' With the dark theme, the list view below the header is redrawn when its tab is
                 ' shown.
                 If GLOB_ISTEMASCURO Then
-                    modListViewHeaderPeltatia.forzaRidisegnoOltreHeader(lvMyBets)
+                    modListViewHeader.forzaRidisegnoOltreHeader(lvMyBets)
                 End If
 
             ElseIf sender.SelectedTab Is TP_Trades Then
 
                 If GLOB_ISTEMASCURO Then
-                    modListViewHeaderPeltatia.forzaRidisegnoOltreHeader(lvMatched)
+                    modListViewHeader.forzaRidisegnoOltreHeader(lvMatched)
                 End If
 
             ElseIf sender.selectedtab Is TP_Grafico Then

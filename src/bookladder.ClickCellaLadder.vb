@@ -363,14 +363,14 @@ Partial Class bookladder
                             ' The offset in ticks is negative for back and positive for lay. For
                             ' example, SCCOND_TICKS_PIAZZA = 2 gives −2 or +2 from the clicked
                             ' price.
-                            Dim offsetodiiif As Integer = BTOptions.Trading.SCCOND_TICKS_PIAZZA
+                            Dim offsetTicks As Integer = BTOptions.Trading.SCCOND_TICKS_PIAZZA
                             If latoda = ModApiBetfair.Side.BACK Then
-                                offsetodiiif = -offsetodiiif
+                                offsetTicks = -offsetTicks
                             End If
 
                             ' "0" is passed as the id here. The boolean passes whether the side is
                             ' back.
-                            BL_BTmercato.GestisciPiazzaScCondizionata(Me.ParentForm, "0", qq, latoda = ModApiBetfair.Side.BACK, stakeDivisoquotapuntata, iBTR_selezionato, False, getQuotaConOffset(qq, offsetodiiif, m_RigaLadderMax), BTOptions.Trading.SL_INSEGUI, BTOptions.Trading.SL_MANTIENISESOSPESO, "", "", "")
+                            BL_BTmercato.GestisciPiazzaScCondizionata(Me.ParentForm, "0", qq, latoda = ModApiBetfair.Side.BACK, stakeDivisoquotapuntata, iBTR_selezionato, False, getQuotaConOffset(qq, offsetTicks, m_RigaLadderMax), BTOptions.Trading.SL_INSEGUI, BTOptions.Trading.SL_MANTIENISESOSPESO, "", "", "")
                         End If
                     End If
                 End If
@@ -422,9 +422,9 @@ Partial Class bookladder
                             End If
                             ' This is the same sign rule written the other way round: it starts
                             ' negative and flips for lay.
-                            Dim offsodiiif As Integer = -BTOptions.Trading.SCCOND_TICKS_PIAZZA
-                            If latoda = ModApiBetfair.Side.LAY Then offsodiiif = -offsodiiif
-                            BL_BTmercato.GestisciPiazzaScCondizionata(Me.ParentForm, "0", qq, latoda = ModApiBetfair.Side.BACK, stakeDivisoquotapuntata, iBTR_selezionato, False, getQuotaConOffset(qq, offsodiiif, m_RigaLadderMax), BTOptions.Trading.SL_INSEGUI, BTOptions.Trading.SL_MANTIENISESOSPESO, "", "", "")
+                            Dim offsetTicks As Integer = -BTOptions.Trading.SCCOND_TICKS_PIAZZA
+                            If latoda = ModApiBetfair.Side.LAY Then offsetTicks = -offsetTicks
+                            BL_BTmercato.GestisciPiazzaScCondizionata(Me.ParentForm, "0", qq, latoda = ModApiBetfair.Side.BACK, stakeDivisoquotapuntata, iBTR_selezionato, False, getQuotaConOffset(qq, offsetTicks, m_RigaLadderMax), BTOptions.Trading.SL_INSEGUI, BTOptions.Trading.SL_MANTIENISESOSPESO, "", "", "")
                         End If
                     End If
                 End If

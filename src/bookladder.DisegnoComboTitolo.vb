@@ -106,18 +106,18 @@ Partial Public Class bookladder
                 rett = e.Bounds
 
                 'aggiungo 23 al bounds x per la scrittura del nome della selezione
-                Dim nledd As Integer = 10
+                Dim latoQuadrato As Integer = 10
 
                 If EsitoNegativo Then
-                    nledd = 6
+                    latoQuadrato = 6
                 End If
 
                 ' Adding 2 when the square shrinks to 6 keeps its centre where the 10-pixel
                 ' square's centre would be. With Bounds.X = 0, both centres sit at x = 28 (23 + 5
                 ' and 25 + 3). With a row height of 20, the 6-pixel square starts at Y + 7.
                 rett.X += 23 + IIf(EsitoNegativo, 2, 0)
-                rett.Y = rett.Y + CInt((rett.Height - nledd) / 2)
-                rett.Height = nledd
+                rett.Y = rett.Y + CInt((rett.Height - latoQuadrato) / 2)
+                rett.Height = latoQuadrato
                 rett.Width = rett.Height
 
                 If BL_BTmercato.idSport = "7" Then
@@ -143,18 +143,18 @@ Partial Public Class bookladder
                 Dim rett As Rectangle
                 rett = e.Bounds
 
-                Dim nledd As Integer = 10
+                Dim latoQuadrato As Integer = 10
 
                 If EsitoNegativo Then
-                    nledd = 6
+                    latoQuadrato = 6
                 End If
 
                 'aggiungo 23 per simulare il rettangolo della larghezza che ha il nome della selezione
                 'qualora un bottone fosse visibile
 
                 rett.X += 23 + IIf(EsitoNegativo, 2, 0)
-                rett.Y = rett.Y + CInt((rett.Height - nledd) / 2)
-                rett.Height = nledd
+                rett.Y = rett.Y + CInt((rett.Height - latoQuadrato) / 2)
+                rett.Height = latoQuadrato
                 rett.Width = rett.Height
 
                 If BL_BTmercato.idSport = "7" Then
@@ -179,7 +179,7 @@ Partial Public Class bookladder
                 End If
 
 
-                Dim ELPDL As Integer = 38
+                Dim xNomeSelezione As Integer = 38
 
                 If BL_BTmercato.idSport = "7" Then
 
@@ -197,12 +197,12 @@ Partial Public Class bookladder
                         e.Graphics.DrawImage(CoreoMaglietta, rettMagli)
                         ' The name offset grows by the silk width plus 4. With a row height of 20
                         ' the silk is 18 wide, so the name starts at 60 instead of 38.
-                        ELPDL += rettMagli.Width + 4
+                        xNomeSelezione += rettMagli.Width + 4
                     End If
 
                 End If
 
-                e.Graphics.DrawString(CStr(CType(sender, ComboBox).Items(e.Index).Description), e.Font, CType(IIf(EsitoNegativo, Brushes.DarkRed, IdealTextBrush(colore)), Brush), e.Bounds.X + ELPDL, e.Bounds.Y)
+                e.Graphics.DrawString(CStr(CType(sender, ComboBox).Items(e.Index).Description), e.Font, CType(IIf(EsitoNegativo, Brushes.DarkRed, IdealTextBrush(colore)), Brush), e.Bounds.X + xNomeSelezione, e.Bounds.Y)
 
             End If
 

@@ -173,12 +173,12 @@ Partial Public Class bookladder
 
                 ' getRigaQuota takes this flag. The same test is repeated for the last price line,
                 ' so both must change together.
-                Dim siteri As Boolean = (m_RigaLadderMax = 349)
+                Dim ladderClassica As Boolean = (m_RigaLadderMax = 349)
                 Dim r1, r2 As Long
 
 
-                r1 = getRigaQuota(quota_best_back, siteri)
-                r2 = getRigaQuota(quota_best_lay, siteri)
+                r1 = getRigaQuota(quota_best_back, ladderClassica)
+                r2 = getRigaQuota(quota_best_lay, ladderClassica)
 
                 Dim y1, y2 As Integer
 
@@ -227,21 +227,21 @@ Partial Public Class bookladder
 
             ' This marker shows the rows in view, scaled like the band. 20 rows with a=350 and
             ' m_RigaLadderMax=349 give 20 px. 2 rows with a=70 give 0.4, which rounds to 0.
-            Dim altezzarobambagnogol As Integer = m_numero_righe / (m_RigaLadderMax + 1) * a
-            Dim topbambagnogol As Integer = m_primariga / (m_RigaLadderMax + 1) * a
+            Dim altezzaMarcatore As Integer = m_numero_righe / (m_RigaLadderMax + 1) * a
+            Dim topMarcatore As Integer = m_primariga / (m_RigaLadderMax + 1) * a
             ' A zero-height marker would vanish. It is forced to 5 px and moved up 2 px so it
             ' stays centred on its top row.
-            If altezzarobambagnogol = 0 Then
-                altezzarobambagnogol = 5
-                topbambagnogol = topbambagnogol - 2
+            If altezzaMarcatore = 0 Then
+                altezzaMarcatore = 5
+                topMarcatore = topMarcatore - 2
             End If
 
             Dim rcsx2 As Rectangle
             rcsx2 = New Rectangle With {
                 .X = 2,
-                .Y = topbambagnogol,
+                .Y = topMarcatore,
                 .Width = l + 1,
-                .Height = altezzarobambagnogol + 1
+                .Height = altezzaMarcatore + 1
             }
             lgb = New System.Drawing.Drawing2D.LinearGradientBrush(rc,
                                                                    Color.FromArgb(222, 222, 244),

@@ -34,30 +34,30 @@ Partial Public Class clsBTMercato
     Private Sub VerificaSeDaRipetere(ByVal idOrdineTrigger As String)
         Try
             ' Only the first entry with this trigger id is repeated.
-            Dim mserab As clScommessaDaRipetere = mkt_ordinidaripetere.Find(Function(mk) mk.idTrigger = idOrdineTrigger)
-            If mserab IsNot Nothing Then
-                If mserab.inseguimentoRip Then
+            Dim scommessaDaRipetere As clScommessaDaRipetere = mkt_ordinidaripetere.Find(Function(mk) mk.idTrigger = idOrdineTrigger)
+            If scommessaDaRipetere IsNot Nothing Then
+                If scommessaDaRipetere.inseguimentoRip Then
                     ' When chasing, the price is recalculated from the current best row: BACK
                     ' moves down by deltaTicksInseguimentoRip, LAY moves up.
-                    If mserab.lato = ModApiBetfair.Side.BACK Then
-                        mserab.quotaScommessa = getQuotaRiga(getBestRowAvToBack(mserab.iBTR, False) - mserab.deltaTicksInseguimentoRip, RigaLadderMax = 349)
+                    If scommessaDaRipetere.lato = ModApiBetfair.Side.BACK Then
+                        scommessaDaRipetere.quotaScommessa = getQuotaRiga(getBestRowAvToBack(scommessaDaRipetere.iBTR, False) - scommessaDaRipetere.deltaTicksInseguimentoRip, RigaLadderMax = 349)
                     Else
-                        mserab.quotaScommessa = getQuotaRiga(getBestRowAvToLay(mserab.iBTR, False) + mserab.deltaTicksInseguimentoRip, RigaLadderMax = 349)
+                        scommessaDaRipetere.quotaScommessa = getQuotaRiga(getBestRowAvToLay(scommessaDaRipetere.iBTR, False) + scommessaDaRipetere.deltaTicksInseguimentoRip, RigaLadderMax = 349)
                     End If
                 End If
-                API_PiazzaScommessaCaller("", 0, "", String.Format(My.Resources.RisorseBT.Ripetizione_Scommessa_Nro, (mserab.RipetizioniEseguite + 1).ToString),
-                                          mserab.lato, mserab.quotaScommessa,
-                                          mserab.sizeScommessa, mserab.iBTR, False, mserab.persistenza, True,
-                                          0, mserab.deltaTicks,
-                                          mserab.isSmart, mserab.StopLoss, mserab.SLAttivaATicks, mserab.SLPiazzaATicks,
-                                          True, mserab.SLInsegui, True, mserab.SLSmart, False, 0, "", mserab.idTrigger, "", "", False, False, "")
+                API_PiazzaScommessaCaller("", 0, "", String.Format(My.Resources.RisorseBT.Ripetizione_Scommessa_Nro, (scommessaDaRipetere.RipetizioniEseguite + 1).ToString),
+                                          scommessaDaRipetere.lato, scommessaDaRipetere.quotaScommessa,
+                                          scommessaDaRipetere.sizeScommessa, scommessaDaRipetere.iBTR, False, scommessaDaRipetere.persistenza, True,
+                                          0, scommessaDaRipetere.deltaTicks,
+                                          scommessaDaRipetere.isSmart, scommessaDaRipetere.StopLoss, scommessaDaRipetere.SLAttivaATicks, scommessaDaRipetere.SLPiazzaATicks,
+                                          True, scommessaDaRipetere.SLInsegui, True, scommessaDaRipetere.SLSmart, False, 0, "", scommessaDaRipetere.idTrigger, "", "", False, False, "")
                 ' Incremented only after the place call returns. If it throws, the catch skips the
                 ' count and the next trigger retries the same repetition.
-                mserab.RipetizioniEseguite += 1
+                scommessaDaRipetere.RipetizioniEseguite += 1
                 ' Removal tests equality, so the entry leaves the list only when the count lands
                 ' exactly on RipetizioniRichieste.
-                If mserab.RipetizioniEseguite = mserab.RipetizioniRichieste Then
-                    mkt_ordinidaripetere.Remove(mserab)
+                If scommessaDaRipetere.RipetizioniEseguite = scommessaDaRipetere.RipetizioniRichieste Then
+                    mkt_ordinidaripetere.Remove(scommessaDaRipetere)
                 End If
             End If
         Catch ex2 As Exception

@@ -830,16 +830,16 @@ Partial Public Class clsBTMercato
                                 If contaRighe = 1 Then .BestRowToBack = indexRiga
                                 If contaRighe <= 3 Then .migliori3RigheBack.Add(indexRiga)
 
-                                Dim voldivo As Decimal = ptd.size
+                                Dim volumeLivello As Decimal = ptd.size
 
-                                .availabletoback(indexRiga) = voldivo
-                                .TOTVAvtoBack += (voldivo)
+                                .availabletoback(indexRiga) = volumeLivello
+                                .TOTVAvtoBack += (volumeLivello)
                                 ' NUMEROQUOTE_TENDENZ = 0 means every level counts towards the
                                 ' PRIME totals.
                                 If contaRighe <= BTOptions.Ladder.NUMEROQUOTE_TENDENZ Or BTOptions.Ladder.NUMEROQUOTE_TENDENZ = 0 Then
-                                    .totaleavtobackPRIME += (voldivo)
+                                    .totaleavtobackPRIME += (volumeLivello)
                                 End If
-                                If voldivo > .MaxAvailabletoBack Then .MaxAvailabletoBack = voldivo
+                                If volumeLivello > .MaxAvailabletoBack Then .MaxAvailabletoBack = volumeLivello
                             Next
 
                             contaRighe = 0
@@ -885,8 +885,8 @@ Partial Public Class clsBTMercato
                         ' cannot send a second one even if it still meets the threshold.
                         cashoutAutoTOT_ON = False
                         Dim esecutore As clsEsecutoreStrat = Nothing
-                        Dim codoim As String = DoCashoutTotaleSilent("", esecutore, "", "", TipoQuotaCashout, cashoutAutoTOT_Canc, "", "", 1D)
-                        ScriviLogFile("Trading", codoim, Me.idMercato)
+                        Dim esitoCashout As String = DoCashoutTotaleSilent("", esecutore, "", "", TipoQuotaCashout, cashoutAutoTOT_Canc, "", "", 1D)
+                        ScriviLogFile("Trading", esitoCashout, Me.idMercato)
 
                     End If
                 End If

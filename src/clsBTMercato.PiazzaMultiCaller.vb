@@ -195,9 +195,9 @@ Partial Public Class clsBTMercato
                     If RispostaDalleApi.Length > 0 Then
                         If RispostaDalleApi.StartsWith("#") Then
                             'ERRORE
-                            For Each daccordo In listaparametriscommesse
-                                Me.AddLogMercato(daccordo.id, IIf(pre_descrizione_log <> "", pre_descrizione_log & " | ", "").ToString & "" & RispostaDalleApi.Substring(1), temaSelezionato.testoLVrosso, False, tagperlog)
-                                Me.m_OrdiniFalliti.Add(daccordo.id)
+                            For Each parametriOrdine In listaparametriscommesse
+                                Me.AddLogMercato(parametriOrdine.id, IIf(pre_descrizione_log <> "", pre_descrizione_log & " | ", "").ToString & "" & RispostaDalleApi.Substring(1), temaSelezionato.testoLVrosso, False, tagperlog)
+                                Me.m_OrdiniFalliti.Add(parametriOrdine.id)
                             Next
                             If idMercatoEsecStrategia = "" Or BTOptions.Generale.AutomazioneMessaggiErrore Then MessaggioErroreTemporizzato(RispostaDalleApi.Substring(1), 300, 220, 10000)
                             If EsecStrategia IsNot Nothing Then EsecStrategia.addLogStrategia(RisorseBT.Fallito & " | " & RispostaDalleApi.Substring(1), nomeregola)
@@ -349,9 +349,9 @@ Partial Public Class clsBTMercato
                         End If
 
                     Else
-                        For Each daccordo In listaparametriscommesse
-                            Me.AddLogMercato(daccordo.id, RisorseBT.PIAZZA_SCOMMESSA_MULTIPLA & ": " & RisorseBT.Errore, temaSelezionato.testoLVrosso, False, tagperlog)
-                            Me.m_OrdiniFalliti.Add(daccordo.id)
+                        For Each parametriOrdine In listaparametriscommesse
+                            Me.AddLogMercato(parametriOrdine.id, RisorseBT.PIAZZA_SCOMMESSA_MULTIPLA & ": " & RisorseBT.Errore, temaSelezionato.testoLVrosso, False, tagperlog)
+                            Me.m_OrdiniFalliti.Add(parametriOrdine.id)
                         Next
                     End If
 

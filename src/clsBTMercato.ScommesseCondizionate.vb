@@ -27,7 +27,7 @@ Partial Public Class clsBTMercato
     Public Function GestisciPiazzaScCondizionata(ByRef FRMchiamante As Form, idOrdineDaModificare As String, quota As Decimal, ordinecondizionatopunta As Boolean, verostake As Decimal, iBTR As Integer, forzasilente As Boolean, quotapiazzamento As Decimal, Optional inseguisil As Boolean = False, Optional mantienisil As Boolean = False, Optional customerOrderRef As String = "", Optional tagAutomazione As String = "", Optional customerStrategyRef As String = "") As String
         Dim SLtemp As New el
         SLtemp.byn = idOrdineDaModificare
-        Dim offerslito As clStopLoss = Nothing
+        Dim slDaModificare As clStopLoss = Nothing
 
         ' The minimum stake check applies only when quota is positive, so a zero or negative quota
         ' skips it.
@@ -56,26 +56,26 @@ Partial Public Class clsBTMercato
                     frmNuovoST.Dispose()
                     Return ""
                 End If
-                offerslito = SLtrovato
+                slDaModificare = SLtrovato
 
-                If offerslito.ScommessaCondizionata Then
+                If slDaModificare.ScommessaCondizionata Then
                     frmNuovoST.Text = My.Resources.RisorseBT.Edita_Scommessa_Condizionata
                     frmNuovoST.chkSmart.Visible = False
                 Else
                     frmNuovoST.UDStake1.Enabled = False
                     frmNuovoST.Text = My.Resources.RisorseBT.Edita_Stop_Loss
                     frmNuovoST.chkSmart.Enabled = False
-                    frmNuovoST.chkSmart.Checked = offerslito.smart
+                    frmNuovoST.chkSmart.Checked = slDaModificare.smart
 
                     frmNuovoST.isTradingSL = True
-                    frmNuovoST.SMARTprezzooriginale = offerslito.prezzooriginale
-                    frmNuovoST.SMARTqtapadre = offerslito.stakeOrigPadre
+                    frmNuovoST.SMARTprezzooriginale = slDaModificare.prezzooriginale
+                    frmNuovoST.SMARTqtapadre = slDaModificare.stakeOrigPadre
 
 
                     frmNuovoST.chkMantieniSeMKTSosp.Visible = False
 
                 End If
-                Select Case offerslito.Persistenza
+                Select Case slDaModificare.Persistenza
                     Case PersistenceType.LAPSE
                         frmNuovoST.RBPersistNessuna.Checked = True
                     Case PersistenceType.PERSIST
@@ -84,25 +84,25 @@ Partial Public Class clsBTMercato
                         frmNuovoST.rbPersistSP.Checked = True
                 End Select
 
-                frmNuovoST.RBPunta.Checked = (offerslito.lato = Side.BACK)
-                frmNuovoST.RBBanca.Checked = (offerslito.lato = Side.LAY)
+                frmNuovoST.RBPunta.Checked = (slDaModificare.lato = Side.BACK)
+                frmNuovoST.RBBanca.Checked = (slDaModificare.lato = Side.LAY)
 
-                frmNuovoST.UDQuota1.Text = offerslito.prezzoattivazione.ToString
+                frmNuovoST.UDQuota1.Text = slDaModificare.prezzoattivazione.ToString
                 frmNuovoST.UDQuota1.Validate()
-                frmNuovoST.UDQuota2.Text = offerslito.prezzoesecuzione.ToString
+                frmNuovoST.UDQuota2.Text = slDaModificare.prezzoesecuzione.ToString
                 frmNuovoST.UDQuota2.Validate()
-                frmNuovoST.UDStake1.Value = offerslito.stakeInAttesa
+                frmNuovoST.UDStake1.Value = slDaModificare.stakeInAttesa
 
                 frmNuovoST.GBTipoScommessa.Enabled = False
 
-                frmNuovoST.chkInsegui.Checked = offerslito.insegui
-                frmNuovoST.chkMantieniSeMKTSosp.Checked = offerslito.SCCond_MantieniSeSospeso
+                frmNuovoST.chkInsegui.Checked = slDaModificare.insegui
+                frmNuovoST.chkMantieniSeMKTSosp.Checked = slDaModificare.SCCond_MantieniSeSospeso
                 ' The label names the opposite side, whose best price is tracked. A tracking order
                 ' also shows its stored reference price.
-                If offerslito.insegui Then
-                    frmNuovoST.chkInsegui.Text = My.Resources.RisorseBT.Insegui_miglior_quota & " " & IIf(offerslito.lato = Side.LAY, My.Resources.RisorseBT.STRTG_tipoLato_PUNTA, My.Resources.RisorseBT.STRTG_tipoLato_BANCA).ToString() & ": " & offerslito.QuotaAvailableRif.ToString
+                If slDaModificare.insegui Then
+                    frmNuovoST.chkInsegui.Text = My.Resources.RisorseBT.Insegui_miglior_quota & " " & IIf(slDaModificare.lato = Side.LAY, My.Resources.RisorseBT.STRTG_tipoLato_PUNTA, My.Resources.RisorseBT.STRTG_tipoLato_BANCA).ToString() & ": " & slDaModificare.QuotaAvailableRif.ToString
                 Else
-                    frmNuovoST.chkInsegui.Text = My.Resources.RisorseBT.Insegui_miglior_quota & " " & IIf(offerslito.lato = Side.LAY, My.Resources.RisorseBT.STRTG_tipoLato_PUNTA, My.Resources.RisorseBT.STRTG_tipoLato_BANCA).ToString()
+                    frmNuovoST.chkInsegui.Text = My.Resources.RisorseBT.Insegui_miglior_quota & " " & IIf(slDaModificare.lato = Side.LAY, My.Resources.RisorseBT.STRTG_tipoLato_PUNTA, My.Resources.RisorseBT.STRTG_tipoLato_BANCA).ToString()
                 End If
 
 
@@ -180,7 +180,7 @@ Partial Public Class clsBTMercato
 
                 Dim SL As clStopLoss
                 If SLtemp.byn <> "0" Then
-                    SL = offerslito
+                    SL = slDaModificare
                 Else
                     SL = New clStopLoss
                 End If

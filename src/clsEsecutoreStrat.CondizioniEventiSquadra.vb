@@ -63,9 +63,9 @@ Partial Public Class clsEsecutoreStrat
     Private Function Condizione_CalcioEventiSquadra(ByRef co As modStrategie.clCondizione, ByRef stopparegola As Boolean, ByRef sintesi As String, nomeregola As String) As Boolean
         ' Integer holder for idrif 1 to 7. It stays 0 when the statistic is unavailable or
         ' RiferimentoLng is not Casa, Ospite or Totale.
-        Dim gdavere As Int32
+        Dim valoreStatistica As Int32
         ' Decimal holder used only for idrif 8, where expected goals are fractional.
-        Dim gdaverea As Decimal
+        Dim valoreStatisticaDec As Decimal
         Try
             Dim pc As modStrategie.clPC_RiferimentoValore
             pc = co.ParametriCond
@@ -88,14 +88,14 @@ Partial Public Class clsEsecutoreStrat
                     If risbt.CartelliniGialli_H > -1 And risbt.CartelliniGialli_A > -1 Then
                         sintesi = My.Resources.RisorseBT.STRTG_COND_EVENTI_GIALLI & " "
                         If pc.RiferimentoLng = RisultatoPuntata.Casa Then
-                            gdavere = risbt.CartelliniGialli_H
-                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_CASA & ": " & gdavere.ToString
+                            valoreStatistica = risbt.CartelliniGialli_H
+                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_CASA & ": " & valoreStatistica.ToString
                         ElseIf pc.RiferimentoLng = RisultatoPuntata.Ospite Then
-                            gdavere = risbt.CartelliniGialli_A
-                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_OSPITE & ": " & gdavere.ToString
+                            valoreStatistica = risbt.CartelliniGialli_A
+                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_OSPITE & ": " & valoreStatistica.ToString
                         ElseIf pc.RiferimentoLng = RisultatoPuntata.Totale Then
-                            gdavere = risbt.CartelliniGialli_H + risbt.CartelliniGialli_A
-                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_TOT_PARTITA & ": " & gdavere.ToString
+                            valoreStatistica = risbt.CartelliniGialli_H + risbt.CartelliniGialli_A
+                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_TOT_PARTITA & ": " & valoreStatistica.ToString
                         End If
                         sintesi &= GetEnumDescription(pc.operatore) & " " & pc.RiferimentoInt.ToString
                     End If
@@ -103,14 +103,14 @@ Partial Public Class clsEsecutoreStrat
                     If risbt.CartelliniRossi_H > -1 And risbt.CartelliniRossi_A > -1 Then
                         sintesi = My.Resources.RisorseBT.STRTG_COND_EVENTI_ROSSI & " "
                         If pc.RiferimentoLng = RisultatoPuntata.Casa Then
-                            gdavere = risbt.CartelliniRossi_H
-                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_CASA & ": " & gdavere.ToString
+                            valoreStatistica = risbt.CartelliniRossi_H
+                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_CASA & ": " & valoreStatistica.ToString
                         ElseIf pc.RiferimentoLng = RisultatoPuntata.Ospite Then
-                            gdavere = risbt.CartelliniRossi_A
-                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_OSPITE & ": " & gdavere.ToString
+                            valoreStatistica = risbt.CartelliniRossi_A
+                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_OSPITE & ": " & valoreStatistica.ToString
                         ElseIf pc.RiferimentoLng = RisultatoPuntata.Totale Then
-                            gdavere = risbt.CartelliniRossi_H + risbt.CartelliniRossi_A
-                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_TOT_PARTITA & ": " & gdavere.ToString
+                            valoreStatistica = risbt.CartelliniRossi_H + risbt.CartelliniRossi_A
+                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_TOT_PARTITA & ": " & valoreStatistica.ToString
                         End If
                         sintesi &= GetEnumDescription(pc.operatore) & " " & pc.RiferimentoInt.ToString
                     End If
@@ -118,14 +118,14 @@ Partial Public Class clsEsecutoreStrat
                     If risbt.CalciDAngolo_H > -1 And risbt.CalciDAngolo_A > -1 Then
                         sintesi = My.Resources.RisorseBT.Statistiche_calci_d_angolo & " "
                         If pc.RiferimentoLng = RisultatoPuntata.Casa Then
-                            gdavere = risbt.CalciDAngolo_H
-                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_CASA & ": " & gdavere.ToString
+                            valoreStatistica = risbt.CalciDAngolo_H
+                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_CASA & ": " & valoreStatistica.ToString
                         ElseIf pc.RiferimentoLng = RisultatoPuntata.Ospite Then
-                            gdavere = risbt.CalciDAngolo_A
-                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_OSPITE & ": " & gdavere.ToString
+                            valoreStatistica = risbt.CalciDAngolo_A
+                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_OSPITE & ": " & valoreStatistica.ToString
                         ElseIf pc.RiferimentoLng = RisultatoPuntata.Totale Then
-                            gdavere = risbt.CalciDAngolo_H + risbt.CalciDAngolo_A
-                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_TOT_PARTITA & ": " & gdavere.ToString
+                            valoreStatistica = risbt.CalciDAngolo_H + risbt.CalciDAngolo_A
+                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_TOT_PARTITA & ": " & valoreStatistica.ToString
                         End If
                         sintesi &= GetEnumDescription(pc.operatore) & " " & pc.RiferimentoInt.ToString
                     End If
@@ -133,14 +133,14 @@ Partial Public Class clsEsecutoreStrat
                     If risbt.TiriInPorta_H > -1 And risbt.TiriInPorta_A > -1 Then
                         sintesi = My.Resources.RisorseBT.Statistiche_Tiri_In_Porta & " "
                         If pc.RiferimentoLng = RisultatoPuntata.Casa Then
-                            gdavere = risbt.TiriInPorta_H
-                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_CASA & ": " & gdavere.ToString
+                            valoreStatistica = risbt.TiriInPorta_H
+                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_CASA & ": " & valoreStatistica.ToString
                         ElseIf pc.RiferimentoLng = RisultatoPuntata.Ospite Then
-                            gdavere = risbt.TiriInPorta_A
-                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_OSPITE & ": " & gdavere.ToString
+                            valoreStatistica = risbt.TiriInPorta_A
+                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_OSPITE & ": " & valoreStatistica.ToString
                         ElseIf pc.RiferimentoLng = RisultatoPuntata.Totale Then
-                            gdavere = risbt.TiriInPorta_H + risbt.TiriInPorta_A
-                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_TOT_PARTITA & ": " & gdavere.ToString
+                            valoreStatistica = risbt.TiriInPorta_H + risbt.TiriInPorta_A
+                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_TOT_PARTITA & ": " & valoreStatistica.ToString
                         End If
                         sintesi &= GetEnumDescription(pc.operatore) & " " & pc.RiferimentoInt.ToString
                     End If
@@ -148,14 +148,14 @@ Partial Public Class clsEsecutoreStrat
                     If risbt.TiriFuori_H > -1 And risbt.TiriFuori_A > -1 Then
                         sintesi = My.Resources.RisorseBT.Statistiche_Tiri_Fuori & " "
                         If pc.RiferimentoLng = RisultatoPuntata.Casa Then
-                            gdavere = risbt.TiriFuori_H
-                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_CASA & ": " & gdavere.ToString
+                            valoreStatistica = risbt.TiriFuori_H
+                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_CASA & ": " & valoreStatistica.ToString
                         ElseIf pc.RiferimentoLng = RisultatoPuntata.Ospite Then
-                            gdavere = risbt.TiriFuori_A
-                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_OSPITE & ": " & gdavere.ToString
+                            valoreStatistica = risbt.TiriFuori_A
+                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_OSPITE & ": " & valoreStatistica.ToString
                         ElseIf pc.RiferimentoLng = RisultatoPuntata.Totale Then
-                            gdavere = risbt.TiriFuori_H + risbt.TiriFuori_A
-                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_TOT_PARTITA & ": " & gdavere.ToString
+                            valoreStatistica = risbt.TiriFuori_H + risbt.TiriFuori_A
+                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_TOT_PARTITA & ": " & valoreStatistica.ToString
                         End If
                         sintesi &= GetEnumDescription(pc.operatore) & " " & pc.RiferimentoInt.ToString
                     End If
@@ -163,14 +163,14 @@ Partial Public Class clsEsecutoreStrat
                     If risbt.TiriTotali_H > -1 And risbt.TiriTotali_A > -1 Then
                         sintesi = My.Resources.RisorseBT.Statistiche_Tiri_Totali & " "
                         If pc.RiferimentoLng = RisultatoPuntata.Casa Then
-                            gdavere = risbt.TiriTotali_H
-                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_CASA & ": " & gdavere.ToString
+                            valoreStatistica = risbt.TiriTotali_H
+                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_CASA & ": " & valoreStatistica.ToString
                         ElseIf pc.RiferimentoLng = RisultatoPuntata.Ospite Then
-                            gdavere = risbt.TiriTotali_A
-                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_OSPITE & ": " & gdavere.ToString
+                            valoreStatistica = risbt.TiriTotali_A
+                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_OSPITE & ": " & valoreStatistica.ToString
                         ElseIf pc.RiferimentoLng = RisultatoPuntata.Totale Then
-                            gdavere = risbt.TiriTotali_H + risbt.TiriTotali_A
-                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_TOT_PARTITA & ": " & gdavere.ToString
+                            valoreStatistica = risbt.TiriTotali_H + risbt.TiriTotali_A
+                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_TOT_PARTITA & ": " & valoreStatistica.ToString
                         End If
                         sintesi &= GetEnumDescription(pc.operatore) & " " & pc.RiferimentoInt.ToString
                     End If
@@ -178,16 +178,16 @@ Partial Public Class clsEsecutoreStrat
                     If risbt.RIS_possperc_home > -1 And risbt.RIS_possperc_away > -1 Then
                         sintesi = My.Resources.RisorseBT.Possesso_palla & " % "
                         If pc.RiferimentoLng = RisultatoPuntata.Casa Then
-                            gdavere = risbt.RIS_possperc_home
-                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_CASA & ": " & gdavere.ToString
+                            valoreStatistica = risbt.RIS_possperc_home
+                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_CASA & ": " & valoreStatistica.ToString
                         ElseIf pc.RiferimentoLng = RisultatoPuntata.Ospite Then
-                            gdavere = risbt.RIS_possperc_away
-                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_OSPITE & ": " & gdavere.ToString
+                            valoreStatistica = risbt.RIS_possperc_away
+                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_OSPITE & ": " & valoreStatistica.ToString
                         ElseIf pc.RiferimentoLng = RisultatoPuntata.Totale Then
                             ' Home and away possession are percentages, so the total is fixed at
                             ' 100 rather than summed.
-                            gdavere = 100
-                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_TOT_PARTITA & ": " & gdavere.ToString
+                            valoreStatistica = 100
+                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_TOT_PARTITA & ": " & valoreStatistica.ToString
                         End If
                         sintesi &= GetEnumDescription(pc.operatore) & " " & pc.RiferimentoInt.ToString
                     End If
@@ -195,14 +195,14 @@ Partial Public Class clsEsecutoreStrat
                     If risbt.GoalsExpected_H > -1 And risbt.GoalsExpected_A > -1 Then
                         sintesi = My.Resources.RisorseBT.Statistiche_Goals_Previsti
                         If pc.RiferimentoLng = RisultatoPuntata.Casa Then
-                            gdaverea = risbt.GoalsExpected_H
-                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_CASA & ": " & gdaverea.ToString
+                            valoreStatisticaDec = risbt.GoalsExpected_H
+                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_CASA & ": " & valoreStatisticaDec.ToString
                         ElseIf pc.RiferimentoLng = RisultatoPuntata.Ospite Then
-                            gdaverea = risbt.GoalsExpected_A
-                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_OSPITE & ": " & gdaverea.ToString
+                            valoreStatisticaDec = risbt.GoalsExpected_A
+                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_SQ_OSPITE & ": " & valoreStatisticaDec.ToString
                         ElseIf pc.RiferimentoLng = RisultatoPuntata.Totale Then
-                            gdaverea = risbt.GoalsExpected_H + risbt.GoalsExpected_A
-                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_TOT_PARTITA & ": " & gdaverea.ToString
+                            valoreStatisticaDec = risbt.GoalsExpected_H + risbt.GoalsExpected_A
+                            sintesi &= My.Resources.RisorseBT.STRTG_EVENTI_TOT_PARTITA & ": " & valoreStatisticaDec.ToString
                         End If
                         sintesi &= GetEnumDescription(pc.operatore) & " " & pc.RiferimentoDec.ToString
                     End If
@@ -211,21 +211,21 @@ Partial Public Class clsEsecutoreStrat
             ' statistic uses the integer RiferimentoInt.
             If pc.idrif = 8 Then
                 Select Case pc.operatore
-                    Case modStrategie.STRTG_tipoOperatoreConfronto.Minore : Return gdaverea < pc.RiferimentoDec
-                    Case modStrategie.STRTG_tipoOperatoreConfronto.MinoreUguale : Return gdaverea <= pc.RiferimentoDec
-                    Case modStrategie.STRTG_tipoOperatoreConfronto.Uguale : Return gdaverea = pc.RiferimentoDec
-                    Case modStrategie.STRTG_tipoOperatoreConfronto.MaggioreUguale : Return gdaverea >= pc.RiferimentoDec
-                    Case modStrategie.STRTG_tipoOperatoreConfronto.Maggiore : Return gdaverea > pc.RiferimentoDec
-                    Case modStrategie.STRTG_tipoOperatoreConfronto.Diverso : Return gdaverea <> pc.RiferimentoDec
+                    Case modStrategie.STRTG_tipoOperatoreConfronto.Minore : Return valoreStatisticaDec < pc.RiferimentoDec
+                    Case modStrategie.STRTG_tipoOperatoreConfronto.MinoreUguale : Return valoreStatisticaDec <= pc.RiferimentoDec
+                    Case modStrategie.STRTG_tipoOperatoreConfronto.Uguale : Return valoreStatisticaDec = pc.RiferimentoDec
+                    Case modStrategie.STRTG_tipoOperatoreConfronto.MaggioreUguale : Return valoreStatisticaDec >= pc.RiferimentoDec
+                    Case modStrategie.STRTG_tipoOperatoreConfronto.Maggiore : Return valoreStatisticaDec > pc.RiferimentoDec
+                    Case modStrategie.STRTG_tipoOperatoreConfronto.Diverso : Return valoreStatisticaDec <> pc.RiferimentoDec
                 End Select
             Else
                 Select Case pc.operatore
-                    Case modStrategie.STRTG_tipoOperatoreConfronto.Minore : Return gdavere < pc.RiferimentoInt
-                    Case modStrategie.STRTG_tipoOperatoreConfronto.MinoreUguale : Return gdavere <= pc.RiferimentoInt
-                    Case modStrategie.STRTG_tipoOperatoreConfronto.Uguale : Return gdavere = pc.RiferimentoInt
-                    Case modStrategie.STRTG_tipoOperatoreConfronto.MaggioreUguale : Return gdavere >= pc.RiferimentoInt
-                    Case modStrategie.STRTG_tipoOperatoreConfronto.Maggiore : Return gdavere > pc.RiferimentoInt
-                    Case modStrategie.STRTG_tipoOperatoreConfronto.Diverso : Return gdavere <> pc.RiferimentoInt
+                    Case modStrategie.STRTG_tipoOperatoreConfronto.Minore : Return valoreStatistica < pc.RiferimentoInt
+                    Case modStrategie.STRTG_tipoOperatoreConfronto.MinoreUguale : Return valoreStatistica <= pc.RiferimentoInt
+                    Case modStrategie.STRTG_tipoOperatoreConfronto.Uguale : Return valoreStatistica = pc.RiferimentoInt
+                    Case modStrategie.STRTG_tipoOperatoreConfronto.MaggioreUguale : Return valoreStatistica >= pc.RiferimentoInt
+                    Case modStrategie.STRTG_tipoOperatoreConfronto.Maggiore : Return valoreStatistica > pc.RiferimentoInt
+                    Case modStrategie.STRTG_tipoOperatoreConfronto.Diverso : Return valoreStatistica <> pc.RiferimentoInt
                 End Select
             End If
 
@@ -317,8 +317,8 @@ Partial Public Class clsEsecutoreStrat
     Private Function Condizione_TennisPTRel(ByRef co As modStrategie.clCondizione, ByRef stopparegola As Boolean, ByRef sintesi As String, nomeregola As String) As Boolean
         ' Away value with the margin already added, so every operator compares home directly
         ' against it.
-        Dim goallid As Integer
-        Dim gdaverec As Int32
+        Dim valoreOspiteConMargine As Integer
+        Dim valoreCasa As Int32
 
         Try
             Dim pc As modStrategie.clPC_RiferimentoValore
@@ -341,36 +341,36 @@ Partial Public Class clsEsecutoreStrat
                 Case 0
                     ' The margin is applied to the away side only. With away 1 set and margin 1,
                     ' the home sets are compared with 2.
-                    goallid = BTCint(risbt.score.away.sets) + vantaggioinput
-                    gdaverec = BTCint(risbt.score.home.sets)
+                    valoreOspiteConMargine = BTCint(risbt.score.away.sets) + vantaggioinput
+                    valoreCasa = BTCint(risbt.score.home.sets)
                     sintesi = "Sets: " & risbt.score.home.sets.ToString & " " & GetEnumDescription(pc.operatore) & " " & risbt.score.away.sets.ToString & IIf(pc.RiferimentoLng = RisultatoPuntata.Casa, " + ", " - ").ToString & pc.RiferimentoInt.ToString
                 Case 1
-                    goallid = BTCint(risbt.score.away.games) + vantaggioinput
-                    gdaverec = BTCint(risbt.score.home.games)
+                    valoreOspiteConMargine = BTCint(risbt.score.away.games) + vantaggioinput
+                    valoreCasa = BTCint(risbt.score.home.games)
                     sintesi = "Games: " & risbt.score.home.games.ToString & " " & GetEnumDescription(pc.operatore) & " " & risbt.score.away.games.ToString & IIf(pc.RiferimentoLng = RisultatoPuntata.Casa, " + ", " - ").ToString & pc.RiferimentoInt.ToString
                 Case 2
                     ' Game points arrive as text. 0, 15, 30, 40 and A map to 0 to 4 so they
                     ' compare in order. Any other numeric text, such as a tie-break count, is used
                     ' as is.
                     Select Case risbt.score.away.score
-                        Case "0" : goallid = 0 + vantaggioinput
-                        Case "15" : goallid = 1 + vantaggioinput
-                        Case "30" : goallid = 2 + vantaggioinput
-                        Case "40" : goallid = 3 + vantaggioinput
-                        Case "A" : goallid = 4 + vantaggioinput
+                        Case "0" : valoreOspiteConMargine = 0 + vantaggioinput
+                        Case "15" : valoreOspiteConMargine = 1 + vantaggioinput
+                        Case "30" : valoreOspiteConMargine = 2 + vantaggioinput
+                        Case "40" : valoreOspiteConMargine = 3 + vantaggioinput
+                        Case "A" : valoreOspiteConMargine = 4 + vantaggioinput
                         Case Else
-                            If IsNumeric(risbt.score.away.score) Then goallid = BTCint(risbt.score.away.score) + vantaggioinput
+                            If IsNumeric(risbt.score.away.score) Then valoreOspiteConMargine = BTCint(risbt.score.away.score) + vantaggioinput
                     End Select
                     ' Home uses the same mapping without the margin. With home 40 and away 30 at
                     ' margin 0, the comparison is 3 against 2.
                     Select Case risbt.score.home.score
-                        Case "0" : gdaverec = 0
-                        Case "15" : gdaverec = 1
-                        Case "30" : gdaverec = 2
-                        Case "40" : gdaverec = 3
-                        Case "A" : gdaverec = 4
+                        Case "0" : valoreCasa = 0
+                        Case "15" : valoreCasa = 1
+                        Case "30" : valoreCasa = 2
+                        Case "40" : valoreCasa = 3
+                        Case "A" : valoreCasa = 4
                         Case Else
-                            If IsNumeric(risbt.score.home.score) Then gdaverec = BTCint(risbt.score.home.score)
+                            If IsNumeric(risbt.score.home.score) Then valoreCasa = BTCint(risbt.score.home.score)
                     End Select
 
                     ' The summary shows the raw point text, not the mapped 0 to 4 values.
@@ -380,12 +380,12 @@ Partial Public Class clsEsecutoreStrat
             ' An idrif other than 0 to 2 leaves both values at 0. The comparison then runs on 0
             ' against 0, and sintesi is not set.
             Select Case pc.operatore
-                Case modStrategie.STRTG_tipoOperatoreConfronto.Minore : Return gdaverec < goallid
-                Case modStrategie.STRTG_tipoOperatoreConfronto.MinoreUguale : Return gdaverec <= goallid
-                Case modStrategie.STRTG_tipoOperatoreConfronto.Uguale : Return gdaverec = goallid
-                Case modStrategie.STRTG_tipoOperatoreConfronto.MaggioreUguale : Return gdaverec >= goallid
-                Case modStrategie.STRTG_tipoOperatoreConfronto.Maggiore : Return gdaverec > goallid
-                Case modStrategie.STRTG_tipoOperatoreConfronto.Diverso : Return gdaverec <> goallid
+                Case modStrategie.STRTG_tipoOperatoreConfronto.Minore : Return valoreCasa < valoreOspiteConMargine
+                Case modStrategie.STRTG_tipoOperatoreConfronto.MinoreUguale : Return valoreCasa <= valoreOspiteConMargine
+                Case modStrategie.STRTG_tipoOperatoreConfronto.Uguale : Return valoreCasa = valoreOspiteConMargine
+                Case modStrategie.STRTG_tipoOperatoreConfronto.MaggioreUguale : Return valoreCasa >= valoreOspiteConMargine
+                Case modStrategie.STRTG_tipoOperatoreConfronto.Maggiore : Return valoreCasa > valoreOspiteConMargine
+                Case modStrategie.STRTG_tipoOperatoreConfronto.Diverso : Return valoreCasa <> valoreOspiteConMargine
                 ' An unknown operator never satisfies the condition.
                 Case Else : Return False
             End Select

@@ -44,7 +44,7 @@ Partial Public Class clsEsecutoreStrat
             End If
             ' Passed to every getRigaQuota call, so both ends of the range are looked up on
             ' the same ladder.
-            Dim ladderebft As Boolean = bt_mkt.RigaLadderMax = 349
+            Dim ladderClassica As Boolean = bt_mkt.RigaLadderMax = 349
             ' Built with scale 2, so 101 becomes 1.01. With 1000 below, these are the bounds
             ' used when the condition sets no odds range.
             Dim rlquotaFiltro_dec As Decimal = New Decimal(101, 0, 0, False, 2)
@@ -75,8 +75,8 @@ Partial Public Class clsEsecutoreStrat
                 End If
                 Dim Ladder_lay As Integer
                 Dim Ladder_Dec As Integer
-                Ladder_lay = getRigaQuota(rlquotaFiltro_lay, ladderebft)
-                Ladder_Dec = getRigaQuota(rlquotaFiltro_dec, ladderebft)
+                Ladder_lay = getRigaQuota(rlquotaFiltro_lay, ladderClassica)
+                Ladder_Dec = getRigaQuota(rlquotaFiltro_dec, ladderClassica)
                 ' Banca sums availabletoback and Punta sums availabletolay. Any other side
                 ' value adds nothing, so the total stays 0 and is compared as such.
                 If ParCond.lato = STRTG_tipoLato.Banca Then
@@ -175,8 +175,8 @@ Partial Public Class clsEsecutoreStrat
                         End If
                         Dim Ladder_lay As Integer
                         Dim Ladder_Dec As Integer
-                        Ladder_lay = getRigaQuota(rlquotaFiltro_lay, ladderebft)
-                        Ladder_Dec = getRigaQuota(rlquotaFiltro_dec, ladderebft)
+                        Ladder_lay = getRigaQuota(rlquotaFiltro_lay, ladderClassica)
+                        Ladder_Dec = getRigaQuota(rlquotaFiltro_dec, ladderClassica)
 
                         ' Unlike the whole-market branch, every side other than Banca reads
                         ' availabletolay here.
@@ -282,7 +282,7 @@ Partial Public Class clsEsecutoreStrat
             Else
                 bt_mkt = m_mercato
             End If
-            Dim ladderebft As Boolean = bt_mkt.RigaLadderMax = 349
+            Dim ladderClassica As Boolean = bt_mkt.RigaLadderMax = 349
             Dim rlquotaFiltro_dec As Decimal = New Decimal(101, 0, 0, False, 2)
             Dim rlquotaFiltro_lay As Decimal = 1000D
             If ParCond.tuttoilmercato Then
@@ -303,8 +303,8 @@ Partial Public Class clsEsecutoreStrat
                         End If
                         Dim Ladder_lay As Integer
                         Dim Ladder_Dec As Integer
-                        Ladder_lay = getRigaQuota(rlquotaFiltro_lay, ladderebft)
-                        Ladder_Dec = getRigaQuota(rlquotaFiltro_dec, ladderebft)
+                        Ladder_lay = getRigaQuota(rlquotaFiltro_lay, ladderClassica)
+                        Ladder_Dec = getRigaQuota(rlquotaFiltro_dec, ladderClassica)
                         For r As Integer = Ladder_lay To Ladder_Dec
                             ' Runners run from 1, so index 0 is read for the market-wide
                             ' volumes per ladder row.
@@ -377,8 +377,8 @@ Partial Public Class clsEsecutoreStrat
                                 End If
                                 Dim Ladder_lay As Integer
                                 Dim Ladder_Dec As Integer
-                                Ladder_lay = getRigaQuota(rlquotaFiltro_lay, ladderebft)
-                                Ladder_Dec = getRigaQuota(rlquotaFiltro_dec, ladderebft)
+                                Ladder_lay = getRigaQuota(rlquotaFiltro_lay, ladderClassica)
+                                Ladder_Dec = getRigaQuota(rlquotaFiltro_dec, ladderClassica)
                                 For r As Integer = Ladder_lay To Ladder_Dec
                                     volumescambiato += bt_mkt.BTRunner(runnerid).Volumi(r)
                                 Next

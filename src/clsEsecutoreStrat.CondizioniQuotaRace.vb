@@ -33,7 +33,7 @@ Partial Public Class clsEsecutoreStrat
             End If
             ' The flag is True only when this market's ladder ends at row 349. Every row/price
             ' conversion below receives it, so they all use this market's ladder.
-            Dim conderbassa As Boolean = btmercato.RigaLadderMax = 349
+            Dim ladderClassica As Boolean = btmercato.RigaLadderMax = 349
             ' With no market book there are no prices. This evaluation fails, but the rule is not
             ' stopped.
             If btmercato.btMarketbook Is Nothing Then
@@ -96,52 +96,52 @@ Partial Public Class clsEsecutoreStrat
             For k = 1 To btmercato.numero_runners
                 If cav.sceltaSelezione = modStrategie.STRTG_tipoSelezione.Qualsiasi_VM Or IDselezione.Contains(k) Then
 
-                    Dim quotaselgetion As Decimal
+                    Dim quotaSelezione As Decimal
 
                     Select Case cav.TipoQuota
                         Case modStrategie.STRTG_tipoQuotaValoreBook.NonDefinito
                             If cav.lato = modStrategie.STRTG_tipoLato.Punta Then
-                                quotaselgetion = btmercato.getBestAvToBack(k, cav.escludimiescommesse)
+                                quotaSelezione = btmercato.getBestAvToBack(k, cav.escludimiescommesse)
                             ElseIf cav.lato = modStrategie.STRTG_tipoLato.Banca Then
-                                quotaselgetion = btmercato.getBestAvToLay(k, cav.escludimiescommesse)
+                                quotaSelezione = btmercato.getBestAvToLay(k, cav.escludimiescommesse)
                             End If
                         Case modStrategie.STRTG_tipoQuotaValoreBook.MigliorePunta
-                            quotaselgetion = btmercato.getBestAvToBack(k, cav.escludimiescommesse)
+                            quotaSelezione = btmercato.getBestAvToBack(k, cav.escludimiescommesse)
                         Case modStrategie.STRTG_tipoQuotaValoreBook.MiglioreBanca
-                            quotaselgetion = btmercato.getBestAvToLay(k, cav.escludimiescommesse)
+                            quotaSelezione = btmercato.getBestAvToLay(k, cav.escludimiescommesse)
                         Case modStrategie.STRTG_tipoQuotaValoreBook.UQS
-                            quotaselgetion = btmercato.BTRunner(k).LastPricePrec
+                            quotaSelezione = btmercato.BTRunner(k).LastPricePrec
                         Case modStrategie.STRTG_tipoQuotaValoreBook.QuotaMaxScambiata
-                            quotaselgetion = getQuotaRiga(btmercato.BTRunner(k).RIGAMAX, conderbassa)
+                            quotaSelezione = getQuotaRiga(btmercato.BTRunner(k).RIGAMAX, ladderClassica)
                         Case modStrategie.STRTG_tipoQuotaValoreBook.QuotaMinScambiata
-                            quotaselgetion = getQuotaRiga(btmercato.BTRunner(k).RIGAMIN, conderbassa)
+                            quotaSelezione = getQuotaRiga(btmercato.BTRunner(k).RIGAMIN, ladderClassica)
                         Case modStrategie.STRTG_tipoQuotaValoreBook.QuotaPiuScambiata
-                            quotaselgetion = getQuotaRiga(btmercato.BTRunner(k).RIGAVOLMAX, conderbassa)
+                            quotaSelezione = getQuotaRiga(btmercato.BTRunner(k).RIGAVOLMAX, ladderClassica)
                         Case modStrategie.STRTG_tipoQuotaValoreBook.QuotaMediaScPunta
-                            quotaselgetion = btmercato.GetPrezzoDiCaricoPunta(k)
+                            quotaSelezione = btmercato.GetPrezzoDiCaricoPunta(k)
                         Case modStrategie.STRTG_tipoQuotaValoreBook.QuotaMediaScBanca
-                            quotaselgetion = btmercato.GetPrezzoDiCaricoBanca(k)
+                            quotaSelezione = btmercato.GetPrezzoDiCaricoBanca(k)
                     End Select
 
                     ' A price of 0 or less counts as unavailable, and that runner is skipped. A
                     ' missing price can therefore never satisfy Minore.
-                    If quotaselgetion > 0 Then
+                    If quotaSelezione > 0 Then
 
                         Dim CondSodddisfatta As Boolean
 
                         Select Case cav.operatore
                             Case modStrategie.STRTG_tipoOperatoreConfronto.Minore
-                                CondSodddisfatta = quotaselgetion < quotavalref
+                                CondSodddisfatta = quotaSelezione < quotavalref
                             Case modStrategie.STRTG_tipoOperatoreConfronto.MinoreUguale
-                                CondSodddisfatta = quotaselgetion <= quotavalref
+                                CondSodddisfatta = quotaSelezione <= quotavalref
                             Case modStrategie.STRTG_tipoOperatoreConfronto.Uguale
-                                CondSodddisfatta = quotaselgetion = quotavalref
+                                CondSodddisfatta = quotaSelezione = quotavalref
                             Case modStrategie.STRTG_tipoOperatoreConfronto.MaggioreUguale
-                                CondSodddisfatta = quotaselgetion >= quotavalref
+                                CondSodddisfatta = quotaSelezione >= quotavalref
                             Case modStrategie.STRTG_tipoOperatoreConfronto.Maggiore
-                                CondSodddisfatta = quotaselgetion > quotavalref
+                                CondSodddisfatta = quotaSelezione > quotavalref
                             Case modStrategie.STRTG_tipoOperatoreConfronto.Diverso
-                                CondSodddisfatta = quotaselgetion <> quotavalref
+                                CondSodddisfatta = quotaSelezione <> quotavalref
                         End Select
 
                         ' For a specific selection, the first listed runner with a positive price
@@ -149,7 +149,7 @@ Partial Public Class clsEsecutoreStrat
                         ' returned.
                         If cav.sceltaSelezione <> modStrategie.STRTG_tipoSelezione.Qualsiasi_VM Then
 
-                            sintesi = btmercato.BTRunner(k).selectionNameWH & " | " & My.Resources.RisorseBT.Quota & " " & quotaselgetion.ToString & " " & GetEnumDescription(cav.operatore) & " " & quotavalref.ToString
+                            sintesi = btmercato.BTRunner(k).selectionNameWH & " | " & My.Resources.RisorseBT.Quota & " " & quotaSelezione.ToString & " " & GetEnumDescription(cav.operatore) & " " & quotavalref.ToString
                             Return CondSodddisfatta
 
                         Else
@@ -158,12 +158,12 @@ Partial Public Class clsEsecutoreStrat
                             ' stored. Only the last match remains in sintesi.
                             If CondSodddisfatta Then
 
-                                sintesi = btmercato.BTRunner(k).selectionNameWH & " | " & My.Resources.RisorseBT.Quota & " " & quotaselgetion.ToString & " " & GetEnumDescription(cav.operatore) & " " & quotavalref.ToString
+                                sintesi = btmercato.BTRunner(k).selectionNameWH & " | " & My.Resources.RisorseBT.Quota & " " & quotaSelezione.ToString & " " & GetEnumDescription(cav.operatore) & " " & quotavalref.ToString
 
                                 If cav.NomeVMIdSel.Trim.Length > 0 Then _
                                         Me.m_strategiaMercato.AddIDSelToDic(cav.NomeVMIdSel, k)
 
-                                sintesi = btmercato.BTRunner(k).selectionNameWH & " | " & My.Resources.RisorseBT.Quota & " " & quotaselgetion.ToString & " " & GetEnumDescription(cav.operatore) & " " & quotavalref.ToString & vbCrLf
+                                sintesi = btmercato.BTRunner(k).selectionNameWH & " | " & My.Resources.RisorseBT.Quota & " " & quotaSelezione.ToString & " " & GetEnumDescription(cav.operatore) & " " & quotavalref.ToString & vbCrLf
 
                                 cond_soddisfatta_unasel = True
 
@@ -216,7 +216,7 @@ Partial Public Class clsEsecutoreStrat
             Else
                 btmercato = m_mercato
             End If
-            Dim conderbassa As Boolean = btmercato.RigaLadderMax = 349
+            Dim ladderClassica As Boolean = btmercato.RigaLadderMax = 349
             If btmercato.btMarketbook Is Nothing Then
                 sintesi = My.Resources.RisorseBT.Dati_mkt_nd
                 Return False
@@ -277,7 +277,7 @@ Partial Public Class clsEsecutoreStrat
                             ' Only unmatched (EXECUTABLE) orders on the chosen side are counted.
                             For Each ment In lo.FindAll(Function(o) (o.status = ModApiBetfair.OrderStatus.EXECUTABLE AndAlso o.side = ModApiBetfair.Side.BACK))
                                 miescommessesel += 1
-                                Dim riga As Long = getRigaQuota(ment.price, conderbassa)
+                                Dim riga As Long = getRigaQuota(ment.price, ladderClassica)
                                 If riga > RigaPIU Then RigaPIU = riga
                             Next
                         End If
@@ -301,7 +301,7 @@ Partial Public Class clsEsecutoreStrat
 
                         If lo IsNot Nothing Then
                             For Each ment In lo.FindAll(Function(o) (o.status = ModApiBetfair.OrderStatus.EXECUTABLE AndAlso o.side = ModApiBetfair.Side.LAY))
-                                Dim riga As Long = getRigaQuota(ment.price, conderbassa)
+                                Dim riga As Long = getRigaQuota(ment.price, ladderClassica)
                                 If riga < RigaPIU Then RigaPIU = riga
                                 miescommessesel += 1
                             Next

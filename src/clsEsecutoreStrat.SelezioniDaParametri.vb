@@ -154,10 +154,10 @@ Partial Public Class clsEsecutoreStrat
                     End If
 
                 Case modStrategie.STRTG_tipoSelezione.SelezioneApplStratPredef
-                    Dim seldaivo1 As Integer = mercatoricerca.getiBTRDaIdeHandicap(m_strategiaMercato.ESEC_StartSelectionId, Convert.ToDouble(m_strategiaMercato.ESEC_StartSelectionHandicap))
+                    Dim iBTRSelezioneIniziale As Integer = mercatoricerca.getiBTRDaIdeHandicap(m_strategiaMercato.ESEC_StartSelectionId, Convert.ToDouble(m_strategiaMercato.ESEC_StartSelectionHandicap))
                     ' The index is added and True is returned only for a positive index.
-                    If seldaivo1 > 0 Then listaidsel.Add(seldaivo1)
-                    Return seldaivo1 > 0
+                    If iBTRSelezioneIniziale > 0 Then listaidsel.Add(iBTRSelezioneIniziale)
+                    Return iBTRSelezioneIniziale > 0
 
 
                 Case modStrategie.STRTG_tipoSelezione.DaUltimaGiocata

@@ -320,10 +320,10 @@ Partial Public Class ctlTraderscopio
                 End If
             End If
 
-            Dim condivo As Integer
+            Dim indiceSalvato As Integer
 
-            condivo = CInt(leggiChiaveINI(MKTCONFIGSECTION, "TraderscopeSortMode", "0"))
-            If (condivo < CmbCrescDecrescTS.Items.Count) And (condivo >= 0) Then
+            indiceSalvato = CInt(leggiChiaveINI(MKTCONFIGSECTION, "TraderscopeSortMode", "0"))
+            If (indiceSalvato < CmbCrescDecrescTS.Items.Count) And (indiceSalvato >= 0) Then
                 CmbCrescDecrescTS.SelectedIndex = leggiChiaveINI(MKTCONFIGSECTION, "TraderscopeSortMode", "0")
             Else
                 CmbCrescDecrescTS.SelectedIndex = 0
@@ -353,10 +353,10 @@ Partial Public Class ctlTraderscopio
 
             ' A value that is not a number makes CInt throw, and the Catch skips the rest of the
             ' setup.
-            condivo = CInt(leggiChiaveINI(MKTCONFIGSECTION, "TraderscopeSortCrit", "0"))
+            indiceSalvato = CInt(leggiChiaveINI(MKTCONFIGSECTION, "TraderscopeSortCrit", "0"))
             ' A saved index outside the list falls back to the first sort criterion.
-            If (condivo < CmbOrdinaTS.Items.Count) And (condivo >= 0) Then
-                CmbOrdinaTS.SelectedIndex = condivo
+            If (indiceSalvato < CmbOrdinaTS.Items.Count) And (indiceSalvato >= 0) Then
+                CmbOrdinaTS.SelectedIndex = indiceSalvato
             Else
                 CmbOrdinaTS.SelectedIndex = 0
             End If

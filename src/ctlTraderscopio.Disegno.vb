@@ -76,7 +76,7 @@ Partial Public Class ctlTraderscopio
 
             ' Counts the rows actually drawn. It is shared with the removed-runner loop below, so
             ' removed selections are stacked after the last drawn row.
-            Dim numerienumericos_traderscopio As Integer = 0
+            Dim righeDisegnate As Integer = 0
 
             For i = 1 To m_btmercato.btMarketbook.numberOfRunners
 
@@ -89,10 +89,10 @@ Partial Public Class ctlTraderscopio
                 If m_btmercato.btMarketbook.runners(id).status = RunnerStatus.ACTIVE Or m_btmercato.btMarketbook.runners(id).status = RunnerStatus.LOSER Or m_btmercato.btMarketbook.runners(id).status = RunnerStatus.WINNER Or m_btmercato.btMarketbook.runners(id).status = RunnerStatus.PLACED Then
 
                     'evidenzio la riga su cui è posto il mouse
-                    If m_rigamouse_traderscopio = numerienumericos_traderscopio + 1 Then
+                    If m_rigamouse_traderscopio = righeDisegnate + 1 Then
                         Dim rectriga_attiva As Rectangle = New Rectangle
                         rectriga_attiva.X = 5
-                        rectriga_attiva.Y = 25 + SPAZIOTITOLO + numerienumericos_traderscopio * m_altezzariga_ts
+                        rectriga_attiva.Y = 25 + SPAZIOTITOLO + righeDisegnate * m_altezzariga_ts
                         rectriga_attiva.Width = 215
                         rectriga_attiva.Height = m_altezzariga_ts
                         If GLOB_ISTEMASCURO Then
@@ -104,7 +104,7 @@ Partial Public Class ctlTraderscopio
                         End If
                     End If
 
-                    numerienumericos_traderscopio += 1
+                    righeDisegnate += 1
                     ' Entry k-1 of m_listaIdB1TS is the runner shown on row k, because it is
                     ' appended in the same step as the counter.
                     m_listaIdB1TS.Add(ir)
@@ -114,7 +114,7 @@ Partial Public Class ctlTraderscopio
                     rectselezione.X = 5
                     ' Row position comes from the drawn-row counter, not from i, so selections
                     ' skipped by the status filter leave no gap.
-                    rectselezione.Y = 25 + SPAZIOTITOLO + (numerienumericos_traderscopio - 1) * m_altezzariga_ts
+                    rectselezione.Y = 25 + SPAZIOTITOLO + (righeDisegnate - 1) * m_altezzariga_ts
                     rectselezione.Width = LCOL1
                     rectselezione.Height = m_altezzariga_ts
                     ' Shrinks the box by 4 px on each side. For example, a row 40 high gives a 32
@@ -221,8 +221,8 @@ Partial Public Class ctlTraderscopio
                     If (m_btmercato.MKT_TotMyBetsMatched > 0 Or m_btmercato.StatoPrevisioneVincita) AndAlso m_btmercato.btMarketbook.runners(id).status = RunnerStatus.ACTIVE Then
 
                         If m_btmercato.btMarketbook.status <> MarketStatus.CLOSED Then
-                            Dim downNoldoSpazio As Rectangle = rectselezione
-                            downNoldoSpazio.Y += 3
+                            Dim rectPL As Rectangle = rectselezione
+                            rectPL.Y += 3
 
                             ' No P/L figures are drawn for ASIAN_HANDICAP_DOUBLE_LINE markets.
                             If m_btmercato.btMarketcatalogue.description.bettingType <> "ASIAN_HANDICAP_DOUBLE_LINE" Then
@@ -242,16 +242,16 @@ Partial Public Class ctlTraderscopio
 
                                     If m_btmercato.MKT_TotMyBetsMatched > 0 Then
                                         Dim s_PLs As String = pls.ToString("C2", BTNUMBERFORMAT)
-                                        e.Graphics.DrawString(s_PLs, m_font7bold, getBrushFromDecimal(pls, False), downNoldoSpazio, GLOB_sf_bassosx)
+                                        e.Graphics.DrawString(s_PLs, m_font7bold, getBrushFromDecimal(pls, False), rectPL, GLOB_sf_bassosx)
                                         Dim szz As Size = TextRenderer.MeasureText(s_PLs, m_font7bold)
                                         ' Moves X past the drawn amount so that the forecast that
                                         ' follows starts right after it.
-                                        downNoldoSpazio.X += szz.Width
+                                        rectPL.X += szz.Width
                                     End If
 
                                     'Previsione vincita, qualora ci siano scommesse piazzate e il mercato non sia chiuso e/o sospeso
                                     If m_btmercato.btMarketbook.status <> MarketStatus.SUSPENDED AndAlso BTOptions.TradingGrid.mostraPrevisioneScommessa AndAlso m_btmercato.StatoPrevisioneVincita Then
-                                        e.Graphics.DrawString(" » " & plsPREV.ToString("C2", BTNUMBERFORMAT), m_font7bold, getBrushFromDecimal(plsPREV, False), downNoldoSpazio, GLOB_sf_bassosx)
+                                        e.Graphics.DrawString(" » " & plsPREV.ToString("C2", BTNUMBERFORMAT), m_font7bold, getBrushFromDecimal(plsPREV, False), rectPL, GLOB_sf_bassosx)
                                     End If
 
                                 Else
@@ -265,19 +265,19 @@ Partial Public Class ctlTraderscopio
 
 
                                     If m_btmercato.MKT_TotMyBetsMatched > 0 Then
-                                        e.Graphics.DrawString(pls.ToString("C2", BTNUMBERFORMAT), m_font7bold, getBrushFromDecimal(pls, False), downNoldoSpazio, GLOB_sf_bassosx)
+                                        e.Graphics.DrawString(pls.ToString("C2", BTNUMBERFORMAT), m_font7bold, getBrushFromDecimal(pls, False), rectPL, GLOB_sf_bassosx)
                                         ' Subtracting 3 px pulls the next piece closer, offsetting
                                         ' the padding that TextRenderer.MeasureText includes
                                         ' around the text.
-                                        downNoldoSpazio.X += TextRenderer.MeasureText(pls.ToString("C2", BTNUMBERFORMAT), m_font7bold).Width - 3
+                                        rectPL.X += TextRenderer.MeasureText(pls.ToString("C2", BTNUMBERFORMAT), m_font7bold).Width - 3
 
                                         ' The "/min" part appears only when the two outcomes
                                         ' differ.
                                         If pls <> plsm Then
-                                            e.Graphics.DrawString("/", m_font7bold, getBrushFromDecimal(0, False), downNoldoSpazio, GLOB_sf_bassosx)
-                                            downNoldoSpazio.X += TextRenderer.MeasureText("/", m_font7bold).Width - 3
-                                            e.Graphics.DrawString(plsm.ToString("C2", BTNUMBERFORMAT), m_font7bold, getBrushFromDecimal(plsm, False), downNoldoSpazio, GLOB_sf_bassosx)
-                                            downNoldoSpazio.X += TextRenderer.MeasureText(plsm.ToString("C2", BTNUMBERFORMAT), m_font7bold).Width - 3
+                                            e.Graphics.DrawString("/", m_font7bold, getBrushFromDecimal(0, False), rectPL, GLOB_sf_bassosx)
+                                            rectPL.X += TextRenderer.MeasureText("/", m_font7bold).Width - 3
+                                            e.Graphics.DrawString(plsm.ToString("C2", BTNUMBERFORMAT), m_font7bold, getBrushFromDecimal(plsm, False), rectPL, GLOB_sf_bassosx)
+                                            rectPL.X += TextRenderer.MeasureText(plsm.ToString("C2", BTNUMBERFORMAT), m_font7bold).Width - 3
                                         End If
                                     End If
 
@@ -286,7 +286,7 @@ Partial Public Class ctlTraderscopio
                                     If m_btmercato.btMarketbook.status <> MarketStatus.SUSPENDED AndAlso BTOptions.TradingGrid.mostraPrevisioneScommessa AndAlso m_btmercato.StatoPrevisioneVincita Then
                                         ' Two values share one string, so a neutral brush (that of
                                         ' zero) is used instead of a sign colour.
-                                        e.Graphics.DrawString("» " & plsPREVMax.ToString("C2", BTNUMBERFORMAT) & "/" & plsPREVMin.ToString("C2", BTNUMBERFORMAT), m_font7bold, getBrushFromDecimal(0, False), downNoldoSpazio, GLOB_sf_bassosx)
+                                        e.Graphics.DrawString("» " & plsPREVMax.ToString("C2", BTNUMBERFORMAT) & "/" & plsPREVMin.ToString("C2", BTNUMBERFORMAT), m_font7bold, getBrushFromDecimal(0, False), rectPL, GLOB_sf_bassosx)
                                     End If
 
                                 End If
@@ -296,15 +296,15 @@ Partial Public Class ctlTraderscopio
                             ' read, or in simulation, and only for runners that had executed back
                             ' or lay amounts.
                             If (m_btmercato.LettiPLFinali Or ModoSIMULAZIONE) AndAlso (m_btmercato.BTRunner(ir).ImportoTotaleOrdiniBExec + m_btmercato.BTRunner(ir).ImportoTotaleOrdiniLExec) > 0 Then
-                                Dim downNoldoSpazio As Rectangle = rectselezione
-                                downNoldoSpazio.Y += 3
+                                Dim rectPL As Rectangle = rectselezione
+                                rectPL.Y += 3
 
                                 'il PL della runner a mercato chiuso
                                 Dim PL_RUNNER_SPGL_ As Decimal = m_btmercato.BTRunner(ir).MKT_Chiuso_PL_Lordo
                                 If BTOptions.Generale.PLNETTO AndAlso PL_RUNNER_SPGL_ > 0 Then
                                     PL_RUNNER_SPGL_ = PL_RUNNER_SPGL_ * m_btmercato.MoltiplicatoreCommissioni
                                 End If
-                                e.Graphics.DrawString(PL_RUNNER_SPGL_.ToString("C2", BTNUMBERFORMAT), m_font9bold, getBrushFromDecimal(PL_RUNNER_SPGL_, False), downNoldoSpazio, GLOB_sf_bassosx)
+                                e.Graphics.DrawString(PL_RUNNER_SPGL_.ToString("C2", BTNUMBERFORMAT), m_font9bold, getBrushFromDecimal(PL_RUNNER_SPGL_, False), rectPL, GLOB_sf_bassosx)
 
 
                             End If
@@ -332,18 +332,18 @@ Partial Public Class ctlTraderscopio
 
                             Dim posizx As Double = getXFromQuota(quotaRIC)
 
-                            Dim bannerprest As Rectangle = Nothing
+                            Dim rectBannerTimer As Rectangle = Nothing
                             ' getXFromQuota gives an offset from the start of the odds column,
                             ' which begins at x 225, so it is added to that origin here and in the
                             ' blocks below.
-                            bannerprest.X = 225 + posizx
-                            bannerprest.Width = TextRenderer.MeasureText(msggg, m_font8regular).Width
-                            bannerprest.Y = rectselezione.Y - 2
-                            bannerprest.Height = TextRenderer.MeasureText(msggg, m_font8regular).Height
+                            rectBannerTimer.X = 225 + posizx
+                            rectBannerTimer.Width = TextRenderer.MeasureText(msggg, m_font8regular).Width
+                            rectBannerTimer.Y = rectselezione.Y - 2
+                            rectBannerTimer.Height = TextRenderer.MeasureText(msggg, m_font8regular).Height
 
-                            e.Graphics.FillRectangle(temaSelezionato.brush_genericBG, bannerprest)
-                            e.Graphics.DrawRectangle(Pens.LightGray, bannerprest)
-                            e.Graphics.DrawString(msggg, m_font8regular, temaSelezionato.brush_genericFG, bannerprest, GLOB_sf_centrosx)
+                            e.Graphics.FillRectangle(temaSelezionato.brush_genericBG, rectBannerTimer)
+                            e.Graphics.DrawRectangle(Pens.LightGray, rectBannerTimer)
+                            e.Graphics.DrawString(msggg, m_font8regular, temaSelezionato.brush_genericFG, rectBannerTimer, GLOB_sf_centrosx)
 
                             rectincona.Height = 24
                             rectincona.Width = 24
@@ -387,7 +387,7 @@ Partial Public Class ctlTraderscopio
                     'quote
                     rectselezione.X = 225
                     rectselezione.Width = lcol3
-                    If m_rigamouse_traderscopio = numerienumericos_traderscopio And m_zonatrading Then
+                    If m_rigamouse_traderscopio = righeDisegnate And m_zonatrading Then
                         e.Graphics.DrawLine(m_penna_quote_traderscopio_sel, _
                                             New Point(rectselezione.X, rectselezione.Y + CInt(rectselezione.Height / 2)), _
                                             New Point(rectselezione.X + rectselezione.Width, rectselezione.Y + CInt(rectselezione.Height / 2)))
@@ -620,12 +620,12 @@ Partial Public Class ctlTraderscopio
                 If m_btmercato.btMarketbook.runners(id).status = RunnerStatus.REMOVED Then
                     Dim runner As Integer = m_btmercato.BTRunner(i).idB0SuMarketCat
 
-                    numerienumericos_traderscopio += 1
+                    righeDisegnate += 1
                     Dim rectselezionermossa As Rectangle = New Rectangle
                     rectselezionermossa.X = 45
                     rectselezionermossa.Width = LCOL2
                     ' This is 15 px lower than an active row at the same position would be.
-                    rectselezionermossa.Y = 5 + (numerienumericos_traderscopio - 1) * m_altezzariga_ts + 20 + SPAZIOTITOLO + 15 'usato lo stesso posto dell'orario
+                    rectselezionermossa.Y = 5 + (righeDisegnate - 1) * m_altezzariga_ts + 20 + SPAZIOTITOLO + 15 'usato lo stesso posto dell'orario
                     rectselezionermossa.Height = m_altezzariga_ts
                     rectselezionermossa.Inflate(-4, -4)
                     e.Graphics.DrawString(m_btmercato.BTRunner(i).selectionNameWH, m_font10bold, temaSelezionato.genericDisabledFGBrush, rectselezionermossa, New StringFormat() With {.Alignment = StringAlignment.Near, .LineAlignment = StringAlignment.Near})

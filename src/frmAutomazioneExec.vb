@@ -616,29 +616,29 @@ Public Class frmAutomazioneExec
         Try
             ' File paths are the keys, so Add cannot meet a duplicate key. Two files with the same
             ' strategy name both appear.
-            Dim striscieperlista As New Dictionary(Of String, String) ' key = percorso/nome del file, value = nome della strategia
-            For Each strada In Directory.GetDirectories(cartella)
-                Dim cartella_x = CType(dditems.Add(Path.GetFileName(strada)), ToolStripMenuItem)
+            Dim nomiStrategiePerFile As New Dictionary(Of String, String) ' key = percorso/nome del file, value = nome della strategia
+            For Each sottocartella In Directory.GetDirectories(cartella)
+                Dim cartella_x = CType(dditems.Add(Path.GetFileName(sottocartella)), ToolStripMenuItem)
                 cartella_x.Image = My.Resources.RisorseBT._16_folder
                 cartella_x.ForeColor = temaSelezionato.menuItemFG
                 cartella_x.BackColor = temaSelezionato.menuItemBG
                 cartella_x.ImageScaling = ToolStripItemImageScaling.None
-                CreaMenuCartellaStrategie(strada, cartella_x.DropDownItems)
+                CreaMenuCartellaStrategie(sottocartella, cartella_x.DropDownItems)
             Next
-            For Each filestrada In Directory.GetFiles(cartella, "*.bts").OrderBy(Function(s) s).ToList
-                Dim strategia = LeggiStrategiaDaFile(filestrada)
+            For Each fileStrategia In Directory.GetFiles(cartella, "*.bts").OrderBy(Function(s) s).ToList
+                Dim strategia = LeggiStrategiaDaFile(fileStrategia)
                 If strategia IsNot Nothing Then
                     ' Locked strategies, strategies hidden from the menu, and strategies that must
                     ' start from a selection are left out.
                     If strategia.PWprotected(False) <> STRTG_protectionStatus.Locked Then
                         If Not strategia.NascondiDaMenuApplicazione And Not strategia.StrategiaRichiedeStartDaSelezione() Then
-                            striscieperlista.Add(filestrada, strategia.nome)
+                            nomiStrategiePerFile.Add(fileStrategia, strategia.nome)
                         End If
                     End If
                 End If
             Next
             ' The menu lists entries by strategy name, not by file name.
-            For Each chiave In striscieperlista.OrderBy(Function(d) d.Value)
+            For Each chiave In nomiStrategiePerFile.OrderBy(Function(d) d.Value)
                 Dim cmd = dditems.Add(chiave.Value)
                 cmd.Tag = chiave.Key
                 ' Only the file path is lowercased, so a match needs the GLOB_strategieImmediate
@@ -849,17 +849,17 @@ Public Class frmAutomazioneExec
                 Dim azione = TreeGetNodeByTag(MKTtreeStrategia, Nothing, idazione.ToString)
                 If azione IsNot Nothing Then
                     'trova il figlio "diverso" del padre di azione
-                    Dim nonn As String
+                    Dim chiaveRamoOpposto As String
                     ' An action sits under an "AZ" branch or its "AZFALSE" sibling. The sibling
                     ' branch is the one reset to the normal style.
                     If azione.Parent.ImageKey = "AZ" Then
-                        nonn = "AZFALSE" ''"SOTTO AZ"
+                        chiaveRamoOpposto = "AZFALSE" ''"SOTTO AZ"
                     Else
-                        nonn = "AZ"      ''"SOTTO CE"
+                        chiaveRamoOpposto = "AZ"      ''"SOTTO CE"
                     End If
                     ' This assumes the action node has a parent and a grandparent.
                     For Each Aquestolivello As TreeNode In azione.Parent.Parent.Nodes
-                        If Aquestolivello.ImageKey = nonn Then
+                        If Aquestolivello.ImageKey = chiaveRamoOpposto Then
                             Aquestolivello.ForeColor = temaSelezionato.treeviewFG
                             If m_fontNodoNormale Is Nothing Then m_fontNodoNormale = New Font(MKTtreeStrategia.Font, Drawing.FontStyle.Regular)
                             Aquestolivello.NodeFont = m_fontNodoNormale

@@ -53,8 +53,8 @@ Public Class frmCandleStickChart
         ' Time labels appear on the price chart only when the volume pane, which carries them
         ' otherwise, is hidden.
         FormsPlot1.Plot.XAxis.Ticks(Not MostraVolumiToolStripMenuItem.Checked)
-        For Each obbb As ToolStripMenuItem In TimeframeToolStripMenuItem.DropDownItems
-            obbb.Checked = False
+        For Each voceTimeframe As ToolStripMenuItem In TimeframeToolStripMenuItem.DropDownItems
+            voceTimeframe.Checked = False
         Next
         Select Case BTOptions.CandleStickCharts.TimeframeSec
             Case 10
@@ -482,8 +482,8 @@ Public Class frmCandleStickChart
 
             Dim myval() As Double = (From x As BT_OHLC In m_btmercato.BTRunner(indiceselezioneB1).listaOHLC Select x.Close).ToArray
 
-            Dim avaliv(pos) As Double
-            Dim avaliz(pos) As Double
+            Dim rialzi(pos) As Double
+            Dim ribassi(pos) As Double
 
             ' Preserve keeps RSI values computed on earlier calls, so the incremental pass only
             ' has to fill the last slot. The array length always equals the candle count of the
@@ -512,8 +512,8 @@ Public Class frmCandleStickChart
                     positivo = 0
                     negativo = -1 * delta
                 End If
-                avaliv(i) = positivo
-                avaliz(i) = negativo
+                rialzi(i) = positivo
+                ribassi(i) = negativo
                 If i >= periodi Then
                     'media ewm
                     If rsifirstcalc = False Then
@@ -521,8 +521,8 @@ Public Class frmCandleStickChart
                         Dim sommapos As Double = 0
                         Dim sommaneg As Double = 0
                         For j = 1 To periodi
-                            sommapos += avaliv(i - j + 1)
-                            sommaneg += avaliz(i - j + 1)
+                            sommapos += rialzi(i - j + 1)
+                            sommaneg += ribassi(i - j + 1)
                         Next
                         avgpos = sommapos / periodi
                         avgneg = sommaneg / periodi
@@ -530,8 +530,8 @@ Public Class frmCandleStickChart
                     Else
                         'ricorda EWMa = EWM(i - 1) + a(t)/n = EWM(i - 1) *(n-1)/n + a(t)/n
 
-                        avgpos = avgpos * (periodi - 1) / periodi + avaliv(i) / periodi
-                        avgneg = avgneg * (periodi - 1) / periodi + avaliz(i) / periodi
+                        avgpos = avgpos * (periodi - 1) / periodi + rialzi(i) / periodi
+                        avgneg = avgneg * (periodi - 1) / periodi + ribassi(i) / periodi
                         ' Guards the division when there were no losses in the window; in that
                         ' case the entry keeps whatever it already held (0 for a newly added
                         ' slot).

@@ -454,7 +454,7 @@ Public Class frmCashoutAv
 
         If GLOB_ISTEMASCURO Then
             ' This runs only with the dark theme.
-            modListViewHeaderPeltatia.forzaRidisegnoOltreHeader(ListView1)
+            modListViewHeader.forzaRidisegnoOltreHeader(ListView1)
         End If
     End Sub
 

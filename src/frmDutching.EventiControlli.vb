@@ -50,21 +50,21 @@ Partial Public Class frmDutching
         Try
 
             'cambia scritta sul bottone e aggiorna interfaccia
-            Dim valoreOPBB As Decimal
+            Dim quotaMigliore As Decimal
 
             For j = 1 To m_numerorunners
                 If RunnerIsActive_BTR(j) Then
                     Dim ir As Integer = m_btmkt.BTRunner(j).idB0SuMarketBook
 
                     If m_btmkt.btMarketbook.runners(ir).ex.availableToLay.Count > 0 Then
-                        valoreOPBB = m_btmkt.btMarketbook.runners(ir).ex.availableToLay(0).price
+                        quotaMigliore = m_btmkt.btMarketbook.runners(ir).ex.availableToLay(0).price
                     Else
                         ' Decimal has no null, so this is zero, and "#.##" formats zero as an
                         ' empty string. A runner with no lay offers therefore gets a blank price
                         ' cell, not "0".
-                        valoreOPBB = Nothing
+                        quotaMigliore = Nothing
                     End If
-                    AggCella(DataGridView1, RigaGridDiRunner_BTR(j), COLONNAQUOTA, valoreOPBB.ToString("#.##", BTNUMBERFORMAT))
+                    AggCella(DataGridView1, RigaGridDiRunner_BTR(j), COLONNAQUOTA, quotaMigliore.ToString("#.##", BTNUMBERFORMAT))
                 End If
             Next
             lblstakedisp.Text = My.Resources.RisorseBT.Dutching_Stake_Disp
@@ -90,7 +90,7 @@ Partial Public Class frmDutching
 
     Private Sub rbPunta_Click(sender As Object, e As EventArgs) Handles rbPunta.Click
         Try
-            Dim valoreOPBB As Decimal
+            Dim quotaMigliore As Decimal
 
             For j = 1 To m_numerorunners
 
@@ -98,13 +98,13 @@ Partial Public Class frmDutching
                     Dim ir As Integer = m_btmkt.BTRunner(j).idB0SuMarketBook
 
                     If m_btmkt.btMarketbook.runners(ir).ex.availableToBack.Count > 0 Then
-                        valoreOPBB = m_btmkt.btMarketbook.runners(ir).ex.availableToBack(0).price
+                        quotaMigliore = m_btmkt.btMarketbook.runners(ir).ex.availableToBack(0).price
                     Else
                         ' As in the lay handler, zero formats to an empty cell, so a runner with
                         ' nothing to back shows a blank price.
-                        valoreOPBB = Nothing
+                        quotaMigliore = Nothing
                     End If
-                    AggCella(DataGridView1, RigaGridDiRunner_BTR(j), COLONNAQUOTA, valoreOPBB.ToString("#.##", BTNUMBERFORMAT))
+                    AggCella(DataGridView1, RigaGridDiRunner_BTR(j), COLONNAQUOTA, quotaMigliore.ToString("#.##", BTNUMBERFORMAT))
                 End If
             Next
             lblstakedisp.Text = My.Resources.RisorseBT.Dutching_Stake_Disp2
@@ -167,10 +167,10 @@ Partial Public Class frmDutching
 
                 ' The offset is applied as a whole number; the Decimal value of the control is
                 ' converted to Integer.
-                Dim OPBB2 As Integer = NUP_OffsetGlob.Value
+                Dim offsetGlobale As Integer = NUP_OffsetGlob.Value
                 ' Column 5 holds the per-runner offset; the global offset overwrites it on every
                 ' active runner.
-                DataGridView1.Rows(RigaGridDiRunner_BTR(i)).Cells(5).Value = OPBB2.ToString
+                DataGridView1.Rows(RigaGridDiRunner_BTR(i)).Cells(5).Value = offsetGlobale.ToString
 
                 If rbBanca.Checked = True Then
                     ' The base is the live price from the grid: column 3 for lay, column 2 for
@@ -192,7 +192,7 @@ Partial Public Class frmDutching
                 ' Zero is left untouched, so a runner without a price stays blank instead of being
                 ' shifted by the offset.
                 If prcQuotaBase > 0 Then
-                    prcQuotaBase = getQuotaConOffset(prcQuotaBase, OPBB2, m_btmkt.RigaLadderMax)
+                    prcQuotaBase = getQuotaConOffset(prcQuotaBase, offsetGlobale, m_btmkt.RigaLadderMax)
                 End If
 
 

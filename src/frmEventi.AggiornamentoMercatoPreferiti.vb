@@ -3,7 +3,7 @@ Option Infer Off
 Imports Betfair.ESAClient.Protocol
 Imports System.Linq
 Imports Betfair.ESAClient.Cache
-Imports SyriRen.modListViewHeaderPeltatia
+Imports SyriRen.modListViewHeader
 Imports Betfair.ESAClient.Orders
 Imports System.Threading.Tasks
 

@@ -208,8 +208,8 @@ Partial Public Class frmEventi
         Try
             ' The forced redraw beyond the header is done only with the dark theme.
             If GLOB_ISTEMASCURO Then
-                modListViewHeaderPeltatia.forzaRidisegnoOltreHeader(CType(lvEventi, ListView))
-                modListViewHeaderPeltatia.forzaRidisegnoOltreHeader(CType(lvMercati, ListView))
+                modListViewHeader.forzaRidisegnoOltreHeader(CType(lvEventi, ListView))
+                modListViewHeader.forzaRidisegnoOltreHeader(CType(lvMercati, ListView))
             End If
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()

@@ -137,15 +137,15 @@ Partial Public Class frmEventi
                 Exit Function
             End If
 
-            Dim miabetting As String = ""
+            Dim filtroSarannoInGioco As String = ""
             ' Any value other than 0 or 1 sends no turnInPlayEnabled clause.
             Select Case flt.operativita
                 Case 0 'Solo in gioco
-                    miabetting = Chr(34) + "turnInPlayEnabled" + Chr(34) + " : true"
+                    filtroSarannoInGioco = Chr(34) + "turnInPlayEnabled" + Chr(34) + " : true"
                 Case 1 'Solo Pre Partita
-                    miabetting = Chr(34) + "turnInPlayEnabled" + Chr(34) + " : false"
+                    filtroSarannoInGioco = Chr(34) + "turnInPlayEnabled" + Chr(34) + " : false"
                 Case 2 'Entrambi
-                    miabetting = ""
+                    filtroSarannoInGioco = ""
             End Select
 
             Dim inplaytext As String = ""
@@ -190,18 +190,18 @@ Partial Public Class frmEventi
 
             End If
 
-            Dim mieladate As String
+            Dim filtroInizio As String
             ' Type 6 sends no marketStartTime clause.
             If flt.tipoorario = 6 Then
-                mieladate = ""
+                filtroInizio = ""
             Else
                 ' The JSON fragment is built by hand, so the quotes from Chr(34) must stay paired.
-                mieladate = Chr(34) + "marketStartTime" + Chr(34) + " : {" + Chr(34) + "from" + Chr(34) + ":" + Chr(34) + ModApiBetfair.daDataAStringa(lastDateA) + Chr(34) + "," + Chr(34) + "to" + Chr(34) + ":" + Chr(34) + ModApiBetfair.daDataAStringa(nextdateA) + Chr(34) + "}"
+                filtroInizio = Chr(34) + "marketStartTime" + Chr(34) + " : {" + Chr(34) + "from" + Chr(34) + ":" + Chr(34) + ModApiBetfair.daDataAStringa(lastDateA) + Chr(34) + "," + Chr(34) + "to" + Chr(34) + ":" + Chr(34) + ModApiBetfair.daDataAStringa(nextdateA) + Chr(34) + "}"
             End If
 
             ' The first query only collects candidate ids; the catalogue shown comes from the
             ' second query, limited to those ids.
-            Dim listamkt As List(Of MarketCatalogue) = Await ModApiBetfair.ListMarketCatalogue("", New List(Of String) From {m_idsport}, Nothing, Nothing, flt.listanazioni, flt.listacompetizioni, flt.listacompetizioni, flt.listamarkettypes, miabetting, flt.BSP, inplaytext, mieladate, flt.miescommesse, False, False, False, "", 1000, flt.listabetdelaymodels, flt.listaRaceTypes, flt.segnali, False)
+            Dim listamkt As List(Of MarketCatalogue) = Await ModApiBetfair.ListMarketCatalogue("", New List(Of String) From {m_idsport}, Nothing, Nothing, flt.listanazioni, flt.listacompetizioni, flt.listacompetizioni, flt.listamarkettypes, filtroSarannoInGioco, flt.BSP, inplaytext, filtroInizio, flt.miescommesse, False, False, False, "", 1000, flt.listabetdelaymodels, flt.listaRaceTypes, flt.segnali, False)
 
             listaIDm = New List(Of String)
             If Not listamkt Is Nothing Then
@@ -226,7 +226,7 @@ Partial Public Class frmEventi
             End If
 
             ' The second query runs even when no id passed the filters, with an empty id list.
-            Dim nuovamkt As List(Of MarketCatalogue) = Await ModApiBetfair.ListMarketCatalogue("", New List(Of String) From {m_idsport}, Nothing, listaIDm, flt.listanazioni, flt.listacompetizioni, flt.listacompetizioni, flt.listamarkettypes, miabetting, flt.BSP, inplaytext, mieladate, flt.miescommesse, False, True, False, "", 1000, flt.listabetdelaymodels, flt.listaRaceTypes, flt.segnali, True)
+            Dim nuovamkt As List(Of MarketCatalogue) = Await ModApiBetfair.ListMarketCatalogue("", New List(Of String) From {m_idsport}, Nothing, listaIDm, flt.listanazioni, flt.listacompetizioni, flt.listacompetizioni, flt.listamarkettypes, filtroSarannoInGioco, flt.BSP, inplaytext, filtroInizio, flt.miescommesse, False, True, False, "", 1000, flt.listabetdelaymodels, flt.listaRaceTypes, flt.segnali, True)
 
             Call SR_ScriviListaCatalogoMercati(False, nuovamkt, "")
         Catch ex As Exception

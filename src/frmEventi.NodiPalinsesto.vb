@@ -9,20 +9,20 @@ Partial Public Class frmEventi
             If Visible = True Then
                 If TabControl1.SelectedTab Is TabPage1 Then
                     If GLOB_ISTEMASCURO = True Then
-                        modListViewHeaderPeltatia.forzaRidisegnoOltreHeader(lvEventi)
-                        modListViewHeaderPeltatia.forzaRidisegnoOltreHeader(lvMercati)
+                        modListViewHeader.forzaRidisegnoOltreHeader(lvEventi)
+                        modListViewHeader.forzaRidisegnoOltreHeader(lvMercati)
                     End If
                 ElseIf TabControl1.SelectedTab Is Tab_Nazioni Then
                     If GLOB_ISTEMASCURO = True Then
-                        modListViewHeaderPeltatia.forzaRidisegnoOltreHeader(listaNazioni)
+                        modListViewHeader.forzaRidisegnoOltreHeader(listaNazioni)
                     End If
                 ElseIf TabControl1.SelectedTab Is Tab_Competizioni Then
                     If GLOB_ISTEMASCURO = True Then
-                        modListViewHeaderPeltatia.forzaRidisegnoOltreHeader(ListaCompetizioni)
+                        modListViewHeader.forzaRidisegnoOltreHeader(ListaCompetizioni)
                     End If
                 ElseIf TabControl1.SelectedTab Is Tab_Preferiti Then
                     If GLOB_ISTEMASCURO = True Then
-                        modListViewHeaderPeltatia.forzaRidisegnoOltreHeader(lvPreferiti)
+                        modListViewHeader.forzaRidisegnoOltreHeader(lvPreferiti)
                     End If
                 End If
             End If
@@ -89,8 +89,8 @@ Partial Public Class frmEventi
     Private Sub frmEventi_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         Try
             If GLOB_ISTEMASCURO = True Then
-                modListViewHeaderPeltatia.forzaRidisegnoOltreHeader(lvEventi)
-                modListViewHeaderPeltatia.forzaRidisegnoOltreHeader(lvMercati)
+                modListViewHeader.forzaRidisegnoOltreHeader(lvEventi)
+                modListViewHeader.forzaRidisegnoOltreHeader(lvMercati)
             End If
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod

@@ -12,7 +12,7 @@ Imports MailKit.Search
 Imports SyriRen.clsTabCompleter
 Imports SyriRen.clsAutoBetHelper
 Imports SyriRen.clsRefreshManager
-Imports SyriRen.modListViewHeaderPeltatia
+Imports SyriRen.modListViewHeader
 
 Partial Public Class frmEventi
 

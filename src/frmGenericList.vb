@@ -701,15 +701,15 @@ Public Partial Class frmGenericList
                 ElseIf e.ColumnIndex = COLONNA_ID Then
                     e.DrawBackground()
                     e.Graphics.DrawString(e.Item.Text, New Font(Me.ListView1.Font.FontFamily.Name, 8, FontStyle.Regular), temaselezionato.brush_genericFG, e.Bounds, GLOB_sf_altocentro)
-                    Dim bbbb_rect As New Rectangle
-                    bbbb_rect = e.Bounds
+                    Dim rettBarraProb As New Rectangle
+                    rettBarraProb = e.Bounds
                     If Me.m_BTMercato.BTRunner(idclass_rb).BestAvToBack > 0 Then
                         ' The bar width is 1 divided by the best back price. For example, a 55 px
                         ' cell at price 4.0 gives 13 px. The > 0 check above keeps the division
                         ' defined. The bar is 3 px high and ends 2 px above the bottom edge.
-                        bbbb_rect.Width = CInt(bbbb_rect.Width * (1 / Me.m_BTMercato.BTRunner(idclass_rb).BestAvToBack))
-                        bbbb_rect.Y += (bbbb_rect.Height - 5)
-                        bbbb_rect.Height = 3
+                        rettBarraProb.Width = CInt(rettBarraProb.Width * (1 / Me.m_BTMercato.BTRunner(idclass_rb).BestAvToBack))
+                        rettBarraProb.Y += (rettBarraProb.Height - 5)
+                        rettBarraProb.Height = 3
                         Dim ColoreSfondo As Brush = Nothing
 
                         If Me.m_BTMercato.idSport = "7" Then
@@ -729,7 +729,7 @@ Public Partial Class frmGenericList
                             End If
                         End If
 
-                        e.Graphics.FillRectangle(ColoreSfondo, bbbb_rect)
+                        e.Graphics.FillRectangle(ColoreSfondo, rettBarraProb)
                     End If
 
                     If GLOB_ISTEMASCURO Then

@@ -318,12 +318,12 @@ Partial Public Class frmGestStrategie
                 If SalvaStrategiaSuFile(nomefile, strattosave) Then
                     TSS_Nomefile.Text = nomefile
                     If nuovafonte Then
-                        Dim o_strposbase As New clStrategiaFile
-                        o_strposbase.salvato = True
-                        o_strposbase.strategia = strattosave
-                        o_strposbase.nuovoFileNonSalvato = False
-                        o_strposbase.idnuovofile = "0"
-                        ElencoFilesStrategie.Add(o_strposbase)
+                        Dim nuovoFileStrategia As New clStrategiaFile
+                        nuovoFileStrategia.salvato = True
+                        nuovoFileStrategia.strategia = strattosave
+                        nuovoFileStrategia.nuovoFileNonSalvato = False
+                        nuovoFileStrategia.idnuovofile = "0"
+                        ElencoFilesStrategie.Add(nuovoFileStrategia)
                         ' Last is the entry added just above, so the clone records the path it was
                         ' written to.
                         ElencoFilesStrategie.Last.strategia.FileName = nomefile

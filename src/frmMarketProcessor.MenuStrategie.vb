@@ -144,15 +144,15 @@ Partial Public Class frmMarketProcessor
     ''' </summary>
     Private Sub ClickMenuStrategie(sender As Object, e As EventArgs)
         Try
-            Dim strada As String = CType(sender, ToolStripItem).Tag
+            Dim fileStrategia As String = CType(sender, ToolStripItem).Tag
             ' The file is checked again because it may have been removed after the menu was built.
-            If strada.Length > 0 AndAlso IO.File.Exists(strada) Then
-                lblStrategia.Tag = strada
+            If fileStrategia.Length > 0 AndAlso IO.File.Exists(fileStrategia) Then
+                lblStrategia.Tag = fileStrategia
                 lblStrategia.Text = CType(sender, ToolStripItem).Text
                 ' Column 2 of the processor list shows the strategy name.
                 lvProcessori.SelectedItems(0).SubItems(2).Text = CType(sender, ToolStripItem).Text
                 ProcessoreSelezionato.nomestrategia = CType(sender, ToolStripItem).Text
-                ProcessoreSelezionato.percorsostrategia = strada
+                ProcessoreSelezionato.percorsostrategia = fileStrategia
             End If
         Catch ex As Exception
             Dim metodo As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod()

@@ -166,15 +166,15 @@ Partial Public Class frmMercato
                             ' The score stays in the record's own order, matching the team columns
                             ' above.
                             mylvt.SubItems.Add(item.goalH.ToString & " - " & item.goalA.ToString)
-                            Dim posix = ""
+                            Dim luogoPartita = ""
                             If Not item.stadio Is Nothing Then
-                                posix = CStr(item.stadio)
+                                luogoPartita = CStr(item.stadio)
 
                             End If
                             If Not item.luogo Is Nothing Then
-                                posix = posix & " " & item.luogo
+                                luogoPartita = luogoPartita & " " & item.luogo
                             End If
-                            mylvt.SubItems.Add(posix)
+                            mylvt.SubItems.Add(luogoPartita)
 
                         Next
                         ' Each match adds to exactly one of goalh, goala and goalp, so their sum

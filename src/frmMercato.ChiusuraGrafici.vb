@@ -197,20 +197,20 @@ Partial Public Class frmMercato
                 m_btmercato.AddLogMercato("", My.Resources.RisorseBT.Log_Chiusura_FrmMkt, temaSelezionato.testoLVblu, False, "", "")
 
                 'Stacca tutte le form del mercato
-                Dim uu As Boolean
+                Dim chiusaUnaStaccata As Boolean
                 Do
-                    uu = False
+                    chiusaUnaStaccata = False
                     ' Closing a detached form changes Application.OpenForms, so the scan stops
                     ' after each close and starts again. It ends only when a full pass finds no
                     ' detached form belonging to this window.
                     For Each frmResult As frmDetached In Application.OpenForms.OfType(Of frmDetached)()
                         If frmResult.rifFRMMercato Is Me Then
                             frmResult.Close()
-                            uu = True
+                            chiusaUnaStaccata = True
                             Exit For
                         End If
                     Next
-                Loop Until uu = False
+                Loop Until chiusaUnaStaccata = False
 
                 GLOB_MAINFORM.EliminaMenuFMercato(FRMMKT_idMercato)
 

@@ -49,7 +49,7 @@ Partial Public Class frmMercato
                 If LvHitTest.SubItem.Text = "" Then Exit Sub
                 ' An executed order cannot change its persistence, so clicks on it are ignored.
                 If LvHitTest.Item.SubItems(11).Text = My.Resources.RisorseBT.ORDINEESEGUITO Then Exit Sub
-                Dim fsh As String = CType(LvHitTest.Item.Tag, String)
+                Dim idScommessa As String = CType(LvHitTest.Item.Tag, String)
                 ' Runners are numbered from 1. Every runner's orders are searched for the bet id
                 ' held in the Tag.
                 For i As Integer = 1 To m_numero_runners
@@ -61,7 +61,7 @@ Partial Public Class frmMercato
                     ' the market book runner at idB0SuMarketBook.
                     If modMain.ModoSIMULAZIONE Then LstOrders = mBTRunner.OrdiniSIMULAZIONE Else LstOrders = m_btmercato.btMarketbook.runners(indexrunnerSM).orders
                     If LstOrders IsNot Nothing Then
-                        Dim corder As BookOrder = LstOrders.Find(Function(x) x.betId = fsh)
+                        Dim corder As BookOrder = LstOrders.Find(Function(x) x.betId = idScommessa)
                         If corder IsNot Nothing Then
                             ' The quick toggle below only swaps LAPSE and PERSIST, so a
                             ' MARKET_ON_CLOSE order always goes through the dialog, as does any
@@ -103,7 +103,7 @@ Partial Public Class frmMercato
                                         corder.persistenceType = fnPersistenza
                                         modMain.SetLVSubItem(LvHitTest.Item.SubItems(4), getDescrPersistenza(fnPersistenza))
                                     Else
-                                        If m_btmercato.API_ModificaPersistenza(fsh, fnPersistenza) Then
+                                        If m_btmercato.API_ModificaPersistenza(idScommessa, fnPersistenza) Then
                                             modMain.SetLVSubItem(LvHitTest.Item.SubItems(4), getDescrPersistenza(fnPersistenza))
                                         End If
                                     End If
@@ -120,7 +120,7 @@ Partial Public Class frmMercato
                                     corder.persistenceType = fnPersistenza
                                     modMain.SetLVSubItem(LvHitTest.Item.SubItems(4), getDescrPersistenza(fnPersistenza))
                                 Else
-                                    If m_btmercato.API_ModificaPersistenza(fsh, fnPersistenza) Then
+                                    If m_btmercato.API_ModificaPersistenza(idScommessa, fnPersistenza) Then
                                         modMain.SetLVSubItem(LvHitTest.Item.SubItems(4), getDescrPersistenza(fnPersistenza))
                                     End If
                                 End If

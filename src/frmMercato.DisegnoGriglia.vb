@@ -1088,8 +1088,8 @@ Partial Public Class frmMercato
                                 Dim ctick As Long
                                 Dim pass As Integer
 
-                                Dim angtimm = m_btmercato.TIMERS_GetDatiGriglia(indrunnerBTRunner, lato, quota, ctick, pass)
-                                If angtimm > 0 Then
+                                Dim importoTimer = m_btmercato.TIMERS_GetDatiGriglia(indrunnerBTRunner, lato, quota, ctick, pass)
+                                If importoTimer > 0 Then
                                     Dim rectimer As Rectangle = rigainteraBTRunner
                                     rectimer.Height /= 6
                                     rectimer.Y = rigainteraBTRunner.Y + rigainteraBTRunner.Height * 5 / 6
@@ -1117,7 +1117,7 @@ Partial Public Class frmMercato
                                     ' ModoTimerStake shows the side, the amount and the price.
                                     ' Otherwise the cell shows ctick / 1000, rounded.
                                     If BTOptions.Generale.ModoTimerStake Then
-                                        e.Graphics.DrawString(IIf(lato = Side.BACK, My.Resources.RisorseBT.STRTG_tipoLato_PUNTA, My.Resources.RisorseBT.STRTG_tipoLato_BANCA).ToString & vbNewLine & angtimm.ToString & " @ " & quota.ToString("#.##", BTNUMBERFORMAT), font7small, IdealTextBrush(brtmr), rigainteraBTRunner, GLOB_sf_centrato)
+                                        e.Graphics.DrawString(IIf(lato = Side.BACK, My.Resources.RisorseBT.STRTG_tipoLato_PUNTA, My.Resources.RisorseBT.STRTG_tipoLato_BANCA).ToString & vbNewLine & importoTimer.ToString & " @ " & quota.ToString("#.##", BTNUMBERFORMAT), font7small, IdealTextBrush(brtmr), rigainteraBTRunner, GLOB_sf_centrato)
                                     Else
                                         e.Graphics.DrawString(CInt(ctick / 1000).ToString, font10bold, IdealTextBrush(brtmr), rigainteraBTRunner, GLOB_sf_centrato)
 
@@ -1165,7 +1165,7 @@ Partial Public Class frmMercato
                             ' NUMCOLONNEPUNTA 3, column 12 shows index 0 and column 10 shows index
                             ' 2.
                             Dim ind_price As Integer = BTOptions.TradingGrid.NUMCOLONNEPUNTA + PRIMACOLONNAPUNTA - 1 - e.ColumnIndex
-                            Dim pieca_attivo As Boolean
+                            Dim bandaOrdiniAttiva As Boolean
                             Dim rigaBox As Rectangle
 
                             e.PaintBackground(e.CellBounds, True)
@@ -1196,11 +1196,11 @@ Partial Public Class frmMercato
                                 ' pending stakes at this price.
                                 Dim expl = m_btmercato.TIMERS_GetDatiGrigliaCella(indrunnerBTRunner, rigaquotaladder, Side.LAY, 0, 0)
 
-                                Dim piecechart_attivo_tmr As Boolean = False
+                                Dim timerAttivo As Boolean = False
 
                                 'gestione timer
                                 If expl > 0 Then
-                                    piecechart_attivo_tmr = True
+                                    timerAttivo = True
                                 End If
 
                                 If (m_btmercato.btMarketbook.status <> MarketStatus.SUSPENDED) Then
@@ -1224,21 +1224,21 @@ Partial Public Class frmMercato
                                     ' while the market is suspended.
                                     griglia.Rows(e.RowIndex).Cells(e.ColumnIndex).Tag = quotaevd
 
-                                    Dim Liboriglin As Decimal = m_btmercato.BTRunner(indrunnerBTRunner).Map_OrdiniL(rigaquotaladder)
-                                    Dim Liboplapend As Decimal = m_btmercato.BTRunner(indrunnerBTRunner).MappaPendingL(rigaquotaladder)
-                                    Dim nrebanner As Integer
+                                    Dim importoOrdiniL As Decimal = m_btmercato.BTRunner(indrunnerBTRunner).Map_OrdiniL(rigaquotaladder)
+                                    Dim importoPending As Decimal = m_btmercato.BTRunner(indrunnerBTRunner).MappaPendingL(rigaquotaladder)
+                                    Dim numeroBande As Integer
 
                                     ' A third band is needed only when the user has a confirmed
                                     ' order or a pending stake at this price; otherwise the cell
                                     ' splits into price and size. A 45 px cell gives 15 px bands,
                                     ' or 22 px with two bands, because 22.5 rounds to even.
-                                    If Liboriglin > 0 Or Liboplapend > 0 Then
-                                        nrebanner = 3
+                                    If importoOrdiniL > 0 Or importoPending > 0 Then
+                                        numeroBande = 3
                                     Else
-                                        nrebanner = 2
+                                        numeroBande = 2
                                     End If
 
-                                    Dim altoquota As Integer = e.CellBounds.Height / nrebanner
+                                    Dim altoquota As Integer = e.CellBounds.Height / numeroBande
 
                                     Dim rigaquotabet As Rectangle = rigainteraBTRunner
 
@@ -1262,13 +1262,13 @@ Partial Public Class frmMercato
                                         e.Graphics.DrawString(listalad.Item(ind_price).size.ToString("C0", BTNUMBERFORMAT), font9regular, Brushes.Black, rigaStakequota, GLOB_sf_altocentro)
                                     End If
 
-                                    If Liboriglin > 0 Then
+                                    If importoOrdiniL > 0 Then
 
                                         rigaBox = New Rectangle(e.CellBounds.X - 1, e.CellBounds.Y + (altoquota * 2), e.CellBounds.Width, altoquota)
 
                                         e.Graphics.FillRectangle(BRUSHSFONDOSCOMMESSE, rigaBox)
                                         e.Graphics.DrawRectangle(Pens.DarkGray, rigaBox)
-                                        pieca_attivo = True
+                                        bandaOrdiniAttiva = True
 
                                         ' A countdown appears only when exactly one order sits at
                                         ' this price and a timed bet matches both this ladder row
@@ -1288,25 +1288,25 @@ Partial Public Class frmMercato
                                         ' When a countdown sits at the top right, the stake moves
                                         ' to the left edge so the two do not overlap.
                                         If (condblink) Then
-                                            e.Graphics.DrawString(Liboriglin.ToString("#0.##", BTNUMBERFORMAT), font7small, BRUSHTESTOSCOMM, rigaBox, GLOB_sf_centrosx)
+                                            e.Graphics.DrawString(importoOrdiniL.ToString("#0.##", BTNUMBERFORMAT), font7small, BRUSHTESTOSCOMM, rigaBox, GLOB_sf_centrosx)
                                         Else
-                                            e.Graphics.DrawString(Liboriglin.ToString("#0.##", BTNUMBERFORMAT), font7small, BRUSHTESTOSCOMM, rigaBox, GLOB_sf_centrato)
+                                            e.Graphics.DrawString(importoOrdiniL.ToString("#0.##", BTNUMBERFORMAT), font7small, BRUSHTESTOSCOMM, rigaBox, GLOB_sf_centrato)
                                         End If
 
-                                    ElseIf Liboplapend > 0 Then
+                                    ElseIf importoPending > 0 Then
                                         ' A pending stake shows only when no confirmed order is at
                                         ' this price. Both use the same third band.
                                         Dim rigaBoxPend As Rectangle = e.CellBounds
                                         rigaBoxPend = New Rectangle(e.CellBounds.X - 1, e.CellBounds.Y + (altoquota * 2), e.CellBounds.Width, altoquota)
                                         e.Graphics.FillRectangle(BRUSHSFONDOPENDING, rigaBoxPend)
-                                        e.Graphics.DrawString(Liboplapend.ToString("C2", BTNUMBERFORMAT), font7small, BRUSHTESTOPENDING, rigaBoxPend, GLOB_sf_centrato)
+                                        e.Graphics.DrawString(importoPending.ToString("C2", BTNUMBERFORMAT), font7small, BRUSHTESTOPENDING, rigaBoxPend, GLOB_sf_centrato)
                                         e.Graphics.DrawRectangle(Pens.DarkGray, rigaBoxPend)
-                                        pieca_attivo = True
+                                        bandaOrdiniAttiva = True
                                     End If
                                     ' The hourglass marks an active timer at this price. It is
                                     ' drawn 12 px square at the top right, whatever the band
                                     ' layout.
-                                    If piecechart_attivo_tmr Then
+                                    If timerAttivo Then
                                         Dim puntonetimer As Rectangle = e.CellBounds
                                         puntonetimer.X += puntonetimer.Width - 12
                                         puntonetimer = New Rectangle(puntonetimer.X, puntonetimer.Y + 2, 12, 12)
@@ -1328,12 +1328,12 @@ Partial Public Class frmMercato
                                 Dim rigaappoggio As Rectangle
                                 ' When an order band is present, m_grid_parteinf chooses between
                                 ' outlining only that band and outlining the part above it.
-                                If pieca_attivo And m_grid_parteinf Then
+                                If bandaOrdiniAttiva And m_grid_parteinf Then
 
                                     rigaappoggio = rigaBox
                                     rigaappoggio.Height -= 1
 
-                                ElseIf pieca_attivo Then
+                                ElseIf bandaOrdiniAttiva Then
                                     rigaappoggio = rigainteraBTRunner
                                     rigaappoggio.Height = rigainteraBTRunner.Height - rigaBox.Height
                                 Else
@@ -1361,7 +1361,7 @@ Partial Public Class frmMercato
                             ' outward. With PRIMACOLONNAPUNTA 10 and NUMCOLONNEPUNTA 3, column 14
                             ' shows index 0, the best lay price.
                             Dim ind_price As Integer = e.ColumnIndex - BTOptions.TradingGrid.NUMCOLONNEPUNTA - PRIMACOLONNAPUNTA - 1
-                            Dim pieca_attivo As Boolean
+                            Dim bandaOrdiniAttiva As Boolean
                             Dim rigaBox As Rectangle
                             e.PaintBackground(e.CellBounds, True)
                             Dim listalad As List(Of PriceSize)
@@ -1379,7 +1379,7 @@ Partial Public Class frmMercato
 
                                 'gestione timer
 
-                                Dim piecechart_attivo_tmr As Boolean = False
+                                Dim timerAttivo As Boolean = False
 
                                 Dim rigaquotaladder = getRigaQuota(quotaevd, m_btmercato.RigaLadderMax = 349)
 
@@ -1390,7 +1390,7 @@ Partial Public Class frmMercato
 
 
                                 If explr > 0 Then
-                                    piecechart_attivo_tmr = True
+                                    timerAttivo = True
                                 End If
 
                                 If (m_btmercato.btMarketbook.status <> MarketStatus.SUSPENDED) Then
@@ -1408,17 +1408,17 @@ Partial Public Class frmMercato
 
                                     griglia.Rows(e.RowIndex).Cells(e.ColumnIndex).Tag = quotaevd
 
-                                    Dim Liborigban As Decimal = m_btmercato.BTRunner(indrunnerBTRunner).Map_OrdiniB(rigaquotaladder)
-                                    Dim Liboplapend As Decimal = m_btmercato.BTRunner(indrunnerBTRunner).MappaPendingB(rigaquotaladder)
-                                    Dim nrebanner As Integer
+                                    Dim importoOrdiniB As Decimal = m_btmercato.BTRunner(indrunnerBTRunner).Map_OrdiniB(rigaquotaladder)
+                                    Dim importoPending As Decimal = m_btmercato.BTRunner(indrunnerBTRunner).MappaPendingB(rigaquotaladder)
+                                    Dim numeroBande As Integer
 
-                                    If (Liborigban > 0) Or (Liboplapend > 0) Then
-                                        nrebanner = 3
+                                    If (importoOrdiniB > 0) Or (importoPending > 0) Then
+                                        numeroBande = 3
                                     Else
-                                        nrebanner = 2
+                                        numeroBande = 2
                                     End If
 
-                                    Dim altoquota As Integer = e.CellBounds.Height / nrebanner
+                                    Dim altoquota As Integer = e.CellBounds.Height / numeroBande
 
                                     Dim rigaquotabet As Rectangle = e.CellBounds
 
@@ -1438,13 +1438,13 @@ Partial Public Class frmMercato
                                         e.Graphics.DrawString(listalad.Item(ind_price).size.ToString("C0", BTNUMBERFORMAT), font9regular, Brushes.Black, rigaStakequota, GLOB_sf_altocentro)
                                     End If
 
-                                    If (Liborigban > 0) Then
+                                    If (importoOrdiniB > 0) Then
 
                                         rigaBox = New Rectangle(e.CellBounds.X - 1, e.CellBounds.Y + (altoquota * 2), e.CellBounds.Width, altoquota)
 
                                         e.Graphics.FillRectangle(BRUSHSFONDOSCOMMESSE, rigaBox)
                                         e.Graphics.DrawRectangle(Pens.DarkGray, rigaBox)
-                                        pieca_attivo = True
+                                        bandaOrdiniAttiva = True
 
                                         Dim lblink As Boolean = False
 
@@ -1459,22 +1459,22 @@ Partial Public Class frmMercato
 
                                         End If
                                         If (lblink) Then
-                                            e.Graphics.DrawString(Liborigban.ToString("#0.##", BTNUMBERFORMAT), font7small, BRUSHTESTOSCOMM, rigaBox, GLOB_sf_centrosx)
+                                            e.Graphics.DrawString(importoOrdiniB.ToString("#0.##", BTNUMBERFORMAT), font7small, BRUSHTESTOSCOMM, rigaBox, GLOB_sf_centrosx)
                                         Else
-                                            e.Graphics.DrawString(Liborigban.ToString("#0.##", BTNUMBERFORMAT), font7small, BRUSHTESTOSCOMM, rigaBox, GLOB_sf_centrato)
+                                            e.Graphics.DrawString(importoOrdiniB.ToString("#0.##", BTNUMBERFORMAT), font7small, BRUSHTESTOSCOMM, rigaBox, GLOB_sf_centrato)
                                         End If
-                                    ElseIf Liboplapend > 0 Then
+                                    ElseIf importoPending > 0 Then
 
                                         Dim rigaBoxPend As Rectangle = e.CellBounds
                                         rigaBoxPend = New Rectangle(e.CellBounds.X - 1, e.CellBounds.Y + (altoquota * 2), e.CellBounds.Width, altoquota)
 
                                         e.Graphics.FillRectangle(BRUSHSFONDOPENDING, rigaBoxPend)
-                                        e.Graphics.DrawString(Liboplapend.ToString("C2", BTNUMBERFORMAT), font7small, BRUSHTESTOPENDING, rigaBoxPend, GLOB_sf_centrato)
+                                        e.Graphics.DrawString(importoPending.ToString("C2", BTNUMBERFORMAT), font7small, BRUSHTESTOPENDING, rigaBoxPend, GLOB_sf_centrato)
                                         e.Graphics.DrawRectangle(Pens.DarkGray, rigaBoxPend)
-                                        pieca_attivo = True
+                                        bandaOrdiniAttiva = True
                                     End If
 
-                                    If piecechart_attivo_tmr Then
+                                    If timerAttivo Then
                                         Dim puntonetimer As Rectangle = e.CellBounds
                                         puntonetimer.X += puntonetimer.Width - 12
                                         puntonetimer = New Rectangle(puntonetimer.X, puntonetimer.Y + 2, 12, 12)
@@ -1491,11 +1491,11 @@ Partial Public Class frmMercato
                             If e.ColumnIndex = m_grid_mousec AndAlso e.RowIndex = m_grid_mouser AndAlso m_btmercato.btMarketbook.status = MarketStatus.OPEN Then
 
                                 Dim rigaappoggio As Rectangle
-                                If pieca_attivo And m_grid_parteinf Then
+                                If bandaOrdiniAttiva And m_grid_parteinf Then
                                     rigaappoggio = rigaBox
                                     rigaappoggio.Height -= 1
 
-                                ElseIf pieca_attivo Then
+                                ElseIf bandaOrdiniAttiva Then
                                     rigaappoggio = rigainteraBTRunner
 
                                     rigaappoggio.Height -= rigaBox.Height

@@ -443,18 +443,18 @@ Partial Public Class frmMercato
             ' their area beyond the header.
             If GLOB_ISTEMASCURO Then
                 If TabControl1.SelectedTab Is TP_InAttesa Then
-                    modListViewHeaderPeltatia.forzaRidisegnoOltreHeader(lvPending)
+                    modListViewHeader.forzaRidisegnoOltreHeader(lvPending)
                 ElseIf TabControl1.SelectedTab Is TP_Scommesse Then
-                    modListViewHeaderPeltatia.forzaRidisegnoOltreHeader(lvOrdini)
-                    modListViewHeaderPeltatia.forzaRidisegnoOltreHeader(LVCasi)
+                    modListViewHeader.forzaRidisegnoOltreHeader(lvOrdini)
+                    modListViewHeader.forzaRidisegnoOltreHeader(LVCasi)
                 ElseIf TabControl1.SelectedTab Is TP_LogEventi Then
-                    modListViewHeaderPeltatia.forzaRidisegnoOltreHeader(lvLog)
+                    modListViewHeader.forzaRidisegnoOltreHeader(lvLog)
                 ElseIf TabControl1.SelectedTab Is TP_Stats And splitContStatistiche.Panel2Collapsed = False Then
-                    modListViewHeaderPeltatia.forzaRidisegnoOltreHeader(lvH2H)
+                    modListViewHeader.forzaRidisegnoOltreHeader(lvH2H)
                 ElseIf TabControl1.SelectedTab Is TP_EqPrices Then
-                    modListViewHeaderPeltatia.forzaRidisegnoOltreHeader(lvQuoteEq)
+                    modListViewHeader.forzaRidisegnoOltreHeader(lvQuoteEq)
                 ElseIf TabControl1.SelectedTab Is TP_ValoriMemorizzati Then
-                    modListViewHeaderPeltatia.forzaRidisegnoOltreHeader(lvStoredValues)
+                    modListViewHeader.forzaRidisegnoOltreHeader(lvStoredValues)
                 End If
             End If
         Catch ex As Exception

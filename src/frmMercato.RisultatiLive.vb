@@ -25,7 +25,7 @@ Partial Public Class frmMercato
 
         ' Set when a control's visibility changes or on the first tennis result, so that
         ' RiposizionaControlliForm runs only once per call.
-        Dim morb As Boolean
+        Dim daRiposizionare As Boolean
 
         Try
 
@@ -124,14 +124,14 @@ Partial Public Class frmMercato
 
                                 If lblPossesso.Visible = False Then
                                     lblPossesso.Visible = True
-                                    morb = True
+                                    daRiposizionare = True
                                 End If
                                 lblPossesso.Invalidate()
                             End If
                         Else
                             If lblPossesso.Visible = True Then
                                 lblPossesso.Visible = False
-                                morb = True
+                                daRiposizionare = True
                             End If
                         End If
 
@@ -302,14 +302,14 @@ Partial Public Class frmMercato
                         lblStatusTennis.Visible = True
                     End If
 
-                    ' Tennis has no time bar, so only the result bar item is enabled. morb forces
+                    ' Tennis has no time bar, so only the result bar item is enabled. daRiposizionare forces
                     ' a layout pass for the tennis panel.
                     If Not m_prima_ricevuto_risultati Then
 
                         BarraRisultatoTSMI.Enabled = True
                         BarraRisultatoTSMI.Checked = BTOptions.Risultati.BarraRisultato
 
-                        morb = True
+                        daRiposizionare = True
 
                         m_prima_ricevuto_risultati = True
 
@@ -473,7 +473,7 @@ Partial Public Class frmMercato
                         lblAwayTennis.Text = risTB.score.away.name
                         BarraRisultatoTSMI.Enabled = True
                         BarraRisultatoTSMI.Checked = BTOptions.Risultati.BarraRisultato
-                        morb = True
+                        daRiposizionare = True
 
                         m_prima_ricevuto_risultati = True
 
@@ -493,7 +493,7 @@ Partial Public Class frmMercato
             End If
 
             ' A single layout pass covers all visibility changes made above.
-            If morb Then
+            If daRiposizionare Then
                 RiposizionaControlliForm()
             End If
 

@@ -365,17 +365,17 @@ Partial Public Class frmMercato
 
     Private Sub TSAddMonitorMercati_Click(sender As Object, e As EventArgs) Handles TSB_AddMonitorMercati.Click
         Try
-            Dim monitorsta As New List(Of modMain.clSimpleMarketIDS)
-            Dim asd As New modMain.clSimpleMarketIDS
-            asd.idevento = FRMMKT_idevento
-            asd.idmercato = FRMMKT_idMercato
-            asd.descr_evento = m_btmercato.btMarketcatalogue.[event].name
-            asd.descr_mercato = m_btmercato.btMarketcatalogue.marketName
-            asd.idSport = m_btmercato.idSport
-            monitorsta.Add(asd)
+            Dim mercatiDaMonitorare As New List(Of modMain.clSimpleMarketIDS)
+            Dim mercatoDaMonitorare As New modMain.clSimpleMarketIDS
+            mercatoDaMonitorare.idevento = FRMMKT_idevento
+            mercatoDaMonitorare.idmercato = FRMMKT_idMercato
+            mercatoDaMonitorare.descr_evento = m_btmercato.btMarketcatalogue.[event].name
+            mercatoDaMonitorare.descr_mercato = m_btmercato.btMarketcatalogue.marketName
+            mercatoDaMonitorare.idSport = m_btmercato.idSport
+            mercatiDaMonitorare.Add(mercatoDaMonitorare)
             ' The list always holds the one market added above, so it is always passed on.
-            If monitorsta.Count > 0 Then
-                modMonitorati.AddMarketsToMonitor(Me, monitorsta, False, False)
+            If mercatiDaMonitorare.Count > 0 Then
+                modMonitorati.AddMarketsToMonitor(Me, mercatiDaMonitorare, False, False)
             End If
 
         Catch ex As Exception

@@ -185,19 +185,19 @@ Partial Public Class frmOpzioni
     Private Sub BtnSetSC_Click(sender As Object, e As EventArgs) Handles BtnSetSC.Click
 
         If lvShortCuts.SelectedItems.Count = 1 Then
-            Dim nuovaScorrerek As String = ""
+            Dim nuovaScorciatoia As String = ""
             ' The prefix order is SHIFT, CTRL, ALT. The duplicate check below is a plain string
             ' comparison, so it only matches another row written in this same order.
-            If chkSC_SHIFT.Checked Then nuovaScorrerek &= "SHIFT+"
-            If chkSC_CTRL.Checked Then nuovaScorrerek &= "CTRL+"
-            If chkSC_ALT.Checked Then nuovaScorrerek &= "ALT+"
-            nuovaScorrerek &= txtSC_Key.Text
+            If chkSC_SHIFT.Checked Then nuovaScorciatoia &= "SHIFT+"
+            If chkSC_CTRL.Checked Then nuovaScorciatoia &= "CTRL+"
+            If chkSC_ALT.Checked Then nuovaScorciatoia &= "ALT+"
+            nuovaScorciatoia &= txtSC_Key.Text
             Dim giaEsiste As Boolean
             For Each lvit As ListViewItem In lvShortCuts.Items
                 ' The selected row is skipped, so setting a row to the combination it already has
                 ' is not reported as a duplicate.
                 If lvit Is lvShortCuts.SelectedItems.Item(0) Then Continue For
-                If lvit.SubItems(2).Text = nuovaScorrerek Then
+                If lvit.SubItems(2).Text = nuovaScorciatoia Then
                     giaEsiste = True
                     Exit For
                 End If
@@ -217,13 +217,13 @@ Partial Public Class frmOpzioni
                 If BTOptions.getShortcutByTag(lvShortCuts.SelectedItems.Item(0).Tag).menuitem Then
                     ' testa se consentita memonica
                     If Not testShortCutKey(questekeys) Then
-                        ShowBT_MSGBOX(Me, nuovaScorrerek & vbNewLine & My.Resources.RisorseBT.SC_ERROR,
+                        ShowBT_MSGBOX(Me, nuovaScorciatoia & vbNewLine & My.Resources.RisorseBT.SC_ERROR,
                                       My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 350, 200, True, "")
                     Else
-                        lvShortCuts.SelectedItems.Item(0).SubItems(2).Text = nuovaScorrerek
+                        lvShortCuts.SelectedItems.Item(0).SubItems(2).Text = nuovaScorciatoia
                     End If
                 Else
-                    lvShortCuts.SelectedItems.Item(0).SubItems(2).Text = nuovaScorrerek
+                    lvShortCuts.SelectedItems.Item(0).SubItems(2).Text = nuovaScorciatoia
                 End If
 
                 editati_shortcuts = True

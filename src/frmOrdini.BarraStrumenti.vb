@@ -197,12 +197,12 @@ Partial Public Class frmOrdini
             If TabControl1.SelectedTab Is TabPage2 Then
                 LeggiScommesseChiuse()
                 If GLOB_ISTEMASCURO Then
-                    modListViewHeaderPeltatia.forzaRidisegnoOltreHeader(listchiuse)
+                    modListViewHeader.forzaRidisegnoOltreHeader(listchiuse)
                 End If
             Else
                 LeggiScommesseAperte()
                 If GLOB_ISTEMASCURO Then
-                    modListViewHeaderPeltatia.forzaRidisegnoOltreHeader(listAttuali)
+                    modListViewHeader.forzaRidisegnoOltreHeader(listAttuali)
                 End If
             End If
         Catch ex As Exception
@@ -214,7 +214,7 @@ Partial Public Class frmOrdini
     Private Sub listAttuali_Resize(sender As Object, e As EventArgs) Handles listAttuali.Resize, listchiuse.Resize
         ' Handles both lists; a hidden list is skipped.
         If sender.visible AndAlso GLOB_ISTEMASCURO Then
-            modListViewHeaderPeltatia.forzaRidisegnoOltreHeader(sender)
+            modListViewHeader.forzaRidisegnoOltreHeader(sender)
         End If
     End Sub
 

@@ -240,8 +240,8 @@ Partial Public Class frmScommessaSingola
         Dim BackSize0 As Decimal
         Dim LaySize0 As Decimal
 
-        Dim QuotaColssi As Decimal
-        Dim QuotaColssiCO As Decimal
+        Dim quotaMigliorePunta As Decimal
+        Dim quotaMiglioreBanca As Decimal
         Dim QuotaBanca As Decimal
         Dim QuotaPunta As Decimal
         Try
@@ -271,15 +271,15 @@ Partial Public Class frmScommessaSingola
                     ' An empty side of the ladder yields a price of 0, which the guards in the
                     ' Select blocks below treat as unusable.
                     If .ex.availableToBack.Count > 0 Then
-                        QuotaColssi = .ex.availableToBack(0).price
+                        quotaMigliorePunta = .ex.availableToBack(0).price
                     Else
-                        QuotaColssi = 0
+                        quotaMigliorePunta = 0
                     End If
 
                     If .ex.availableToLay.Count > 0 Then
-                        QuotaColssiCO = .ex.availableToLay(0).price
+                        quotaMiglioreBanca = .ex.availableToLay(0).price
                     Else
-                        QuotaColssiCO = 0
+                        quotaMiglioreBanca = 0
                     End If
                     ' QuotaBanca is the price proposed for a lay and QuotaPunta the price proposed
                     ' for a back, both taken from m_tipoquotaco. With quotadisponibile the lay
@@ -290,26 +290,26 @@ Partial Public Class frmScommessaSingola
                     ' opposite side into the spread. Any other value leaves both at 0.
                     Select Case m_tipoquotaco
                         Case modStrategie.STRTG_tipoQuoteCashoutGlob.quotadisponibile
-                            QuotaBanca = QuotaColssiCO
+                            QuotaBanca = quotaMiglioreBanca
                         Case modStrategie.STRTG_tipoQuoteCashoutGlob.quotadisponibilepiumeno1
                             ' The second argument to getRigaQuota and getQuotaRiga is the Boolean
                             ' result of comparing RigaLadderMax with 349, not the number itself.
                             ' When a guard fails, the proposed price is 0.
-                            If QuotaColssiCO > 1.01 Then QuotaBanca = modLadder.getQuotaRiga(modLadder.getRigaQuota(QuotaColssiCO, mybtmkt.RigaLadderMax = 349) + 1, mybtmkt.RigaLadderMax = 349) Else QuotaBanca = 0
+                            If quotaMiglioreBanca > 1.01 Then QuotaBanca = modLadder.getQuotaRiga(modLadder.getRigaQuota(quotaMiglioreBanca, mybtmkt.RigaLadderMax = 349) + 1, mybtmkt.RigaLadderMax = 349) Else QuotaBanca = 0
                         Case modStrategie.STRTG_tipoQuoteCashoutGlob.davantialbook
-                            If QuotaColssi > 0 AndAlso QuotaColssi < 1000 Then QuotaBanca = modLadder.getQuotaRiga(modLadder.getRigaQuota(QuotaColssi, mybtmkt.RigaLadderMax = 349) - 1, mybtmkt.RigaLadderMax = 349) Else QuotaBanca = 0 'l'altro tipo lo uso solo se clicco uno stars e indietreggio di uno 
+                            If quotaMigliorePunta > 0 AndAlso quotaMigliorePunta < 1000 Then QuotaBanca = modLadder.getQuotaRiga(modLadder.getRigaQuota(quotaMigliorePunta, mybtmkt.RigaLadderMax = 349) - 1, mybtmkt.RigaLadderMax = 349) Else QuotaBanca = 0 'l'altro tipo lo uso solo se clicco uno stars e indietreggio di uno 
                         Case modStrategie.STRTG_tipoQuoteCashoutGlob.piuredditizia
-                            QuotaBanca = QuotaColssi
+                            QuotaBanca = quotaMigliorePunta
                     End Select
                     Select Case m_tipoquotaco
                         Case modStrategie.STRTG_tipoQuoteCashoutGlob.quotadisponibile
-                            QuotaPunta = QuotaColssi
+                            QuotaPunta = quotaMigliorePunta
                         Case modStrategie.STRTG_tipoQuoteCashoutGlob.quotadisponibilepiumeno1
-                            If QuotaColssi < 1000 Then QuotaPunta = modLadder.getQuotaRiga(modLadder.getRigaQuota(QuotaColssi, mybtmkt.RigaLadderMax = 349) - 1, mybtmkt.RigaLadderMax = 349) Else QuotaPunta = 0
+                            If quotaMigliorePunta < 1000 Then QuotaPunta = modLadder.getQuotaRiga(modLadder.getRigaQuota(quotaMigliorePunta, mybtmkt.RigaLadderMax = 349) - 1, mybtmkt.RigaLadderMax = 349) Else QuotaPunta = 0
                         Case modStrategie.STRTG_tipoQuoteCashoutGlob.davantialbook
-                            If QuotaColssiCO > 1.01 Then QuotaPunta = modLadder.getQuotaRiga(modLadder.getRigaQuota(QuotaColssiCO, mybtmkt.RigaLadderMax = 349) + 1, mybtmkt.RigaLadderMax = 349) Else QuotaPunta = 0 'l'altro tipo lo uso solo se clicco uno stars e indietreggio di uno 
+                            If quotaMiglioreBanca > 1.01 Then QuotaPunta = modLadder.getQuotaRiga(modLadder.getRigaQuota(quotaMiglioreBanca, mybtmkt.RigaLadderMax = 349) + 1, mybtmkt.RigaLadderMax = 349) Else QuotaPunta = 0 'l'altro tipo lo uso solo se clicco uno stars e indietreggio di uno 
                         Case modStrategie.STRTG_tipoQuoteCashoutGlob.piuredditizia
-                            QuotaPunta = QuotaColssiCO
+                            QuotaPunta = quotaMiglioreBanca
                     End Select
                     ' The odds fields follow the market only while their live box is ticked or a
                     ' refresh was requested. UDQuota1 gets the back price for back-first bets, and

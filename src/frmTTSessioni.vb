@@ -179,7 +179,7 @@ Public Class frmTTSessioni
         If GLOB_ISTEMASCURO Then
             ' With the dark theme the area past the last header needs a forced repaint after
             ' resizing.
-            modListViewHeaderPeltatia.forzaRidisegnoOltreHeader(lvSessioni)
+            modListViewHeader.forzaRidisegnoOltreHeader(lvSessioni)
         End If
     End Sub
 

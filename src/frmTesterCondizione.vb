@@ -71,9 +71,9 @@ Public Class frmTesterCondizione
             ' for them. condizionedatestare must be assigned before the button is clicked.
             If condizionedatestare.tipo = STRTG_tipoCondizione.PL_Conto Or condizionedatestare.tipo = STRTG_tipoCondizione.SaldoContoBetfair Then
                 'test su condizioni secche
-                Dim eseguiti As New clsEsecutoreStrat(Nothing, 0)
+                Dim esecutore As New clsEsecutoreStrat(Nothing, 0)
                 Dim desccond As String = ""
-                Dim risultato As Boolean = eseguiti.verificaSingolaCondizione(condizionedatestare, desccond)
+                Dim risultato As Boolean = esecutore.verificaSingolaCondizione(condizionedatestare, desccond)
                 txtRisTest.Text = desccond
                 If risultato Then
                     lblEsito.Text = TestCond_VERIFICATA
@@ -113,9 +113,9 @@ Public Class frmTesterCondizione
                         lblEsito.ForeColor = temaSelezionato.labelFG
                         Exit Sub
                     End If
-                    Dim eseguiti As New clsEsecutoreStrat(rifmercatoditest, 0)
+                    Dim esecutore As New clsEsecutoreStrat(rifmercatoditest, 0)
                     Dim desccond As String = ""
-                    Dim risultato As Boolean = eseguiti.verificaSingolaCondizione(condizionedatestare, desccond)
+                    Dim risultato As Boolean = esecutore.verificaSingolaCondizione(condizionedatestare, desccond)
                     ' The description arrives as one line with " | " between parts; each part gets
                     ' its own line here.
                     desccond = desccond.Replace(" | ", vbNewLine)

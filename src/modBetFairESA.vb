@@ -220,8 +220,8 @@ Module modBetFairESA
             Dim mercato As clsBTMercato = getBTMercatobyID(s.MarketId)
 
             If Not mercato Is Nothing AndAlso Not mercato.btMarketbook Is Nothing Then
-                For Each aziende In mercato.btMarketbook.runners
-                    Dim runnerintercettato As Runner = aziende
+                For Each runnerBook In mercato.btMarketbook.runners
+                    Dim runnerintercettato As Runner = runnerBook
                     Dim handicap
                     If runnerintercettato.handicap <> Nothing Then
                         handicap = runnerintercettato.handicap
@@ -380,10 +380,10 @@ Module modBetFairESA
                 ' other than PASSIVE and DYNAMIC are dropped.
                 If (Not (s.MarketDefinition.BetDelayModels Is Nothing)) Then
                     mercato.btMarketbook.betDelayModels = New List(Of BetDelayModel)
-                    For Each carattere As String In s.MarketDefinition.BetDelayModels
-                        If carattere = "PASSIVE" Then
+                    For Each modello As String In s.MarketDefinition.BetDelayModels
+                        If modello = "PASSIVE" Then
                             mercato.btMarketbook.betDelayModels.Add(BetDelayModel.PASSIVE)
-                        ElseIf carattere = "DYNAMIC" Then
+                        ElseIf modello = "DYNAMIC" Then
                             mercato.btMarketbook.betDelayModels.Add(BetDelayModel.DYNAMIC)
                         End If
                     Next
@@ -419,34 +419,34 @@ Module modBetFairESA
 
             Dim imoneypool As Decimal = 0
             For itot As Integer = 0 To mercato.btMarketbook.runners.Count - 1
-                Dim aziende As Runner = mercato.btMarketbook.runners.Item(itot)
+                Dim runnerBook As Runner = mercato.btMarketbook.runners.Item(itot)
                 Dim handicap
-                If aziende.handicap <> Nothing Then
-                    handicap = aziende.handicap
+                If runnerBook.handicap <> Nothing Then
+                    handicap = runnerBook.handicap
                 Else
                     handicap = Nothing
                 End If
                 ' Runners are matched on selection id and handicap as in the order handler. A
                 ' runner missing from this snapshot keeps its previous prices and status. A status
                 ' code outside 0 to 6 leaves the runner's status as it was.
-                Dim sr = e.Snap.MarketRunners.ToList.Find(Function(r) r.RunnerId.SelectionId = aziende.selectionId And r.RunnerId.Handicap = handicap)
+                Dim sr = e.Snap.MarketRunners.ToList.Find(Function(r) r.RunnerId.SelectionId = runnerBook.selectionId And r.RunnerId.Handicap = handicap)
                 If Not sr Is Nothing Then
                     'define runner state
                     Select Case sr.Definition.Status
                         Case(2)
-                            aziende.status = RunnerStatus.LOSER
+                            runnerBook.status = RunnerStatus.LOSER
                         Case(1)
-                            aziende.status = RunnerStatus.WINNER
+                            runnerBook.status = RunnerStatus.WINNER
                         Case(0)
-                            aziende.status = RunnerStatus.ACTIVE
+                            runnerBook.status = RunnerStatus.ACTIVE
                         Case(3)
-                            aziende.status = RunnerStatus.REMOVED
+                            runnerBook.status = RunnerStatus.REMOVED
                         Case(6)
-                            aziende.status = RunnerStatus.PLACED
+                            runnerBook.status = RunnerStatus.PLACED
                         Case(5)
-                            aziende.status = RunnerStatus.HIDDEN
+                            runnerBook.status = RunnerStatus.HIDDEN
                         Case(4)
-                            aziende.status = RunnerStatus.REMOVED_VACANT
+                            runnerBook.status = RunnerStatus.REMOVED_VACANT
                     End Select
 
                     Dim AvailableToLay As New List(Of PriceSize)
@@ -467,14 +467,14 @@ Module modBetFairESA
                             ' are merged. Zero entries leave the ladder and the pool unchanged.
                             If pzvirtuale.price > 0 And pzvirtuale.size > 0 Then
                                 Dim bTrovato As Boolean = False
-                                Dim dximportobanco As Decimal
+                                Dim prezzoLivello As Decimal
                                 ' The lay ladder is kept in ascending price order. A virtual price
                                 ' goes in before the first real level with a higher price. For
                                 ' example, with levels 2.0 and 2.2, a virtual 2.1 is inserted at
                                 ' index 1, and a virtual 2.4 falls through to the end.
                                 For f As Integer = 1 To AvailableToLay.Count
-                                    dximportobanco = CDec(AvailableToLay(f - 1).price)
-                                    If pzvirtuale.price = dximportobanco Then 'trovato prezzo interessato
+                                    prezzoLivello = CDec(AvailableToLay(f - 1).price)
+                                    If pzvirtuale.price = prezzoLivello Then 'trovato prezzo interessato
                                         ' When the same price already exists, the virtual size
                                         ' replaces the real one, and the pool moves only by the
                                         ' difference. For example, 10 real and 15 virtual adds 5,
@@ -483,7 +483,7 @@ Module modBetFairESA
                                         AvailableToLay(f - 1).size = pzvirtuale.size
                                         bTrovato = True
                                         Exit For
-                                    ElseIf pzvirtuale.price < dximportobanco Then
+                                    ElseIf pzvirtuale.price < prezzoLivello Then
                                         AvailableToLay.Insert(f - 1, pzvirtuale)
                                         imoneypool += pzvirtuale.size
                                         bTrovato = True
@@ -498,7 +498,7 @@ Module modBetFairESA
                         Next
                     End If
 
-                    aziende.ex.availableToLay = AvailableToLay
+                    runnerBook.ex.availableToLay = AvailableToLay
 
                     Dim availabletoback As New List(Of PriceSize)
                     For i As Integer = 0 To sr.Prices.AvailableToBack.Count - 1
@@ -515,19 +515,19 @@ Module modBetFairESA
                             ' are merged. Zero entries leave the ladder and the pool unchanged.
                             If pzvirtuale.price > 0 And pzvirtuale.size > 0 Then
                                 Dim bTrovato As Boolean = False
-                                Dim dximportobanco As Decimal
+                                Dim prezzoLivello As Decimal
                                 ' The back ladder is kept in descending price order, the mirror of
                                 ' the lay ladder. A virtual price goes in before the first real
                                 ' level with a lower price. For example, with levels 2.2 and 2.0,
                                 ' a virtual 2.1 lands at index 1.
                                 For f As Integer = 1 To availabletoback.Count
-                                    dximportobanco = CDec(availabletoback(f - 1).price)
-                                    If pzvirtuale.price = dximportobanco Then 'trovato prezzo interessato
+                                    prezzoLivello = CDec(availabletoback(f - 1).price)
+                                    If pzvirtuale.price = prezzoLivello Then 'trovato prezzo interessato
                                         imoneypool += (pzvirtuale.size - availabletoback(f - 1).size)
                                         availabletoback(f - 1).size = pzvirtuale.size
                                         bTrovato = True
                                         Exit For
-                                    ElseIf pzvirtuale.price > dximportobanco Then
+                                    ElseIf pzvirtuale.price > prezzoLivello Then
                                         availabletoback.Insert(f - 1, pzvirtuale)
                                         imoneypool += pzvirtuale.size
                                         bTrovato = True
@@ -542,24 +542,24 @@ Module modBetFairESA
                         Next
                     End If
 
-                    aziende.ex.availableToBack = availabletoback
+                    runnerBook.ex.availableToBack = availabletoback
 
                     Dim tradedVolume As New List(Of PriceSize)
                     For i As Integer = 0 To sr.Prices.Traded.Count - 1
                         tradedVolume.Add(New PriceSize With {.price = sr.Prices.Traded(i).Price, .size = Math.Round(sr.Prices.Traded(i).Size * RATEVERSUSGBP, 2)})
                     Next
-                    aziende.ex.tradedVolume = tradedVolume
+                    runnerBook.ex.tradedVolume = tradedVolume
 
-                    aziende.lastPriceTraded = sr.Prices.LastTradedPrice
-                    aziende.totalMatched = Math.Round(sr.Prices.TradedVolume * RATEVERSUSGBP, 2)
+                    runnerBook.lastPriceTraded = sr.Prices.LastTradedPrice
+                    runnerBook.totalMatched = Math.Round(sr.Prices.TradedVolume * RATEVERSUSGBP, 2)
 
                     ' Starting price fields are written only into an sp object the runner already
                     ' has. ActualSp changes only when the definition carries a BSP.
-                    If Not aziende.sp Is Nothing Then
-                        aziende.sp.farPrice = sr.Prices.StartingPriceFar
-                        aziende.sp.nearPrice = sr.Prices.StartingPriceNear
+                    If Not runnerBook.sp Is Nothing Then
+                        runnerBook.sp.farPrice = sr.Prices.StartingPriceFar
+                        runnerBook.sp.nearPrice = sr.Prices.StartingPriceNear
                         If Not sr.Definition.Bsp Is Nothing Then
-                            aziende.sp.ActualSp = sr.Definition.Bsp
+                            runnerBook.sp.ActualSp = sr.Definition.Bsp
                         End If
                     End If
 

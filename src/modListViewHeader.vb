@@ -2,14 +2,14 @@ Imports System.Drawing
 Imports System.Windows.Forms
 Imports System.Runtime.InteropServices
 
-Module modListViewHeaderPeltatia
+Module modListViewHeader
     Private Declare Function SendMessage Lib "user32.dll" (ByVal hWnd As IntPtr, ByVal msg As Integer, ByVal wp As IntPtr, ByVal lp As IntPtr) As IntPtr
     <DllImport("user32.dll")>
     Public Function GetDC(ByVal hwnd As IntPtr) As IntPtr
     End Function
 
     <DllImport("user32.dll")>
-    Public Function ReleaseDC(ByVal hwnd As IntPtr, ByVal peltatia As IntPtr) As IntPtr
+    Public Function ReleaseDC(ByVal hwnd As IntPtr, ByVal hdc As IntPtr) As IntPtr
     End Function
 
     Public Function GetHeaderControl(ByVal list As ListView) As IntPtr
@@ -22,8 +22,8 @@ Module modListViewHeaderPeltatia
     ''' </summary>
     Public Sub DisegnaOltreHeader(ByRef lv As ListView, ByRef boundslast As Rectangle)
         Dim hwnd As IntPtr = GetHeaderControl(lv)
-        Dim peltatia As IntPtr = GetDC(hwnd)
-        Dim g As Graphics = Graphics.FromHdc(peltatia)
+        Dim hdc As IntPtr = GetDC(hwnd)
+        Dim g As Graphics = Graphics.FromHdc(hdc)
         Dim rec As New Rectangle(boundslast.Right, boundslast.Top, lv.Width - boundslast.Right + 30, boundslast.Height)
         g.FillRectangle(temaSelezionato.brush_genericBG, rec)
         rec.Y -= 1
@@ -31,7 +31,7 @@ Module modListViewHeaderPeltatia
         g.DrawRectangle(Pens.LightGray, rec)
         ' The Graphics is disposed before the DC is released; each GetDC is paired with ReleaseDC.
         g.Dispose()
-        ReleaseDC(hwnd, peltatia)
+        ReleaseDC(hwnd, hdc)
     End Sub
 
 

@@ -36,12 +36,12 @@ Partial Public Module modMain
 
                     ' A row is highlighted when its team is either the home side or the away side,
                     ' so both teams of the match stand out in the table.
-                    Dim razzainhome As Nullable(Of Boolean) = classe.teamID = avv.idH
-                    Dim razzainaway As Nullable(Of Boolean) = classe.teamID = avv.idA
+                    Dim isSquadraCasa As Nullable(Of Boolean) = classe.teamID = avv.idH
+                    Dim isSquadraOspite As Nullable(Of Boolean) = classe.teamID = avv.idA
 
-                    Dim incopp As Nullable(Of Boolean) = razzainhome OrElse razzainaway
+                    Dim isSquadraPartita As Nullable(Of Boolean) = isSquadraCasa OrElse isSquadraOspite
 
-                    If incopp Then
+                    If isSquadraPartita Then
                         itm.BackColor = Color.Yellow
                     Else
                         itm.BackColor = temaSelezionato.listvwlighterBG
