@@ -391,7 +391,7 @@ Partial Public Class clsEsecutoreStrat
             ' not short-circuit, idsports(0) and tipimercati(0) are always read, so an empty list
             ' throws and the function returns 0. Orders are kept only if settled at or after the
             ' UTC form of datebegin.
-            For Each co As ClearedOrderSummary In BTlistaOrdiniChiusi.FindAll(Function(x) (idsports.Contains(CStr(x.eventTypeId)) Or idsports(0) = "0") And (tipimercati.Contains(x.itemDescription.marketType) Or tipimercati(0) = "0") And x.settledDate >= datebegin.ToUniversalTime)
+            For Each co As ClearedOrderSummary In BTlistaOrdiniChiusi.FindAll(Function(x) (idsports.Contains(x.eventTypeId) Or idsports(0) = "0") And (tipimercati.Contains(x.itemDescription.marketType) Or tipimercati(0) = "0") And x.settledDate >= datebegin.ToUniversalTime)
 
                 ' Net result per order is profit minus commission, e.g. profit 10.00 with
                 ' commission 0.50 adds 9.50.

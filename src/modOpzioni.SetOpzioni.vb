@@ -11,8 +11,7 @@ Partial Public Module modOpzioni
                 Dim lopzioni As New SetOpzioni
                 If File.Exists(nomefile) Then
                     fs.Position = 0
-                    Dim lletto As SetOpzioni = CType(formatter.Deserialize(fs), SetOpzioni)
-                    Return lletto
+                    Return CType(formatter.Deserialize(fs), SetOpzioni)
                 End If
             End Using
             Return Nothing

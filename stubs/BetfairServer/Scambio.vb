@@ -470,9 +470,8 @@ Public Module Scambio
     End Function
 
     Private Function ReportPiazzato(o As Ordine, istruzione As JToken) As JObject
-        Dim j As New JObject From {{"status", "SUCCESS"}, {"instruction", istruzione}, {"betId", o.betId}, {"placedDate", o.piazzato},
+        Return New JObject From {{"status", "SUCCESS"}, {"instruction", istruzione}, {"betId", o.betId}, {"placedDate", o.piazzato},
             {"averagePriceMatched", o.PrezzoMedio}, {"sizeMatched", o.Abbinato}, {"orderStatus", o.Stato}}
-        Return j
     End Function
 
     Private Function IstruzioneJson(o As Ordine) As JObject
