@@ -10,12 +10,12 @@ Partial Public Class clsBTMercato
     'SL
 
     ''' <summary>
-    ''' Criterio di ricerca di uno stop loss per id (byn) da passare a mkt_stopLosses.Find.
+    ''' Criterio di ricerca di uno stop loss per id (idCercato) da passare a mkt_stopLosses.Find.
     ''' </summary>
-    Private Class el
-        Public byn As String
-        Public Function byo(sl As clStopLoss) As Boolean
-            Return sl.id = byn
+    Private Class CercaStopLossPerId
+        Public idCercato As String
+        Public Function Corrisponde(sl As clStopLoss) As Boolean
+            Return sl.id = idCercato
         End Function
     End Class
 
@@ -25,8 +25,8 @@ Partial Public Class clsBTMercato
     ''' on rejection and "" when the order to edit is not found.
     ''' </summary>
     Public Function GestisciPiazzaScCondizionata(ByRef FRMchiamante As Form, idOrdineDaModificare As String, quota As Decimal, ordinecondizionatopunta As Boolean, verostake As Decimal, iBTR As Integer, forzasilente As Boolean, quotapiazzamento As Decimal, Optional inseguisil As Boolean = False, Optional mantienisil As Boolean = False, Optional customerOrderRef As String = "", Optional tagAutomazione As String = "", Optional customerStrategyRef As String = "") As String
-        Dim SLtemp As New el
-        SLtemp.byn = idOrdineDaModificare
+        Dim SLtemp As New CercaStopLossPerId
+        SLtemp.idCercato = idOrdineDaModificare
         Dim slDaModificare As clStopLoss = Nothing
 
         ' The minimum stake check applies only when quota is positive, so a zero or negative quota
@@ -41,15 +41,15 @@ Partial Public Class clsBTMercato
 
         ' Editing always opens the dialog unless forzasilente is set. The silent branch always
         ' adds a new order and ignores idOrdineDaModificare.
-        If (BTOptions.Trading.CONFERMA_SCOMMESSA = True Or SLtemp.byn <> "0") And forzasilente = False Then
+        If (BTOptions.Trading.CONFERMA_SCOMMESSA = True Or SLtemp.idCercato <> "0") And forzasilente = False Then
 
             Dim frmNuovoST As New frmOrdineCondizionato
 
             frmNuovoST.SetDati(Me)
 
 
-            If SLtemp.byn <> "0" Then
-                Dim SLtrovato As clStopLoss = mkt_stopLosses.Find(AddressOf SLtemp.byo)
+            If SLtemp.idCercato <> "0" Then
+                Dim SLtrovato As clStopLoss = mkt_stopLosses.Find(AddressOf SLtemp.Corrisponde)
                 ' If the order is no longer in the list, the form is released and nothing changes.
                 If SLtrovato Is Nothing Then
                     frmNuovoST.Close()
@@ -179,14 +179,14 @@ Partial Public Class clsBTMercato
             If frmNuovoST.DialogResult = DialogResult.OK Then
 
                 Dim SL As clStopLoss
-                If SLtemp.byn <> "0" Then
+                If SLtemp.idCercato <> "0" Then
                     SL = slDaModificare
                 Else
                     SL = New clStopLoss
                 End If
 
                 ' An edited order keeps the runner index it was created with.
-                If SLtemp.byn = "0" Then SL.iBTR = iBTR
+                If SLtemp.idCercato = "0" Then SL.iBTR = iBTR
 
                 With SL
                     If frmNuovoST.RBPersistNessuna.Checked Then
@@ -215,7 +215,7 @@ Partial Public Class clsBTMercato
 
                     ' Only new orders and conditional bets take the side from the dialog. A stop
                     ' loss keeps its side and updates smart instead.
-                    If SLtemp.byn = "0" Or .ScommessaCondizionata Then
+                    If SLtemp.idCercato = "0" Or .ScommessaCondizionata Then
                         .lato = IIf(frmNuovoST.RBBanca.Checked = False, Side.BACK, Side.LAY)
                     Else
                         .smart = frmNuovoST.chkSmart.Checked
@@ -237,7 +237,7 @@ Partial Public Class clsBTMercato
                 End With
                 ' The id, creation date and list entry are set before performMonitorOnBet and the
                 ' event, so handlers see the new order.
-                If SLtemp.byn = "0" Then
+                If SLtemp.idCercato = "0" Then
                     SL.ScommessaCondizionata = True
                     SL.DataCreazione = Now
                     SL.id = staccaID()

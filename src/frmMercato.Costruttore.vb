@@ -89,8 +89,8 @@ Partial Public Class frmMercato
 
         ' Only the primary screen's width is checked. Below 1550 pixels the form uses MinimumSize
         ' and larger team-name fonts; otherwise it opens at 1200 x 700.
-        Dim BF As Screen = Screen.PrimaryScreen  'se primary screen è < 1550 di larghezza ridimensiona
-        If BF.Bounds.Width < 1550 Then
+        Dim schermo As Screen = Screen.PrimaryScreen  'se primary screen è < 1550 di larghezza ridimensiona
+        If schermo.Bounds.Width < 1550 Then
             Me.Size = MinimumSize
             lblhome.Font = font12Bold
             lblAway.Font = font12Bold

@@ -26,10 +26,10 @@ Partial Class frmMercato
             ' Drops rows whose Tag matches no id in either the stop-loss list or the pending-order
             ' list. The two lists share this ListView, so a row survives if either one holds its
             ' id.
-            For Each frm As ListViewItem In Me.lvPending.Items.Cast(Of ListViewItem).ToList()
-                Dim keepthisrow As Boolean = m_btmercato.mkt_stopLosses.Find(Function(y As clStopLoss) y.id = frm.Tag) IsNot Nothing
-                If Not keepthisrow Then keepthisrow = m_btmercato.mkt_pendingOrders.Find(Function(y As pendingOrder) y.id = frm.Tag) IsNot Nothing
-                If Not keepthisrow Then Me.lvPending.Items.Remove(frm)
+            For Each rigaEsistente As ListViewItem In Me.lvPending.Items.Cast(Of ListViewItem).ToList()
+                Dim keepthisrow As Boolean = m_btmercato.mkt_stopLosses.Find(Function(y As clStopLoss) y.id = rigaEsistente.Tag) IsNot Nothing
+                If Not keepthisrow Then keepthisrow = m_btmercato.mkt_pendingOrders.Find(Function(y As pendingOrder) y.id = rigaEsistente.Tag) IsNot Nothing
+                If Not keepthisrow Then Me.lvPending.Items.Remove(rigaEsistente)
             Next
 
             For Each srow As clStopLoss In m_btmercato.mkt_stopLosses
@@ -138,7 +138,7 @@ Partial Class frmMercato
                 ' Incremental path: a row is dropped only when its betId is in no runner's order
                 ' list. Rows that no longer pass the matched-state filter stay until a call with
                 ' updateall set to True.
-                For Each frm As ListViewItem In Me.lvOrdini.Items.Cast(Of ListViewItem).ToList()
+                For Each rigaEsistente As ListViewItem In Me.lvOrdini.Items.Cast(Of ListViewItem).ToList()
                     Dim trovato As Boolean = False
                     For idr = 1 To m_numero_runners
                         Dim marketRunnerIdx As Integer = m_btmercato.BTRunner(idr).idB0SuMarketBook
@@ -150,11 +150,11 @@ Partial Class frmMercato
                             orders = m_btmercato.btMarketbook.runners(marketRunnerIdx).orders
                         End If
                         If Not orders Is Nothing Then
-                            trovato = orders.Find(Function(BO As BookOrder) BO.betId = frm.Tag) IsNot Nothing
+                            trovato = orders.Find(Function(BO As BookOrder) BO.betId = rigaEsistente.Tag) IsNot Nothing
                         End If
                         If trovato Then Exit For
                     Next
-                    If Not frm Is Nothing AndAlso Not trovato Then Me.lvOrdini.Items.Remove(frm)
+                    If Not rigaEsistente Is Nothing AndAlso Not trovato Then Me.lvOrdini.Items.Remove(rigaEsistente)
                 Next
             End If
 
