@@ -121,7 +121,7 @@ Partial Public Class frmDutching
         End Try
     End Sub
 
-    Private Sub NumericUpDown1_ValueChanged(sender As Object, e As EventArgs) Handles NUP_OffSet.ValueChanged
+    Private Sub NUP_OffSet_ValueChanged(sender As Object, e As EventArgs) Handles NUP_OffSet.ValueChanged
         If fasecaricamento Then Exit Sub
         ' The offset is corrected before recalculating, so the table never uses an out-of-range
         ' value.
@@ -129,7 +129,7 @@ Partial Public Class frmDutching
         AggiornaTabella()
     End Sub
 
-    Private Sub NumericUpDown1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles NUP_OffSet.KeyPress
+    Private Sub NUP_OffSet_KeyPress(sender As Object, e As KeyPressEventArgs) Handles NUP_OffSet.KeyPress
         Select Case e.KeyChar
             Case "0"c To "9"c ' numeri
             Case ControlChars.Back ' non capita di limitare i codici tasto?
@@ -152,7 +152,7 @@ Partial Public Class frmDutching
         End Select
     End Sub
 
-    Private Sub NumericUpDown1_TextChanged(sender As Object, e As EventArgs) Handles NUP_OffSet.TextChanged
+    Private Sub NUP_OffSet_TextChanged(sender As Object, e As EventArgs) Handles NUP_OffSet.TextChanged
         ' Runs on every keystroke and is not guarded by the loading flag.
         ValidavaloreOffset()
     End Sub

@@ -1,7 +1,7 @@
 Partial Public Class frmDutching
     Inherits System.Windows.Forms.Form
 
-    Private Sub BtnTu_Click(sender As Object, e As EventArgs) Handles BtnSelettore.Click
+    Private Sub BtnSelettore_Click(sender As Object, e As EventArgs) Handles BtnSelettore.Click
         ' The offset of the button's own height opens the runner menu just below the button rather
         ' than over it.
         MenuSelettoreSel.Show(sender, New Point(0, sender.Height))

@@ -86,7 +86,7 @@ Partial Public Class frmEventi
     ''' This steps forward through the matches and does not wrap. After the last match, further
     ''' clicks leave the selection where it is.
     ''' </summary>
-    Private Sub ToolStripButton1_Click(sender As Object, e As EventArgs) Handles TSB_SearchNext.Click
+    Private Sub TSB_SearchNext_Click(sender As Object, e As EventArgs) Handles TSB_SearchNext.Click
         Try
             If (PALI_nodesfound IsNot Nothing And PALI_nodesfound.Count > 0) Then
                 PALI_nodesfoundindex += 1

@@ -160,7 +160,7 @@ Partial Public Class frmGestStrategie
         MenuStripStrategie.Renderer = New clBTRender
     End Sub
 
-    Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs) Handles chkNomiFiles.CheckedChanged
+    Private Sub chkNomiFiles_CheckedChanged(sender As Object, e As EventArgs) Handles chkNomiFiles.CheckedChanged
         AggiornaLVStrategie(lvfile.Tag, "")
     End Sub
 

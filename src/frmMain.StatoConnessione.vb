@@ -62,7 +62,7 @@ Partial Public Class frmMain
         doOpzioni(-1)
     End Sub
 
-    Private Sub ToolStripButton3_Click(sender As Object, e As EventArgs) Handles TSB_BTOpzioni.Click
+    Private Sub TSB_BTOpzioni_Click(sender As Object, e As EventArgs) Handles TSB_BTOpzioni.Click
         doOpzioni(-1)
     End Sub
 

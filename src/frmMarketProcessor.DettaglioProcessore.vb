@@ -66,7 +66,7 @@ Partial Public Class frmMarketProcessor
     Call BT_COMBO_DrawItem2(sender, e)
   End Sub
 
-  Private Sub CmbTipoEvento_DrawItem(sender As Object, e As EventArgs) Handles cmbDurataInrRif.DrawItem, cmbInizioTraOre.DrawItem, cmbInizioDaOre.DrawItem
+  Private Sub CmbOre_DrawItem(sender As Object, e As EventArgs) Handles cmbDurataInrRif.DrawItem, cmbInizioTraOre.DrawItem, cmbInizioDaOre.DrawItem
     Call BT_COMBO_DrawItem(sender, e)
   End Sub
 
@@ -405,7 +405,7 @@ Partial Public Class frmMarketProcessor
 
   End Sub
 
-  Private Sub ToolStripButton4_Click(sender As Object, e As EventArgs) Handles TSB_Arresta.Click
+  Private Sub TSB_Arresta_Click(sender As Object, e As EventArgs) Handles TSB_Arresta.Click
     Try
       If ProcessoreSelezionato IsNot Nothing Then
         ProcessoreSelezionato.status = False

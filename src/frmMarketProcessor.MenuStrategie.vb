@@ -263,7 +263,7 @@ Partial Public Class frmMarketProcessor
         End If
     End Sub
 
-    Private Sub ToolStripButton5_Click(sender As Object, e As EventArgs) Handles TSB_ArrestaTutti.Click
+    Private Sub TSB_ArrestaTutti_Click(sender As Object, e As EventArgs) Handles TSB_ArrestaTutti.Click
         ArrestaTutti()
     End Sub
     Public Sub ArrestaTutti()

@@ -29,7 +29,7 @@ Partial Public Class frmMarketProcessor
     End Sub
 
 
-    Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs) Handles chkSostituisciStrat.CheckedChanged
+    Private Sub chkSostituisciStrat_CheckedChanged(sender As Object, e As EventArgs) Handles chkSostituisciStrat.CheckedChanged
         Try
             If bloccaagg = False Then
                 If Me.ProcessoreSelezionato IsNot Nothing Then

@@ -146,7 +146,7 @@ Partial Public Class frmMonitorMercati
 
     End Sub
 
-    Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSB_EliminaChiusi.Click
+    Private Sub TSB_EliminaChiusi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSB_EliminaChiusi.Click
         EliminaChiusi()
     End Sub
 

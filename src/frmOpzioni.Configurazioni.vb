@@ -277,7 +277,7 @@ Partial Public Class frmOpzioni
 #End Region
 
 #Region "Gestione Strategie"
-    Private Sub Button20_Click(sender As Object, e As EventArgs) Handles BtnSelStrategia.Click
+    Private Sub BtnSelStrategia_Click(sender As Object, e As EventArgs) Handles BtnSelStrategia.Click
         Try
             ' The menu is rebuilt on every click so that strategies added or removed since the
             ' last click are shown, and old entries do not pile up.

@@ -10,9 +10,8 @@ Imports Betfair.ESAClient
 Partial Public Class frmOpzioni
     Inherits System.Windows.Forms.Form
 
-    Private Sub BtnDefaultFemale3_Click(sender As Object, e As EventArgs) Handles BtnDefaultFemale2.Click
-        ' The handler name says 3, but it handles BtnDefaultFemale2 and writes lblWav2. Default
-        ' paths keep the literal [PROGRAMDATA] token in front; it is not resolved here.
+    Private Sub BtnDefaultFemale2_Click(sender As Object, e As EventArgs) Handles BtnDefaultFemale2.Click
+        ' Default paths keep the literal [PROGRAMDATA] token in front; it is not resolved here.
         lblWav2.Text = "[PROGRAMDATA]\" & GLOB_SOUNDS_FOLDER_NAME & My.Resources.RisorseBT.SOUNDS_FEMALE_VOICES_FOLDER & My.Resources.RisorseBT.NomeFileWav_Piazzamento
         editati_suoni = True
     End Sub
@@ -107,13 +106,13 @@ Partial Public Class frmOpzioni
         editati_suoni = True
     End Sub
 
-    Private Sub BtnDefaultMale3_Click_1(sender As Object, e As EventArgs) Handles BtnDefaultMale3.Click
+    Private Sub BtnDefaultMale3_Click(sender As Object, e As EventArgs) Handles BtnDefaultMale3.Click
         lblWav3.Text = "[PROGRAMDATA]\" & GLOB_SOUNDS_FOLDER_NAME & My.Resources.RisorseBT.SOUNDS_MALE_VOICES_FOLDER & My.Resources.RisorseBT.NomeFileWav_CancOrdineRiuscita
         editati_suoni = True
 
     End Sub
 
-    Private Sub BtnDefaultFemale3_Click_1(sender As Object, e As EventArgs) Handles BtnDefaultFemale3.Click
+    Private Sub BtnDefaultFemale3_Click(sender As Object, e As EventArgs) Handles BtnDefaultFemale3.Click
         lblWav3.Text = "[PROGRAMDATA]\" & GLOB_SOUNDS_FOLDER_NAME & My.Resources.RisorseBT.SOUNDS_FEMALE_VOICES_FOLDER & My.Resources.RisorseBT.NomeFileWav_CancOrdineRiuscita
         editati_suoni = True
     End Sub

@@ -462,12 +462,12 @@ Partial Public Class frmOpzioni
     ''' <summary>
     ''' This handler is wired to the Male8 button and writes slot 8.
     ''' </summary>
-    Private Sub BtnDefaultMale2_Click(sender As Object, e As EventArgs) Handles BtnDefaultMale8.Click
+    Private Sub BtnDefaultMale8_Click(sender As Object, e As EventArgs) Handles BtnDefaultMale8.Click
         lblWav8.Text = "[PROGRAMDATA]\" & GLOB_SOUNDS_FOLDER_NAME & My.Resources.RisorseBT.SOUNDS_MALE_VOICES_FOLDER & My.Resources.RisorseBT.NomeFileWav_Ordine_Parz_Abb
         editati_suoni = True
     End Sub
 
-    Private Sub BtnDefaultFemale2_Click(sender As Object, e As EventArgs) Handles BtnDefaultFemale8.Click
+    Private Sub BtnDefaultFemale8_Click(sender As Object, e As EventArgs) Handles BtnDefaultFemale8.Click
         lblWav8.Text = "[PROGRAMDATA]\" & GLOB_SOUNDS_FOLDER_NAME & My.Resources.RisorseBT.SOUNDS_FEMALE_VOICES_FOLDER & My.Resources.RisorseBT.NomeFileWav_Ordine_Parz_Abb
         editati_suoni = True
     End Sub
@@ -475,7 +475,7 @@ Partial Public Class frmOpzioni
     ''' <summary>
     ''' This handler is wired to the Male2 button and writes slot 2.
     ''' </summary>
-    Private Sub BtnDefaultMale3_Click(sender As Object, e As EventArgs) Handles BtnDefaultMale2.Click
+    Private Sub BtnDefaultMale2_Click(sender As Object, e As EventArgs) Handles BtnDefaultMale2.Click
         lblWav2.Text = "[PROGRAMDATA]\" & GLOB_SOUNDS_FOLDER_NAME & My.Resources.RisorseBT.SOUNDS_MALE_VOICES_FOLDER & My.Resources.RisorseBT.NomeFileWav_Piazzamento
         editati_suoni = True
     End Sub

@@ -76,13 +76,13 @@ Partial Public Class frmScommessaSingola
         ReleaseGraphicsResources()
     End Sub
 
-    Private Sub CmbStakeProfitto_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CmbStakeTipo1.SelectedIndexChanged
+    Private Sub CmbStakeTipo1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CmbStakeTipo1.SelectedIndexChanged
         ' The caricamento guard stops the stake from being recalculated while the form is
         ' still being filled.
         If Not caricamento Then UDStakeS_ValueChanged(UDStake1)
     End Sub
 
-    Private Sub CmbStakeResp_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CmbStakeTipo2.SelectedIndexChanged
+    Private Sub CmbStakeTipo2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CmbStakeTipo2.SelectedIndexChanged
         Try
             If Not caricamento Then UDStakeS_ValueChanged(UDStake2)
         Catch ex As Exception

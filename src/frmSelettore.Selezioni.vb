@@ -72,7 +72,7 @@ Partial Public Class frmSelettore
         MercatiPreferitiTSMI.Image = My.Resources.RisorseBT._16_fav_win
         TabelloneMercatiTSMI.Image = My.Resources.RisorseBT._16_tabellone_mercati
 
-        ' Setting SelectedIndex raises SelectedIndexChanged, which RadioButton1_CheckedChanged
+        ' Setting SelectedIndex raises SelectedIndexChanged, which FiltriStato_CheckedChanged
         ' handles, so AggiornaListaSelettore runs while the constructor is still going.
         With cmbOperativita
             .Items.Add(My.Resources.RisorseBT.Operativita_1)
@@ -426,7 +426,7 @@ Partial Public Class frmSelettore
     ''' A single handler serves the in-play, BSP and operation controls. It skips the refresh while
     ''' a predefined filter sets them one by one.
     ''' </summary>
-    Private Sub RadioButton1_CheckedChanged(sender As Object, e As EventArgs) Handles rbInGiocoEntrambi.CheckedChanged, rbInGiocoNo.CheckedChanged, rbInGiocoSi.CheckedChanged, cmbOperativita.SelectedIndexChanged, rbBSPNo.CheckedChanged, rbBSPSi.CheckedChanged, rbBSPTutti.CheckedChanged
+    Private Sub FiltriStato_CheckedChanged(sender As Object, e As EventArgs) Handles rbInGiocoEntrambi.CheckedChanged, rbInGiocoNo.CheckedChanged, rbInGiocoSi.CheckedChanged, cmbOperativita.SelectedIndexChanged, rbBSPNo.CheckedChanged, rbBSPSi.CheckedChanged, rbBSPTutti.CheckedChanged
 
         Try
             If m_selezione_filtro_predef Then Exit Sub
