@@ -23,46 +23,44 @@ Partial Class bookladder
             If colonna = COLONNASCOMMESSEBACK Then
                 With BL_BTmercato.BTRunner(iBTR_selezionato)
                     Dim fermoloss As Decimal = .MappaSL_B(riga)
-                    Dim AnnullaTradoSl As Boolean = False
-                    Dim AnnullaSl As Boolean = False
-                    Dim AnnullaTrado As Boolean = False
-                    ' The flags are named for cancelling, but a True flag skips that kind of item
-                    ' below. AnnullaTrado skips the bets block, AnnullaTradoSl skips the pending
-                    ' block and AnnullaSl skips the stop-loss block. When two or three kinds share
+                    Dim saltaPending As Boolean = False
+                    Dim saltaStopLoss As Boolean = False
+                    Dim saltaScommesse As Boolean = False
+                    ' A True flag skips that kind of item below. When two or three kinds share
                     ' the row, perclarghezza picks the one the click acts on. With only one kind,
                     ' no flag is set and that kind is handled.
                     If .Map_OrdiniBQ(riga) > 0 AndAlso .MappaPendingBQ(riga) > 0 AndAlso .MappaSL_BQ(riga) = 0 Then
                         ' The left half (below 0.5) acts on the bets and the right half on the
                         ' pending order.
-                        If perclarghezza < 0.5 Then AnnullaTradoSl = True Else AnnullaTrado = True
+                        If perclarghezza < 0.5 Then saltaPending = True Else saltaScommesse = True
                     End If
                     If .Map_OrdiniBQ(riga) = 0 AndAlso .MappaPendingBQ(riga) > 0 AndAlso .MappaSL_BQ(riga) > 0 Then
                         ' The left half acts on the pending order and the right half on the stop
                         ' loss.
-                        If perclarghezza < 0.5 Then AnnullaSl = True Else AnnullaTradoSl = True
+                        If perclarghezza < 0.5 Then saltaStopLoss = True Else saltaPending = True
                     End If
                     If .Map_OrdiniBQ(riga) > 0 AndAlso .MappaPendingBQ(riga) = 0 AndAlso .MappaSL_BQ(riga) > 0 Then
                         ' The left half acts on the bets and the right half on the stop loss.
-                        If perclarghezza < 0.5 Then AnnullaSl = True Else AnnullaTrado = True
+                        If perclarghezza < 0.5 Then saltaStopLoss = True Else saltaScommesse = True
                     End If
                     ' With bets, pending and stop loss all present, the cell splits into thirds.
                     ' Below 0.33 only the bets are handled, from 0.33 to 0.66 only the pending
                     ' order, and from 0.66 up only the stop loss. For example, 0.5 sets
-                    ' AnnullaTrado and AnnullaSl, so only the pending block runs.
+                    ' saltaScommesse and saltaStopLoss, so only the pending block runs.
                     If .Map_OrdiniBQ(riga) > 0 AndAlso .MappaPendingBQ(riga) > 0 AndAlso .MappaSL_BQ(riga) > 0 Then
                         If perclarghezza < 0.33 Then
-                            AnnullaSl = True
-                            AnnullaTradoSl = True
+                            saltaStopLoss = True
+                            saltaPending = True
                         ElseIf perclarghezza < 0.66 Then
-                            AnnullaTrado = True
-                            AnnullaSl = True
+                            saltaScommesse = True
+                            saltaStopLoss = True
                         Else
-                            AnnullaTrado = True
-                            AnnullaTradoSl = True
+                            saltaScommesse = True
+                            saltaPending = True
                         End If
                     End If
 
-                    If .Map_OrdiniBQ(riga) > 0 And AnnullaTrado = False Then
+                    If .Map_OrdiniBQ(riga) > 0 And saltaScommesse = False Then
                         ' The right button cancels this row's back bets, or with Shift creates a
                         ' stop loss for them. The left button works on a single order.
                         If pulsante = Windows.Forms.MouseButtons.Right Then
@@ -140,7 +138,7 @@ Partial Class bookladder
 
                     End If
 
-                    If .MappaPendingBQ(riga) > 0 And AnnullaTradoSl = False Then
+                    If .MappaPendingBQ(riga) > 0 And saltaPending = False Then
 
                         ' One click deletes only the first pending order on this row and side,
                         ' even when several exist.
@@ -149,7 +147,7 @@ Partial Class bookladder
                             Exit For
                         Next
                     End If
-                    If ((.MappaSL_BQ(riga) > 0) Or (.MappaSC_BQ(riga) > 0)) And AnnullaSl = False Then
+                    If ((.MappaSL_BQ(riga) > 0) Or (.MappaSC_BQ(riga) > 0)) And saltaStopLoss = False Then
 
                         ' As with pending orders, only the first stop loss or conditional bet on
                         ' the row is touched per click.
@@ -181,43 +179,40 @@ Partial Class bookladder
             'Scommesse da lato lay 
             If colonna = COLONNASCOMMESSELAY Then
                 With BL_BTmercato.BTRunner(iBTR_selezionato)
-                    Dim AnnullaTradoSl As Boolean = False
-                    Dim AnnullaSl As Boolean = False
-                    Dim AnnullaTrado As Boolean = False
+                    Dim saltaScommesse As Boolean = False
+                    Dim saltaStopLoss As Boolean = False
+                    Dim saltaPending As Boolean = False
 
-                    ' On the lay side the flags map differently. AnnullaTradoSl skips the bets
-                    ' block, AnnullaTrado skips the pending block and AnnullaSl skips the
-                    ' stop-loss block. Stop losses and conditional bets (SL plus SC) count
-                    ' together here.
+                    ' Stop losses and conditional bets (SL plus SC) count together here.
                     If .Map_OrdiniLQ(riga) > 0 AndAlso .MappaPendingLQ(riga) > 0 AndAlso (.MappaSL_LQ(riga) + .MappaSC_LQ(riga)) = 0 Then
                         ' The left half acts on the pending order and the right half on the bets.
-                        If perclarghezza < 0.5 Then AnnullaTradoSl = True Else AnnullaTrado = True
+                        If perclarghezza < 0.5 Then saltaScommesse = True Else saltaPending = True
                     End If
                     If .Map_OrdiniLQ(riga) > 0 AndAlso .MappaPendingLQ(riga) = 0 AndAlso (.MappaSL_LQ(riga) + .MappaSC_LQ(riga)) > 0 Then
                         ' The left half acts on the stop loss and the right half on the bets.
-                        If perclarghezza < 0.5 Then AnnullaTradoSl = True Else AnnullaSl = True
+                        If perclarghezza < 0.5 Then saltaScommesse = True Else saltaStopLoss = True
                     End If
                     If .Map_OrdiniLQ(riga) = 0 AndAlso .MappaPendingLQ(riga) > 0 AndAlso (.MappaSL_LQ(riga) + .MappaSC_LQ(riga)) > 0 Then
                         ' The left half acts on the stop loss and the right half on the pending
                         ' order.
-                        If perclarghezza < 0.5 Then AnnullaTrado = True Else AnnullaSl = True
+                        If perclarghezza < 0.5 Then saltaPending = True Else saltaStopLoss = True
                     End If
                     ' The thirds run in the same order as the back side: below 0.33 bets, from
                     ' 0.33 to 0.66 pending, from 0.66 up stop loss.
                     If .Map_OrdiniLQ(riga) > 0 AndAlso .MappaPendingLQ(riga) > 0 AndAlso (.MappaSL_LQ(riga) + .MappaSC_LQ(riga)) > 0 Then
                         If perclarghezza < 0.33 Then
-                            AnnullaSl = True
-                            AnnullaTrado = True
+                            saltaStopLoss = True
+                            saltaPending = True
                         ElseIf perclarghezza < 0.66 Then
-                            AnnullaTradoSl = True
-                            AnnullaSl = True
+                            saltaScommesse = True
+                            saltaStopLoss = True
                         Else
-                            AnnullaTradoSl = True
-                            AnnullaTrado = True
+                            saltaScommesse = True
+                            saltaPending = True
                         End If
                     End If
 
-                    If .Map_OrdiniLQ(riga) > 0 And AnnullaTradoSl = False Then
+                    If .Map_OrdiniLQ(riga) > 0 And saltaScommesse = False Then
                         If pulsante = Windows.Forms.MouseButtons.Right Then
                             If Shifterello Then
                                 BL_BTmercato.CreaSLDiScommesseSuRiga(riga, ModApiBetfair.Side.LAY, iBTR_selezionato)
@@ -276,14 +271,14 @@ Partial Class bookladder
 
                     End If
 
-                    If .MappaPendingLQ(riga) > 0 And AnnullaTrado = False Then
+                    If .MappaPendingLQ(riga) > 0 And saltaPending = False Then
 
                         For Each pendel In BL_BTmercato.mkt_pendingOrders.FindAll(Function(e) e.QuotaPendingRiga = riga AndAlso e.lato = ModApiBetfair.Side.LAY)
                             BL_BTmercato.DeletePendingOrder(pendel.id, True, STRTG_tipoLato.Entrambi, -1, 1.01D, 1000D, False)
                             Exit For
                         Next
                     End If
-                    If ((.MappaSL_LQ(riga) > 0) Or (.MappaSC_LQ(riga) > 0)) And AnnullaSl = False Then
+                    If ((.MappaSL_LQ(riga) > 0) Or (.MappaSC_LQ(riga) > 0)) And saltaStopLoss = False Then
 
                         For Each slel In BL_BTmercato.mkt_stopLosses.FindAll(Function(e) e.rigaattivazione = riga AndAlso e.lato = ModApiBetfair.Side.LAY)
                             If Ctrello Then
