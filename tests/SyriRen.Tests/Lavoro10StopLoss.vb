@@ -173,6 +173,11 @@ Public Class Lavoro10StopLoss
         Dim restano As List(Of pendingOrder) = AmbienteProva.SuUI(Function() m.mkt_pendingOrders.ToList())
         Assert.DoesNotContain(po3, restano)
         Assert.Contains(po4, restano)
+        ' la chiusura trade rimasta e le due puntate non restano al test che segue
+        AmbienteProva.SuUI(Sub() m.DeletePendingOrder("", True, STRTG_tipoLato.Entrambi, 4, 1.01D, 1000D))
+        For Each r As Integer In {3, 4}
+            AmbienteProva.SuUI(Sub() m.CancellaScommesseSuRiga(CInt(getRigaQuota(12D, True)), ModApiBetfair.Side.BACK, r))
+        Next
     End Sub
 
 End Class

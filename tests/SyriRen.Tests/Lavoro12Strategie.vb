@@ -222,9 +222,10 @@ Public Class Lavoro12Strategie
                                End Sub)
             Assert.True(AmbienteProva.Attendi(Function() Not Application.OpenForms.OfType(Of frmEditRegola).Any(Function(x) x.Visible)))
             Dim r As clRegola = AmbienteProva.SuUI(Function() CType(Campo(g, "GESTSTRTG_strategia"), clStrategia).getRegolaById(CStr(nodo.Tag)))
+            ' il gestore copia le scelte nella regola quando il dialogo gli torna, dopo che si è nascosto
+            Assert.True(AmbienteProva.Attendi(Function() r.deltatDISATT = TimeSpan.FromMinutes(5)))
             Assert.True(r.fineimpostata)
             Assert.Equal(STRTG_tipoTempoRegola.avvioStrategia, r.tipoDisattivazione)
-            Assert.Equal(TimeSpan.FromMinutes(5), r.deltatDISATT)
             ' riaperta, la regola mostra la sua fine e lascia com'era l'avvio
             d = ApriRegola(g, nodo)
             Dim scelte As Boolean() = AmbienteProva.SuUI(Function()
