@@ -742,7 +742,6 @@ Partial Public Class frmMercato
             m_dataAperturaFinestra = Now
         Catch ex As Exception
             Dim metodo As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod()
-            Dim infoErrore As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray))
             LogError(ex, metodo)
         End Try
 

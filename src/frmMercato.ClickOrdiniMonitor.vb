@@ -131,7 +131,6 @@ Partial Public Class frmMercato
             End If
         Catch ex As Exception
             Dim currentSub = System.Reflection.MethodInfo.GetCurrentMethod
-            Dim msg As String = String.Format("{0}.{1}({2})", currentSub.ReflectedType.FullName, currentSub.Name, String.Join(",", currentSub.GetParameters().[Select](Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
             LogError(ex, currentSub)
             modMain.ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, modMain.BTMSGBoxIcon.warning)
         End Try
@@ -147,7 +146,6 @@ Partial Public Class frmMercato
             Await GLOB_MAINFORM.creaFinestraMercato(datiTag(0), datiTag(1), datiTag(2))
         Catch ex As Exception
             Dim currentSub = System.Reflection.MethodInfo.GetCurrentMethod
-            Dim msg As String = String.Format("{0}.{1}({2})", currentSub.ReflectedType.FullName, currentSub.Name, String.Join(",", currentSub.GetParameters().[Select](Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
             LogError(ex, currentSub)
             modMain.ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, modMain.BTMSGBoxIcon.warning)
         End Try
@@ -191,7 +189,6 @@ Partial Public Class frmMercato
             If trovato = False Then modMain.ShowBT_MSGBOX(Me, My.Resources.RisorseBT.Mercato_Non_Disponibile, My.Resources.RisorseBT.Avvertenza, modMain.BTMSGBoxIcon.warning)
         Catch ex As Exception
             Dim currentSub = System.Reflection.MethodInfo.GetCurrentMethod
-            Dim msg As String = String.Format("{0}.{1}({2})", currentSub.ReflectedType.FullName, currentSub.Name, String.Join(",", currentSub.GetParameters().[Select](Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
             LogError(ex, currentSub)
             modMain.ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, modMain.BTMSGBoxIcon.warning)
         End Try

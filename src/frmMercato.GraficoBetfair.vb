@@ -60,7 +60,6 @@ Partial Public Class frmMercato
             frmDetached.Timer1.Start()
         Catch ex As Exception
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
-            Dim firma As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
             LogError(ex, metodo)
             ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
         End Try

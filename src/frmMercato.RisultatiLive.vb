@@ -502,7 +502,6 @@ Partial Public Class frmMercato
             ' Any exception ends the update here. Controls keep whatever was already set and the
             ' caller sees no error.
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            Dim firmaMetodo As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
             LogError(ex, metodo)
         End Try
     End Sub

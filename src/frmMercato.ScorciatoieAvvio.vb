@@ -93,7 +93,6 @@ Partial Public Class frmMercato
 
         Catch ex As Exception
             Dim mb As MethodBase = MethodBase.GetCurrentMethod
-            Dim methodName As String = String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters().Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray()))
             LogError(ex, mb)
             ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.warning, "", "", Nothing, 0, 0, True, "")
         End Try
@@ -210,7 +209,6 @@ Partial Public Class frmMercato
 
         Catch ex As Exception
             Dim mb As MethodBase = MethodBase.GetCurrentMethod
-            Dim methodName As String = String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters().Select(Function(o) $"{o.ParameterType} {o.Name}").ToArray()))
             LogError(ex, mb)
         End Try
 

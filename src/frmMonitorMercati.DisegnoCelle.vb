@@ -328,7 +328,6 @@ Partial Public Class frmMonitorMercati
         Catch ex As Exception
             m_applicazionemassivaincorso = False
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod
-            Dim firma As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray))
             LogError(ex, metodo)
         End Try
     End Sub

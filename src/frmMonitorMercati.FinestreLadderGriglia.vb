@@ -27,8 +27,6 @@ Partial Public Class frmMonitorMercati
 
         Catch ex As Exception
             Dim currentMethod = System.Reflection.MethodBase.GetCurrentMethod
-            Dim parameterStrings = currentMethod.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray
-            Dim message As String = String.Format("{0}.{1}({2})", currentMethod.ReflectedType.FullName, currentMethod.Name, String.Join(",", parameterStrings))
             LogError(ex, currentMethod)
             ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.info, "", "", Nothing, 300, 200, True, "")
         End Try
@@ -45,8 +43,6 @@ Partial Public Class frmMonitorMercati
 
         Catch ex As Exception
             Dim currentMethod = System.Reflection.MethodBase.GetCurrentMethod
-            Dim parameterStrings = currentMethod.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray
-            Dim message As String = String.Format("{0}.{1}({2})", currentMethod.ReflectedType.FullName, currentMethod.Name, String.Join(",", parameterStrings))
             LogError(ex, currentMethod)
             ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.info, "", "", Nothing, 300, 200, True, "")
         End Try

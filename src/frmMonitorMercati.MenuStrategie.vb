@@ -57,7 +57,6 @@ Partial Public Class frmMonitorMercati
         Catch exc As Exception
             Me.m_applicazionemassivaincorso = False
             Dim mtd As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", mtd.ReflectedType.FullName, mtd.Name, String.Join(",", mtd.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
             LogError(exc, mtd)
         End Try
     End Sub

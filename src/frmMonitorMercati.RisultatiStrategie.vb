@@ -195,7 +195,6 @@ Partial Public Class frmMonitorMercati
         Catch ex As Exception
 
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
-            Dim ErrMessage As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().[Select](Function(o) $"{o.ParameterType} {o.Name}").ToArray()))
             LogError(ex, metodo)
             ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Errore, BTMSGBoxIcon.errore, "", "", Nothing, 0, 0, True, "")
 
@@ -240,7 +239,6 @@ Partial Public Class frmMonitorMercati
         Catch ex As Exception
 
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
-            Dim ErrMessage As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().[Select](Function(o) $"{o.ParameterType} {o.Name}").ToArray()))
             LogError(ex, metodo)
 
         End Try
@@ -312,7 +310,6 @@ Partial Public Class frmMonitorMercati
         Catch ex As Exception
 
             Dim metodo As MethodBase = MethodBase.GetCurrentMethod()
-            Dim ErrMessage As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().[Select](Function(o) $"{o.ParameterType} {o.Name}").ToArray()))
             LogError(ex, metodo)
             ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Errore, BTMSGBoxIcon.errore, "", "", Nothing, 0, 0, True, "")
 

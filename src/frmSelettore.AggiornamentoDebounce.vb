@@ -41,7 +41,6 @@ Partial Public Class frmSelettore
 
         Catch ex As Exception
             Dim currentMethodReflection As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod
-            Dim MethodName As String = String.Format("{0}.{1}({2})", currentMethodReflection.ReflectedType.FullName, currentMethodReflection.Name, String.Join(",", currentMethodReflection.GetParameters.Select(Function(p) String.Format("{0} {1}", p.ParameterType, p.Name)).ToArray))
             LogError(ex, currentMethodReflection)
         End Try
     End Sub

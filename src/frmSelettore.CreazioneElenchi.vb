@@ -38,7 +38,6 @@ Partial Public Class frmSelettore
             If GLOB_ISTEMASCURO Then forzaRidisegnoOltreHeader(GLOB_frmpreferiti.ListPreferiti)
         Catch ex As Exception
             Dim currentMethod = System.Reflection.MethodInfo.GetCurrentMethod()
-            Dim msg As String = $"{currentMethod.ReflectedType.FullName}.{currentMethod.Name}({String.Join(",", currentMethod.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())})"
             LogError(ex, currentMethod)
             MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
         End Try
@@ -53,7 +52,6 @@ Partial Public Class frmSelettore
             GLOB_MKTProcessor.BringToFront()
         Catch ex As Exception
             Dim currentMethod = System.Reflection.MethodInfo.GetCurrentMethod()
-            Dim msg As String = $"{currentMethod.ReflectedType.FullName}.{currentMethod.Name}({String.Join(",", currentMethod.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())})"
             LogError(ex, currentMethod)
             MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
         End Try
@@ -154,7 +152,6 @@ Partial Public Class frmSelettore
 
         Catch ex As Exception
             Dim currentMethod = System.Reflection.MethodInfo.GetCurrentMethod()
-            Dim msg As String = $"{currentMethod.ReflectedType.FullName}.{currentMethod.Name}({String.Join(",", currentMethod.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())})"
             Me.m_blocca_listanaz_ItemChecked = False
             Me.m_blocca_listacomp_ItemChecked = False
             Me.m_blocca_listatipimkt_ItemChecked = False
@@ -207,7 +204,6 @@ Partial Public Class frmSelettore
 
         Catch ex As Exception
             Dim currentMethod = System.Reflection.MethodInfo.GetCurrentMethod()
-            Dim msg As String = $"{currentMethod.ReflectedType.FullName}.{currentMethod.Name}({String.Join(",", currentMethod.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())})"
             If inAggiornamento Then
                 m_blocca_listatipimkt_ItemChecked = False
                 listTipiMercato.EndUpdate()
@@ -246,7 +242,6 @@ Partial Public Class frmSelettore
 
         Catch ex As Exception
             Dim currentMethod = System.Reflection.MethodInfo.GetCurrentMethod()
-            Dim msg As String = $"{currentMethod.ReflectedType.FullName}.{currentMethod.Name}({String.Join(",", currentMethod.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())})"
             If inAggiornamento Then listCompetizioni.EndUpdate()
             LogError(ex, currentMethod)
         End Try

@@ -134,7 +134,6 @@ Public Class frmTesterCondizione
                 End If
             End If
         Catch ex As Exception
-            Dim msg As String = String.Format("{0}.{1}({2})", MethodBase.GetCurrentMethod().ReflectedType.FullName, MethodBase.GetCurrentMethod().Name, String.Join(",", (From p As ParameterInfo In MethodBase.GetCurrentMethod().GetParameters Select $"{p.ParameterType} {p.Name}").ToArray))
             LogError(ex, MethodBase.GetCurrentMethod())
             txtRisTest.Text = ex.Message
             lblEsito.Text = "..."

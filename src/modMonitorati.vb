@@ -288,8 +288,6 @@ nodialog:
 
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            Dim firma As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name,
-                                                String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
             LogError(ex, metodo)
             If silente = False Then
                 ShowBT_MSGBOX(frmchiamante, ex.Message, My.Resources.RisorseBT.Avvertenza,

@@ -599,7 +599,6 @@ Public Module modSegnali
                 End If
             Catch ex As Exception
                 Dim metodo = Reflection.MethodBase.GetCurrentMethod()
-                Dim firma = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
                 LogError(ex, metodo)
                 MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
             End Try
