@@ -98,9 +98,7 @@ Partial Public Class frmMercato
             m_pennabiancasp2 = New Pen(Brushes.White) With {.Width = 2}
             m_pennagiallasp2 = New Pen(Brushes.Yellow, 2)
 
-            Using penTabControlBG As New Pen(temaSelezionato.TabControlBG)
-                m_colore_tabcontrolBG = penTabControlBG.Color
-            End Using
+            m_colore_tabcontrolBG = ColoreDaBrush(temaSelezionato.TabControlBG)
 
             font7small = New Font("Small", 7, FontStyle.Regular, GraphicsUnit.Point)
 

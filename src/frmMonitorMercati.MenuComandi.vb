@@ -166,11 +166,10 @@ Partial Public Class frmMonitorMercati
                 Else
                     li.SubItems(COLONNARACESTATUS).Tag = bm.RACE_percent
                 End If
+                ' Only this subitem's bounds are repainted, so a timer tick does not redraw the whole
+                ' list.
+                lvmonitor.Invalidate(li.SubItems(COLONNARACESTATUS).Bounds)
             End If
-
-            ' Only this subitem's bounds are repainted, so a timer tick does not redraw the whole
-            ' list.
-            If li IsNot Nothing Then lvmonitor.Invalidate(li.SubItems(COLONNARACESTATUS).Bounds)
         Catch ex As Exception
             Dim mb As MethodBase = MethodBase.GetCurrentMethod()
             Call String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
@@ -223,7 +222,6 @@ Partial Public Class frmMonitorMercati
             End If
         Catch ex As Exception
             Dim mb As MethodBase = MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
             LogError(ex, mb)
             ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.info, "", "", Nothing, 300, 200, True, "")
         End Try
@@ -239,7 +237,6 @@ Partial Public Class frmMonitorMercati
             End If
         Catch ex As Exception
             Dim mb As MethodBase = MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", mb.ReflectedType.FullName, mb.Name, String.Join(",", mb.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
             LogError(ex, mb)
             ShowBT_MSGBOX(Me, ex.Message, My.Resources.RisorseBT.Avvertenza, BTMSGBoxIcon.info, "", "", Nothing, 300, 200, True, "")
         End Try

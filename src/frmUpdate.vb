@@ -37,7 +37,6 @@ Public Class frmUpdate
                     If IO.File.Exists(path) Then
                         txtnovita.LoadFile(path)
                         IO.File.Delete(path)
-                        wc.Dispose()
                     End If
                     End Using
                 End If

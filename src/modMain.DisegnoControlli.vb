@@ -37,10 +37,7 @@ Partial Public Module modMain
                         e.Graphics.DrawString(e.Header.Text, e.Font, temaSelezionato.listviewTestoBrush, e.Bounds, GLOB_sf_centrosx)
 
                     Case HorizontalAlignment.Right
-                        Using sfDestra As New StringFormat(GLOB_sf_centrato)
-                            sfDestra.Alignment = StringAlignment.Far
-                            e.Graphics.DrawString(e.Header.Text, e.Font, temaSelezionato.listviewTestoBrush, e.Bounds, sfDestra)
-                        End Using
+                        e.Graphics.DrawString(e.Header.Text, e.Font, temaSelezionato.listviewTestoBrush, e.Bounds, GLOB_sf_centrodx)
                 End Select
 
                 ' Only the rightmost displayed column, in the dark theme, paints the area beyond

@@ -8,13 +8,8 @@ Partial Public Module modOpzioni
         Try
             Dim formatter As New BinaryFormatter
             Using fs As New FileStream(nomefile, FileMode.Open, FileAccess.Read)
-                Dim lopzioni As New SetOpzioni
-                If File.Exists(nomefile) Then
-                    fs.Position = 0
-                    Return CType(formatter.Deserialize(fs), SetOpzioni)
-                End If
+                Return CType(formatter.Deserialize(fs), SetOpzioni)
             End Using
-            Return Nothing
         Catch ex As Exception
             Dim lmetodo As MethodBase = MethodBase.GetCurrentMethod()
             Dim lfirma As String = String.Format("{0}.{1}({2})", lmetodo.ReflectedType.FullName, lmetodo.Name, String.Join(",", lmetodo.GetParameters().Select(Function(p) String.Format("{0} {1}", p.ParameterType, p.Name)).ToArray()))
