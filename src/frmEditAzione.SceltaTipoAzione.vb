@@ -240,14 +240,7 @@ Partial Public Class frmEditAzione
     ''' placeholders, as the options dialog stores its sounds.
     ''' </summary>
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
-        Dim testo As String = lblPercorsoSuono.Text.Replace("[APPLICATION]\", Application.StartupPath).Replace("[PROGRAMDATA]\", GLOBAL_cartellafilescomuni)
-        OpenFileDialog1.InitialDirectory = GLOBAL_cartellafilescomuni & GLOB_SOUNDS_FOLDER_NAME
-        OpenFileDialog1.FileName = If(IO.File.Exists(testo), testo, "")
-        OpenFileDialog1.Filter = My.Resources.RisorseBT.File_Audio_Filter
-        If OpenFileDialog1.ShowDialog = DialogResult.OK Then
-            testo = Replace(OpenFileDialog1.FileName, Application.StartupPath, "[APPLICATION]\", 1, -1, CompareMethod.Text)
-            lblPercorsoSuono.Text = Replace(testo, GLOBAL_cartellafilescomuni, "[PROGRAMDATA]\", 1, -1, CompareMethod.Text)
-        End If
+        ScegliFileSuono(OpenFileDialog1, lblPercorsoSuono)
     End Sub
 
     ''' <summary>

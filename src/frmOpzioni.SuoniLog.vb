@@ -122,7 +122,6 @@ Partial Public Class frmOpzioni
     End Sub
 
     Private Sub BtnSelFileWav_Click(sender As Object, e As EventArgs) Handles BtnSelFileWav1.Click, BtnSelFileWav10.Click, BtnSelFileWav11.Click, BtnSelFileWav12.Click, BtnSelFileWav2.Click, BtnSelFileWav3.Click, BtnSelFileWav4.Click, BtnSelFileWav5.Click, BtnSelFileWav6.Click, BtnSelFileWav7.Click, BtnSelFileWav8.Click, BtnSelFileWav9.Click
-        Dim testo As String = ""
         Dim lbl As Label = Nothing
         If sender Is BtnSelFileWav1 Then
             lbl = lblWav1
@@ -151,25 +150,7 @@ Partial Public Class frmOpzioni
         End If
         ' Every button in the Handles list has a matching branch, so lbl is always set here. A new
         ' button needs its own branch.
-        testo = lbl.Text
-        testo = Replace(testo, "[APPLICATION]\", Application.StartupPath)
-        testo = Replace(testo, "[PROGRAMDATA]\", GLOBAL_cartellafilescomuni)
-        ' The dialog opens in the sounds folder. The current file is preselected only if it still
-        ' exists.
-        OpenFileDialog1.InitialDirectory = GLOBAL_cartellafilescomuni & GLOB_SOUNDS_FOLDER_NAME
-        If IO.File.Exists(testo) Then
-            OpenFileDialog1.FileName = testo
-        Else
-            OpenFileDialog1.FileName = ""
-        End If
-        OpenFileDialog1.Filter = My.Resources.RisorseBT.File_Audio_Filter
-        If OpenFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
-            ' Paths under the application or common data folder are stored back as placeholders so
-            ' they still resolve after a move. The prefix is matched ignoring case, and the stored
-            ' label text keeps its original case.
-            testo = Replace(OpenFileDialog1.FileName, Application.StartupPath, "[APPLICATION]\", 1, -1, CompareMethod.Text)
-            lbl.Text = Replace(testo, GLOBAL_cartellafilescomuni, "[PROGRAMDATA]\", 1, -1, CompareMethod.Text)
-        End If
+        ScegliFileSuono(OpenFileDialog1, lbl)
         ' This is set even when the dialog is cancelled.
         editati_suoni = True
     End Sub

@@ -3,6 +3,24 @@ Imports System.Globalization
 
 Partial Public Module modMain
 
+  ''' <summary>
+  ''' Sceglie il file audio di un'etichetta che ne tiene il percorso con i segnaposti [APPLICATION]\ e
+  ''' [PROGRAMDATA]\. La finestra si apre nella cartella dei suoni, col file attuale scelto se esiste
+  ''' ancora. Il file scelto torna con i segnaposti, confrontati senza distinzione di maiuscole e con
+  ''' il resto del percorso com'è, così resta valido se la cartella si sposta.
+  ''' </summary>
+  Public Sub ScegliFileSuono(dialogo As OpenFileDialog, lbl As Label)
+    Dim testo As String = Replace(lbl.Text, "[APPLICATION]\", Application.StartupPath)
+    testo = Replace(testo, "[PROGRAMDATA]\", GLOBAL_cartellafilescomuni)
+    dialogo.InitialDirectory = GLOBAL_cartellafilescomuni & GLOB_SOUNDS_FOLDER_NAME
+    dialogo.FileName = If(IO.File.Exists(testo), testo, "")
+    dialogo.Filter = My.Resources.RisorseBT.File_Audio_Filter
+    If dialogo.ShowDialog = DialogResult.OK Then
+      testo = Replace(dialogo.FileName, Application.StartupPath, "[APPLICATION]\", 1, -1, CompareMethod.Text)
+      lbl.Text = Replace(testo, GLOBAL_cartellafilescomuni, "[PROGRAMDATA]\", 1, -1, CompareMethod.Text)
+    End If
+  End Sub
+
   '''<summary>
   '''Ritorna un intero da una stringa numerica
   '''</summary>
