@@ -123,38 +123,17 @@ Partial Public Class frmOpzioni
 
         BtnCFGSave.Image = My.Resources.RisorseBT._16_save
         BtnCFGRename.Image = My.Resources.RisorseBT._16_rename
+        ' One image serves every default button; the dark theme inverts it and the bin once.
+        Dim imgDefault As Image = My.Resources.RisorseBT._16_restore_default
+        Dim imgCestino As Image = My.Resources.RisorseBT._16_trash
         If GLOB_ISTEMASCURO = True Then
-            ' The image is inverted once and the same instance is shared by the other
-            ' default buttons.
-            BtnDefaultColors.Image = InvertImageColors(My.Resources.RisorseBT._16_restore_default)
-            BtnSC_Default.Image = BtnDefaultColors.Image
-            BtnDefaultRaceTimes.Image = BtnDefaultColors.Image
-            BtnDefaultMkt.Image = BtnDefaultColors.Image
-            BtnDefaultGen.Image = BtnDefaultColors.Image
-            BtnDefaultLive.Image = BtnDefaultColors.Image
-            BtnDefaultBF.Image = BtnDefaultColors.Image
-            BtnDefaultGrid.Image = BtnDefaultColors.Image
-            BtnDefaultTrading.Image = BtnDefaultColors.Image
-            BtnDefaultCO.Image = BtnDefaultColors.Image
-            BtnDefaultGrafici.Image = BtnDefaultColors.Image
-            BtnDefaultLadder.Image = BtnDefaultColors.Image
-            BtnCFGDelete.Image = InvertImageColors(My.Resources.RisorseBT._16_trash)
-
-        Else
-            BtnDefaultColors.Image = My.Resources.RisorseBT._16_restore_default
-            BtnSC_Default.Image = My.Resources.RisorseBT._16_restore_default
-            BtnDefaultRaceTimes.Image = My.Resources.RisorseBT._16_restore_default
-            BtnDefaultMkt.Image = My.Resources.RisorseBT._16_restore_default
-            BtnDefaultGen.Image = My.Resources.RisorseBT._16_restore_default
-            BtnDefaultLive.Image = My.Resources.RisorseBT._16_restore_default
-            BtnDefaultBF.Image = My.Resources.RisorseBT._16_restore_default
-            BtnDefaultGrid.Image = My.Resources.RisorseBT._16_restore_default
-            BtnDefaultTrading.Image = My.Resources.RisorseBT._16_restore_default
-            BtnDefaultCO.Image = My.Resources.RisorseBT._16_restore_default
-            BtnDefaultGrafici.Image = My.Resources.RisorseBT._16_restore_default
-            BtnDefaultLadder.Image = My.Resources.RisorseBT._16_restore_default
-            BtnCFGDelete.Image = My.Resources.RisorseBT._16_trash
+            imgDefault = InvertImageColors(imgDefault)
+            imgCestino = InvertImageColors(imgCestino)
         End If
+        For Each pulsante As Button In {BtnDefaultColors, BtnSC_Default, BtnDefaultRaceTimes, BtnDefaultMkt, BtnDefaultGen, BtnDefaultLive, BtnDefaultBF, BtnDefaultGrid, BtnDefaultTrading, BtnDefaultCO, BtnDefaultGrafici, BtnDefaultLadder}
+            pulsante.Image = imgDefault
+        Next
+        BtnCFGDelete.Image = imgCestino
 
         ' MODOXTRADER takes precedence, so in that mode the IT and ES branches below never run and
         ' they do not remove the race-times tab. If no branch matches, HelpNamespace keeps its
