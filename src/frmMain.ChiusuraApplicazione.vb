@@ -167,6 +167,7 @@ Partial Public Class frmMain
 
             If File.Exists(GLOBAL_cartellafilescomuni & "TSMarkers.dat") Then
                 Dim s As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+                s.Binder = New BinderTipiConsentiti
                 Dim aStreamFromFile As FileStream
 
                 aStreamFromFile = New FileStream(GLOBAL_cartellafilescomuni & "TSMarkers.dat", FileMode.Open, FileAccess.Read)

@@ -302,6 +302,7 @@ Partial Public Class frmMain
 
             If IO.File.Exists(filepath) Then
                 Dim bf As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
+                bf.Binder = New BinderTipiConsentiti
                 Using fs As New IO.FileStream(filepath, IO.FileMode.Open, IO.FileAccess.Read)
                     ' A zero-length file is skipped rather than deserialized.
                     If fs.Length > 0 Then

@@ -240,6 +240,7 @@ Partial Public Class frmMain
             Dim fileFiltri As String = GLOBAL_cartellafilescomuni & "marketfilters.dat"
             If File.Exists(fileFiltri) Then
                 Dim binFiltri As New BinaryFormatter
+                binFiltri.Binder = New BinderTipiConsentiti
                 Using fsFiltri As New FileStream(fileFiltri, FileMode.Open, FileAccess.Read)
                     fsFiltri.Position = 0
                     ListaFiltriMercati = binFiltri.Deserialize(fsFiltri)
@@ -270,6 +271,7 @@ Partial Public Class frmMain
             Dim fileShortCut As String = GLOBAL_cartellafilescomuni & "shortcuts.dat"
             If File.Exists(fileShortCut) Then
                 Dim binFmr As New BinaryFormatter
+                binFmr.Binder = New BinderTipiConsentiti
                 Using fsPreferiti As New FileStream(fileShortCut, FileMode.Open, FileAccess.Read)
                     Try
                         fsPreferiti.Position = 0
@@ -336,6 +338,7 @@ Partial Public Class frmMain
 
             If File.Exists(fileSaldo) Then
                 Dim binF As New BinaryFormatter
+                binF.Binder = New BinderTipiConsentiti
                 Using fs As New FileStream(fileSaldo, FileMode.Open, FileAccess.Read)
                     fs.Position = 0
                     listaSaldo = binF.Deserialize(fs)

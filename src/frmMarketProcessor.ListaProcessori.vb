@@ -170,6 +170,7 @@ Partial Public Class frmMarketProcessor
             If File.Exists(nomefile) Then
 
                 Dim formatter As Runtime.Serialization.Formatters.Binary.BinaryFormatter = New Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+                formatter.Binder = New BinderTipiConsentiti
 
                 Dim stream As FileStream = New FileStream(nomefile, FileMode.Open, FileAccess.Read)
 

@@ -461,6 +461,7 @@ Public Class frmSelColonne
             Dim filedest As String = GLOBAL_cartellafilescomuni & "MonitorCFG.dat"
             If System.IO.File.Exists(filedest) Then
                 Dim bf1 As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+                bf1.Binder = New BinderTipiConsentiti
                 Using fs1 As New System.IO.FileStream(filedest, System.IO.FileMode.Open, System.IO.FileAccess.Read)
                     fs1.Position = 0
                     listaCFGMonitor = bf1.Deserialize(fs1)

@@ -567,6 +567,7 @@ Public Class frmTT
         Try
             ' deserializza il file e lo carica in TabellaTrader
             Dim interf_formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+            interf_formatter.Binder = New BinderTipiConsentiti
             ' Open the file containing the serialized data.
             Using fs As New FileStream(nomefile, FileMode.Open, FileAccess.Read)
             Dim tts As New clTT

@@ -7,6 +7,7 @@ Partial Public Module modOpzioni
     Public Function LeggiSetOpzioniDaFile(nomefile As String) As SetOpzioni
         Try
             Dim formatter As New BinaryFormatter
+            formatter.Binder = New BinderTipiConsentiti
             Using fs As New FileStream(nomefile, FileMode.Open, FileAccess.Read)
                 Return CType(formatter.Deserialize(fs), SetOpzioni)
             End Using

@@ -753,6 +753,7 @@ Public Module modSegnali
                 Dim nome As String = GLOBAL_cartellafilescomuni & "tipssources.dat"
                 If IO.File.Exists(nome) Then
                     Dim formatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
+                    formatter.Binder = New BinderTipiConsentiti
                     Dim stream As New IO.FileStream(nome, IO.FileMode.Open, IO.FileAccess.Read)
                     stream.Position = 0
                     Try
@@ -776,6 +777,7 @@ Public Module modSegnali
                 nome = GLOBAL_cartellafilescomuni & "tipslist.dat"
                 If IO.File.Exists(nome) Then
                     Dim formatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
+                    formatter.Binder = New BinderTipiConsentiti
                     Dim stream As New IO.FileStream(nome, IO.FileMode.Open, IO.FileAccess.Read)
                     stream.Position = 0
                     Try

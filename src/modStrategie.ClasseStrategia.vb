@@ -202,6 +202,7 @@ Partial Public Module modStrategie
         Try
 
             Dim binary As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+            binary.Binder = New BinderTipiConsentiti
 
             If System.IO.File.Exists(nomefile) = True Then
 
