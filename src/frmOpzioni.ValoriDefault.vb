@@ -454,10 +454,10 @@ Partial Public Class frmOpzioni
         cmbquoteTendenza.SelectedIndex = 0
 
         NudSchedaLadder1.Value = 255
-        NudSchedaLadder1.Value = 255
-        NudSchedaLadder1.Value = 255
-        NudSchedaLadder1.Value = 255
-        NudSchedaLadder1.Value = 100
+        NudSchedaLadder2.Value = 255
+        NudSchedaLadder3.Value = 255
+        NudSchedaLadder4.Value = 255
+        NudSchedaLadder5.Value = 100
 
         chkQuotaPiazzaSL.Checked = True
         chkTrackingMouse.Checked = True
