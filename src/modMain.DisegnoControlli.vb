@@ -208,7 +208,8 @@ Partial Public Module modMain
     End Function
 
     ''' <summary>
-    ''' Returns True only when every enabled check passes (after nega). Any exception gives False.
+    ''' Returns True when every enabled check passes; with nega, when any of them fails. Any
+    ''' exception gives False.
     ''' </summary>
     Public Function ApplicaFiltroSelezioniARunner(ByRef fi As clFiltroSelezioni, ByRef mb As MarketBook, ByRef mc As MarketCatalogue, ByRef fm As clFiltroMercati, indicerunner_catb1 As Integer) As Boolean
         Try
@@ -226,27 +227,26 @@ Partial Public Module modMain
                 ' 3.02 fails.
                 passafiltro = fi.minLTP <= runnerTrovato.lastPriceTraded And fi.maxLTP >= runnerTrovato.lastPriceTraded
             End If
-            If passafiltro = False Then Return False
+            If passafiltro = False Then Return fi.nega
             If fi.bAVTOBACK = True Then
                 ' An empty or missing back ladder counts as price 0, so such a runner passes only
                 ' when minAVTOBACK is 0 or less.
                 Dim disponibileback As Decimal = If(runnerTrovato.ex.availableToBack IsNot Nothing AndAlso runnerTrovato.ex.availableToBack.Count > 0, runnerTrovato.ex.availableToBack(0).price, 0)
                 passafiltro = fi.minAVTOBACK <= disponibileback And fi.maxAVTOBACK >= disponibileback
             End If
-            If passafiltro = False Then Return False
+            If passafiltro = False Then Return fi.nega
             If fi.bAVTOLAY = True Then
                 ' Same rule for the lay side: no offers means price 0.
                 Dim disponibilelay As Decimal = If(runnerTrovato.ex.availableToLay IsNot Nothing AndAlso runnerTrovato.ex.availableToLay.Count > 0, runnerTrovato.ex.availableToLay(0).price, 0)
                 passafiltro = fi.minAVTOLAY <= disponibilelay And fi.maxAVTOLAY >= disponibilelay
             End If
-            If passafiltro = False Then Return False
+            If passafiltro = False Then Return fi.nega
 
             If fi.bAbbinate = True Then
                 passafiltro = runnerTrovato.totalMatched >= fi.minAbbinate And runnerTrovato.totalMatched <= fi.maxAbbinate
             End If
-            ' Earlier failures return False before this point, so nega only flips the outcome once
-            ' the LTP, back and lay checks have passed; a runner failing any of those is rejected
-            ' whatever nega says.
+            ' A failing LTP, back or lay check has already returned nega, so here nega flips the
+            ' outcome of all the enabled checks together.
             If fi.nega = True Then passafiltro = Not passafiltro
             If passafiltro = False Then Return False
 
