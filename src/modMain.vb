@@ -233,7 +233,7 @@ Partial Public Module modMain
     Public Function GetOnlyVisibleLVItembyTag(ByRef lv As ListView, ByVal tag As String) As ListViewItem
         Try
             'raggruppo le discipline e i mercati
-            Dim collection = From item As ListViewItem In lv.Items.Cast(Of ListViewItem) Where item.Tag Is tag Select item
+            Dim collection = From item As ListViewItem In lv.Items.Cast(Of ListViewItem) Where Equals(item.Tag, tag) Select item
 
             ' Any runs the query once, and FirstOrDefault then runs it again. If nothing
             ' matches, the result is Nothing either way.
