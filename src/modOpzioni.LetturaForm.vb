@@ -257,7 +257,7 @@ Partial Public Module modOpzioni
             .schedaLog = f_opt.chkFMKTSchedaLog.Checked
             .schedaRiepilogo = f_opt.chkFMKTSchedaRiepilogo.Checked
             ' Predictor page flag.
-            .schedaPredictor = f_opt.chkFMKTSchedaRiepilogo.Checked
+            .schedaPredictor = f_opt.chkFMKTPredictor.Checked
             .schedaPending = f_opt.chkFMKTPending.Checked
 
             ' The first checked radio decides. If none is checked, PaginaApertura keeps its
