@@ -133,4 +133,14 @@ Public Class Lavoro05Eventi
         Assert.Equal(guasto, IO.File.ReadAllBytes(nome))
     End Sub
 
+    <Fact>
+    Public Sub FiltroSelezioniNegato_PassaLaSelezioneFuoriDalleQuote()
+        ' "Nega" con la sola ultima quota fra 2 e 3: passa la selezione a 5, non quella a 2,5
+        Dim filtro As New clFiltroSelezioni With {.bLTP = True, .minLTP = 2D, .maxLTP = 3D, .nega = True}
+        Dim mc As New MarketCatalogue With {.runners = New List(Of RunnerCatalog) From {New RunnerCatalog With {.selectionId = 1}, New RunnerCatalog With {.selectionId = 2}}}
+        Dim mb As New MarketBook With {.runners = New List(Of Runner) From {New Runner With {.selectionId = 1, .lastPriceTraded = 5}, New Runner With {.selectionId = 2, .lastPriceTraded = 2.5}}}
+        Assert.True(ApplicaFiltroSelezioniARunner(filtro, mb, mc, Nothing, 1))
+        Assert.False(ApplicaFiltroSelezioniARunner(filtro, mb, mc, Nothing, 2))
+    End Sub
+
 End Class

@@ -218,4 +218,13 @@ Public Class Lavoro13Monitor
         End Try
     End Sub
 
+    <Fact>
+    Public Sub VoceCercataPerTag_TrovataConUnaStringaUguale()
+        ' il tag cercato ha lo stesso testo, ma non è la stessa istanza di stringa
+        Dim lv As New ListView
+        Dim voce = lv.Items.Add("Inter v Milan")
+        voce.Tag = "1.200000002"
+        Assert.Same(voce, GetOnlyVisibleLVItembyTag(lv, New String("1.200000002".ToCharArray())))
+    End Sub
+
 End Class

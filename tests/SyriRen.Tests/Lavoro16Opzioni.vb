@@ -82,4 +82,46 @@ Public Class Lavoro16Opzioni
         End Try
     End Sub
 
+    <Fact>
+    Public Sub PredefinitiLadder_OgniAltezzaDiSchedaAlSuoValore()
+        amb.Accedi()
+        Principale()
+        Dim altezze As Decimal() = AmbienteProva.SuUI(Function()
+                                                          Dim opz As New frmOpzioni
+                                                          opz.Inizializza()
+                                                          opz.NudSchedaLadder2.Value = 50
+                                                          opz.NudSchedaLadder5.Value = 50
+                                                          Chiama(opz, "BtnDefaultLadder_Click", Nothing, EventArgs.Empty)
+                                                          Dim r = {opz.NudSchedaLadder1.Value, opz.NudSchedaLadder2.Value, opz.NudSchedaLadder3.Value, opz.NudSchedaLadder4.Value, opz.NudSchedaLadder5.Value}
+                                                          opz.Dispose()
+                                                          Return r
+                                                      End Function)
+        ' gli stessi valori che la lettura dell'INI dà in mancanza delle chiavi
+        Assert.Equal({255D, 255D, 255D, 255D, 100D}, altezze)
+    End Sub
+
+    <Fact>
+    Public Sub SchedaPredictor_LettaDalSuoControllo()
+        amb.Accedi()
+        Principale()
+        Dim vecchi = (BTOptions.FinestraMercato.schedaRiepilogo, BTOptions.FinestraMercato.schedaPredictor)
+        Try
+            ' riepilogo sì, predictor no: ognuna delle due schede resta com'era
+            AmbienteProva.SuUI(Sub()
+                                   BTOptions.FinestraMercato.schedaRiepilogo = True
+                                   BTOptions.FinestraMercato.schedaPredictor = False
+                                   Dim opz As New frmOpzioni
+                                   opz.Inizializza()
+                                   DaSetOpzioniAFRMOpzioni(opz, BTOptions)
+                                   DaFRMOpzioniASetOpzioni(opz, BTOptions, False)
+                                   opz.Dispose()
+                               End Sub)
+            Assert.True(BTOptions.FinestraMercato.schedaRiepilogo)
+            Assert.False(BTOptions.FinestraMercato.schedaPredictor)
+        Finally
+            BTOptions.FinestraMercato.schedaRiepilogo = vecchi.Item1
+            BTOptions.FinestraMercato.schedaPredictor = vecchi.Item2
+        End Try
+    End Sub
+
 End Class
