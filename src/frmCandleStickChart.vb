@@ -23,6 +23,10 @@ Public Class frmCandleStickChart
     Private rsifirstcalc As Boolean
     Private avgpos As Double
     Private avgneg As Double
+    ' Averages as of the candle before the last one computed: that candle may still be forming,
+    ' so the next call computes it again from these.
+    Private avgposprec As Double
+    Private avgnegprec As Double
 
     Public Sub New()
 
@@ -486,22 +490,29 @@ Public Class frmCandleStickChart
             Dim ribassi(pos) As Double
 
             ' Preserve keeps RSI values computed on earlier calls, so the incremental pass only
-            ' has to fill the last slot. The array length always equals the candle count of the
-            ' runner.
+            ' has to fill the slots from the last one computed before. The array length always
+            ' equals the candle count of the runner.
+            Dim posprec As Integer = If(rsi Is Nothing, 0, rsi.Length - 1)
             ReDim Preserve rsi(pos)
 
             Dim periodi As Integer
             periodi = BTCint(TSCMB_NPeriodiRSI.SelectedItem)
-            ' rsifirstcalc is False after RicreaPlots resets it; then the averages restart from
-            ' zero and the whole history is walked again.
+            ' rsifirstcalc is False after RicreaPlots resets it, or when the last candle computed
+            ' was the one that seeded the averages; then the averages restart from zero and the
+            ' whole history is walked again.
+            If posprec <= periodi Then rsifirstcalc = False
             If rsifirstcalc = False Then
                 avgpos = 0
                 avgneg = 0
+            Else
+                avgpos = avgposprec
+                avgneg = avgnegprec
             End If
             ' On the first pass the loop starts at 1 because each step needs the previous close;
-            ' once seeded, only the last index pos is recomputed. Each call therefore advances the
-            ' smoothed averages by one step.
-            For i = IIf(rsifirstcalc = False, 1, pos) To pos
+            ' once seeded, it starts again from the last candle computed before (it may have
+            ' changed since, while still forming), so a call with the same candle count does not
+            ' advance the smoothed averages twice.
+            For i = IIf(rsifirstcalc = False, 1, posprec) To pos
                 Dim delta As Double = myval(i) - (myval(i - 1))
                 Dim positivo As Double
                 Dim negativo As Double
@@ -530,13 +541,14 @@ Public Class frmCandleStickChart
                     Else
                         'ricorda EWMa = EWM(i - 1) + a(t)/n = EWM(i - 1) *(n-1)/n + a(t)/n
 
+                        avgposprec = avgpos
+                        avgnegprec = avgneg
                         avgpos = avgpos * (periodi - 1) / periodi + rialzi(i) / periodi
                         avgneg = avgneg * (periodi - 1) / periodi + ribassi(i) / periodi
-                        ' Guards the division when there were no losses in the window; in that
-                        ' case the entry keeps whatever it already held (0 for a newly added
-                        ' slot).
-                        If avgneg > 0 Then rsi(i) = 100 - (100 / (1 + (avgpos / avgneg)))
                     End If
+                    ' With no losses in the window the RSI is 100, and 0 when the price did not
+                    ' move at all.
+                    rsi(i) = If(avgneg > 0, 100 - (100 / (1 + (avgpos / avgneg))), If(avgpos > 0, 100, 0))
                 End If
             Next
         Catch ex As Exception

@@ -1,7 +1,8 @@
 ' Lavoro 20, grafici: la finestra frmChart aperta sul mercato (SetDatiMercato, come dal menu della
 ' finestra del mercato) disegna lo storico del mercato: a ogni campione del timer dello storico il
 ' mercato avvisa il grafico, che passa al grafico (stand-in di ScottPlot) le serie delle selezioni.
-' Il traderscopio della finestra del mercato ha l'altezza per le righe delle selezioni.
+' Il traderscopio della finestra del mercato ha l'altezza per le righe delle selezioni. Il grafico a
+' candele (frmCandleStickChart) calcola l'RSI delle chiusure della selezione.
 Imports SyriRen
 
 <Collection("Betfair")>
@@ -46,5 +47,53 @@ Public Class Lavoro20Grafici
                                        End Function)
         Assert.True(esito.Item1 >= esito.Item2, esito.ToString())
     End Sub
+
+    <Fact>
+    Public Sub RSIDellaCandelaInFormazioneContataUnaVolta()
+        ' l'ultima candela si muove e l'evento delle candele arriva due volte con lo stesso numero
+        ' di candele: l'RSI resta quello ricalcolato da capo (RicreaPlots)
+        Dim esito = RSICandele({10, 11, 10, 12, 11, 13, 12}, Sub(f, candele)
+                                                               candele.Last.Close = 14
+                                                               Chiama(f, "m_btmercato_EventoAddOHLC", Campo(f, "m_btmercato"))
+                                                               Chiama(f, "m_btmercato_EventoAddOHLC", Campo(f, "m_btmercato"))
+                                                           End Sub)
+        Assert.Equal(esito.Item2.Last, esito.Item1.Last)
+    End Sub
+
+    <Fact>
+    Public Sub RSIACentoSeLaQuotaSaleSempre()
+        Dim esito = RSICandele({10, 11, 12, 13, 14, 15, 16, 17}, Sub(f, candele)
+                                                                   End Sub)
+        Assert.Equal({100.0, 100.0, 100.0}, esito.Item2.Skip(5))
+    End Sub
+
+    ''' <summary>
+    ''' Apre frmCandleStickChart sulla prima selezione, con candele dalle chiusure date e RSI a 5
+    ''' periodi, esegue azione e restituisce l'RSI dopo l'azione e quello ricalcolato da capo.
+    ''' </summary>
+    Private Function RSICandele(chiusure As Double(), azione As Action(Of frmCandleStickChart, List(Of BT_OHLC))) As (Double(), Double())
+        Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
+        Return AmbienteProva.SuUI(Function()
+                                      Dim r = m.BTRunner(1)
+                                      Dim candele = r.listaOHLC, volumi = r.listaVolumiOHLC
+                                      r.listaOHLC = chiusure.Select(Function(c, i) New BT_OHLC With {.Open = c, .High = c, .Low = c, .Close = c, .DateTime = Date.Today.AddMinutes(i), .TimeSpan = TimeSpan.FromMinutes(1)}).ToList
+                                      r.listaVolumiOHLC = chiusure.Select(Function(c) 0.0).ToList
+                                      Dim f As New frmCandleStickChart
+                                      Try
+                                          f.setMercato(m, 1)
+                                          ' l'indice 1 della tendina è il periodo 5
+                                          f.TSCMB_NPeriodiRSI.SelectedIndex = 1
+                                          Chiama(f, "RicreaPlots")
+                                          azione(f, r.listaOHLC)
+                                          Dim dopo = CType(Campo(f, "rsi"), Double()).ToArray
+                                          Chiama(f, "RicreaPlots")
+                                          Return (dopo, CType(Campo(f, "rsi"), Double()).ToArray)
+                                      Finally
+                                          f.Dispose()
+                                          r.listaOHLC = candele
+                                          r.listaVolumiOHLC = volumi
+                                      End Try
+                                  End Function)
+    End Function
 
 End Class
