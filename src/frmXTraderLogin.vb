@@ -126,8 +126,9 @@ Public Class frmXTraderLogin
                         ' Get cookie header and remove possible additional whitespace or ";"
                         Dim cookieHeader As String = cookieStringBuilder.ToString().TrimEnd(New Char() {" "c, ";"c})
 
-                        ' Only a cookie string that begins with the session identifier is parsed
-                        If cookieHeader.StartsWith("ssoid=") Then
+                        ' The cookie string is parsed only once it holds the session identifier,
+                        ' in whatever position
+                        If cookies.Exists(Function(c) c.Name = "ssoid") Then
                             Try
                                 ' Parse cookie header, extract Betfair SSOID and assign it to global variable (the following function returns false if errorCode<>"")
                                 If ParseCookie(cookieHeader) Then
