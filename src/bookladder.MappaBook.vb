@@ -18,9 +18,9 @@ Partial Public Class bookladder
 
         Catch ex As Exception
 
+            MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
             Dim currentMethod As System.Reflection.MethodBase = System.Reflection.MethodInfo.GetCurrentMethod()
-            Dim paramNames As String = String.Join(",", currentMethod.GetParameters.Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray())
-            String.Format("{0}.{1}({2})", currentMethod.ReflectedType.FullName, currentMethod.Name, paramNames)
+            LogError(ex, currentMethod)
 
         End Try
     End Sub

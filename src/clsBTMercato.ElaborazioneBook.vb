@@ -977,7 +977,7 @@ Partial Public Class clsBTMercato
 
         Catch ex As Exception
             Dim metodo As System.Reflection.MethodBase = System.Reflection.MethodBase.GetCurrentMethod()
-            Dim firmaMetodo As String = String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(p) p.ParameterType.Name).ToArray()))
+            LogError(ex, metodo)
             ' ultimoAggBook is updated even when processing fails, and the exception goes no
             ' further.
             ultimoAggBook = Now

@@ -192,7 +192,8 @@ Partial Public Class clsBTMercato
 
         Catch ex As Exception
             Dim metodo As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, metodo)
+            m_OrdiniFalliti.Add(idist)
         End Try
 
     End Sub
@@ -289,7 +290,8 @@ Partial Public Class clsBTMercato
 
         Catch ex As Exception
             Dim metodo As Reflection.MethodBase = Reflection.MethodBase.GetCurrentMethod()
-            Call String.Format("{0}.{1}({2})", metodo.ReflectedType.FullName, metodo.Name, String.Join(",", metodo.GetParameters().Select(Function(o) String.Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
+            LogError(ex, metodo)
+            m_OrdiniFalliti.Add(iparametri.id)
         End Try
 
     End Sub

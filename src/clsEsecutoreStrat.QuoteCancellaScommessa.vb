@@ -246,10 +246,10 @@ Partial Public Class clsEsecutoreStrat
             End If
 
         Catch ex As Exception
-            ' Any exception ends the calculation here and is not rethrown. Bounds already assigned
-            ' before the failure are kept, and the rest keep the caller's values.
+            ' Any exception ends the calculation here and is logged, not rethrown. Bounds already
+            ' assigned before the failure are kept, and the rest keep the caller's values.
             Dim mthb As System.Reflection.MethodBase = System.Reflection.MethodInfo.GetCurrentMethod()
-            Dim PLoG As String = String.Format("{0}.{1}({2})", mthb.ReflectedType.FullName, mthb.Name, String.Join(",", (From [in] In mthb.GetParameters Select String.Format("{0} {1}", [in].ParameterType, [in].Name)).ToArray))
+            LogError(ex, mthb)
 
         End Try
 
