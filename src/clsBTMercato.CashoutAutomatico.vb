@@ -203,10 +203,9 @@ Partial Public Class clsBTMercato
                     If listaOrdini IsNot Nothing Then
                         ' An order passes if it is an executable LIMIT order priced between
                         ' minquota and maxquota inclusive, and its side matches latoSTRTG
-                        ' (Entrambi matches both sides). A non-zero sottotipo must also equal Val
-                        ' of the last character of customerStrategyRef, e.g. "ABC3" gives 3. A
-                        ' non-digit gives 0, which never matches.
-                        For Each ordcor In listaOrdini.FindAll(Function(m) m.orderType = OrderType.LIMIT AndAlso m.status = OrderStatus.EXECUTABLE AndAlso ((latoSTRTG = STRTG_tipoLato.Entrambi AndAlso (sottotipo = 0 OrElse sottotipo = Val(m.customerStrategyRef.Substring(m.customerStrategyRef.Length - 1)))) OrElse (m.side = If(latoSTRTG = STRTG_tipoLato.Banca, ModApiBetfair.Side.LAY, ModApiBetfair.Side.BACK) AndAlso (sottotipo = 0 OrElse sottotipo = Val(m.customerStrategyRef.Substring(m.customerStrategyRef.Length - 1))))) AndAlso m.price >= minquota AndAlso m.price <= maxquota)
+                        ' (Entrambi matches both sides). A non-zero sottotipo also picks only
+                        ' the orders with nothing matched (1) or only the partly matched ones (2).
+                        For Each ordcor In listaOrdini.FindAll(Function(m) m.orderType = OrderType.LIMIT AndAlso m.status = OrderStatus.EXECUTABLE AndAlso ((latoSTRTG = STRTG_tipoLato.Entrambi AndAlso (sottotipo = 0 OrElse sottotipo = If(m.sizeMatched = 0, 1, 2))) OrElse (m.side = If(latoSTRTG = STRTG_tipoLato.Banca, ModApiBetfair.Side.LAY, ModApiBetfair.Side.BACK) AndAlso (sottotipo = 0 OrElse sottotipo = If(m.sizeMatched = 0, 1, 2)))) AndAlso m.price >= minquota AndAlso m.price <= maxquota)
                             ' With solosetag set, only orders that ceOrdineTaggato reports as
                             ' carrying that tag are cancelled.
                             If solosetag = "" OrElse ceOrdineTaggato(ordcor.betId, solosetag) > 0 Then

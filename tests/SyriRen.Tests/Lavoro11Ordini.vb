@@ -50,6 +50,18 @@ Public Class Lavoro11Ordini
     End Sub
 
     <Fact>
+    Public Sub CancellaSoloNonAbbinateSenzaRiferimentoStrategia()
+        Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
+        ' Inter punta 3 € a 5,0 a mano (senza riferimento di strategia): resta in attesa, nulla abbinato
+        AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 5D, ModApiBetfair.Side.BACK, 3D, 1, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True))
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 1).Any(Function(o) o.price = 5 AndAlso o.sizeRemaining = 3 AndAlso o.status = ModApiBetfair.OrderStatus.EXECUTABLE)), AmbienteProva.UscitaServer())
+
+        ' "cancella le non abbinate per nulla" (sottotipo 1) la annulla
+        AmbienteProva.SuUI(Function() m.GestisciCancellaScommesse(1, STRTG_tipoLato.Entrambi, 1.01D, 1000D, STRTG_SottoTipoScNonAbb.Integre, ""))
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() Not AmbienteProva.Ordini(m, 1).Any(Function(o) o.price = 5 AndAlso o.sizeRemaining = 3 AndAlso o.status = ModApiBetfair.OrderStatus.EXECUTABLE)), AmbienteProva.UscitaServer())
+    End Sub
+
+    <Fact>
     Public Sub ListaScommesseAperteDentroLaFinestra()
         ' la colonna Cancella, l'ultima, si raggiunge scorrendo la lista, che sta nella finestra
         Dim dentro = AmbienteProva.SuUI(Function()
