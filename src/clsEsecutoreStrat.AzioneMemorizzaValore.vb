@@ -631,9 +631,9 @@ Partial Public Class clsEsecutoreStrat
 
                             Case modStrategie.STRTG_tipoSV_Selezione.Quota_Piu_Scambiata
                                 m_StoredValue_LetturaAggiornamento = m_mkt.CreaAggiornaStoredValue(
-                                                                                    m_SV.nomeValore, m_mkt.BTRunner(i).maxTradedPrice, modStrategie.STRTG_TipoStoredValue.tipo_odd,
+                                                                                    m_SV.nomeValore, getQuotaRiga(m_mkt.BTRunner(i).RIGAVOLMAX, m_mkt.RigaLadderMax = 349), modStrategie.STRTG_TipoStoredValue.tipo_odd,
                                                                                     i, m_SV.nota, m_SV.MemSuStrategia, m_SV.MemSuApplicazione, False, Me)
-                                sintesi &= m_mkt.BTRunner(i).maxTradedPrice.ToString
+                                sintesi &= getQuotaRiga(m_mkt.BTRunner(i).RIGAVOLMAX, m_mkt.RigaLadderMax = 349).ToString
 
                             Case modStrategie.STRTG_tipoSV_Selezione.Volume_Quota_Piu_Scambiata
                                 m_StoredValue_LetturaAggiornamento = m_mkt.CreaAggiornaStoredValue(

@@ -63,7 +63,7 @@ Partial Public Class clsEsecutoreStrat
             ' selections standing, and the assignment to sintesi replaces the text gathered for
             ' them.
             For Each idselez In idSelezioni
-                Dim stake As Decimal
+                Dim stake As Decimal = 0
                 If axp.tipostake = modStrategie.STRTG_tipoStake.fisso Then
                     stake = axp.stake
                 ElseIf axp.tipostake = modStrategie.STRTG_tipoStake.perccassa Then
@@ -111,8 +111,8 @@ Partial Public Class clsEsecutoreStrat
                 If stake = 0 Then Return False
 
                 Dim errMsg As String = ""
-                Dim BEST_q_attiva As Decimal
-                Dim BEST_q_piazza As Decimal
+                Dim BEST_q_attiva As Decimal = 0
+                Dim BEST_q_piazza As Decimal = 0
 
                 If Not AzionePiazzaScCondGetQuote(axp, cmercato, idselez, BEST_q_attiva, BEST_q_piazza, errMsg) Then
                     sintesi = errMsg

@@ -198,7 +198,7 @@ Partial Public Class clsEsecutoreStrat
                             End If
                         End If
                         '***** CALCOLO LO STAKE
-                        Dim stake As Decimal
+                        Dim stake As Decimal = 0
                         If parazione.tipostake = STRTG_tipoStake.fisso Then
                             stake = parazione.stake
                         ElseIf parazione.tipostake = STRTG_tipoStake.perccassa Then

@@ -91,7 +91,7 @@ Partial Public Class clsEsecutoreStrat
                         And (quota >= sgn.minPrice Or sgn.minPrice <= 0))) Then
 
                             'Quota rientra tra i limiti del segnale
-                            Dim stake As Decimal
+                            Dim stake As Decimal = 0
 
                             If parpiazza.stakepunta.tipostake = STRTG_tipoStake.fisso Then
                                 stake = parpiazza.stakepunta.stake
@@ -197,7 +197,7 @@ Partial Public Class clsEsecutoreStrat
                         Or (quota <= sgn.maxPrice And quota >= sgn.minPrice) _
                         Or (sgn.maxPrice < 0 And sgn.minPrice < 0)) Then
 
-                            Dim stake As Decimal
+                            Dim stake As Decimal = 0
 
                             'Quota rientra tra i limiti del segnale
                             If parpiazza.stakebanca.tipostake = STRTG_tipoStake.fisso Then

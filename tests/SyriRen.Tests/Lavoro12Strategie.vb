@@ -1,8 +1,10 @@
 ' Lavoro 12: le strategie. Le condizioni si valutano sul mercato aperto con l'esecutore del mercato
 ' (verificaSingolaCondizione, come il tester delle condizioni): formula con le variabili del
 ' mercato e con un valore memorizzato di testo, numero di selezioni, negazione. Una regola che
-' punta e poi arresta la strategia invia la puntata nello stesso ciclo. Una strategia salvata su
-' file si rilegge uguale. Nel gestore delle strategie aperto dalla finestra principale la finestra
+' punta e poi arresta la strategia invia la puntata nello stesso ciclo. Una condizionata con lo stake
+' memorizzato sulla selezione non parte sulla selezione che non lo ha; memorizzare la quota più
+' scambiata dà quella col volume maggiore. Una strategia salvata su file si rilegge uguale.
+' Nel gestore delle strategie aperto dalla finestra principale la finestra
 ' dell'albero nasce nel suo pannello e, dopo "Nuova strategia", vi sta dove l'utente clicca il
 ' nodo delle azioni; la lista delle strategie sta nel suo pannello e vi mostra la strategia appena
 ' creata. Nel dialogo della regola la fine "dall'avvio della strategia" si salva come tale e alla
@@ -77,6 +79,56 @@ Public Class Lavoro12Strategie
         Finally
             AmbienteProva.SuUI(Sub() ese.Strategia(False) = Nothing)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub CondizionataSenzaStakeMemorizzatoSullaSelezione()
+        Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
+        Dim ese As clsEsecutoreStrat = m.EsecutoriStrategia(0)
+        ' condizionate di punta a 1000 su Inter e Milan con lo stake memorizzato sulla selezione, che ha solo Inter
+        Dim s As New clStrategia With {.nome = "Stake memorizzato"}
+        s.ESEC_dicSelIDS("Inter e Milan") = New List(Of Integer) From {1, 2}
+        Dim az As New clAzione With {.ParametriAz = New clPA_PiazzaScCondizionata With {
+            .sceltaSelezione = STRTG_tipoSelezione.Qualsiasi_VM, .NomeVMIDsel = "Inter e Milan", .lato = STRTG_tipoLato.Punta,
+            .tipostake = STRTG_tipoStake.valoreMem, .svStakeDove = STRTG_SVDove.selezione, .svStakeNome = "Stake",
+            .tipoquota_A = STRTG_tipoQuotaScommessa.QuotaFissa, .quotaattivazione = 1000D, .tipoquota_P = STRTG_tipoQuotaScommessa.QuotaFissa, .quotapiazzamento = 1000D}}
+        Dim prima As List(Of clStopLoss) = AmbienteProva.SuUI(Function() m.mkt_stopLosses.ToList())
+        Try
+            Dim nuove As List(Of clStopLoss) = AmbienteProva.SuUI(Function()
+                                                                      ese.Strategia(False) = s
+                                                                      m.BTRunner(1).Runner_Stored_Values.Add(New clBT_StoredValue With {.nome = "Stake", .tipo = STRTG_TipoStoredValue.tipo_decimal, .valoredec = 2D})
+                                                                      Chiama(ese, "Azione_PIazzaScCond", az, False, "", "Stake memorizzato")
+                                                                      Return m.mkt_stopLosses.Except(prima).ToList()
+                                                                  End Function)
+            ' Milan non ha lo stake: su Milan non parte nulla
+            Assert.Contains(nuove, Function(sl) sl.iBTR = 1)
+            Assert.DoesNotContain(nuove, Function(sl) sl.iBTR = 2)
+        Finally
+            AmbienteProva.SuUI(Sub()
+                                   m.mkt_stopLosses.RemoveAll(Function(sl) Not prima.Contains(sl))
+                                   m.deleteStoredValue("Stake", 1)
+                                   ese.Strategia(False) = Nothing
+                               End Sub)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MemorizzaLaQuotaPiuScambiata()
+        Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
+        Dim ese As clsEsecutoreStrat = m.EsecutoriStrategia(0)
+        ' Inter ha scambiato 5200 a 2,1 e 3100 a 2,12 (dati.json): la quota più scambiata è 2,1
+        Dim az As New clAzione With {.ParametriAz = New clPA_StoredValues With {.nomeValore = "Più scambiata",
+            .sceltaSelezione = STRTG_tipoSelezione.PosBetfair, .valorepos = 1, .tipoValoreSelezione = STRTG_tipoSV_Selezione.Quota_Piu_Scambiata}}
+        Dim sv As clBT_StoredValue = AmbienteProva.SuUI(Function()
+                                                            ese.Strategia(False) = New clStrategia With {.nome = "Memorizza"}
+                                                            Chiama(ese, "Azione_MemorizzaValore", az, New clRegola, False, "")
+                                                            Return m.BTRunner(1).Runner_Stored_Values.Find(Function(v) v.nome = "Più scambiata")
+                                                        End Function)
+        AmbienteProva.SuUI(Sub()
+                               m.deleteStoredValue("Più scambiata", 1)
+                               ese.Strategia(False) = Nothing
+                           End Sub)
+        Assert.Equal(2.1D, sv.valoreodd)
     End Sub
 
     <Fact>
