@@ -9,8 +9,8 @@ Partial Class bookladder
     ''' it is expected as a 0–1 position across the cell.
     ''' </summary>
     Private Sub ClicksuCellaLadder(riga As Integer, colonna As Integer, pulsante As Windows.Forms.MouseButtons, perclarghezza As Decimal)
-        ' Any exception ends the click silently, and the steps after the failing one, including
-        ' the reselect, do not run.
+        ' Any exception ends the click with a message and a log entry, and the steps after the
+        ' failing one, including the reselect, do not run.
         Try
             ' The modifier keys are read once at the start and drive every branch below.
             Dim Ctrello As Boolean = ((Control.ModifierKeys And Keys.Control) = Keys.Control)
@@ -111,11 +111,9 @@ Partial Class bookladder
                             Else
                                 If lBTOrders IsNot Nothing Then
                                     Dim qq As Decimal = BLGetQuotaDaRiga(riga)
-                                    ' Without modifiers, the newest back order at this price is
-                                    ' cancelled. It is chosen by placedDate without the
-                                    ' sizeRemaining filter, so an order with nothing remaining can
-                                    ' be the one picked.
-                                    For Each bColl In lBTOrders.FindAll(Function(e) e.side = ModApiBetfair.Side.BACK And e.price = qq)
+                                    ' Without modifiers, the newest back order at this price that
+                                    ' still has size remaining is cancelled.
+                                    For Each bColl In lBTOrders.FindAll(Function(e) e.side = ModApiBetfair.Side.BACK And e.sizeRemaining > 0 And e.price = qq)
                                         If bbook Is Nothing Then
                                             bbook = bColl
                                         Else
@@ -250,7 +248,7 @@ Partial Class bookladder
                                 BL_BTmercato.CreaPendingDiScommesseSuRiga(riga, ModApiBetfair.Side.LAY, iBTR_selezionato)
                             Else
                                 Dim qq As Decimal = BLGetQuotaDaRiga(riga)
-                                For Each bColl In lBTOrders.FindAll(Function(e) e.side = ModApiBetfair.Side.LAY And e.price = qq)
+                                For Each bColl In lBTOrders.FindAll(Function(e) e.side = ModApiBetfair.Side.LAY And e.sizeRemaining > 0 And e.price = qq)
                                     If bbook Is Nothing Then
                                         bbook = bColl
                                     Else
@@ -457,6 +455,8 @@ Partial Class bookladder
             ' When the parent is a watch list, the control is reselected after the click.
             If TypeOf ParentForm Is frmWatchList Then Me.Select()
         Catch ex As Exception
+            MessaggioErroreTemporizzato(ex.Message, 300, 220, 10000, -1, -1, False)
+            LogError(ex, System.Reflection.MethodBase.GetCurrentMethod())
         End Try
     End Sub
 

@@ -322,7 +322,7 @@ Partial Public Class frmScommessaSingola
                         End If
 
                     ElseIf sender Is UDStake2 Then
-                        If RBPuntaBanca.Checked Or RBBancaPunta.Checked Or RBPBSubito.Checked Then
+                        If (RBPuntaBanca.Checked Or RBBancaPunta.Checked Or RBPBSubito.Checked) AndAlso ValoreDecDaTXT(UDQuota1.Text) > 0 Then
                             caricamento = True
                             CmbStakeTipo1.SelectedIndex = 0
 

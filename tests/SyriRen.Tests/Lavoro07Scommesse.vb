@@ -4,7 +4,9 @@
 ' scommessa condizionata già raggiunta dal libro parte una volta sola e lascia la lista del mercato;
 ' una condizionata inseguita segue la quota che si allontana e parte quando torna. Col trading subito
 ' la bancata e la sua contropuntata, in una sola chiamata, si confermano ciascuna col suo bet id. Nel
-' dialogo d'ordine una banca-punta senza puntata sulla prima gamba non si può inviare.
+' dialogo d'ordine una banca-punta senza puntata sulla prima gamba non si può inviare, e col trading
+' smart il secondo stake cambiato con la prima quota vuota non ferma i ricalcoli. Un clic sulla scala
+' annulla l'ordine ancora vivo, non uno più recente già abbinato alla stessa quota.
 Imports SyriRen
 
 <Collection("Betfair")>
@@ -24,6 +26,27 @@ Public Class Lavoro07Scommesse
 
         AmbienteProva.SuUI(Sub() m.CancellaScommesseSuRiga(CInt(getRigaQuota(3D, True)), ModApiBetfair.Side.BACK, 1))
         Assert.True(AmbienteProva.AttendiLibro(m, Function() Not AmbienteProva.Ordini(m, 1).Any(Function(o) o.price = 3 AndAlso o.sizeRemaining > 0)))
+    End Sub
+
+    <Fact>
+    Public Sub ClicSullaScalaAnnullaLOrdineAncoraVivo()
+        Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
+        ' Inter punta 2 € a 3,5: resta in attesa
+        AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 3.5D, ModApiBetfair.Side.BACK, 2D, 1, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True))
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 1).Any(Function(o) o.price = 3.5F AndAlso o.sizeRemaining = 2)), AmbienteProva.UscitaServer())
+        ' un aggiornamento del libro come dal timer del mercato porta l'ordine sulla scala
+        AmbienteProva.SuUIAttendi(Function() m.AggiornaMarkeBook())
+        AmbienteProva.SuUI(Sub()
+                               Dim f = Application.OpenForms.OfType(Of frmMercato).First(Function(x) x.FRMMKT_idMercato = "1.200000001")
+                               Dim lad = CType(Campo(f, "listaladders"), List(Of bookladder)).First(Function(l) CInt(Campo(l, "iBTR_selezionato")) = 1)
+                               ' il libro ha a 3,5 anche una puntata più recente già tutta abbinata
+                               Dim viva As BookOrder = AmbienteProva.Ordini(m, 1).First(Function(o) o.price = 3.5F AndAlso o.sizeRemaining = 2)
+                               AmbienteProva.Ordini(m, 1).Add(New BookOrder With {.betId = "999", .side = ModApiBetfair.Side.BACK, .price = 3.5F, .size = 2, .sizeMatched = 2,
+                                   .status = ModApiBetfair.OrderStatus.EXECUTION_COMPLETE, .placedDate = viva.placedDate.AddSeconds(1)})
+                               ' clic sinistro sulla colonna delle puntate, alla riga di 3,5
+                               Chiama(lad, "ClicksuCellaLadder", CInt(getRigaQuota(3.5D, True)), CInt(Campo(lad, "COLONNASCOMMESSEBACK")), MouseButtons.Left, 0.1D)
+                           End Sub)
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() Not AmbienteProva.Ordini(m, 1).Any(Function(o) o.price = 3.5F AndAlso o.sizeRemaining > 0)), AmbienteProva.UscitaServer())
     End Sub
 
     <Fact>
@@ -72,6 +95,32 @@ Public Class Lavoro07Scommesse
             ' il pulsante d'invio segue il libro del mercato, come a ogni suo aggiornamento
             AmbienteProva.SuUI(Sub() Chiama(f, "mybtmkt_ElaboratoBook", m))
             Assert.False(AmbienteProva.SuUI(Function() f.BtnInvia.Enabled))
+        Finally
+            AmbienteProva.SuUI(Sub()
+                                   Chiama(f, "BtnAnnulla_Click", Nothing, EventArgs.Empty)
+                                   f.Dispose()
+                               End Sub)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SecondoStakeConPrimaQuotaVuota()
+        Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
+        ' dialogo d'ordine punta-banca col trading smart: la prima quota è vuota, la seconda è 2,3
+        Dim f As frmScommessaSingola = AmbienteProva.SuUI(Function()
+                                                              Dim d As New frmScommessaSingola With {.caricamento = True}
+                                                              d.setModoOrdine(m, 1, False)
+                                                              d.RBPuntaBanca.Checked = True
+                                                              d.chkSmartTrading.Checked = True
+                                                              d.UDQuota1.Text = ""
+                                                              d.UDQuota2.SelectedItem = (2.3D).ToString("#.##", BTNUMBERFORMAT)
+                                                              d.caricamento = False
+                                                              Return d
+                                                          End Function)
+        Try
+            ' cambiato il secondo stake, il dialogo non resta in caricamento: i ricalcoli seguenti si fanno
+            AmbienteProva.SuUI(Sub() f.UDStake2.Value = 2D)
+            Assert.False(AmbienteProva.SuUI(Function() f.caricamento))
         Finally
             AmbienteProva.SuUI(Sub()
                                    Chiama(f, "BtnAnnulla_Click", Nothing, EventArgs.Empty)
