@@ -257,8 +257,10 @@ Public Class AmbienteProva
     Public Sub Dispose() Implements IDisposable.Dispose
         ' All'uscita Mono interrompe il thread d'interfaccia anche mentre disegna: con la sessione
         ' chiusa il gestore delle eccezioni non gestite del programma non apre la finestra modale
-        ' del logout, che terrebbe vivo il processo.
+        ' del logout, che terrebbe vivo il processo. Il recupero della sessione si segna già in corso
+        ' (2): la sessione chiusa non lo avvia dal timer di frmMain mentre il processo esce.
         sessToken = ""
+        StatoRilogin = 2
         Try
             If server IsNot Nothing AndAlso Not server.HasExited Then server.Kill()
         Catch
