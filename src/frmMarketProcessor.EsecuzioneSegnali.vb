@@ -135,6 +135,7 @@ Partial Public Class frmMarketProcessor
             Dim methodName As System.Reflection.MethodBase
             methodName = System.Reflection.MethodBase.GetCurrentMethod
             Dim sErrore As String = String.Format("{0}.{1}({2})", methodName.ReflectedType.FullName, methodName.Name, String.Join(",", (From x In methodName.GetParameters() Let p1 = String.Format("{0} {1}", x.ParameterType, x.Name) Select p1).ToArray()))
+            processore?.creaElementoLog(Now, sErrore & ": " & ex.Message)
         End Try
         Return False
     End Function
@@ -156,6 +157,7 @@ Partial Public Class frmMarketProcessor
             Dim methodName As System.Reflection.MethodBase
             methodName = System.Reflection.MethodBase.GetCurrentMethod
             Dim sErrore As String = String.Format("{0}.{1}({2})", methodName.ReflectedType.FullName, methodName.Name, String.Join(",", (From x In methodName.GetParameters() Let p1 = String.Format("{0} {1}", x.ParameterType, x.Name) Select p1).ToArray()))
+            processore?.creaElementoLog(Now, sErrore & ": " & ex.Message)
         End Try
         Return False
     End Function
