@@ -62,11 +62,14 @@ Partial Public Class clsBTMercato
                 oo.ScommessaPadreInSpostamento = True
             Next
 
+            ' Each stop loss's rows, prices and flag as they were before the shift.
+            Dim slPrimaDelloSpostamento As New List(Of (sl As clStopLoss, rigaesecuzione As Long, prezzoesecuzione As Decimal, rigaattivazione As Long, prezzoattivazione As Decimal, prezzooriginale As Decimal, spostamentopadre As Boolean))
             For Each ss As clStopLoss In mkt_stopLosses.FindAll(Function(x) listaidgiocate.Contains(x.idOrdinePadre))
 
+                slPrimaDelloSpostamento.Add((ss, ss.rigaesecuzione, ss.prezzoesecuzione, ss.rigaattivazione, ss.prezzoattivazione, ss.prezzooriginale, ss.SLspostamentopadre))
                 ss.SLspostamentopadre = True
                 ' The stop losses are shifted before the exchange answers. On no response or
-                ' failure they stay shifted.
+                ' failure they are put back after the call.
                 ss.prezzooriginale = nuovoPrezzo
 
                 'qui mi trovo il delta rispetto alla riga su cui è attivo o esegue.
@@ -103,6 +106,20 @@ Partial Public Class clsBTMercato
 
             ListaIBTRScommesseInCorso.Remove(iBTR)
             ImportoScommesseInCorso = Nothing
+
+            ' No response or failure: the old bet is taken as unchanged, so each stop loss gets
+            ' back its rows, prices and flag and is evaluated again. One deleted during the shift
+            ' stays deleted.
+            If rr Is Nothing OrElse rr.status = ModApiBetfair.ExecutionReportStatus.FAILURE Then
+                For Each prima In slPrimaDelloSpostamento
+                    prima.sl.rigaesecuzione = prima.rigaesecuzione
+                    prima.sl.prezzoesecuzione = prima.prezzoesecuzione
+                    prima.sl.rigaattivazione = prima.rigaattivazione
+                    prima.sl.prezzoattivazione = prima.prezzoattivazione
+                    prima.sl.prezzooriginale = prima.prezzooriginale
+                    prima.sl.SLspostamentopadre = prima.spostamentopadre
+                Next
+            End If
 
             Dim sl As String = $"{My.Resources.RisorseBT.SPOSTA_SCOMMESSA} | MarketId: {idMercato} | BetId: {String.Join(",", listaidgiocate)} | {My.Resources.RisorseBT.Quota}: {vecchioprezzo.ToString} --> {nuovoPrezzo.ToString}"
 
@@ -153,11 +170,10 @@ Partial Public Class clsBTMercato
                         End If
 
                     End If
-                    Dim ssl As clStopLoss = mkt_stopLosses.Find(Function(x) x.idOrdinePadre = vecchioid)
-                    If ssl IsNot Nothing Then
+                    For Each ssl As clStopLoss In mkt_stopLosses.FindAll(Function(x) x.idOrdinePadre = vecchioid)
                         ssl.TriggerIdFuturo = nuovoid
                         ssl.prezzooriginale = nuovoPrezzo
-                    End If
+                    Next
 
 
                     For Each ors As clScommessaDaRipetere In mkt_ordinidaripetere

@@ -2,7 +2,8 @@
 ' bancata sopra la quota di ingresso (tick di attivazione e di piazzamento delle opzioni); sulla stessa
 ' riga una seconda volta lo toglie. La voce "Cancella tutti gli stop loss" della finestra del mercato
 ' li toglie tutti e lascia le scommesse condizionate. Uno stop-loss inseguito segue la quota che va a
-' favore e parte quando va contro.
+' favore e parte quando va contro. Uno spostamento della puntata che il cambio rifiuta lascia lo
+' stop-loss alle sue quote.
 ' Annullate dal menu tutte le chiusure trade, l'elenco "In attesa" non ne tiene righe.
 ' Una chiusura trade si annulla dalla sua riga e non parte più; annullate per runner restano quelle
 ' degli altri.
@@ -96,6 +97,29 @@ Public Class Lavoro10StopLoss
         AmbienteProva.SuUI(Sub() m.CancellaScommesseSuRiga(CInt(getRigaQuota(3.25D, True)), ModApiBetfair.Side.BACK, 1))
         Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 1).Any(Function(o) o.side = ModApiBetfair.Side.LAY AndAlso o.price = 3.35F AndAlso o.sizeMatched = 2)), AmbienteProva.UscitaServer())
         Assert.DoesNotContain(sl, AmbienteProva.SuUI(Function() m.mkt_stopLosses.ToList()))
+    End Sub
+
+    <Fact>
+    Public Sub SpostamentoRifiutatoLasciaLoStopLoss()
+        Dim m As clsBTMercato = amb.Mercato("7", "33000004", "1.200000005")
+        ' Vento del Nord punta 2 € a 5 (non abbinata), con lo stop-loss 2 e 3 tick sopra: 5,2 e 5,3
+        AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 5D, ModApiBetfair.Side.BACK, 2D, 2, False, ModApiBetfair.PersistenceType.LAPSE, forzanotrading:=True, forzasilente:=True))
+        Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 2).Any(Function(o) o.price = 5 AndAlso o.sizeRemaining = 2)), AmbienteProva.UscitaServer())
+        BTOptions.Trading.SL_TICKS_ATTIVA = 2
+        BTOptions.Trading.SL_TICKS_PIAZZA = 3
+        Dim riga As Integer = CInt(getRigaQuota(5D, True))
+        AmbienteProva.SuUI(Sub() m.CreaSLDiScommesseSuRiga(riga, ModApiBetfair.Side.BACK, 2))
+        Dim sl As clStopLoss = AmbienteProva.SuUI(Function() m.mkt_stopLosses.Last())
+
+        ' spostata a 5,05 (fuori scala, come da un valore predefinito di una strategia): il cambio
+        ' rifiuta la sostituzione, la puntata resta a 5 e lo stop-loss alle sue quote
+        AmbienteProva.SuUI(Sub() m.GestisciSpostaScommessa(5D, 5.05D, ModApiBetfair.Side.BACK, 2))
+        Assert.True(AmbienteProva.Attendi(Function() Not m.ListaIBTRScommesseInCorso.Contains(2)))
+        Assert.Equal({riga - 2L, riga - 3L}, {sl.rigaattivazione, sl.rigaesecuzione})
+        Assert.Equal({5.2D, 5.3D, 5D}, {sl.prezzoattivazione, sl.prezzoesecuzione, sl.prezzooriginale})
+        Assert.False(sl.SLspostamentopadre)
+        AmbienteProva.SuUI(Sub() m.CreaSLDiScommesseSuRiga(riga, ModApiBetfair.Side.BACK, 2))
+        AmbienteProva.SuUI(Sub() m.CancellaScommesseSuRiga(riga, ModApiBetfair.Side.BACK, 2))
     End Sub
 
     <Fact>
