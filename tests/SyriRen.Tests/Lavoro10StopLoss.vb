@@ -111,8 +111,8 @@ Public Class Lavoro10StopLoss
         AmbienteProva.SuUI(Sub() m.CreaSLDiScommesseSuRiga(riga, ModApiBetfair.Side.BACK, 2))
         Dim sl As clStopLoss = AmbienteProva.SuUI(Function() m.mkt_stopLosses.Last())
 
-        ' spostata a 5,05 (fuori scala, come da un valore predefinito di una strategia): il cambio
-        ' rifiuta la sostituzione, la puntata resta a 5 e lo stop-loss alle sue quote
+        ' spostata a 5,05, che non è una quota della scala: il cambio rifiuta la sostituzione, la
+        ' puntata resta a 5 e lo stop-loss alle sue quote
         AmbienteProva.SuUI(Sub() m.GestisciSpostaScommessa(5D, 5.05D, ModApiBetfair.Side.BACK, 2))
         Assert.True(AmbienteProva.Attendi(Function() Not m.ListaIBTRScommesseInCorso.Contains(2)))
         Assert.Equal({riga - 2L, riga - 3L}, {sl.rigaattivazione, sl.rigaesecuzione})
