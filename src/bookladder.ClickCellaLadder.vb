@@ -29,17 +29,18 @@ Partial Class bookladder
                     ' A True flag skips that kind of item below. When two or three kinds share
                     ' the row, perclarghezza picks the one the click acts on. With only one kind,
                     ' no flag is set and that kind is handled.
-                    If .Map_OrdiniBQ(riga) > 0 AndAlso .MappaPendingBQ(riga) > 0 AndAlso .MappaSL_BQ(riga) = 0 Then
+                    ' Stop losses and conditional bets (SL plus SC) count together here.
+                    If .Map_OrdiniBQ(riga) > 0 AndAlso .MappaPendingBQ(riga) > 0 AndAlso (.MappaSL_BQ(riga) + .MappaSC_BQ(riga)) = 0 Then
                         ' The left half (below 0.5) acts on the bets and the right half on the
                         ' pending order.
                         If perclarghezza < 0.5 Then saltaPending = True Else saltaScommesse = True
                     End If
-                    If .Map_OrdiniBQ(riga) = 0 AndAlso .MappaPendingBQ(riga) > 0 AndAlso .MappaSL_BQ(riga) > 0 Then
+                    If .Map_OrdiniBQ(riga) = 0 AndAlso .MappaPendingBQ(riga) > 0 AndAlso (.MappaSL_BQ(riga) + .MappaSC_BQ(riga)) > 0 Then
                         ' The left half acts on the pending order and the right half on the stop
                         ' loss.
                         If perclarghezza < 0.5 Then saltaStopLoss = True Else saltaPending = True
                     End If
-                    If .Map_OrdiniBQ(riga) > 0 AndAlso .MappaPendingBQ(riga) = 0 AndAlso .MappaSL_BQ(riga) > 0 Then
+                    If .Map_OrdiniBQ(riga) > 0 AndAlso .MappaPendingBQ(riga) = 0 AndAlso (.MappaSL_BQ(riga) + .MappaSC_BQ(riga)) > 0 Then
                         ' The left half acts on the bets and the right half on the stop loss.
                         If perclarghezza < 0.5 Then saltaStopLoss = True Else saltaScommesse = True
                     End If
@@ -47,7 +48,7 @@ Partial Class bookladder
                     ' Below 0.33 only the bets are handled, from 0.33 to 0.66 only the pending
                     ' order, and from 0.66 up only the stop loss. For example, 0.5 sets
                     ' saltaScommesse and saltaStopLoss, so only the pending block runs.
-                    If .Map_OrdiniBQ(riga) > 0 AndAlso .MappaPendingBQ(riga) > 0 AndAlso .MappaSL_BQ(riga) > 0 Then
+                    If .Map_OrdiniBQ(riga) > 0 AndAlso .MappaPendingBQ(riga) > 0 AndAlso (.MappaSL_BQ(riga) + .MappaSC_BQ(riga)) > 0 Then
                         If perclarghezza < 0.33 Then
                             saltaStopLoss = True
                             saltaPending = True

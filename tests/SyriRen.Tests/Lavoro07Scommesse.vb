@@ -6,7 +6,8 @@
 ' la bancata e la sua contropuntata, in una sola chiamata, si confermano ciascuna col suo bet id. Nel
 ' dialogo d'ordine una banca-punta senza puntata sulla prima gamba non si può inviare, e col trading
 ' smart il secondo stake cambiato con la prima quota vuota non ferma i ricalcoli. Un clic sulla scala
-' annulla l'ordine ancora vivo, non uno più recente già abbinato alla stessa quota.
+' annulla l'ordine ancora vivo, non uno più recente già abbinato alla stessa quota; su una riga con
+' un pending e una condizionata, un clic sulla metà della condizionata lascia il pending.
 Imports SyriRen
 
 <Collection("Betfair")>
@@ -47,6 +48,41 @@ Public Class Lavoro07Scommesse
                                Chiama(lad, "ClicksuCellaLadder", CInt(getRigaQuota(3.5D, True)), CInt(Campo(lad, "COLONNASCOMMESSEBACK")), MouseButtons.Left, 0.1D)
                            End Sub)
         Assert.True(AmbienteProva.AttendiLibro(m, Function() Not AmbienteProva.Ordini(m, 1).Any(Function(o) o.price = 3.5F AndAlso o.sizeRemaining > 0)), AmbienteProva.UscitaServer())
+    End Sub
+
+    <Fact>
+    Public Sub ClicSullaMetaDellaCondizionataLasciaIlPending()
+        Dim m As clsBTMercato = amb.Mercato("1", "33000001", "1.200000001")
+        Dim t As clOPT_Trading = BTOptions.Trading
+        Dim prima = (t.TRADING_ATTIVO, t.TRADING_SUBITO, t.TRADING_TICKS, t.SL_ATTIVO)
+        Dim riga As Integer = CInt(getRigaQuota(1.93D, True))
+        Dim sc As clStopLoss = Nothing
+        Try
+            t.TRADING_ATTIVO = True : t.TRADING_SUBITO = False : t.TRADING_TICKS = 3 : t.SL_ATTIVO = False
+            ' Inter banca 2 € a 1,9 (non abbinata) col trading: la sua puntata d'uscita attende a 1,93
+            AmbienteProva.SuUI(Sub() m.MKT_gestisciPiazzaScommessa("", Nothing, 1.9D, ModApiBetfair.Side.LAY, 2D, 1, False, ModApiBetfair.PersistenceType.LAPSE, forzasilente:=True))
+            Assert.True(AmbienteProva.AttendiLibro(m, Function() AmbienteProva.Ordini(m, 1).Any(Function(o) o.price = 1.9F AndAlso o.sizeRemaining = 2)), AmbienteProva.UscitaServer())
+            Assert.True(AmbienteProva.Attendi(Function() m.mkt_pendingOrders.Any(Function(p) p.QuotaPendingRiga = riga AndAlso p.lato = ModApiBetfair.Side.BACK)))
+            ' e una bancata condizionata a 1,93, sotto la migliore quota per bancare (2,12): non parte
+            AmbienteProva.SuUI(Function() m.GestisciPiazzaScCondizionata(Nothing, "0", 1.93D, False, 2D, 1, True, 1.93D))
+            sc = AmbienteProva.SuUI(Function() m.mkt_stopLosses.Last())
+            ' un aggiornamento del libro come dal timer del mercato porta entrambe sulla scala, alla riga di 1,93
+            AmbienteProva.SuUIAttendi(Function() m.AggiornaMarkeBook())
+            ' clic sinistro sulla metà destra della cella nella colonna delle puntate, quella della
+            ' condizionata: il pending resta
+            AmbienteProva.SuUI(Sub()
+                                   Dim f = Application.OpenForms.OfType(Of frmMercato).First(Function(x) x.FRMMKT_idMercato = "1.200000001")
+                                   Dim lad = CType(Campo(f, "listaladders"), List(Of bookladder)).First(Function(l) CInt(Campo(l, "iBTR_selezionato")) = 1)
+                                   Chiama(lad, "ClicksuCellaLadder", riga, CInt(Campo(lad, "COLONNASCOMMESSEBACK")), MouseButtons.Left, 0.9D)
+                               End Sub)
+            Assert.True(AmbienteProva.SuUI(Function() m.mkt_pendingOrders.Any(Function(p) p.QuotaPendingRiga = riga AndAlso p.lato = ModApiBetfair.Side.BACK)))
+        Finally
+            t.TRADING_ATTIVO = prima.Item1 : t.TRADING_SUBITO = prima.Item2 : t.TRADING_TICKS = prima.Item3 : t.SL_ATTIVO = prima.Item4
+            AmbienteProva.SuUI(Sub()
+                                   If sc IsNot Nothing Then m.DeleteScommessaCond(sc.id)
+                                   m.CancellaScommesseSuRiga(CInt(getRigaQuota(1.9D, True)), ModApiBetfair.Side.LAY, 1)
+                               End Sub)
+        End Try
     End Sub
 
     <Fact>
