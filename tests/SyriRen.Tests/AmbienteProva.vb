@@ -43,6 +43,12 @@ Public Class AmbienteProva
         t.Start()
         pronto.WaitOne()
         contestoUI = contesto
+        ' All'uscita del processo il ciclo di messaggi termina prima che Mono interrompa i thread: un
+        ' thread d'interfaccia ancora vivo a volte non si lascia interrompere e Mono lo attende per sempre.
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub()
+                                                           contesto.Post(Sub() Application.ExitThread(), Nothing)
+                                                           t.Join(TimeSpan.FromSeconds(10))
+                                                       End Sub
     End Sub
 
     ''' <summary>Esegue f sul thread d'interfaccia e ne restituisce il risultato (eccezioni comprese).</summary>
