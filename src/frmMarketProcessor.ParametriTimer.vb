@@ -261,7 +261,6 @@ Partial Public Class frmMarketProcessor
             Next
         Catch ex As Exception
             Dim currentMethod = System.Reflection.MethodBase.GetCurrentMethod()
-            Dim currentMethodName = [String].Format("{0}.{1}({2})", currentMethod.ReflectedType.FullName, currentMethod.Name, [String].Join(",", currentMethod.GetParameters().[Select](Function(o) [String].Format("{0} {1}", o.ParameterType, o.Name)).ToArray()))
             LogError(ex, currentMethod)
         End Try
     End Sub
